@@ -1,0 +1,450 @@
+Friend Module modUSConstant
+#Region "GENERAL CONSTANTS FOR US RULES"
+    ' ** US registry entries.
+    Public Const US_CORRECTION_URL_O_ASP = "flgUSCorO.ASP"
+    Public Const US_SORT_SPECS = "US Sort Specifications" ' Sort option screen
+    Public Const US_SORT_MAIL_CLASS = "US Sort Mail Class"
+    ''' <summary>
+    ''' SECTION_US_SORT_OPTIONS and SECTION_US_CORRECTION_OPTIONS are subkeys of this key.
+    ''' </summary>
+    Public Const SECTION_US_DATA_OPTIONS As String = "SOFTWARE\Flagship\iAddress\Options\us"
+    Public Const PERIODICAL_PATH As String = "Periodical"             ' path of periodical DAT file
+    Public Const FIRST_CLASS_PATH As String = "FirstClass"             ' path of first class DAT file
+    Public Const STANDARD_PATH As String = "Standard Class"             ' path of standard DAT file
+    Public Const CASS_FORMS_PATH As String = "Cass Forms Path"             ' path of cass forms
+    Public Const LAST_US_PARAMETER_REPORT_SAVE_LOCATION As String = "Last_US_Parameter_Report_Save_Location"
+    Public Const LAST_US_QUALIFICATION_REPORT_SAVE_LOCATION As String = "Last_US_Qualification_Report_Save_Location"
+    Public Const DO_CREATE_CERTIFICATION_EXPORT_TABLE As String = "Do_Create_Certification_Export_Table"
+    Public Const DO_GET_FILE_VALUES_FORM_US_SORT_OPTIONS As String = "Do_Get_File_Values_Form_US_Sort_Options"
+
+    ' Add return values here
+    Public Const SUCCESS As Integer = 1 ' Report completed successfully
+    ''' <summary>
+    ''' Return codes: 1 success, -1 failure, -2 failure for lack of a tray size. FAILURE is Short,
+    ''' the others Integer; they compare equal after widening.
+    ''' </summary>
+    Public Const FAILURE As Short = -1 ' Report was not completed
+    Public Const FAILURENOTRAYSIZE As Integer = -2
+    ' US SORT OPTIONS registry entries
+    Public Const SECTION_US_SORT_OPTIONS As String = "SOFTWARE\Flagship\iAddress\Options\us\sort" ' For more info, See VENDEXEC.TXT, in the CASS Certification documents
+    ' US CORRECTION OPTIONS
+    Public Const SECTION_US_CORRECTION_OPTIONS As String = "SOFTWARE\Flagship\iAddress\Options\us\Correction" ' For more info, See VENDEXEC.TXT, in the CASS Certification documents
+    ' US Qualification Report Section
+    Public Const SECTION_PRINTING_US_QUALIFICATION_REPORT As String = "SOFTWARE\Flagship\iAddress\Options\us\Printing\Qualifaction_report"
+    Public Const SECTION_PRINTING_US_POSTAGE_STATEMENT_REPORT As String = "SOFTWARE\Flagship\iAddress\Options\us\Printing\Postage_Statement"
+
+    ' Add output parameters here.
+    ' Parameters for Facility (used in the CASS Reports both screen and file output)
+    Public Const FLAGSHIP_SOFTWARE_USPS_VENDOR_CODE As String = "9210" ' Assigned by CERTIFICATION_AGENT
+
+    ' For Rate Category
+    Public Const NONE As String = "NONE"
+    Public Const PERMIT_IMPRINT As String = "PERMIT IMPRINT"
+    Public Const PRECANCELED_STAMPS As String = "PRECANCELED STAMPS"
+    Public Const METERED As String = "METERED"
+    Public Const FEDERAL_AGENCY As String = "FEDERAL AGENCY"
+    Public Const PC_POSTAGE As String = "PC POSTAGE"
+    Public Const SMART_METER As String = "SMART METER"
+
+    ' For Entry Level
+    Public Const ENTRY_CODE_NONE As String = "N"
+    Public Const ENTRY_CODE_DNDC As String = "B"
+    Public Const ENTRY_CODE_DASF As String = "F"
+    Public Const ENTRY_CODE_DADC As String = "A"
+    Public Const ENTRY_CODE_DSCF As String = "S"
+    Public Const ENTRY_CODE_DDU As String = "D"
+
+    Public Const ENTRY_LEVEL_DNDC As String = "DNDC"
+    Public Const ENTRY_LEVEL_DASF As String = "DASF"
+    Public Const ENTRY_LEVEL_DADC As String = "DADC"
+    Public Const ENTRY_LEVEL_DSCF As String = "DSCF"
+    Public Const ENTRY_LEVEL_DDU As String = "DDU"
+    Public Const ENTRY_LEVEL_NONE As String = "NONE"
+
+    Public Const OPT_USE_PREF_CITY_NAME As String = "UsePrefCityName"
+    ' US Mail Classes
+    Public Const US_FIRST_CLASS_MAIL As String = "First Class Mail"
+    Public Const US_STANDARD_MAIL As String = "Standard Mail"
+    Public Const US_MARKETING_MAIL As String = "Marketing Mail"
+    Public Const US_PERIODICAL_MAIL As String = "Periodical Mail"
+    Public Const US_BOUND_PRINTED_MATTER_MAIL As String = "Bound Printed Matter"
+
+    ' Piece Types
+    Public Const US_LETTER_TYPE As String = "LETTER"
+    Public Const US_FLAT_TYPE As String = "FLAT"
+    Public Const US_PARCEL_TYPE As String = "PARCEL"
+    Public Const US_CARD_TYPE As String = "CARD"
+    Public Const US_IRREGULARPARCEL_TYPE As String = "IRREGULARPARCEL"
+
+    Public Const PARCELTYPE_RECTANGULAR As String = "RECTANGULAR"
+    Public Const PARCELTYPE_NONRECTANGULAR As String = "NONRECTANGULAR"
+    Public Const PARCELTYPE_SOFTPACK As String = "SOFTPACK"
+    Public Const PARCELTYPE_TUBEROLL As String = "TUBEROLL"
+
+    ' US Print Options
+
+    Public Const OPT_IMB_ENCODE As String = "IMB_ENCODE"
+    Public Const OPT_USE_SORT_ORDER As String = "USE_SORT_ORDER"
+
+    ' Break Marks
+
+    Public Const BREAK_MARK_BUNDLE As String = "BREAK_MARK_BUNDLE"
+    Public Const BREAK_MARK_CONTAINER As String = "BREAK_MARK_CONTAINER"
+    Public Const BREAK_MARK_PALLET As String = "BREAK_MARK_PALLET"
+    Public Const SYNCHRONIZE_ENVSET As String = "SYNCHRONIZE_ENVSET"
+
+    ' Packaging Description CODES.
+    Public Const PKG_DESCRIPTION_MERCHANDISE As String = "Merchandise"
+    Public Const PKG_DESCRIPTION_GIFT As String = "Gift"
+    Public Const PKG_DESCRIPTION_DOCUMENT As String = "Document"
+    Public Const PKG_DESCRIPTION_COMMMERCIAL_SAMPLE As String = "Commercial Sample"
+    Public Const PKG_DESCRIPTION_RETURN_GOODS As String = "Returned Goods"
+    Public Const PKG_DESCRIPTION_OTHER As String = "Other (Explain in Comments)"
+    Public Const PKG_DESCRIPTION_HUMANITARIAN_DONATION As String = "Humanitarian Donations"
+    Public Const PKG_DESCRIPTION_DANGEROUS_GOODS As String = "Dangerous Goods"
+
+    ' Packaging Restriction CODES.
+    Public Const PKG_RESTRICTION_QUARANTINE As String = "Quarantine"
+    Public Const PKG_RESTRICTION_SANITARY_INSPECTION As String = "Sanitary Inspection"
+    Public Const PKG_RESTRICTION_PHYTOSANITARY_INSPECTION As String = "Phytosanitary Inspection"
+    Public Const PKG_RESTRICTION_OTHER As String = "Other Restriction"
+
+    ' US Micellaneous Constants
+    Public Const UNSORTABLE As Integer = 9999999
+    Public Const NON_DPCD As Integer = 9999998
+    Public Const NON_CARR As Integer = 9999997
+
+    ''' <summary>
+    ''' Multiply to convert: 16 ounces × 0.0625 = 1 pound; 1.5 pounds × 16 = 24 ounces.
+    ''' </summary>
+    Public Const OUNCES_TO_POUNDS As Double = 0.0625
+    Public Const POUNDS_TO_OUNCES As Double = 16
+
+#End Region
+
+#Region "US MAIL CLASSES"
+    Public Const FIRST_CLASS_MAIL As String = "FIRST CLASS MAIL"
+    Public Const STANDARD_MAIL As String = "STANDARD MAIL"
+    Public Const MARKETING_MAIL As String = "MARKETING MAIL"
+    Public Const PERIODICALS_MAIL As String = "PERIODICALS MAIL"
+    Public Const BOUND_PRINTED_MATTER As String = "BOUND PRINTED MATTER"
+
+    ''' <summary>
+    ''' IDs are three-digit strings, so string order equals numeric order; piece IDs (200s) and
+    ''' package IDs (500s) use separate hundreds, keeping the groups apart.
+    ''' </summary>
+    Public Const FIRST_CLASS_MAIL_ID As String = "100"
+    Public Const MARKETING_MAIL_ID As String = "101"
+    Public Const PERIODICALS_MAIL_ID As String = "102"
+    Public Const BOUND_PRINTED_MATTER_ID As String = "103"
+    Public Const NEWS_MAIL_ID As String = "104"
+    Public Const LIBRARY_MAIL_ID As String = "105"
+    Public Const PRIORITY_MAIL_ID As String = "106"
+    Public Const PRIORITY_MAIL_EXPRESS_ID As String = "107"
+    Public Const PARCEL_SELECT_ID As String = "108"
+    Public Const OVERNIGHT_MAIL_ID As String = "109"
+    Public Const CRITICAL_MAIL_ID As String = "110"
+    Public Const GROUND_ADVANTAGE_ID As String = "111"
+
+#End Region
+
+#Region "US MAIL PIECE CONSTRAINTS"
+
+#Region "US LETTERS"
+    ' FCM	SM	PER		US_LETTER dimensional constraints
+    Public Const US_LETTER_LENGTH_MAX As Double = 11.5
+    ''' <summary>
+    ''' Limits mix Short and Double; Short limits widen to Double when compared with a measured
+    ''' size.
+    ''' </summary>
+    Public Const US_LETTER_LENGTH_MIN As Short = 5
+    Public Const US_LETTER_HEIGHT_MAX As Double = 6.125
+    Public Const US_LETTER_HEIGHT_MIN As Double = 3.5
+    Public Const US_LETTER_THICKNESS_MAX As Double = 0.25
+    Public Const US_LETTER_THICKNESS_MIN As Double = 0.007
+    ''' <summary>
+    ''' Machinable letters have a lower weight ceiling than nonmachinable ones: 3.3 against 3.5.
+    ''' </summary>
+    Public Const US_LETTER_WEIGHT_MACH_MAX As Double = 3.3
+    Public Const US_LETTER_WEIGHT_NONMACH_MAX As Double = 3.5
+    Public Const US_LETTER_WEIGHT_MIN As Short = 0
+
+    ''' <summary>
+    ''' Aspect ratio is length divided by height: 9 / 4 = 2.25 passes, 11.5 / 3.5 ≈ 3.29 exceeds
+    ''' 2.5.
+    ''' </summary>
+    Public Const US_LETTER_ASPECT_MAX As Double = 2.5
+    Public Const US_LETTER_ASPECT_MIN As Double = 1.3
+
+#End Region
+
+#Region "US Cards"
+    ''' <summary>
+    ''' Every card size limit lies within the letter limits, so a card also passes the letter size
+    ''' checks; test for a card first where it should win.
+    ''' </summary>
+    Public Const US_CARD_LENGTH_MAX As Short = 6
+    Public Const US_CARD_LENGTH_MIN As Short = 5
+    Public Const US_CARD_HEIGHT_MAX As Double = 4.5
+    Public Const US_CARD_HEIGHT_MIN As Double = 3.5
+    Public Const US_CARD_THICKNESS_MAX As Double = 0.016
+    Public Const US_CARD_THICKNESS_MIN As Double = 0.007
+    Public Const US_CARD_WEIGHT_MAX As Double = 3.5
+    Public Const US_CARD_WEIGHT_MIN As Short = 0
+#End Region
+
+#Region "US Flats"
+    ' US_FLAT dimensions constraints
+    Public Const US_FLAT_LENGTH_MAX As Short = 15
+    Public Const US_FLAT_LENGTH_MIN As Double = 11.5
+    Public Const US_FLAT_HEIGHT_MAX As Short = 12
+    Public Const US_FLAT_HEIGHT_MIN As Double = 6.125
+    Public Const US_FLAT_THICKNESS_MAX As Double = 0.75
+    Public Const US_FLAT_THICKNESS_MIN As Double = 0.25
+    ''' <summary>
+    ''' The flat weight ceiling depends on the mail class: FCM 13, BPM 15, STD 16, PER 70.4; pick
+    ''' the one for the class being sorted.
+    ''' </summary>
+    Public Const US_FLAT_WEIGHT_FCM_MAX As Short = 13
+    Public Const US_FLAT_WEIGHT_BPM_MAX As Short = 15
+    Public Const US_FLAT_WEIGHT_STD_MAX As Short = 16
+    ''' <summary>
+    ''' 70.4 × OUNCES_TO_POUNDS = 4.4, the same limit in pounds.
+    ''' </summary>
+    Public Const US_FLAT_WEIGHT_PER_MAX As Double = 70.4
+
+    Public Const US_FLAT_WEIGHT_MIN As Short = 0
+#End Region
+
+#Region "US PARCELS"
+    ' US_PARCEL dimensional constraints
+    Public Const US_PARCEL_LENGTH_MAX As Short = 34
+    Public Const US_PARCEL_LENGTH_MIN As Short = 6
+    Public Const US_PARCEL_HEIGHT_MAX As Short = 17
+    Public Const US_PARCEL_HEIGHT_MIN As Short = 3
+    Public Const US_PARCEL_THICKNESS_MAX As Short = 17
+    Public Const US_PARCEL_THICKNESS_MIN As Double = 0.25
+    ' US_PARCEL weight constraints
+    Public Const US_PARCEL_WEIGHT_FCM_MAX As Short = 13
+    Public Const US_PARCEL_WEIGHT_STD_MAX As Short = 16
+    Public Const US_PARCEL_WEIGHT_MAX As Short = 400
+    ''' <summary>
+    ''' Parcels have a weight minimum of 6, unlike the 0 minimum for letters, cards and flats.
+    ''' </summary>
+    Public Const US_PARCEL_WEIGHT_MIN As Short = 6
+#End Region
+
+#Region "US Merchandise"
+    Public Const US_ONEFOOTMM_LENGTH As Double = 10.25
+    Public Const US_ONEFOOTMM_WIDTH As Short = 10
+    Public Const US_ONEFOOTMM_HEIGHT As Double = 4.625
+
+    Public Const US_TWOFOOTMM_LENGTH As Short = 21
+    Public Const US_TWOFOOTMM_WIDTH As Short = 10
+    Public Const US_TWOFOOTMM_HEIGHT As Double = 4.625
+
+    Public Const US_EMM_LENGTH As Double = 21.75
+    Public Const US_EMM_WIDTH As Double = 11.5
+    Public Const US_EMM_HEIGHT As Double = 6.125
+
+    Public Const US_FLATTUB_LENGTH As Double = 14.75
+    Public Const US_FLATTUB_WIDTH As Double = 10.75
+    ''' <summary>
+    ''' A flat tub's height runs from 8 to 11.25, while its length and width are fixed.
+    ''' </summary>
+    Public Const US_FLATTUB_HEIGHT_MAX As Double = 11.25
+    Public Const US_FLATTUB_HEIGHT_MIN As Short = 8
+
+#End Region
+#End Region
+
+#Region "PIECEIDs for Pieceinfo for Promotions"
+
+    Public Const CARDS_ID As Short = 200
+    Public Const LETTER_ID As Short = 201
+    Public Const FLAT_ID As Short = 202
+    Public Const PARCELS_ID As Short = 203
+    Public Const IRREGULAR_PARCELS_ID As Short = 204
+    Public Const NOT_FLAT_ID As Short = 205
+
+#End Region
+
+#Region "COMMBASE PACKAGES"
+    Public Const US_DEFAULTPARCEL_ID As Short = 500
+    Public Const US_COMMBASEPARCEL_ID As Short = 501
+    Public Const US_COMMPLUSPARCEL_ID As Short = 502
+
+#End Region
+#Region "CASS REPORTS"
+    Public Const US_QUALIFICATION_REPORT As String = "US Qualification Report"
+    Public Const US_STATEMENT_OF_MAILING_REPORT As String = "US Statement of Mailing Report"
+#End Region
+
+#Region "US SORT TYPE"
+    Public Const US_SORTTYPE_UNKNOWN As Short = -1
+    Public Const US_SORTTYPE_CARRIERROUTE As Short = 1
+    Public Const US_SORTTYPE_AUTOMATION As Short = 2
+    Public Const US_SORTTYPE_MACHINABLE As Short = 3
+    Public Const US_SORTTYPE_NONMACHINABLE As Short = 4
+    Public Const US_SORTTYPE_COSACKED As Short = 5
+    ''' <summary>
+    ''' COSACKED and COTRAYED share 5, so no Select Case or comparison can tell them apart; the
+    ''' values equal the SORT TYPES constants of the same names.
+    ''' </summary>
+    Public Const US_SORTTYPE_COTRAYED As Short = 5
+    Public Const US_SORTTYPE_MERGED As Short = 6
+#End Region
+
+#Region "US LABELS STOCK LINE SIZES"
+    Public Const LINE_COUNT_LETTER As Short = 70
+    Public Const LINE_COUNT_LANDSCAPE As Short = 38
+#End Region
+
+#Region "IMB USPS FSB ENCODER ERROR RETURN CODES"
+    ''' <summary>
+    ''' 0 is success; each nonzero value names one failure.
+    ''' </summary>
+    Public Const USPS_FSB_ENCODER_API_SUCCESS As Short = 0
+    Public Const USPS_FSB_ENCODER_API_SELFTEST_FAILED As Short = 1
+    Public Const USPS_FSB_ENCODER_API_BAR_STRING_IS_NULL As Short = 2
+    Public Const USPS_FSB_ENCODER_API_BYTE_CONVERSION_FAILED As Short = 3
+    Public Const USPS_FSB_ENCODER_API_RETRIEVE_TABLE_FAILED As Short = 4
+    Public Const USPS_FSB_ENCODER_API_CODEWORD_CONVERSION_FAILED As Short = 5
+    Public Const USPS_FSB_ENCODER_API_CHARACTER_RANGE_ERROR As Short = 6
+    Public Const USPS_FSB_ENCODER_API_TRACK_STRING_IS_NULL As Short = 7
+    Public Const USPS_FSB_ENCODER_API_ROUTE_STRING_IS_NULL As Short = 8
+    Public Const USPS_FSB_ENCODER_API_TRACK_STRING_BAD_LENGTH As Short = 9
+    Public Const USPS_FSB_ENCODER_API_TRACK_STRING_HAS_INVALID_DATA As Short = 10
+    Public Const USPS_FSB_ENCODER_API_TRACK_STRING_HAS_INVALID_DIGIT2 As Short = 11
+    Public Const USPS_FSB_ENCODER_API_ROUTE_STRING_BAD_LENGTH As Short = 12
+    Public Const USPS_FSB_ENCODER_API_ROUTE_STRING_HAS_INVALID_DATA As Short = 13
+
+#End Region
+
+#Region "MOVE UPDATE CODES"
+    ''' <summary>
+    ''' 0 means no move update was applied; 7 marks it as not needed, which is a different answer.
+    ''' </summary>
+    Public Const US_MOVEUPDATE_NONE As Short = 0
+    Public Const US_MOVEUPDATE_ACS As Short = 1
+    Public Const US_MOVEUPDATE_NCOA As Short = 2
+    Public Const US_MOVEUPDATE_FASTFORWARD As Short = 3
+    Public Const US_MOVEUPDATE_MMUP As Short = 4
+    Public Const US_MOVEUPDATE_ANCILLARYSERVICE As Short = 5
+    Public Const US_MOVEUPDATE_MULTIPLE As Short = 6
+    Public Const US_MOVEUPDATE_NOTNEEDED As Short = 7
+    Public Const US_MOVEUPDATE_ONECODEACS As Short = 8
+#End Region
+
+#Region "USPS POSTAGE STATEMENT OPTIONS"
+    'POST METHODS
+    Public Const POSTAGE_METHOD_CPP As String = "C"
+    Public Const POSTAGE_METHOD_PVDS As String = "V"
+    Public Const POSTAGE_METHOD_CAPS As String = "T"
+    Public Const POSTAGE_METHOD_DEBIT As String = "D"
+    Public Const POSTAGE_METHOD_OTHER As String = "O"
+    Public Const POSTAGE_METHOD_BILLING As String = "B"
+
+    Public Const PAYMENT_STAMP As String = "S"
+    Public Const PAYMENT_PERMIT As String = "P"
+    Public Const PAYMENT_METER_LOW As String = "L"
+    Public Const PAYMENT_METER_COR As String = "C"
+    Public Const PAYMENT_METER_NTH As String = "M"
+    Public Const PAYMENT_ALT_DEL As String = "A"
+    Public Const PAYMENT_CASH As String = "H"
+    Public Const PAYMENT_PERMIT_PARTIAL As String = "I"
+    Public Const PAYMENT_GOV As String = "G"
+    ''' <summary>
+    ''' Letters repeat across groups: "T" is also POSTAGE_METHOD_CAPS and TRAY_SIZE_FLATTUB, and "C"
+    ''' is also POSTAGE_METHOD_CPP, so a code means something only within its group.
+    ''' </summary>
+    Public Const PAYMENT_PERMIT_PENDING As String = "T"
+
+    Public Const TRAY_SIZE_ONE As String = "1"
+    Public Const TRAY_SIZE_TWO As String = "2"
+    Public Const TRAY_SIZE_EMM As String = "E"
+    Public Const TRAY_SIZE_FLATTUB As String = "T"
+    Public Const TRAY_SIZE_SACK10 As String = "R"
+    Public Const TRAY_SIZE_SACK15 As String = "S"
+    Public Const TRAY_SIZE_PALLET As String = "P"
+
+#End Region
+
+#Region "EXTRA STRING DEFINITIONS"
+    Public Const INCHESTOFLATTUBHANDLES As Short = 8 '90925 subtract when calculating pallet dimensions
+#End Region
+
+#Region "SORT PASS STRING DEFINTIONS"
+
+    Public Const PASS_FIRST As Short = 1
+    Public Const PASS_CPT_RIDEALONG As Short = 2
+    Public Const PASS_CPT_REPOSITIONABLE As Short = 3
+
+#End Region
+
+#Region "SORT TYPES"
+
+    ''' <summary>
+    ''' Numbers equal the US_SORTTYPE constants, 1 to 6; changing one set alone makes the two
+    ''' disagree.
+    ''' </summary>
+    Public Const CARRIERROUTE As Short = 1
+    Public Const AUTOMATION As Short = 2
+    Public Const MACHINABLE As Short = 3
+    Public Const NONMACHINABLE As Short = 4
+    Public Const COTRAYED As Short = 5
+    Public Const MERGED As Short = 6
+
+    Public Const US_ES_HAZARDOUSMATERIAL As Short = 857
+    Public Const US_ES_USPSTRACKING As Short = 920
+    Public Const US_ES_SIGNATURECONFIRMATION As Short = 921
+    Public Const US_ES_INSURANCELESS As Short = 930
+    Public Const US_ES_INSURANCEMORE As Short = 931
+#End Region
+
+#Region "USQUICKPICK SCREEN NUMBERS"
+    Public Const SCREEN_MAILER_INFORMATION As Short = 1
+    Public Const SCREEN_SORTATION_TYPE As Short = 2
+    Public Const SCREEN_PIECE_INFO As Short = 3
+    Public Const SCREEN_PRICING_AND_FILL As Short = 4
+    Public Const SCREEN_PERIODICAL_INFO As Short = 5
+    Public Const SCREEN_MAILDAT_OPTIONS As Short = 6
+    Public Const SCREEN_MAILDAT_ID As Short = 7
+    Public Const SCREEN_SHIPPING_SERVICES As Short = 8
+    Public Const SCREEN_CUSTOMS_OPTIONS As Short = 9
+    Public Const SCREEN_CUSTOMS_IMPORTER As Short = 10
+    Public Const SCREEN_CUSTOMS_PIECE As Short = 11
+    Public Const SCREEN_SORT_SUMMARY As Short = 12
+    ''' <summary>
+    ''' 99 lies outside SCREEN_US_FIRSTSCREEN to SCREEN_US_MAX, so a walk over screens 1 to 12 never
+    ''' reaches it.
+    ''' </summary>
+    Public Const SCREEN_ADVANCED_PALLETS As Short = 99
+
+    ''' <summary>
+    ''' Equals SCREEN_SORT_SUMMARY, the last numbered screen.
+    ''' </summary>
+    Public Const SCREEN_US_MAX As Short = 12
+    Public Const SCREEN_US_FIRSTSCREEN As Short = 1
+
+    ''' <summary>
+    ''' Each PASS_CPT value is one above the RIDEALONG value of the same name: ridealong 1 with pass
+    ''' 2, repositionable 2 with pass 3.
+    ''' </summary>
+    Public Const RIDEALONG_NONE As Short = 0
+    Public Const RIDEALONG_RIDEALONG As Short = 1
+    Public Const RIDEALONG_REPOSITIONABLE As Short = 2
+
+    Public Const GROUPS_BUNDLES As Short = 0
+    Public Const GROUPS_TRAYSIZEONE As Short = 1
+    Public Const GROUPS_TRAYSIZETWO As Short = 2
+    Public Const GROUPS_PIECESONPALLETS As Short = 3
+#End Region
+
+#Region "US SORT LABELS"
+    Public Const PERMIT_HOLDER As String = "PERMIT_HOLDER"
+    Public Const MAILING_AGENT As String = "MAILING_AGENT"
+    Public Const PREPARED_FOR As String = "PERPARED_FOR"
+
+#End Region
+End Module

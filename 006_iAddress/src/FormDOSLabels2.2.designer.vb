@@ -1,0 +1,51 @@
+Partial Class FormDOSLabels2
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _cmbLeft_10 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_9 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_8 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_7 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_6 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_5 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_4 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_3 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_2 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_1 As System.Windows.Forms.ComboBox
+    Public WithEvents _cmbLeft_0 As System.Windows.Forms.ComboBox
+    Public WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Label15 As System.Windows.Forms.Label
+    Public WithEvents Label14 As System.Windows.Forms.Label
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents lblfnam As System.Windows.Forms.Label
+    Public WithEvents Frame5 As System.Windows.Forms.GroupBox
+    Public WithEvents txtTopMargin As System.Windows.Forms.TextBox
+    Public WithEvents txtLabelAcross As System.Windows.Forms.TextBox
+    Public WithEvents txtLabelWidth As System.Windows.Forms.TextBox
+    Public WithEvents txtLinesPerLabel As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelPos_3 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelPos_2 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelPos_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelPos_0 As System.Windows.Forms.TextBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+    Public WithEvents opt8Line As System.Windows.Forms.RadioButton
+    Public WithEvents opt6Line As System.Windows.Forms.RadioButton
+    Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Public WithEvents opt17Char As System.Windows.Forms.RadioButton
+    Public WithEvents opt12Char As System.Windows.Forms.RadioButton
+    Public WithEvents opt10Char As System.Windows.Forms.RadioButton
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+End Class

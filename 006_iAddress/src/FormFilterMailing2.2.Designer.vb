@@ -1,0 +1,66 @@
+Partial Class FormFilterMailing2
+	Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents chkFunknown As System.Windows.Forms.CheckBox
+	Public WithEvents chkFuncoded As System.Windows.Forms.CheckBox
+	Public WithEvents chkFuncorrectable As System.Windows.Forms.CheckBox
+	Public WithEvents cmdExcludeRecordType As System.Windows.Forms.Button
+	Public WithEvents Label18 As System.Windows.Forms.Label
+	Public WithEvents Frame10 As System.Windows.Forms.GroupBox
+	Public WithEvents _SSTab1_TabPage3 As System.Windows.Forms.TabPage
+	Public WithEvents chkNonvisibleControlCharacters As System.Windows.Forms.CheckBox
+	Public WithEvents chkNonBreakingSpace As System.Windows.Forms.CheckBox
+	Public WithEvents chkWinNewLine As System.Windows.Forms.CheckBox
+	Public WithEvents chkLineFeed As System.Windows.Forms.CheckBox
+	Public WithEvents chkTab As System.Windows.Forms.CheckBox
+	Public WithEvents cmdExtraCharReplace As System.Windows.Forms.Button
+	Public WithEvents lstColumns As System.Windows.Forms.ListBox
+	Public WithEvents chkCarriageRet As System.Windows.Forms.CheckBox
+	Public WithEvents chkFormFeed As System.Windows.Forms.CheckBox
+	Public WithEvents chkDBLSpace As System.Windows.Forms.CheckBox
+	Public WithEvents Frame6 As System.Windows.Forms.Panel
+	Public WithEvents _SSTab1_TabPage4 As System.Windows.Forms.TabPage
+	Public WithEvents Label12 As System.Windows.Forms.Label
+	Public WithEvents Label13 As System.Windows.Forms.Label
+	Public WithEvents Label14 As System.Windows.Forms.Label
+	Public WithEvents lstCustomFilterPostal As System.Windows.Forms.ListBox
+	Public WithEvents txtAddPostal As System.Windows.Forms.TextBox
+	Public WithEvents cmdCustomAddPostal As System.Windows.Forms.Button
+	Public WithEvents cmdCustomRemovePostal As System.Windows.Forms.Button
+	Public WithEvents txtCountDupe As System.Windows.Forms.TextBox
+	Public WithEvents cmdCustomExcludeCountProvince As System.Windows.Forms.Button
+	Public WithEvents lstCustomFilterProvince As System.Windows.Forms.ListBox
+	Public WithEvents txtCountProvince As System.Windows.Forms.TextBox
+	Public WithEvents cmdCustomRemoveCountProvince As System.Windows.Forms.Button
+	Public WithEvents cmdCustomAddCountProvince As System.Windows.Forms.Button
+	Public WithEvents cmdCustomExcludePostal As System.Windows.Forms.Button
+	Public WithEvents _SSTab1_TabPage5 As System.Windows.Forms.TabPage
+	Public WithEvents cmbFieldNames As System.Windows.Forms.ComboBox
+	Public WithEvents cmbOperators As System.Windows.Forms.ComboBox
+	Public WithEvents txtExcludeValues As System.Windows.Forms.TextBox
+	Public WithEvents cmdExcludeBasic As System.Windows.Forms.Button
+	Public WithEvents lblCustomExcludeInformation As System.Windows.Forms.Label
+	Public WithEvents Label15 As System.Windows.Forms.Label
+	Public WithEvents Label16 As System.Windows.Forms.Label
+	Public WithEvents Frame4 As System.Windows.Forms.Panel
+	Public WithEvents _SSTab1_TabPage6 As System.Windows.Forms.TabPage
+	Public WithEvents cmdGeocodeExclude As System.Windows.Forms.Button
+	Public WithEvents optGeoClose As System.Windows.Forms.RadioButton
+	Public WithEvents optGeoFar As System.Windows.Forms.RadioButton
+	Public WithEvents txtGeoPieces As System.Windows.Forms.TextBox
+	Public WithEvents chkGeoUncoded As System.Windows.Forms.CheckBox
+	Public WithEvents txtGeoCloser As System.Windows.Forms.TextBox
+	Public WithEvents txtGeoFarther As System.Windows.Forms.TextBox
+	Public WithEvents Label25 As System.Windows.Forms.Label
+	Public WithEvents Label24 As System.Windows.Forms.Label
+	Public WithEvents Label23 As System.Windows.Forms.Label
+	Public WithEvents Label22 As System.Windows.Forms.Label
+	Public WithEvents Label21 As System.Windows.Forms.Label
+	Public WithEvents Label20 As System.Windows.Forms.Label
+	Public WithEvents Label19 As System.Windows.Forms.Label
+	Public WithEvents Frame11 As System.Windows.Forms.GroupBox
+	Public WithEvents _SSTab1_TabPage7 As System.Windows.Forms.TabPage
+	Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+	Public WithEvents cmdView As System.Windows.Forms.Button
+#End Region
+End Class

@@ -1,0 +1,53 @@
+Partial Class FormSelectAddress2
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _lstoptions_13 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_12 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_11 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_10 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_9 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_8 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_7 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_6 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_5 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_4 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_3 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_2 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_1 As System.Windows.Forms.ComboBox
+    Public WithEvents _lstoptions_0 As System.Windows.Forms.ComboBox
+    Public WithEvents DBScroll As System.Windows.Forms.HScrollBar
+    Public WithEvents LBFields As System.Windows.Forms.ListBox
+    Public WithEvents txtFrench As System.Windows.Forms.TextBox
+    Public WithEvents txtEnglish As System.Windows.Forms.TextBox
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents FrameLanguage As System.Windows.Forms.Panel
+    Public WithEvents lblFirmName As System.Windows.Forms.Label
+    Public WithEvents lblUrbanization As System.Windows.Forms.Label
+    Public WithEvents FrameFirmNameUrnab As System.Windows.Forms.Panel
+    Public WithEvents lblUserFirmCount As System.Windows.Forms.Label
+    Public WithEvents lblCountyCode As System.Windows.Forms.Label
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents lblWalk As System.Windows.Forms.Label
+    Public WithEvents lblELot As System.Windows.Forms.Label
+    Public WithEvents lblCarrierRoute As System.Windows.Forms.Label
+    Public WithEvents lblDeliveryPoint As System.Windows.Forms.Label
+    Public WithEvents lblZipPLus4 As System.Windows.Forms.Label
+    Public WithEvents frameUSOnlyColumns As System.Windows.Forms.Panel
+    Public WithEvents lblDMC As System.Windows.Forms.Label
+    Public WithEvents lblBagBun As System.Windows.Forms.Label
+    Public WithEvents frameBagBunDMC As System.Windows.Forms.Panel
+    Public WithEvents lblCanWeight As System.Windows.Forms.Label
+    Public WithEvents lblCanThickness As System.Windows.Forms.Label
+    Public WithEvents lblThickness As System.Windows.Forms.Label
+    Public WithEvents lblWeight As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents lblProv As System.Windows.Forms.Label
+    Public WithEvents lblCity As System.Windows.Forms.Label
+    Public WithEvents lblName As System.Windows.Forms.Label
+    Public WithEvents lblLNAM As System.Windows.Forms.Label
+    Public WithEvents lblfnam As System.Windows.Forms.Label
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents lblPCode As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,55 @@
+Partial Class FormWindowsLabels2
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _tabTextBoxes_TabPage6 As TabPage
+    Public WithEvents chkIncludeBarcode As CheckBox
+    Public WithEvents txtBarLeft As TextBox
+    Public WithEvents txtBarTop As TextBox
+    Public WithEvents lblUSPSIMBImage As Label
+    Public WithEvents Label6 As Label
+    Public WithEvents lblBarcode As Label
+    Public WithEvents Label7 As Label
+    Public WithEvents Label5 As Label
+    Public WithEvents Label4 As Label
+    Public WithEvents frameBarcode As GroupBox
+    Public WithEvents _tabTextBoxes_TabPage7 As TabPage
+    Public WithEvents txtMachineableBarcodeTop As TextBox
+    Public WithEvents txtMachineableBarcodeLeft As TextBox
+    Public WithEvents chkIncludeMachineableBarcode As CheckBox
+    Public WithEvents Label13 As Label
+    Public WithEvents Label12 As Label
+    Public WithEvents Label9 As Label
+    Public WithEvents Label8 As Label
+    Public WithEvents Frame2 As Panel
+    Public WithEvents _tabTextBoxes_TabPage8 As TabPage
+    Public WithEvents chkIncludeQRCode As CheckBox
+    Public WithEvents txtQRCWidth As TextBox
+    Public WithEvents txtQRCLeft As TextBox
+    Public WithEvents txtQRCTop As TextBox
+    Public WithEvents picQRCodeSample As PictureBox
+    Public WithEvents lblQRWarning As Label
+    Public WithEvents Label22 As Label
+    Public WithEvents Label21 As Label
+    Public WithEvents Label17 As Label
+    Public WithEvents Label16 As Label
+    Public WithEvents Label15 As Label
+    Public WithEvents Label14 As Label
+    Public WithEvents _tabTextBoxes_TabPage9 As TabPage
+    Public WithEvents tabTextBoxes As TabControl
+    Public WithEvents optNoUncoded As RadioButton
+    Public WithEvents optIncludeUncoded As RadioButton
+    Public WithEvents frameIncludeUncoded As Panel
+    Public WithEvents cmdProperties As Button
+    Public WithEvents cmbLabelForms As ComboBox
+    Public WithEvents cmbTemplates As ComboBox
+    Public WithEvents cmdPrint As Button
+    Public WithEvents cmdExit As Button
+    Public WithEvents HScrollOneLabel As HScrollBar
+    Public WithEvents VScrollOneLabel As VScrollBar
+    Public WithEvents cmdFirstRecord As Button
+    Public WithEvents cmdLastRecord As Button
+    Public WithEvents cmdForward10PercentRecords As Button
+    Public WithEvents cmdPrevious10PercentRecords As Button
+    Public WithEvents txtGotoRecordNumber As TextBox
+    Public WithEvents cmdPreviousRecord As Button
+End Class

@@ -1,0 +1,55 @@
+Partial Class FormWindowsLabels2
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents txtLeft As System.Windows.Forms.TextBox
+    Public WithEvents cmdFont As System.Windows.Forms.Button
+    Public WithEvents cmdAddField As System.Windows.Forms.Button
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents lblTopunits As System.Windows.Forms.Label
+    Public WithEvents lblLeftUnits As System.Windows.Forms.Label
+    Public WithEvents Frame1 As System.Windows.Forms.Panel
+    Public WithEvents FrameTabData As System.Windows.Forms.Panel
+    Public WithEvents chkTestForTruncation As System.Windows.Forms.CheckBox
+    Public WithEvents cmbWindowsTemplate As System.Windows.Forms.ComboBox
+    Public WithEvents cmdSave As System.Windows.Forms.Button
+    Public WithEvents cmdDelete As System.Windows.Forms.Button
+    Public WithEvents framWindowsTemplates As System.Windows.Forms.Panel
+    Public WithEvents _tabTextBoxes_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents _tabTextBoxes_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents _tabTextBoxes_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents _tabTextBoxes_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents _tabTextBoxes_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents chkAspect As System.Windows.Forms.CheckBox
+    Public WithEvents optFrench As System.Windows.Forms.RadioButton
+    Public WithEvents optEnglish As System.Windows.Forms.RadioButton
+    Public WithEvents cmdIndiciaFont As System.Windows.Forms.Button
+    Public WithEvents txtIndiciaHeight As System.Windows.Forms.TextBox
+    Public WithEvents txtIndiciaWidth As System.Windows.Forms.TextBox
+    Public WithEvents cmdDeleteIndicia As System.Windows.Forms.Button
+    Public WithEvents picIndiciaPreview As System.Windows.Forms.PictureBox
+    Public WithEvents txtCPCNumber As System.Windows.Forms.TextBox
+    Public WithEvents cmbMailingType As System.Windows.Forms.ComboBox
+    Public WithEvents txtIndiciaTop As System.Windows.Forms.TextBox
+    Public WithEvents txtIndicaLeft As System.Windows.Forms.TextBox
+    Public WithEvents lblMailingType As System.Windows.Forms.Label
+    Public WithEvents lblCPCNumbuer As System.Windows.Forms.Label
+    Public WithEvents lblIndiciaWidth As System.Windows.Forms.Label
+    Public WithEvents lblIndiciaHeight As System.Windows.Forms.Label
+    Public WithEvents lblIndiciaTop As System.Windows.Forms.Label
+    Public WithEvents lblIndiciaLeft As System.Windows.Forms.Label
+    Public WithEvents FrameIndicia As System.Windows.Forms.GroupBox
+    Public WithEvents _tabTextBoxes_TabPage5 As System.Windows.Forms.TabPage
+    Public WithEvents cmdDeletePicture As System.Windows.Forms.Button
+    Public WithEvents cmdInsertPicture As System.Windows.Forms.Button
+    Public WithEvents txtPicWidth As System.Windows.Forms.TextBox
+    Public WithEvents txtPicHeight As System.Windows.Forms.TextBox
+    Public WithEvents tpic As System.Windows.Forms.PictureBox
+    Public WithEvents txtPicLeft As System.Windows.Forms.TextBox
+    Public WithEvents txtPicTop As System.Windows.Forms.TextBox
+    Public WithEvents lblPicWidth As System.Windows.Forms.Label
+    Public WithEvents lblPicHeight As System.Windows.Forms.Label
+    Public WithEvents lblPicTop As System.Windows.Forms.Label
+    Public WithEvents lblPicLeft As System.Windows.Forms.Label
+    Public WithEvents FramePicture As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,51 @@
+Option Compare Text
+
+Module modAcrobatStuff
+
+    Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal HWND As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+
+    Public Function GetResourcePDF(ResourceName As String) As String
+
+        ' Resources are looked up by bare name, so "Docs\Guide.pdf" becomes "Guide".
+        ResourceName = IO.Path.GetFileNameWithoutExtension(ResourceName)
+        Dim oResource = My.Resources.ResourceManager.GetObject(ResourceName)
+        If oResource IsNot Nothing AndAlso oResource.GetType() = GetType(Byte()) Then
+            Return GetResourcePDF(DirectCast(oResource, Byte()))
+        End If
+        Return String.Empty
+
+    End Function
+
+    Public Function GetResourcePDF(ResourceArray As Byte()) As String
+
+        ' Each call writes a new file, and nothing here removes it.
+        Dim PDFFileName As String = GenerateUniqueFileName(GetWorkPath(""), ".pdf")
+        System.IO.File.WriteAllBytes(PDFFileName, ResourceArray)
+        Return PDFFileName
+
+    End Function
+
+    Public Sub ShowPDF(filename As String)
+
+        Dim thread As Threading.Thread
+        Dim threadStart As Threading.ThreadStart
+
+        threadStart = New Threading.ThreadStart(Sub()
+                                                    Diagnostics.Process.Start(filename)
+                                                End Sub)
+
+        ' An empty name, as GetResourcePDF returns for a missing resource, is ignored without a
+        ' message.
+        If filename <> "" Then
+            If IO.File.Exists(filename) = False Then
+                MsgBox(Lt("Failed to display pdf.  File does not exist"), 0, Lt("File Not Found"))
+                Exit Sub
+            End If
+            ' A background thread cannot keep the application running after the forms close.
+            thread = New System.Threading.Thread(threadStart) With {.IsBackground = True}
+            thread.Start()
+        End If
+
+    End Sub
+
+End Module

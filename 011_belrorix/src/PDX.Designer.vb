@@ -1,0 +1,3 @@
+Friend Class PDX
+
+End Class
