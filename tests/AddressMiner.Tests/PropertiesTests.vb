@@ -1,0 +1,18 @@
+Imports System.IO
+Imports Xunit
+
+Public Class PropertiesTests
+
+    <Fact>
+    Public Sub LoadReadsKeyValueLinesAndSkipsCommentsAndBlankLines()
+        Dim p As New Properties
+        Using sr As New StreamReader(New MemoryStream(Text.Encoding.ASCII.GetBytes("# comment" & vbCrLf & vbCrLf & "Input=c:\list.csv" & vbCrLf & "NoEquals" & vbCrLf & "Fields=5" & vbCrLf)))
+            p.load(sr)
+        End Using
+        Assert.Equal("c:\list.csv", p.GetProperty("Input"))
+        Assert.Equal("5", p.GetProperty("Fields", "0"))
+        Assert.Equal("", p.GetProperty("NoEquals"))
+        Assert.Equal("dflt", p.GetProperty("Missing", "dflt"))
+    End Sub
+
+End Class
