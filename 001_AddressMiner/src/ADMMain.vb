@@ -71,10 +71,10 @@ Public Class ADMMain
             End If
             cancelButton.Enabled = True
             cancelButton.Visible = True
-            ' Modal: Run blocks here until the job window closes, then reads job.cancel to choose
-            ' the result.
+            ' Modal: Run blocks here until the job window closes (or, given an XML configuration,
+            ' until runADM has done the job without it), then reads job.cancel to choose the result.
             Using p_frmMain As frmMain = New frmMain()
-                p_frmMain.ShowDialog()
+                If String.IsNullOrEmpty(xmlCfg) Then p_frmMain.ShowDialog() Else p_frmMain.runADM(xmlCfg)
 
                 If job.cancel Then
                     Run = "0"

@@ -112,7 +112,7 @@ Friend Class AutoJob
             Case "INPUT_FILE"
                 inputFile.file = GetNodeValue(node, "")
             Case "REJECT_FILE"
-                outputFile.file = GetNodeValue(node, "")
+                rejectFile.file = GetNodeValue(node, "")
             Case "FIELDS_PRE"
                 PreAdd = Convert.ToInt16(GetNodeValue(node, "0"))
             Case "FIELDS_POST"
@@ -124,7 +124,7 @@ Friend Class AutoJob
             Case "LABEL_FIXED_LINES"
                 fixedLines = Convert.ToInt16(GetNodeValue(node, "0"))
             Case "LABEL_TYPE"
-                labelType = CStr(outputFile.file = GetNodeValue(node, ""))
+                labelType = GetNodeValue(node, "")
             Case Else
                 MsgBox(node.Name & " " & Lt("not specified in CASortDetails Load_Node code.") & vbCrLf & _
                         Lt("Your sort component may be out of date.") & Le("IADD:2106"), vbOKOnly, Lt("Warning"))

@@ -170,7 +170,7 @@ cmdOutputBrowse_Click_Error:
             If job.db Is Nothing Then
                 job.cancel = True
             Else
-                If job.fileType = fileType.dtText Then
+                If job.fileType = fileType.ft_txt Then
                     ' Text files are queried by their file name as the table; other types use the
                     ' first table the database lists. Brackets allow names with spaces.
                     job.dt = job.db.GetDataTable("select * from [" & job.inputFile.fileName & "]")
@@ -263,6 +263,8 @@ cmdRun_Click_Error:
             job.hasHeader = False
             ConvertLabel(CShort(job.labelType), job.fixedLines)
             If job.cancel Then GoTo cleanup
+            CorrectCSV(job)
+        Else
             If job.cancel Then GoTo cleanup
 
             Me.lblStatus.Text = Lt("Loading") & "..."
@@ -276,7 +278,8 @@ cmdRun_Click_Error:
             If job.db Is Nothing Then
                 job.cancel = True
             Else
-                job.dt = job.db.GetDataTable(tmp)
+                If job.fileType = fileType.ft_txt Then tmp = job.inputFile.fileName Else tmp = job.db.getTablesList(0)
+                job.dt = job.db.GetDataTable("select * from [" & tmp & "]")
                 If job.cancel Then GoTo cleanup
                 job.tableName = tmp
                 If job.dt Is Nothing Then
@@ -373,12 +376,12 @@ frmMain_Load_Error:
             ' inputs only have to be of a known type.
             job.fileType = GetFileType(job.inputFile)
             If job.labelFile Then
-                If job.fileType <> fileType.dtText Then
+                If job.fileType <> fileType.ft_txt Then
                     Validate_Renamed = False
                     MsgBox(Lt("Only text files can be processed as label files."), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Lt("Invalid File Type"))
                 End If
             Else
-                If job.fileType = fileType.dtUnknown Then
+                If job.fileType = fileType.ft_unknown Then
                     Validate_Renamed = False
                     MsgBox(Lt("Address Miner only supports text files or excel files. The file selected does not appear to be a supported file."), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Lt("Invalid File Type"))
                 End If

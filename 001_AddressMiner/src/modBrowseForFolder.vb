@@ -43,7 +43,7 @@ Module modBrowseForFolder
             SHGetPathFromIDList(pidlDialog, path)
             ' The API pads the result with a null. Everything from the first Chr(0) onward is
             ' dropped.
-            path = Left$(path, InStr(path, Chr$(0)) - 1)
+            path = Left$(path, InStr(path, Chr(0)) - 1)
         End If
         Return path
     End Function

@@ -56,7 +56,7 @@ ErrHandler:
 
         Dim dbFile As Object = GenerateUniqueFileInTempFolder("temp", ".accdb")
 
-        job.outputFile.filepath = GetWorkPath()
+        job.outputFile.filepath = GetWorkPath("")
         job.outputFile.fileName = "tempAddressMiner"
         job.outputFile.fileExt = ".adm"
 
@@ -267,7 +267,7 @@ ErrHandler:
 
         On Error GoTo ErrHandler
 
-        job.outputFile.filepath = GetWorkPath()
+        job.outputFile.filepath = GetWorkPath("")
         job.outputFile.fileName = "tempAddressMiner"
         job.outputFile.fileExt = ".adm"
 
@@ -401,7 +401,7 @@ ErrHandler:
 
         id = 1
 
-        job.outputFile.filepath = GetWorkPath()
+        job.outputFile.filepath = GetWorkPath("")
         job.outputFile.fileName = "tempAddressMiner"
         job.outputFile.fileExt = ".adm"
 

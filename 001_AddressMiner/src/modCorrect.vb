@@ -122,6 +122,9 @@ Module modCorrect
                 pBar.pBarUpdate(True)
             Next
             TransRecord.Commit()
+
+            job.db = outfile
+            If job.labelFile Then ExportLabel() Else ExportReject()
         End Using
 
         If job.recordCount > 0 Then
@@ -140,6 +143,34 @@ ErrorHandler:
         Else
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mines one work-file record: the input fields between the PreAdd and PostAdd fields are
+    ''' searched (fixUncorrectable) for a postal code, a province, a city and the address lines.
+    ''' A record where these are found gets them in its ADM_ fields and the state "F"; any other
+    ''' record gets the state "U" and goes to the reject file.
+    ''' </summary>
+    Private Sub CorrectRecord(ByRef record As DataRow, ByRef recSet As DataTable)
+        Dim found() As String = Split(fixUncorrectable(toString_Renamed(record, recSet, outSettings.preAddressFields, outSettings.postAddressFields)), "|")
+        Dim result() As String
+        Dim i As Short
+
+        Address = New AddressRecord
+        If UBound(found) = 4 Then
+            Address.Add1 = found(0) : If found(0) <> "" Then Address.add1Pos = 0
+            Address.Add2 = found(1) : If found(1) <> "" Then Address.add2Pos = 1
+            Address.city = found(2) : If found(2) <> "" Then Address.cityPos = 2
+            Address.prov = found(3) : If found(3) <> "" Then Address.provPos = 3
+            Address.pc = found(4) : If found(4) <> "" Then Address.pcPos = 4
+        End If
+        Address.SetRecords(found)
+
+        result = Address.ReturnAddress(Address.recordState)
+        record("ADM_RECORD_STATE") = IIf(Address.recordState = FIXED, "F", "U")
+        For i = 2 To 10
+            record(i) = If(result(i), "")
+        Next
     End Sub
 
 End Module

@@ -163,4 +163,40 @@ PROC_ERR:
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the records that could not be mined (state "U") to the reject file in the layout of
+    ''' a delimited input (its header row first when it had one), then removes them from the work
+    ''' file, as ExportLabel does for label files. Inputs of other layouts are written comma
+    ''' delimited.
+    ''' </summary>
+    Public Sub ExportReject()
+        On Error GoTo PROC_ERR
+
+        Dim rsReject As DataTable = job.db.GetDataTable("SELECT * FROM addlist WHERE ADM_RECORD_STATE='U'")
+        Dim delim As String = ","
+
+        If Len(Dir(job.rejectFile.file)) > 0 Then Kill(job.rejectFile.file)
+        If rsReject.Rows.Count = 0 Then Exit Sub
+
+        If Left(job.txtFileType, 10) = "Delimited(" Then delim = Mid(job.txtFileType, 11, Len(job.txtFileType) - 11)
+        Using sw As New IO.StreamWriter(job.rejectFile.file, False, Text.Encoding.Default)
+            If job.hasHeader Then sw.WriteLine(GetDelimitedRow(rsReject, delim))
+            For Each dr As DataRow In rsReject.Rows
+                Dim fields As New List(Of String)
+                For Each dc As DataColumn In rsReject.Columns
+                    If Not isADMField(dc.ColumnName) Then fields.Add(SurroundQuotes(dr(dc).ToString()))
+                Next
+                sw.WriteLine(String.Join(delim, fields))
+            Next
+        End Using
+
+        job.db.Execute("DELETE * FROM addlist WHERE ADM_RECORD_STATE='U';")
+
+        Exit Sub
+
+PROC_ERR:
+        Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
+
+    End Sub
+
 End Module

@@ -45,7 +45,7 @@ Module modImport
             If Len(txtFileType) = 0 Then
                 Using f As New FormSelectTextFormat2
                     f.SetCharacterSet("1252")
-                    job.hasHeader = f.GuessHeader(file.filepath, "1252")
+                    job.hasHeader = f.GuessHeader(file.file, "1252")
                     header = job.hasHeader
                     If Not f.DoSelectTextFormat(file, job, "1252") Then
                         Return ole

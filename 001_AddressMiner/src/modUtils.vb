@@ -27,7 +27,7 @@ Public Function trimWhiteSpace(ByRef words As String) As String
     word = Replace(word, vbTab, " ")
     word = Trim(word)
     ' Non-breaking spaces are removed everywhere, not turned into spaces.
-    word = Replace(word, Chr$(160), "")
+    word = Replace(word, Chr(160), "")
     word = Replace(word, vbCr, "")
     word = Replace(word, vbLf, "")
 
@@ -133,7 +133,7 @@ End Function
         lclWorkAMFile.filepath = GetWorkPath("")
         lclWorkAMFile.fileName = "tempAddressMiner"
         lclWorkAMFile.fileExt = ".adm"
-        job.outputFile.@file = lclWorkAMFile.file
+        job.outputFile.file = lclWorkAMFile.file
         job.tableName = job.inputFile.fileNameOnly
 
         Try

@@ -82,7 +82,7 @@ Module mod_LossyCompare
     Function IsLossyCompare(ByRef S1 As String, ByRef S2 As String) As Single
         Dim V1 As String, V2 As String, Diff As Single
         If (S1 = "" And S2 = "") Or S1 = S2 Then Return 0
-        If IsDecimal(S2) = True Then
+        If modUtils.IsDecimal(S2) = True Then
             Return IsLossyNumeric(S1, S2)
         Else
             V1 = S1 : V2 = S2 : Diff = 0

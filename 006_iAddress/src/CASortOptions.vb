@@ -103,13 +103,13 @@ Imports System.IO
         ' short-circuit, so StarsLast is read even when StarsFirst is not "1", and StarsFirst is
         ' read again in the ElseIf.
         If gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StarsFirst", "", True) = "1" And gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StarsLast", "", True) = "1" Then
-            OELStarsPosition = EStarsPosition.esTopAndBottom
+            OELStarsPosition = OELStars.first_and_last
         ElseIf gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StarsFirst", "", True) = "1" Then
-            OELStarsPosition = EStarsPosition.esTop
+            OELStarsPosition = OELStars.first
         Else
             ' Bottom is the fallback for every StarsFirst value other than "1", including the
             ' empty default and the case where only StarsLast is "1".
-            OELStarsPosition = EStarsPosition.esBottom
+            OELStarsPosition = OELStars.last
         End If
 
         ' Bundle and container breaks share the same fallback "*", so unless saved settings change

@@ -102,7 +102,7 @@ Public Class EmailValidation
                         ' Only a WebException queues the batch for retry. Any other exception goes
                         ' to the outer Catch and ends batching.
                         Try
-                            Using POWS As Flagship.WebUtils.WebClientHWS = New Flagship.WebUtils.WebClientHWS
+                            Using POWS As WebClientHWS = New WebClientHWS
                                 sJSON = POWS.DoHWSJSON(C.SERVER_HWS_URL + "do", oSerializer.Serialize(oTaskIn), False, Nothing, Nothing)
                             End Using
                         Catch ex As Net.WebException
@@ -147,7 +147,7 @@ Public Class EmailValidation
                 Try
                     oTaskIn.list = New JSONWSAddress() {}
                     oTaskIn.list.Add(address)
-                    Using POWS As Flagship.WebUtils.WebClientHWS = New Flagship.WebUtils.WebClientHWS
+                    Using POWS As WebClientHWS = New WebClientHWS
                         sJSON = POWS.DoHWSJSON(C.SERVER_HWS_URL + "do", oSerializer.Serialize(oTaskIn), False, Nothing, Nothing)
                     End Using
                     If sJSON.Contains("""status"":400") Then

@@ -113,7 +113,7 @@ Partial Friend Class FormCustomerData2
             End If
 
             ' Seeds cannot be added to a job that is already sorted, even when seed records exist.
-            If modStartUp.ImpFile.LastState = USPSAIMModule.enuProcType.SORTED Or modStartUp.ImpFile.LastState = USPSAIMModule.enuProcType.SORTED_PACKAGES Then
+            If modStartUp.ImpFile.LastState = modSetProgramState.StateAfterSort Or modStartUp.ImpFile.LastState = modSetProgramState.StateAfterSort Then
                 cmdAddToFile.Enabled = False
             End If
         Catch myException As Exception
@@ -168,7 +168,7 @@ Partial Friend Class FormCustomerData2
 
     Private Sub FormCustomerData2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Adding to file needs a loaded job that is not yet sorted.
-        If modStartUp.ImpFile.jobLoaded AndAlso modStartUp.ImpFile.LastState <> USPSAIMModule.enuProcType.SORTED AndAlso modStartUp.ImpFile.LastState <> USPSAIMModule.enuProcType.SORTED_PACKAGES Then
+        If modStartUp.ImpFile.jobLoaded AndAlso modStartUp.ImpFile.LastState <> modSetProgramState.StateAfterSort AndAlso modStartUp.ImpFile.LastState <> modSetProgramState.StateAfterSort Then
             cmdAddToFile.Enabled = True
         Else
             cmdAddToFile.Enabled = False

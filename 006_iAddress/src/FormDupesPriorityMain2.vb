@@ -480,7 +480,7 @@ L0:
             'Create dupe reports
             Using reports As New FormDupesReports2
                 reports.SetDupeResults(dupeResult)
-                If reports.ShowDupeForm(Me, 0) = DupeReportStatus.GenerationCancelled Then Exit Sub
+                If reports.ShowDupeForm(Me, 0) = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
             End Using
 
         Catch ex As Exception

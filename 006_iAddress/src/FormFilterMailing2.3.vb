@@ -18,33 +18,6 @@ Imports iAddress.Common
 Partial Friend Class FormFilterMailing2
     Inherits System.Windows.Forms.Form
 
-    Private filterSeeds As Boolean
-    Dim addlistCount As Integer
-
-    Public WithEvents chkFilterSeeds As System.Windows.Forms.CheckBox
-    Public WithEvents chkOnlyUncorrectables As System.Windows.Forms.CheckBox
-    Public WithEvents txtNumberOfRecords As System.Windows.Forms.TextBox
-    Public WithEvents pbRandom As System.Windows.Forms.ProgressBar
-    Public WithEvents ComboColumnNames As System.Windows.Forms.ListBox
-    Public WithEvents lstMergeFiles As System.Windows.Forms.ListBox
-    Public WithEvents chkNonvisibleControlCharacters As System.Windows.Forms.CheckBox
-    Public WithEvents chkNonBreakingSpace As System.Windows.Forms.CheckBox
-    Public WithEvents chkWinNewLine As System.Windows.Forms.CheckBox
-    Public WithEvents chkLineFeed As System.Windows.Forms.CheckBox
-    Public WithEvents chkTab As System.Windows.Forms.CheckBox
-    Public WithEvents lstColumns As System.Windows.Forms.ListBox
-    Public WithEvents chkCarriageRet As System.Windows.Forms.CheckBox
-    Public WithEvents chkFormFeed As System.Windows.Forms.CheckBox
-    Public WithEvents chkDBLSpace As System.Windows.Forms.CheckBox
-    Public WithEvents cmbFieldNames As System.Windows.Forms.ComboBox
-    Public WithEvents cmbOperators As System.Windows.Forms.ComboBox
-    Public WithEvents optGeoClose As System.Windows.Forms.RadioButton
-    Public WithEvents txtGeoPieces As System.Windows.Forms.TextBox
-    Public WithEvents chkGeoUncoded As System.Windows.Forms.CheckBox
-    Public WithEvents txtGeoCloser As System.Windows.Forms.TextBox
-    Public WithEvents txtGeoFarther As System.Windows.Forms.TextBox
-    Public WithEvents lblRandomSelection As System.Windows.Forms.Label
-
     Public Sub DoExtraCharReplace()
         Dim recordCount As Integer = 0
         Dim obj As String

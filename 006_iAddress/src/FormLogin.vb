@@ -109,7 +109,7 @@ exit_function:
     End Sub
 
     Private Sub LnkRegister_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRegister.LinkClicked
-        Dim uriString As String = C.SERVER_SASWL_URL & "/register.jsp?lang=" + If(currentLanguage = iALang.English, "en", "fr")
+        Dim uriString As String = C.SERVER_SASWL_URL & "/register.jsp?lang=" + If(currentLanguage = ENGLISH, "en", "fr")
         LaunchBrowser(uriString)
     End Sub
 
@@ -306,17 +306,17 @@ exit_function:
     End Sub
 
     Private Sub BtnLanguage_Click(sender As Object, e As EventArgs) Handles btnLanguage.Click
-        If currentLanguage = iALang.English Then
-            currentLanguage = iALang.French
+        If currentLanguage = ENGLISH Then
+            currentLanguage = FRENCH
         Else
-            currentLanguage = iALang.English
+            currentLanguage = ENGLISH
         End If
         modSettings.SetWhatIsCurrentLanguage(currentLanguage)
         SetFormLanguage()
     End Sub
 
     Private Sub SetFormLanguage()
-        If currentLanguage = iALang.English Then
+        If currentLanguage = ENGLISH Then
             btnLanguage.Image = My.Resources.lang_french
         Else
             btnLanguage.Image = My.Resources.lang_english

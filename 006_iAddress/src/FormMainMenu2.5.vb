@@ -144,9 +144,9 @@ bad_error:
     ''' leaves the setting unchanged.
     ''' </summary>
     Private Sub DisableOptions()
-        If GetWhatIsCurrentLanguage() = LANGUAGE_FRENCH Then
+        If GetWhatIsCurrentLanguage() = FRENCH Then
             mnuHelpContent.Enabled = False
-        ElseIf GetWhatIsCurrentLanguage() = LANGUAGE_ENGLISH Then
+        ElseIf GetWhatIsCurrentLanguage() = ENGLISH Then
             mnuHelpContent.Enabled = True
         End If
     End Sub
@@ -156,7 +156,7 @@ bad_error:
     ''' price-sheet items.
     ''' </summary>
     Private Sub PublicationMailToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PublicationMailToolStripMenuItem.Click
-        If currentLanguage = LANGUAGE_ENGLISH Then
+        If currentLanguage = ENGLISH Then
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/pm_pricesheet-e.pdf")
         Else
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/pm_pricesheet-f.pdf")
@@ -164,7 +164,7 @@ bad_error:
     End Sub
 
     Private Sub ALLToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ALLToolStripMenuItem.Click
-        If currentLanguage = LANGUAGE_ENGLISH Then
+        If currentLanguage = ENGLISH Then
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/CPprices-e.pdf")
         Else
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/CPprices-f.pdf")
@@ -172,7 +172,7 @@ bad_error:
     End Sub
 
     Private Sub PersonalizedMailToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PersonalizedMailToolStripMenuItem.Click
-        If currentLanguage = LANGUAGE_ENGLISH Then
+        If currentLanguage = ENGLISH Then
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/cppm_pricesheet-e.pdf")
         Else
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/cppm_pricesheet-f.pdf")
@@ -180,7 +180,7 @@ bad_error:
     End Sub
 
     Private Sub LetterMailToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LetterMailToolStripMenuItem.Click
-        If currentLanguage = LANGUAGE_ENGLISH Then
+        If currentLanguage = ENGLISH Then
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/lm_pricesheet-e.pdf")
         Else
             LaunchBrowser("https://www.canadapost.ca/tools/pg/prices/lm_pricesheet-f.pdf")
@@ -217,8 +217,8 @@ bad_error:
         ' The icon is disabled while the switch runs so a second click cannot start another
         ' switch. Afterwards only the other language's icon is shown.
         mnuIconEN.Enabled = False
-        ToLanguage(LANGUAGE_ENGLISH, GetFormMainMenu())
-        SetWhatIsCurrentLanguage(LANGUAGE_ENGLISH)
+        ToLanguage(ENGLISH, GetFormMainMenu())
+        SetWhatIsCurrentLanguage(ENGLISH)
         DisplayNewsFeed()
         DisplayReleaseNotes()
         SetCopyright()
@@ -233,8 +233,8 @@ bad_error:
         Cursor = Cursors.WaitCursor
 
         mnuIconFR.Enabled = False
-        ToLanguage(LANGUAGE_FRENCH, GetFormMainMenu())
-        SetWhatIsCurrentLanguage(LANGUAGE_FRENCH)
+        ToLanguage(FRENCH, GetFormMainMenu())
+        SetWhatIsCurrentLanguage(FRENCH)
         DisplayNewsFeed()
         DisplayReleaseNotes()
         SetCopyright()
@@ -311,10 +311,10 @@ bad_error:
         st.Reset()
         st.Start()
         UpdateCaptions(Me)
-        If currentLanguage = LANGUAGE_ENGLISH Then
+        If currentLanguage = ENGLISH Then
             mnuIconEN.Visible = False
             mnuIconFR.Visible = True
-        ElseIf currentLanguage = LANGUAGE_FRENCH Then
+        ElseIf currentLanguage = FRENCH Then
             mnuIconEN.Visible = True
             mnuIconFR.Visible = False
         End If

@@ -465,19 +465,19 @@ Partial Friend Class FormSettings2
             If optEnglish.Checked = True Then
                 ' The menus are retranslated only when the chosen language differs from the
                 ' current one. The current language is recorded after ToLanguage runs.
-                If GetWhatIsCurrentLanguage() = ELanguage.French Then
-                    ToLanguage(ELanguage.English, GetFormMainMenu())
-                    SetWhatIsCurrentLanguage(ELanguage.English)
+                If GetWhatIsCurrentLanguage() = FRENCH Then
+                    ToLanguage(ENGLISH, GetFormMainMenu())
+                    SetWhatIsCurrentLanguage(ENGLISH)
                 End If
             ElseIf optFrench.Checked = True Then
-                If GetWhatIsCurrentLanguage() = ELanguage.English Then
-                    ToLanguage(ELanguage.French, GetFormMainMenu())
-                    SetWhatIsCurrentLanguage(ELanguage.French)
+                If GetWhatIsCurrentLanguage() = ENGLISH Then
+                    ToLanguage(FRENCH, GetFormMainMenu())
+                    SetWhatIsCurrentLanguage(FRENCH)
                 End If
             Else
                 ' With neither language option checked, English is recorded without translating
                 ' the menus.
-                SetWhatIsCurrentLanguage(ELanguage.English)
+                SetWhatIsCurrentLanguage(ENGLISH)
             End If
 
             ' US Check add OEL Position setting (First, Last or Both)

@@ -280,7 +280,7 @@ Partial Friend Class FormViewDatabase2
 
                     ' Records can only be edited or deleted from the lookup while the job is in
                     ' the fielded or corrected state.
-                    If ImpFile.LastState = STATEFielded Or ImpFile.LastState = STATECorrected Then
+                    If ImpFile.LastState = modSetProgramState.StateBeforeValidation Or ImpFile.LastState = modSetProgramState.StateAfterValidation Then
                         searchBox.cmdAddressSave.Visible = True
                         searchBox.cmdDeleteRecord.Enabled = True
                         searchBox.SetEditMode(True)
@@ -597,9 +597,9 @@ FormLoadError:
             ' A whole group is shown when any of its members is flagged common.
             SQL = "select " & tFields & " from addlist where dupes in (select dupes from addlist where IsCommon<>0) order by dupes, iaddressid"
         ElseIf optUncoded.Checked Then
-            ' Before the job reaches STATEAppended, uncoded rows come from tmpUncoded, which
+            ' Before the job reaches modSetProgramState.StateAfterValidation, uncoded rows come from tmpUncoded, which
             ' ViewWhich rebuilds. From that state on, a null ListOrder marks a row as uncoded.
-            If ImpFile.LastState < STATEAppended Then
+            If ImpFile.LastState < modSetProgramState.StateAfterValidation Then
                 If ImportDMDTable(ImpFile.dbADO) Then
                     SQL = "select " & tFields & " from addlist WHERE addlist.iaddressid in (select * from  tmpUncoded) order by iaddressid"
                 Else
@@ -736,7 +736,7 @@ FormLoadError:
                 End If
             ElseIf optUncoded.Checked = True Then
                 lastView = "UNCODED"
-                If ImpFile.LastState < STATEAppended Then
+                If ImpFile.LastState < modSetProgramState.StateAfterValidation Then
                     '
                     'XXXXXXXXXXXXISSUE:DMD dependency in CA View XXXXXXXXXXXXX
                     If "US_DB" = ImpFile.currentCountryMode Then
@@ -1222,13 +1222,13 @@ FormLoadError:
 
         If enabled_Renamed Then
             ' Merge is allowed only after duplicate detection, while the job is fielded. Delete is
-            ' disabled from STATEAppended onward.
-            If ImpFile.DupeDone And ImpFile.LastState = STATEFielded Then
+            ' disabled from modSetProgramState.StateAfterValidation onward.
+            If ImpFile.DupeDone And ImpFile.LastState = modSetProgramState.StateBeforeValidation Then
                 cmdMerge.Enabled = True
             Else
                 cmdMerge.Enabled = False
             End If
-            If ImpFile.LastState >= STATEAppended Then
+            If ImpFile.LastState >= modSetProgramState.StateAfterValidation Then
                 cmdDelete.Enabled = False
             Else
                 cmdDelete.Enabled = True

@@ -2,21 +2,6 @@ Option Compare Text
 Imports iAddress.modStandardUtils
 
 Partial Module USSortVerify
-#Region "CheckReducedOverflow classes"
-    Private Class ReducedOverflowResult
-        Public Property Zip As String
-        Public Property PresortPieces As Integer
-        Public Property SortNumber As Integer
-        Public Property DEntryCode As String
-    End Class
-    Private Class ReducedOverflowResult2
-        Public Property PkgDest As String
-        Public Property PieceTotal As Integer
-        Public Property RateLevel As String
-        Public Property PalletID As Integer
-        Public Property TrayNum As Integer
-    End Class
-#End Region
     Private Function CheckReducedOverflow(ByRef soptions As USSortOptions, ByRef dtm As DTManager, ByRef cacheLabelList As CacheLabelList, ByRef st_sortInfo() As SortInfo) As String
         Dim maxPieces As Integer
         ' Option Compare Text makes the = tests here case-insensitive, but Contains on the array

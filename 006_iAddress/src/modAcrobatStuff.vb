@@ -2,7 +2,6 @@ Option Compare Text
 
 Module modAcrobatStuff
 
-    Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal HWND As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Function GetResourcePDF(ResourceName As String) As String
 

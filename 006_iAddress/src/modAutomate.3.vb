@@ -103,9 +103,9 @@ Partial Module modAutomate
 
                 Select Case automationPart
 
-                    Case AutomateSettings.ImportInputFile
+                    Case AutomateSettings.PROCESS_LOADFILE
 
-                        ImpFile.LastState = STATE_OPEN
+                        ImpFile.LastState = modSetProgramState.StateBeforeValidation
 
                         ' Only the first input file's extension decides between loading a saved
                         ' job and importing a list.
@@ -127,7 +127,7 @@ Partial Module modAutomate
                             SetRecordCountADO(iAddSettings.quietMode)
                         End If
 
-                    Case AutomateSettings.Undo
+                    Case AutomateSettings.PROCESS_UNDOJOB
                         ' Undo acts only when the input was a saved job file. A freshly imported
                         ' list has nothing to undo.
                         If fileLoaded Then
@@ -154,17 +154,17 @@ Partial Module modAutomate
                             End With
                         End If
 
-                    Case AutomateSettings.DoDupe
+                    Case AutomateSettings.PROCESS_DUPLICATES
                         If jobFlow(index).dupeOption.doDupe Then
                             If Not CA_Auto_Duplicates(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.UpperLower
+                    Case AutomateSettings.PROCESS_FIELDFORMATTING
                         ' A split state is reset to open before field formatting runs.
                         If ImpFile.LastState = STATE_SPLIT Then
-                            ImpFile.LastState = STATE_OPEN
+                            ImpFile.LastState = modSetProgramState.StateBeforeValidation
                         End If
 
                         currentSection = "Before doUpperLower Call"
@@ -174,19 +174,19 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.Correction
+                    Case AutomateSettings.PROCESS_CORRECTION
                         D.FileLog(D.LOG_FILE_BATCH, "Start Automation Correction.")
                         currentSection = "Before Correction Call"
                         ' When both flags are set, validation-only takes priority and correction
                         ' is not run.
                         If jobFlow(index).caCorrectionOption.DoValidationOnly Then
                             GetFormMainMenu().MnuValidation_Click(Nothing, New System.EventArgs())
-                            ImpFile.LastState = STATE_VALIDATION
+                            ImpFile.LastState = modSetProgramState.StateAfterValidation
                         ElseIf jobFlow(index).caCorrectionOption.DoCorrection Then
                             If Not CA_Auto_Correction(index, correctionReport) Then
                                 Return False
                             End If
-                            ImpFile.LastState = STATE_VALIDATION
+                            ImpFile.LastState = modSetProgramState.StateAfterValidation
                         End If
 
                         'we run upperlower again so Validation tool reports look proper
@@ -225,7 +225,7 @@ Partial Module modAutomate
                             blDoSortation = False
                         End If
 
-                    Case AutomateSettings.UpdateMove
+                    Case AutomateSettings.PROCESS_MOVEUPDATE
                         ' Any one of the four move-update flags is enough to run the step.
                         If jobFlow(index).moveUpdateOption.NcoaDoNcoa Or jobFlow(index).moveUpdateOption.NcoaDoNcoaTest Or jobFlow(index).moveUpdateOption.NcoaOnlyCMA Or jobFlow(index).moveUpdateOption.NcoaOnlyCDL Then
                             If Not CA_Auto_MoveUpdate(index, correctionReport) Then
@@ -233,7 +233,7 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.Geocoding
+                    Case AutomateSettings.PROCESS_GEOCODING
                         If jobFlow(index).geocodingOption.geoDoGeocode Then
                             ' The exclude table is created before geocoding, as it is before
                             ' filtering.
@@ -243,7 +243,7 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.CreateExcludeAddresses
+                    Case AutomateSettings.PROCESS_FILTER
                         ' filterIndex goes up before it is read, so each CreateExcludeAddresses
                         ' entry in ProcessOrder uses the next entry in filterOptionsList. Once the
                         ' index passes the end of the list, the step does nothing.
@@ -257,7 +257,7 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.PctLookup
+                    Case AutomateSettings.PROCESS_PCT
                         If jobFlow(index).doPCT Then
                             LogIt(Lt("Batch call PCT."), 0, False)
                             If Not CA_Auto_PCT(index) Then
@@ -265,39 +265,39 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.Sort
+                    Case AutomateSettings.PROCESS_SORT
                         If blDoSortation Then
                             If Not CA_Auto_Sortation(index) Then
                                 Return False
                             End If
-                            ImpFile.LastState = STATE_POSTNET_BARCODE
+                            ImpFile.LastState = modSetProgramState.StateAfterSort
                         Else
                             'reports are printed even when no sort is run
                             PrintCAReports(jobFlow(index).caSortOptions, (jobFlow(index).caCorrectionOption.DoCorrection Or jobFlow(index).caCorrectionOption.DoValidationOnly), False)
                         End If
 
-                    Case AutomateSettings.Genderize
+                    Case AutomateSettings.PROCESS_GENDERIZE
                         If jobFlow(index).genderOption.genderize Then
                             If Not CA_Auto_Genderize(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.Demographic
+                    Case AutomateSettings.PROCESS_DEMOGRAPHICSREPORT
                         If jobFlow(index).demographicOption.demographic And jobFlow(index).demographicOption.demoFileName <> "" Then
                             If Not CA_Auto_DemographicReport(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.QRCampaign
+                    Case AutomateSettings.PROCESS_QRCAMPAIGN
                         If jobFlow(index).qrDoQRCampaign Then
                             If Not CA_Auto_QRCampaign(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.EmailValidation
+                    Case AutomateSettings.PROCESS_EMAIL_VALIDATION
 
                         If jobFlow(index).emailOption.DoEmailValidation Then
                             If Not Auto_EmailValidation(index) Then
@@ -305,28 +305,28 @@ Partial Module modAutomate
                             End If
                         End If
 
-                    Case AutomateSettings.PhoneValidation
+                    Case AutomateSettings.PROCESS_PHONE_VALIDATION
                         If jobFlow(index).phoneOption.DoPhoneValidation Then
                             If Not Auto_PhoneValidation(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.ExportExtended
+                    Case AutomateSettings.PROCESS_EXTENDEDEXPORT
                         If jobFlow(index).automationExportOption.ExtendedExport.doExport Then
                             If Not CA_Auto_ExtendedExport(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.ExportMYOB
+                    Case AutomateSettings.PROCESS_SQLEXPORT
                         If jobFlow(index).automationExportOption.SqlExport.doExport Then
                             If Not CA_Auto_SQLExport(index) Then
                                 Return False
                             End If
                         End If
 
-                    Case AutomateSettings.ExportRegular
+                    Case AutomateSettings.PROCESS_REGULAREXPORT
                         For i As Integer = 0 To jobFlow(index).automationExportOption.RegularExport.Count - 1
                             Using model = New FormExportDatabase2
                                 ' Each regular export gets its own FormExportDatabase2. Using
@@ -338,7 +338,7 @@ Partial Module modAutomate
 
                         Next
 
-                    Case AutomateSettings.SaveJob
+                    Case AutomateSettings.PROCESS_SAVEJOB
                         ' State is restored before saving, whether or not a save file is set.
                         Setup_RestoreState()
                         If jobFlow(index).saveCompleteJob <> "" Then

@@ -140,7 +140,7 @@ Partial Module modAutomate
         ImpFile.mailingDate = typeAutomate.JobFlow(index).MailingDate
         ' Import is marked done only after every file has loaded; any load failure has already
         ' returned False above.
-        ImpFile.LastState = STATE_2_IMPORT_DONE
+        ImpFile.LastState = modSetProgramState.StateBeforeValidation
 
         ' This reads the CASS export flag from JobFlow(0), not from JobFlow(index), so the first
         ' job's setting decides it for every job run here. The two deletes remove those iaddressid

@@ -4,7 +4,7 @@ Imports iAddress.mod2DBarcodes
 Imports iAddress.modIMB
 Imports iAddress.modPublicationsMail
 
-Partial Public Module modCASort
+Partial Module modCASort
     Public Sub RunAutoCASort()
         Dim xml As String = CreateCASortXml()
         ' Cleared before the wizard runs, so the sort below only runs if the wizard sets this to

@@ -34,12 +34,12 @@ Module modIaddUtilities
         Dim numpossibleNewFields As Integer
 
         ' from the beginning if it won't go over the max then let it go
-        If ImpFile.LastState = FileState.FINISHED_LAYOUT And 0 Then
+        If ImpFile.LastState = modSetProgramState.StateBeforeValidation And 0 Then
             numpossibleNewFields = ImpFile.fieldCount
         Else
             ' if it is from the beginning with a job loaded
 
-            If ImpFile.LastState = FileState.EMPTY_STATE Or Not ImpFile.jobLoaded Then
+            If ImpFile.LastState = modSetProgramState.StateBeforeJob Or Not ImpFile.jobLoaded Then
                 numpossibleNewFields = 200
             Else
                 If ImpFile.fieldCount > (250) Then

@@ -2156,7 +2156,7 @@ restartInsert:
     ''' <summary>
     ''' Strips leading delimiters only. No digits are removed here.
     ''' </summary>
-    Private Function RemoveLeadingDelimiterCharatersAndNumbers(ByRef str_Renamed As String) As String
+    Friend Function RemoveLeadingDelimiterCharatersAndNumbers(ByRef str_Renamed As String) As String
 
         Dim i As Integer
         Dim delimiters As String()

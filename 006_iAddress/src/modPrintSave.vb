@@ -42,7 +42,7 @@ Module modPrintSave
                 ' In VB a Nothing string equals "", so an unset path skips the save.
                 If caSortOption.PrintReportsOptionCA.saveReportStatementMailingPDF <> "" Then
                     saveSTMPDFFileName = caSortOption.PrintReportsOptionCA.saveReportStatementMailingPDF
-                    CreateCAStatementOfMailing(DB, saveSTMPDFFileName, currentLanguage = Languages.French)
+                    CreateCAStatementOfMailing(DB, saveSTMPDFFileName, currentLanguage = FRENCH)
                 End If
             End Using
         End If

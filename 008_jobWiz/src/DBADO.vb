@@ -597,7 +597,7 @@ Public Class DBADO
             Throw New Exception(Le(" - ") + Lt("Failed on:") & Space(1) & databaseName & vbCrLf & vbTab & ex.Message, ex)
         End Try
     End Function
-    Public Shared Function OpenDatabase(databaseName As String, dataType As DatabaseTypeEnum, header As Boolean, password As String) As DBADO
+    Public Shared Function OpenDatabase(databaseName As String, dataType As DatabaseTypeEnum, Optional header As Boolean = True, Optional password As String = "") As DBADO
         Dim db As New DBADO
         db.OpenADODB(databaseName, dataType, header, password, False, OpenTypeEnum.LENIENT)
         Return db

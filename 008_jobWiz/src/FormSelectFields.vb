@@ -304,7 +304,7 @@ Friend Class FormSelectFields
                 If Len(tableName) > 8 Then
                     Select Case getFileSignature(JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).InputFile)
                         Case "Dbase III;"
-                            tableName = StripPathAndExtension(StripPathName(CopyToTempFile(JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).InputFile, GetWorkPath(), Le("DBFFIX"), ".DBF")))
+                            tableName = StripPathAndExtension(StripPathName(CopyToTempFile(JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).InputFile, GetWorkPath(String.Empty), Le("DBFFIX"), ".DBF")))
                     End Select
                 End If
 

@@ -62,4 +62,16 @@ Module JWiz_modGlobals
 
     Public JobNumber As Short
 
+    ''' <summary>
+    ''' Where the stars of the OEL go on container labels, as the sortation page offers them
+    ''' (Last, First, First and Last); the numbers are those of CASortOptions.OELStarsPosition.
+    ''' </summary>
+    Public Class CASort
+        Public Enum enumOELPosition As Short
+            Front = 4001
+            Back = 4002
+            NoPref = 4003
+        End Enum
+    End Class
+
 End Module

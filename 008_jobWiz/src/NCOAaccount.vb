@@ -104,7 +104,7 @@ Class NCOAaccount
     ''' <summary>
     ''' Blank or whitespace-only text counts as missing and yields nullValue.
     ''' </summary>
-    Private Function GetNodeValue(ByRef node As System.Xml.XmlElement, ByRef nullValue) As Object
+    Private Function GetNodeValue(ByRef node As System.Xml.XmlElement, ByRef nullValue As Object) As Object
         If String.IsNullOrWhiteSpace(node.InnerText) Then
             Return nullValue
         Else

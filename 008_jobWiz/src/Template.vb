@@ -38,7 +38,7 @@ Public Class Template
     Public jsonGenericTemplate As JSONGenericTemplate
     Public jsonFixedLengthTemplate As JSONFixedLengthTemplate
     Public Property TemplateLoaded As Boolean
-    Private Property LoadedTemplateType As jobWiz.Template.TemplateType
+    Private Property LoadedTemplateType As Template.TemplateType
     Enum TemplateType
         None = 0
         AddressMapping = 1
@@ -75,27 +75,27 @@ Public Class Template
     Public Sub New(ByRef jsonAddressTemplate As JSONAddressTemplate)
         Me.New()
         Me.jsonAddressTemplate = jsonAddressTemplate
-        Me.LoadedTemplateType = jobWiz.Template.TemplateType.AddressMapping
+        Me.LoadedTemplateType = Template.TemplateType.AddressMapping
         Me.TemplateLoaded = True
     End Sub
 
     Public Sub New(ByRef jsonGenericTemplate As JSONGenericTemplate)
         Me.New()
         Me.jsonGenericTemplate = jsonGenericTemplate
-        Me.LoadedTemplateType = jobWiz.Template.TemplateType.Generic
+        Me.LoadedTemplateType = Template.TemplateType.Generic
         Me.TemplateLoaded = True
     End Sub
 
     Public Sub New(ByRef jsonFixedLengthTemplate As JSONFixedLengthTemplate)
         Me.New()
         Me.jsonFixedLengthTemplate = jsonFixedLengthTemplate
-        Me.LoadedTemplateType = jobWiz.Template.TemplateType.FixedLength
+        Me.LoadedTemplateType = Template.TemplateType.FixedLength
         Me.TemplateLoaded = True
     End Sub
 
     Public Sub ClearTemplate()
         Me.TemplateLoaded = False
-        Me.LoadedTemplateType = jobWiz.Template.TemplateType.None
+        Me.LoadedTemplateType = Template.TemplateType.None
         Me.jsonAddressTemplate = New JSONAddressTemplate
         Me.jsonGenericTemplate = New JSONGenericTemplate
         Me.jsonFixedLengthTemplate = New JSONFixedLengthTemplate
@@ -116,13 +116,13 @@ Public Class Template
     Public Overrides Function ToString() As String
         If Me.TemplateLoaded Then
             Select Case Me.LoadedTemplateType
-                Case jobWiz.Template.TemplateType.None
+                Case Template.TemplateType.None
                     Return Lt("Template loaded without type")
-                Case jobWiz.Template.TemplateType.AddressMapping
+                Case Template.TemplateType.AddressMapping
                     Return jsonAddressTemplate.ToString
-                Case jobWiz.Template.TemplateType.Generic
+                Case Template.TemplateType.Generic
                     Return jsonGenericTemplate.ToString
-                Case jobWiz.Template.TemplateType.FixedLength
+                Case Template.TemplateType.FixedLength
                     Return jsonFixedLengthTemplate.ToString
                 Case Else
                     Return Lt("Template loaded with invalid type")
@@ -238,17 +238,17 @@ Public Class Template
 
     Private Function SetMemberVariables(ByRef envRS As OleDb.OleDbDataReader, templateType As Template.TemplateType) As Boolean
 
-        If templateType = jobWiz.Template.TemplateType.AddressMapping Then
+        If templateType = Template.TemplateType.AddressMapping Then
             Me.jsonAddressTemplate = New JSONAddressTemplate(envRS)
             ' A row only counts as loaded with a positive TemplateID and a non-blank name.
             ' Otherwise the type is reset to None.
             Me.TemplateLoaded = (Me.jsonAddressTemplate.TemplateID > 0 AndAlso Not String.IsNullOrWhiteSpace(Me.jsonAddressTemplate.TemplateName))
 
-        ElseIf templateType = jobWiz.Template.TemplateType.Generic Then
+        ElseIf templateType = Template.TemplateType.Generic Then
             Me.jsonGenericTemplate = New JSONGenericTemplate(envRS)
             Me.TemplateLoaded = (Me.jsonGenericTemplate.TemplateID > 0 AndAlso Not String.IsNullOrWhiteSpace(Me.jsonGenericTemplate.TemplateName))
 
-        ElseIf templateType = jobWiz.Template.TemplateType.FixedLength Then
+        ElseIf templateType = Template.TemplateType.FixedLength Then
             ' The reader overload never loads fixed-length templates, and the file overload below
             ' loads only those.
             Me.TemplateLoaded = False
@@ -259,7 +259,7 @@ Public Class Template
         If Me.TemplateLoaded Then
             Me.LoadedTemplateType = templateType
         Else
-            Me.LoadedTemplateType = jobWiz.Template.TemplateType.None
+            Me.LoadedTemplateType = Template.TemplateType.None
         End If
 
         Return Me.TemplateLoaded
@@ -268,11 +268,11 @@ Public Class Template
 
     Private Function SetMemberVariables(filename As String, templateType As Template.TemplateType) As Boolean
 
-        If templateType = jobWiz.Template.TemplateType.AddressMapping Then
+        If templateType = Template.TemplateType.AddressMapping Then
             Me.TemplateLoaded = False
-        ElseIf templateType = jobWiz.Template.TemplateType.Generic Then
+        ElseIf templateType = Template.TemplateType.Generic Then
             Me.TemplateLoaded = False
-        ElseIf templateType = jobWiz.Template.TemplateType.FixedLength Then
+        ElseIf templateType = Template.TemplateType.FixedLength Then
             Me.jsonFixedLengthTemplate = New JSONFixedLengthTemplate(filename)
             ' This is marked loaded without checking the file's contents.
             ' JSONFixedLengthTemplate.IsValid is not consulted here.
@@ -284,7 +284,7 @@ Public Class Template
         If Me.TemplateLoaded Then
             Me.LoadedTemplateType = templateType
         Else
-            Me.LoadedTemplateType = jobWiz.Template.TemplateType.None
+            Me.LoadedTemplateType = Template.TemplateType.None
         End If
 
 
@@ -298,16 +298,16 @@ Public Class Template
         Dim templateJSON As String
         Dim sql As String = String.Empty
 
-        If Me.LoadedTemplateType = jobWiz.Template.TemplateType.AddressMapping Then
+        If Me.LoadedTemplateType = Template.TemplateType.AddressMapping Then
             templateJSON = serializer.Serialize(Me.jsonAddressTemplate)
             sql = "DELETE FROM TemplateTable WHERE TemplateName=@templateName"
 
-        ElseIf Me.LoadedTemplateType = jobWiz.Template.TemplateType.Generic Then
+        ElseIf Me.LoadedTemplateType = Template.TemplateType.Generic Then
             templateJSON = serializer.Serialize(Me.jsonGenericTemplate)
             ' Both name and form are matched, since one name can be used by several forms.
             sql = "DELETE FROM GenericTemplate WHERE Templatename=@templateName AND Formname=@Formname"
 
-        ElseIf Me.LoadedTemplateType = jobWiz.Template.TemplateType.FixedLength Then
+        ElseIf Me.LoadedTemplateType = Template.TemplateType.FixedLength Then
             templateJSON = serializer.Serialize(Me.jsonFixedLengthTemplate)
 
         Else
@@ -327,14 +327,14 @@ Public Class Template
         If String.IsNullOrWhiteSpace(response.errormessage) Then
 
             Select Case Me.LoadedTemplateType
-                Case jobWiz.Template.TemplateType.AddressMapping,
-                     jobWiz.Template.TemplateType.Generic
+                Case Template.TemplateType.AddressMapping,
+                     Template.TemplateType.Generic
                     'Delete from local cache as well
                     Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
                         Using cmd As New OleDb.OleDbCommand(sql, db.connection)
-                            If Me.LoadedTemplateType = jobWiz.Template.TemplateType.AddressMapping Then
+                            If Me.LoadedTemplateType = Template.TemplateType.AddressMapping Then
                                 cmd.Parameters.Add("@templateName", OleDb.OleDbType.VarWChar).Value = Me.jsonAddressTemplate.TemplateName
-                            ElseIf Me.LoadedTemplateType = jobWiz.Template.TemplateType.Generic Then
+                            ElseIf Me.LoadedTemplateType = Template.TemplateType.Generic Then
                                 cmd.Parameters.Add("@templateName", OleDb.OleDbType.VarWChar).Value = Me.jsonGenericTemplate.TemplateName
                                 cmd.Parameters.Add("@Formname", OleDb.OleDbType.VarWChar).Value = Me.jsonGenericTemplate.FormName
                             End If
@@ -343,7 +343,7 @@ Public Class Template
                     End Using
 
 
-                Case jobWiz.Template.TemplateType.FixedLength
+                Case Template.TemplateType.FixedLength
                     If System.IO.File.Exists(AddDirSep(GetTemplatePath()) & Me.jsonFixedLengthTemplate.TemplateName & ".tpl") Then
                         System.IO.File.Delete(AddDirSep(GetTemplatePath()) & Me.jsonFixedLengthTemplate.TemplateName & ".tpl")
                     End If
@@ -452,14 +452,14 @@ Public Class Template
         Try
 
             Select Case templateType
-                Case jobWiz.Template.TemplateType.AddressMapping,
-                     jobWiz.Template.TemplateType.Generic
+                Case Template.TemplateType.AddressMapping,
+                     Template.TemplateType.Generic
 
                     Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
                         Using cmd As New OleDb.OleDbCommand With {.Connection = db.connection}
 
 
-                            If templateType = jobWiz.Template.TemplateType.AddressMapping Then
+                            If templateType = Template.TemplateType.AddressMapping Then
                                 Me.jsonAddressTemplate = New JSONAddressTemplate
                                 cmd.CommandText = "SELECT " & FIELDS_TEMPLATETABLE &
                                     ", 0 as wlloginID, '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "' as modified " &
@@ -467,7 +467,7 @@ Public Class Template
                                 cmd.Parameters.Clear()
                                 cmd.Parameters.AddWithValue("@templateName", Name)
 
-                            ElseIf templateType = jobWiz.Template.TemplateType.Generic AndAlso Not String.IsNullOrWhiteSpace(formName) Then
+                            ElseIf templateType = Template.TemplateType.Generic AndAlso Not String.IsNullOrWhiteSpace(formName) Then
                                 Me.jsonGenericTemplate = New JSONGenericTemplate
                                 cmd.CommandText = "SELECT " & FIELDS_GENERICTEMPLATE &
                                     ", 0 as wlloginID, '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "' as modified " &
@@ -490,7 +490,7 @@ Public Class Template
                             End Using
                         End Using
                     End Using
-                Case jobWiz.Template.TemplateType.FixedLength
+                Case Template.TemplateType.FixedLength
                     ' Fixed Length Templates
                     Dim strFilename As String = AddDirSep(GetTemplatePath()) & Name & ".tpl"
 
@@ -516,7 +516,7 @@ Public Class Template
 
         ' With no loaded type or a blank name, nothing is sent and the empty string is returned,
         ' which callers cannot tell apart from success.
-        If Me.LoadedTemplateType = jobWiz.Template.TemplateType.AddressMapping AndAlso
+        If Me.LoadedTemplateType = Template.TemplateType.AddressMapping AndAlso
             Not String.IsNullOrWhiteSpace(Me.jsonAddressTemplate.TemplateName) Then
 
             jsonObj = Me.jsonAddressTemplate
@@ -529,7 +529,7 @@ Public Class Template
                 Me.SetTemplateByTemplateName(Name:=Me.jsonAddressTemplate.TemplateName, formName:=String.Empty, templateType:=Me.LoadedTemplateType)
             End If
 
-        ElseIf Me.LoadedTemplateType = jobWiz.Template.TemplateType.Generic AndAlso
+        ElseIf Me.LoadedTemplateType = Template.TemplateType.Generic AndAlso
             Not String.IsNullOrWhiteSpace(Me.jsonGenericTemplate.TemplateName) AndAlso
             Not String.IsNullOrWhiteSpace(Me.jsonGenericTemplate.FormName) Then
 
@@ -540,7 +540,7 @@ Public Class Template
                 Me.SetTemplateByTemplateName(Name:=Me.jsonGenericTemplate.TemplateName, formName:=Me.jsonGenericTemplate.FormName, templateType:=Me.LoadedTemplateType)
             End If
 
-        ElseIf Me.LoadedTemplateType = jobWiz.Template.TemplateType.FixedLength AndAlso
+        ElseIf Me.LoadedTemplateType = Template.TemplateType.FixedLength AndAlso
             Not String.IsNullOrWhiteSpace(Me.jsonFixedLengthTemplate.TemplateName) Then
 
             jsonObj = Me.jsonFixedLengthTemplate
@@ -873,7 +873,7 @@ Public Class Template
 
         ' An existing template of that name and form is loaded only so it can be deleted on the
         ' server before the new contents are sent.
-        tmpTemplate.SetTemplateByTemplateName(templateName, targetForm.Name, jobWiz.Template.TemplateType.Generic)
+        tmpTemplate.SetTemplateByTemplateName(templateName, targetForm.Name, Template.TemplateType.Generic)
 
         If tmpTemplate.TemplateLoaded Then
             '' Delete from Server
@@ -882,7 +882,7 @@ Public Class Template
 
         tmpTemplate.jsonGenericTemplate.LoadFromForm(targetForm, templateName)
         tmpTemplate.TemplateLoaded = True
-        tmpTemplate.LoadedTemplateType = jobWiz.Template.TemplateType.Generic
+        tmpTemplate.LoadedTemplateType = Template.TemplateType.Generic
         ' The result of UpdateTemplate is not checked. The name is returned whether or not the
         ' save succeeded.
         tmpTemplate.UpdateTemplate(True)
@@ -927,7 +927,7 @@ Public Class Template
                STR_NEW_TEMPLATE <> templateNameTemp AndAlso
                Not InternalTemplates.Contains(templateNameTemp) Then
 
-                tmpTemplate.SetTemplateByTemplateName(templateNameTemp, formName, jobWiz.Template.TemplateType.Generic)
+                tmpTemplate.SetTemplateByTemplateName(templateNameTemp, formName, Template.TemplateType.Generic)
                 If tmpTemplate.TemplateLoaded Then
                     ' 7 is DialogResult.No. Declining blanks the name so the loop prompts again.
                     If 7 = System.Windows.Forms.MessageBox.Show(Lt("Template already exists, overwrite?"),

@@ -13,9 +13,9 @@ Module modCustomerUtils
     ''' </summary>
     Public Sub SetCustomerName(ByRef cmbBox As ComboBox, ByRef inCustomerNames As List(Of String), ByRef inCustomerNumbers As List(Of String))
 
-        Dim cust As CanlcpCLI.Customer
+        Dim cust As Customer
 
-        For Each custInfo In CanlcpCLI.Customer.GetAllCustomer
+        For Each custInfo In Customer.GetAllCustomer
 
             inCustomerNames.Add(custInfo.customername)
 
@@ -23,11 +23,11 @@ Module modCustomerUtils
 
             If custInfo.customername = typeAutomate.JobFlow(JobNumber).company.CustomerName Then cmbBox.Text = custInfo.customername
 
-            cust = New CanlcpCLI.Customer(custInfo.wlcustomerid)
+            cust = New Customer(custInfo.wlcustomerid)
 
             ' The settings database is opened read-only once for every customer.
-            Using db As New DB_OLE.DBOLE(modSettings.GetSettingsFile, DB_OLE.DBOLE.DatabaseTypeEnum.Access2000,
-                                         DB_OLE.DBOLE.OpenModeEnum.READ, False, "")
+            Using db As New DBOLE(modSettings.GetSettingsFile, DBOLE.DatabaseTypeEnum.Access2000,
+                                         DBOLE.OpenModeEnum.READ, False, "")
                inCustomerNumbers.Add(cust.GetCPCNumber(db))
             End Using
 

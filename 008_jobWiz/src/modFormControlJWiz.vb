@@ -32,7 +32,7 @@ Module modFormControlJWiz
     Dim _ncoaOptions As FormNCOAoptions
     Dim _ncoaReports As FormNCOAreports
     Dim _getFixedLength As FormGetFixedLength
-    Dim _fixedLength As FormFixedLength
+    Dim _fixedLength As FormFixedLength2
     Dim _extendedExport As FormExtendedExport
     Dim _fixedLengthByLength As FormFixedLengthByLength
     Dim _selectSeedGroup As FormSelectSeedGroup
@@ -311,9 +311,9 @@ Module modFormControlJWiz
         Return _getFixedLength
     End Function
 
-    Public Function GetFormFixedLength() As FormFixedLength
+    Public Function GetFormFixedLength() As FormFixedLength2
         If _fixedLength Is Nothing OrElse _fixedLength.IsDisposed Then
-            _fixedLength = New FormFixedLength
+            _fixedLength = New FormFixedLength2
         End If
         Return _fixedLength
     End Function

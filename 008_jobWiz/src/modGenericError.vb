@@ -10,6 +10,19 @@ Module modGenericError
         mtWarningOKOnly = 4
         mtWarningOKCancel = 5
         mtFatal = 6
+        ' Names that the callers in this part use for the kinds above.
+        mtLogError = mtloginfo
+        Normal = mtInformation
+        Informational = mtInformation
+        mtWarning = mtWarningOKOnly
+        Warning = mtWarningOKOnly
+        mtError = mtWarningOKOnly
+        Error_Renamed = mtWarningOKOnly
+        Expired = mtWarningOKOnly
+        CriticalError = mtFatal
+        mtCriticalOKOnly = mtFatal
+        CustomError = mtWarningOKOnly
+        Exception = mtWarningOKOnly
     End Enum
 
     ''' <summary>
@@ -28,18 +41,18 @@ Module modGenericError
         GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
     End Sub
 
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String, title As String)
-        GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String, title As String) As MsgBoxResult
+        Return GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
+    End Function
 
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String, title As String, style As MessageType)
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String, title As String, style As MessageType) As MsgBoxResult
         If ex IsNot Nothing Then
             ' Code, exception message and text go on separate lines. The exception is then passed
             ' as Nothing, so its message is not repeated and no Source line is added.
             msg = errorCode & Environment.NewLine & ex.Message & Environment.NewLine & msg
         End If
-        IAddressMessageExceptionNew(Nothing, style, msg, title)
-    End Sub
+        Return IAddressMessageExceptionNew(Nothing, style, msg, title)
+    End Function
 
     Public Structure moduleType
         Public Const GEOSMART As String = "GeoSmart"

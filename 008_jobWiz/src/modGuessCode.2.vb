@@ -12,7 +12,7 @@ Partial Module modGuessCode
         ' maxFields is the last column index and is included.
         For ccount As Integer = 0 To maxFields
 
-            If IsColumnString(rsTemp.Fields(ccount).Type) = True Then
+            If DBADO.IsColumnString(rsTemp.Fields(ccount).Type) = True Then
                 Dim xx As String = FVSADODB(rsTemp.Fields(ccount)).ToUpper.Trim
                 Dim xy As String = rsTemp.Fields(ccount).Name.ToUpper.Trim
 

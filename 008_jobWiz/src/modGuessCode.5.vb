@@ -477,7 +477,7 @@ ReturnPC:
                     ' Every field
                     For j = 0 To maxFields
 
-                        If IsColumnNumeric(rstemp.Fields(j).Type) Then
+                        If DBADO.IsColumnNumeric(rstemp.Fields(j).Type) Then
                             strValue = FVSADODB(rstemp.Fields(j)).Trim()
 
                             ' find a field longer than 5
@@ -665,7 +665,7 @@ ReturnPC:
                 For j = 0 To MaxFields
                     If rstemp.EOF = False Then
                         If IsDBNull(rstemp.Fields(j).Value) = False Then
-                            If IsColumnString(rstemp.Fields(j).Type) = True Then
+                            If DBADO.IsColumnString(rstemp.Fields(j).Type) = True Then
                                 ' The test is case-sensitive and runs on the untrimmed value, so
                                 ' only text that starts exactly with URB counts.
                                 If Left(FVSADODB(rstemp.Fields(j)), 3) = "URB" Then Return j

@@ -105,7 +105,7 @@ Partial Module modGuessCode
     Do While pCod < maxRec And foundIt = False
 
       For fld = 0 To maxFields
-        If IsColumnString(rstemp.Fields(fld).Type()) Then
+        If DBADO.IsColumnString(rstemp.Fields(fld).Type()) Then
           fldVal = UCase(FVSADODB(rstemp.Fields(fld))).Trim()
           ' Every branch only sets foundIt, so codes listed under two provinces, such as "TN" or
           ' "NT", just count as a match.
@@ -191,7 +191,7 @@ Partial Module modGuessCode
 
       For fld = 0 To maxFields
 
-        If IsColumnString(rstemp.Fields(fld).Type()) Then
+        If DBADO.IsColumnString(rstemp.Fields(fld).Type()) Then
 
           Dim vals() As String = UCase(FVSADODB(rstemp.Fields(fld))).Trim().Split(" "c)
 

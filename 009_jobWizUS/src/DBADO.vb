@@ -196,7 +196,7 @@ Public Class DBADO
                 ' back, and names are compared without regard to case.
                 results = _adoConn.OpenSchema(ADODB.SchemaEnum.adSchemaColumns, New Object() {Nothing, Nothing, tablename})
                 While results.EOF = False
-                    If FVS(results.Fields("COLUMN_NAME")).ToUpper = fieldName Then
+                    If FVSADODB(results.Fields("COLUMN_NAME")).ToUpper = fieldName Then
                         results.Close()
                         results = Nothing
                         Return True
@@ -423,7 +423,7 @@ Public Class DBADO
         Dim result As New DBADO
         ' US_DB mode sends every file name here, including .pjf64. OpenADODB then keeps Access2000
         ' for those files.
-        If databaseName.ToUpper.EndsWith(".PJF") OrElse (JWiz_modGlobals.impfile IsNot Nothing AndAlso JWiz_modGlobals.impfile.currentCountryMode = "US_DB") Then
+        If databaseName.ToUpper.EndsWith(".PJF") OrElse (modJWiz_GlobalsUS.impfile IsNot Nothing AndAlso modJWiz_GlobalsUS.impfile.currentCountryMode = "US_DB") Then
             result.OpenADODB(databaseName, DatabaseTypeEnum.Access2000, False, "", OpenTypeEnum.LENIENT)
         ElseIf databaseName.ToUpper.EndsWith(".PJF64") Then
             result.OpenADODB(databaseName, DatabaseTypeEnum.Accdb, False, "", OpenTypeEnum.LENIENT)
@@ -495,7 +495,7 @@ Public Class DBADO
         If strict = OpenTypeEnum.LENIENT Then
             ' A .pjf file, or a .pjf64 file in US_DB mode, is opened as Access2000 unless Accdb
             ' was asked for, and is opened exclusively.
-            If lowerName.EndsWith(".pjf") OrElse (lowerName.EndsWith(".pjf64") AndAlso JWiz_modGlobals.impfile.currentCountryMode = "US_DB") Then
+            If lowerName.EndsWith(".pjf") OrElse (lowerName.EndsWith(".pjf64") AndAlso modJWiz_GlobalsUS.impfile.currentCountryMode = "US_DB") Then
                 If dataType <> DatabaseTypeEnum.Access2000 And dataType <> DatabaseTypeEnum.Accdb Then dataType = DatabaseTypeEnum.Access2000
                 _adoConn.Mode = ADODB.ConnectModeEnum.adModeShareExclusive
             ElseIf lowerName.EndsWith(".pjf64") Then
@@ -1277,7 +1277,7 @@ Public Class DBADO
             Try
                 rs2 = db.OpenRecordSet("Select count(*) FROM " & rs.Source.ToString)
                 If rs2 IsNot Nothing AndAlso Not rs2.BOF AndAlso Not rs2.EOF Then
-                    count = FVI(rs2.Fields(0))
+                    count = FVIADODB(rs2.Fields(0))
                     Return count
                 End If
             Catch ex As Exception
@@ -1287,7 +1287,7 @@ Public Class DBADO
                     Try
                         rs2 = db.OpenRecordSet("select count(*) from " & rs.Source.ToString.Replace("$", ""))
                         If Not rs2.BOF AndAlso Not rs2.EOF Then
-                            Return FVI(rs2.Fields(0))
+                            Return FVIADODB(rs2.Fields(0))
                         End If
                     Catch ex2 As Exception
 
@@ -1368,8 +1368,8 @@ Public Class DBADO
             Try
                 results = _adoConn.OpenSchema(SchemaEnum.adSchemaColumns, New Object() {Nothing, Nothing, tablename})
                 While results.EOF = False
-                    If FVS(results.Fields("COLUMN_NAME")).ToUpper = fieldName Then
-                        len = FVS(results.Fields("CHARACTER_MAXIMUM_LENGTH"))
+                    If FVSADODB(results.Fields("COLUMN_NAME")).ToUpper = fieldName Then
+                        len = FVSADODB(results.Fields("CHARACTER_MAXIMUM_LENGTH"))
                         results.Close()
                         results = Nothing
                         Return len

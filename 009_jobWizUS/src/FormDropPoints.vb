@@ -84,7 +84,7 @@ Friend Class FormDropPoints
 		' A result starting with "F" is a failure. Otherwise "P" starts a payload from the third
 		' character of alternating NAME|values pairs.
 		If Strings.Left(retValue, 1) = "F" Then
-			IAddressMessage(Nothing, MessageType.ErrMsgBox, Lt("Error loading drop points for job.") & Environment.NewLine() & Mid(retValue, 5), Lt("Drop Point Failure"), False)
+			IAddressMessage(Nothing, MessageType.mtError, Lt("Error loading drop points for job.") & Environment.NewLine() & Mid(retValue, 5), Lt("Drop Point Failure"), False)
 			Return False
 		End If
 
@@ -133,7 +133,7 @@ Friend Class FormDropPoints
 			Return True
 
 		Catch ex As Exception
-			IAddressMessage(Err, MessageType.ErrMsgBox, ex.Message, Lt("Drop Point Failure"), False)
+			IAddressMessage(Err, MessageType.mtError, ex.Message, Lt("Drop Point Failure"), False)
 			Return False
 		End Try
 	End Function

@@ -8,6 +8,13 @@ Friend Class FormPrompt
 	''' ChangeCaption.
 	''' </summary>
 	Public PromptFor As Short
+	''' <summary>
+	''' Values for PromptFor. FormSelectFields opens the first question, the one that also offers
+	''' to merge another file into the job, with PromptForName.
+	''' </summary>
+	Public Enum ePromptFor As Short
+		PromptForName = 0
+	End Enum
 	' this form will be used for asking whether the user wants
     'to do correction/validation,NCOA move update and also
     'the sortation

@@ -1129,11 +1129,11 @@ Friend Class FormSelectFields
 			' missing. The user is offered the bundled installer, run passively from the program
 			' folder. The open still returns False, so the step must be retried.
 			If Err.Number = 429 Then
-				Dim result As DialogResult = IAddressMessage(Nothing, MessageType.Question, Lt("iAddress couldn't find the Microsoft Office ACE drivers. Would you like to run the installer?"), "Office ACE Drivers Missing", False)
+				Dim result As DialogResult = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("iAddress couldn't find the Microsoft Office ACE drivers. Would you like to run the installer?"), "Office ACE Drivers Missing", False)
 				If result = DialogResult.Yes Then
 					Dim oldPath As String = AddDirSep(GetIAddressPath())
 					If Dir(oldPath & Le("AccessDatabaseEngine.exe")) = vbNullString Then
-						If DialogResult.Yes = IAddressMessage(Nothing, MessageType.Question, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), "Unable to Find ACE Installer", False) Then
+						If DialogResult.Yes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), "Unable to Find ACE Installer", False) Then
 							LaunchBrowser("https://www.google.ca/search?q=access+database+engine&oq=access+database+engine&aqs=chrome.0.69i57j0l3j69i62l2.3923j0&sourceid=chrome&ie=UTF-8#bav=on.2,or.r_cp.r_qf.&fp=c79ffe694d8ab3c6&q=access+database+engine+site:microsoft.com")
 						End If
 					Else

@@ -829,4 +829,11 @@ Module JWiz_modRunParts
     End Select
     Return header
   End Function
+
+  ''' <summary>
+  ''' The "True"/"False" text that GetAutomationInformation writes for a flag in the configuration.
+  ''' </summary>
+  Public Function TrueOrFalse(ByRef value As Boolean) As String
+    Return If(value, "True", "False")
+  End Function
 End Module

@@ -11,7 +11,8 @@ Module modFormControlJWizUS
     Private _FormExport As FormExport
     Private _FormExtras As FormExtras
     Private _FormFilterMailing As FormFilterMailing
-    Private _FormFixedLength As FormFixedLength
+    Private _FormFixedLength As FormFixedLength2
+    Private _FormGetFixedLength As FormGetFixedLength
     Private _FormGenderize As FormGenderize
     ''' <summary>
     ''' Holds a FormHTMLReport2, handed out by GetFormHTMLReport.
@@ -176,11 +177,18 @@ Module modFormControlJWizUS
         Return _FormNCOAUS
     End Function
 
-    Public Function GetFormFixedLength() As FormFixedLength
+    Public Function GetFormFixedLength() As FormFixedLength2
         If _FormFixedLength Is Nothing OrElse _FormFixedLength.IsDisposed Then
-            _FormFixedLength = New FormFixedLength
+            _FormFixedLength = New FormFixedLength2
         End If
         Return _FormFixedLength
+    End Function
+
+    Public Function GetFormGetFixedLength() As FormGetFixedLength
+        If _FormGetFixedLength Is Nothing OrElse _FormGetFixedLength.IsDisposed Then
+            _FormGetFixedLength = New FormGetFixedLength
+        End If
+        Return _FormGetFixedLength
     End Function
 
     Public Function GetFormMoreThanOneTable() As FormMoreThanOneTable

@@ -20,7 +20,7 @@ Module modGenerateFileName
                 ElseIf fileExt = ".pjf" Then
                     newDB = DBADO.CreateDatabase(generatedName, DBADO.DatabaseTypeEnum.Access2000, False)
                 Else
-                    IAddressMessage(Nothing, MessageType.Error, "IADD:2117" & Global.System.Environment.NewLine & Lt("Failed to create work file: unknown extension"), "iAddress Error", False)
+                    IAddressMessage(Nothing, MessageType.mtError, "IADD:2117" & Global.System.Environment.NewLine & Lt("Failed to create work file: unknown extension"), "iAddress Error", False)
                     ' An unknown extension is not retried, and Nothing is returned.
                     Exit Do
                 End If
@@ -31,7 +31,7 @@ Module modGenerateFileName
                 tries = tries + 1
                 ' The error is shown only once, after the last failed attempt.
                 If tries >= retires Then
-                    IAddressMessage(Err(), MessageType.Error, "IADD:2117" & System.Environment.NewLine & Lt("Failed to create work file:") & Global.System.Environment.NewLine & Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured."), "iAddress Error", False)
+                    IAddressMessage(Err(), MessageType.mtError, "IADD:2117" & System.Environment.NewLine & Lt("Failed to create work file:") & Global.System.Environment.NewLine & Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured."), "iAddress Error", False)
                 End If
             End Try
 

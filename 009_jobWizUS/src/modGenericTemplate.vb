@@ -33,7 +33,7 @@ Module modGenericTemplate
                 If RS.Fields("Templatename").Value.ToString = currentTemplateSelection Then
                     isTemplateInList = True
                 End If
-                theComboBox.Items.Add(FV(RS.Fields("Templatename")))
+                theComboBox.Items.Add(FVADODB(RS.Fields("Templatename")))
                 RS.MoveNext()
             Loop
 
@@ -114,7 +114,7 @@ Module modGenericTemplate
             While Not RS.EOF
                 ' Add throws on a repeated Fieldname. The exception is swallowed, so only the
                 ' fields read before it are applied.
-                hashMap.Add(FVS(RS.Fields("Fieldname")), FVS(RS.Fields("theValue")))
+                hashMap.Add(FVSADODB(RS.Fields("Fieldname")), FVSADODB(RS.Fields("theValue")))
                 RS.MoveNext()
             End While
 
@@ -206,7 +206,7 @@ Module modGenericTemplate
             envSetDB = DBADO.OpenDatabaseEnvset()
             RS = envSetDB.OpenRecordSet("SELECT Templatename FROM GenericTemplate WHERE Formname='" & Replace(theForm.Name, "'", "''") & "' GROUP BY Templatename")
             Do While RS.EOF = False
-                templateList.Add(FV(RS.Fields("Templatename")))
+                templateList.Add(FVADODB(RS.Fields("Templatename")))
                 RS.MoveNext()
             Loop
         Finally

@@ -53,7 +53,7 @@ Module modGuessCode
             For i = 0 To maxField
 
                 If DBADO.IsColumnString(rstemp.Fields(i).Type) Then
-                    StrTemp = UCase(FVS(rstemp.Fields(i))).Trim
+                    StrTemp = UCase(FVSADODB(rstemp.Fields(i))).Trim
                     ' "TN" and "NT" appear in more than one branch. The first branch that matches
                     ' is taken, and every branch gives the same result.
                     Select Case StrTemp
@@ -209,13 +209,13 @@ Module modGuessCode
         Else
             ' This leaves the caller's recordset on its first row.
             rstemp.MoveFirst() 'First row values may be null
-            If Right(" " & FV(rstemp.Fields(ADD)), 1) = "1" Then
-                st = Trim(Left(" " & FV(rstemp.Fields(ADD)), Len(FV(rstemp.Fields(ADD)))) & "2")
+            If Right(" " & FVADODB(rstemp.Fields(ADD)), 1) = "1" Then
+                st = Trim(Left(" " & FVADODB(rstemp.Fields(ADD)), Len(FVADODB(rstemp.Fields(ADD)))) & "2")
             Else
-                st = Trim(FV(rstemp.Fields(ADD)) & "2")
+                st = Trim(FVADODB(rstemp.Fields(ADD)) & "2")
             End If
             For i = 0 To maxField
-                If UCase(st) = UCase(FV(rstemp.Fields(i))) Then
+                If UCase(st) = UCase(FVADODB(rstemp.Fields(i))) Then
                     add2 = i
                     Exit For
                 End If
@@ -673,7 +673,7 @@ Module modGuessCode
         linked = LinkUserGender(dbG)
         cntg = 0
         Do While Not impfile.rstemp.EOF
-            zfname = FindFirstName(FV(impfile.rstemp.Fields("FNAM")))
+            zfname = FindFirstName(FVADODB(impfile.rstemp.Fields("FNAM")))
             If linked = False Then
                 rst = dbG.OpenRecordSet("SELECT * FROM Names WHERE Name = '" & Replace(zfname, "'", "''") & "'")
             Else
@@ -692,7 +692,7 @@ Module modGuessCode
                 impfile.rstemp.Update()
             Else
                 cntl = cntl + 1
-                impfile.rstemp.Fields("NameGender").Value = FV(rst.Fields("Sex"))
+                impfile.rstemp.Fields("NameGender").Value = FVADODB(rst.Fields("Sex"))
                 impfile.rstemp.Update()
             End If
             ' Clearing here keeps an error on one row from marking the rows after it.
@@ -898,10 +898,10 @@ Module modGuessCode
                 For i As Integer = 0 To maxColumns
                     ' A bare "CA" value is only remembered. Any other column holding a state value
                     ' wins, and "CA" is returned only if no other state column turns up.
-                    If FVS(rstemp.Fields(i)).Trim.ToUpper.Equals("CA") Then
+                    If FVSADODB(rstemp.Fields(i)).Trim.ToUpper.Equals("CA") Then
                         iCAfields = i
                     Else
-                        If IsState(FVS(rstemp.Fields(i)).Trim) = True Then
+                        If IsState(FVSADODB(rstemp.Fields(i)).Trim) = True Then
                             Return i
                         End If
                     End If
@@ -952,7 +952,7 @@ Module modGuessCode
                     For fields = 1 To maxrow
                         For city = 0 To maxcol
                             If DBADO.IsColumnString(rstemp.Fields(city).Type) Then
-                                StrTemp = FVS(rstemp.Fields(city)).Trim
+                                StrTemp = FVSADODB(rstemp.Fields(city)).Trim
                                 ' This branch takes 6 to 26 characters and the zip branch takes 5
                                 ' to 26. A value that starts or ends with a digit is never taken
                                 ' as a city.
@@ -974,13 +974,13 @@ Module modGuessCode
                     Next
                 Else
                     For fields = 1 To maxrow
-                        zip5 = Left(FVS(rstemp.Fields(zip)), 5)
+                        zip5 = Left(FVSADODB(rstemp.Fields(zip)), 5)
                         ' The first sampled value that is not a known zip ends the search, and -1
                         ' is returned.
                         If IsZipCode(table_DistinctZipcodes, zip5) = False Then Exit For
                         Dim cityName As String = GetCityFromZip(Table_DistinctPreferedCityName, zip5).Trim.ToUpper
                         For city = 0 To maxcol
-                            StrTemp = FVS(rstemp.Fields(city)).Trim.ToUpper
+                            StrTemp = FVSADODB(rstemp.Fields(city)).Trim.ToUpper
                             If StrTemp.Length >= 5 AndAlso StrTemp.Length <= 26 _
                                 AndAlso Not IsNumeric(StrTemp.Substring(0, 1)) AndAlso Not IsNumeric(StrTemp.Substring(StrTemp.Length - 1, 1)) Then
                                 If StrTemp = cityName Then
@@ -1083,7 +1083,7 @@ Module modGuessCode
             For JCOUNT = 1 To maxrow
                 For j = 0 To maxcol
                     If Not rstemp.EOF Then
-                        transfert = FVS(rstemp.Fields(j)).Trim.ToUpper
+                        transfert = FVSADODB(rstemp.Fields(j)).Trim.ToUpper
                         ' Values of 4 characters or fewer are never tested.
                         If transfert.Length > 4 Then
                             If GuessAddLine(transfert) = True Then Return j
@@ -1202,7 +1202,7 @@ Module modGuessCode
             ' first check that is not a tie decides the result.
             If pc = zip And zip <> -1 Then
                 For k = 1 To CheckUpto
-                    Dim zip_val As String = FVS(rstemp.Fields(zip)).Trim
+                    Dim zip_val As String = FVSADODB(rstemp.Fields(zip)).Trim
                     If IsPC(zip_val) Then
                         CadaDB += 1
                     End If
@@ -1230,8 +1230,8 @@ Module modGuessCode
             ' code. Counts from the check above carry over, because they are not reset here.
             If pc > -1 AndAlso zip > -1 AndAlso pc <> zip Then
                 For k = 1 To CheckUpto
-                    Dim pc_val As String = FVS(rstemp.Fields(pc))
-                    Dim zip5_val As String = Left(FVS(rstemp.Fields(zip)), 5).Trim
+                    Dim pc_val As String = FVSADODB(rstemp.Fields(pc))
+                    Dim zip5_val As String = Left(FVSADODB(rstemp.Fields(zip)), 5).Trim
 
                     If IsPC(pc_val) Then
                         CadaDB = CadaDB + 1
@@ -1255,7 +1255,7 @@ Module modGuessCode
             ' count for both sides.
             If state = prov And state > -1 Then
                 For k = 1 To CheckUpto
-                    Dim state_val As String = FVS(rstemp.Fields(state)).Trim
+                    Dim state_val As String = FVSADODB(rstemp.Fields(state)).Trim
                     If IsState(state_val) Then
                         CombinedDB = CombinedDB + 1
                     End If
@@ -1278,8 +1278,8 @@ Module modGuessCode
                 CombinedDB = 0
                 CadaDB = 0
                 For k = 1 To CheckUpto
-                    Dim state_val As String = FVS(rstemp.Fields(state)).Trim
-                    Dim prov_val As String = FVS(rstemp.Fields(prov)).Trim
+                    Dim state_val As String = FVSADODB(rstemp.Fields(state)).Trim
+                    Dim prov_val As String = FVSADODB(rstemp.Fields(prov)).Trim
 
                     If IsState(state_val) Then
                         CombinedDB += 1

@@ -70,7 +70,7 @@ Module modUSSortSpecifics
         ' Exactly one row is required; zero or duplicate rows fall back.
         If DBADO.RecordCount(trs, impfile.dbTemp) <> 1 Then GoTo EndSub
 
-        boolFullTray = FVS(trs.Fields("Full Tray Only")) = "Y"
+        boolFullTray = FVSADODB(trs.Fields("Full Tray Only")) = "Y"
 
         If boolFullTray Then
             TrayMin = GetTrayMin(soptions, trayType)
@@ -134,7 +134,7 @@ EndSub:
             MinPieces = RsGetInteger(trs.Fields("MinPieces"), 0)
             MinWeight = RsGetInteger(trs.Fields("MinWeight"), 0)
             MinPercent = RsGetSingle(trs.Fields("MinPercent"), 0)
-            traytypeName = FVS(trs.Fields("Name"))
+            traytypeName = FVSADODB(trs.Fields("Name"))
         End If
         trs.Close()
         trs = Nothing

@@ -435,8 +435,8 @@ Module modUtilityDB
                             rs.Fields("newValue").Value = newValue
                         Else
                             rs.Fields("field").Value = rstemp.Fields(fieldEnum).Name
-                            rs.Fields("oldValue").Value = FVS(rstemp.Fields(fieldEnum))
-                            rs.Fields("newValue").Value = FVS(rstemp.Fields(fieldEnum))
+                            rs.Fields("oldValue").Value = FVSADODB(rstemp.Fields(fieldEnum))
+                            rs.Fields("newValue").Value = FVSADODB(rstemp.Fields(fieldEnum))
                         End If
                         rs.Update()
                 End Select
@@ -547,7 +547,7 @@ Module modUtilityDB
         While rs.EOF = False
             t = ""
             For i = 0 To rs.Fields.Count - 1
-                t = "[" & FVS(rs.Fields(i)) & "]," & t
+                t = "[" & FVSADODB(rs.Fields(i)) & "]," & t
             Next i
             rs.MoveNext()
         End While

@@ -372,7 +372,7 @@ Friend Class OBJPrinter
         obj.setScaleMode(scaleMode)
     End Sub
 
-    Public Sub Setfont(ByVal inFontName As String, ByVal inFontSize As Double, ByVal inFontBold As Boolean, ByVal inFontItalic As Boolean)
+    Public Sub Setfont(ByVal inFontName As String, ByVal inFontSize As Double, Optional ByVal inFontBold As Boolean = False, Optional ByVal inFontItalic As Boolean = False)
         obj.setfont(inFontName, inFontSize, inFontBold, inFontItalic)
     End Sub
 

@@ -72,4 +72,24 @@ Module modLabelGlobals
 
     Public xmlLog As String
 
+    ''' <summary>
+    ''' Output names and the package label template from the job's words (modXMLparser), read by
+    ''' the label forms and USPrint.
+    ''' </summary>
+    Public PDFFileName As String
+    Public ZebraName As String
+    Public TemplateName As String
+
+    ''' <summary>
+    ''' Bundle and FIM layout values that SetGlobals (modXMLparser) sets for every job.
+    ''' </summary>
+    Public BUNMINHEIGHT As Double
+    Public BUNMINWIDTH As Double
+    Public BUNMINBOTTOM As Double
+    Public RIGHTFROMRIGHT As Double
+    Public BLANKRIGHTSPACE As Double
+    Public SIZEOFFIM As Double
+    Public HEIGHTOFFIM As Double
+    Public WIDTHOFFIM As Double
+
 End Module

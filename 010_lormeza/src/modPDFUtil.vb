@@ -132,7 +132,7 @@ Module modPDFUtil
             Dim pd As System.Drawing.Printing.PrintDocument
             Dim DefaultPageSettings As System.Drawing.Printing.PageSettings
             Print = New PrintDialog
-            pd = New Drawing.Printing.PrintDocument
+            pd = New System.Drawing.Printing.PrintDocument
             DefaultPageSettings = New System.Drawing.Printing.PageSettings
 
             Print.AllowPrintToFile = True
@@ -160,7 +160,7 @@ Module modPDFUtil
         End Try
     End Sub
 
-    Public Sub PrintPDFFile(printerSetting As Drawing.Printing.PrinterSettings, pageSetting As Drawing.Printing.PageSettings, ByVal PDFFileName As String)
+    Public Sub PrintPDFFile(printerSetting As System.Drawing.Printing.PrinterSettings, pageSetting As System.Drawing.Printing.PageSettings, ByVal PDFFileName As String)
         Dim printer As New PdfPrinter(printerSetting, pageSetting)
 
         printer.Print(PDFFileName, 1, Nothing)

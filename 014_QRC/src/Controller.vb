@@ -26,7 +26,7 @@ Public Class Controller
 
     End Sub
 
-    Public Sub SetCurrentStatus(ByRef title As String, ByRef percent As Double)
+    Public Sub SetCurrentStatus(Optional ByRef title As String = "", Optional ByRef percent As Double = 0)
         RaiseEvent CurrentStatus(title, percent)
     End Sub
 

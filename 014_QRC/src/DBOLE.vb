@@ -13,7 +13,7 @@ Public Class DBOLE
 
     Const LOG_FILE_DBOLE_ERROR As String = "oleError.log"
 
-    Public Sub New(fileName As String, dbtype As DatabaseTypeEnum, openMode As OpenModeEnum, header As Boolean, password As String)
+    Public Sub New(fileName As String, dbtype As DatabaseTypeEnum, openMode As OpenModeEnum, Optional header As Boolean = False, Optional password As String = "")
         _Filename = fileName
         _RecordsAffected = 0
         Dim conn1 As String

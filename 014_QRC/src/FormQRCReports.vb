@@ -1,4 +1,4 @@
-Friend Class FormQRCReports
+Public Class FormQRCReports
     Private currentID As String
     Private reports As List(Of QRReport)
     Private updating As Boolean

@@ -21,17 +21,17 @@ Public Class PDFSharpW
     Private Const IN1 As Double = 72 '1 inch = 72 Points
 
     ' Default PDFwriter values
-    Private Const DEFAULT_PAGESIZE As PdfSharp.PageSize = PageSize.Letter
+    Private Const DEFAULT_PAGESIZE As Global.PdfSharp.PageSize = PageSize.Letter
     Private Const DEFAULT_PAGEORIENTATION As PageOrientation = PageOrientation.Portrait
 
     ' Required objects to recreate ReportLab's PDFGen library
     Public Property MARGINVERT As Double
     Public Property MARGINHORZ As Double
-    Public ReadOnly Property PDFDoc As PdfSharp.Pdf.PdfDocument
-    Private currentPage As PdfSharp.Pdf.PdfPage
+    Public ReadOnly Property PDFDoc As Global.PdfSharp.Pdf.PdfDocument
+    Private currentPage As Global.PdfSharp.Pdf.PdfPage
     Public ReadOnly Property Filename As String
-    Private DefaultFont As PdfSharp.Drawing.XFont
-    Private DefaultBrush As PdfSharp.Drawing.XSolidBrush
+    Private DefaultFont As Global.PdfSharp.Drawing.XFont
+    Private DefaultBrush As Global.PdfSharp.Drawing.XSolidBrush
     Public Property ScaleMode As Scale
 
     ''' <summary>
@@ -187,12 +187,12 @@ Public Class PDFSharpW
 
     Private Sub Initialize(ByRef PdfFile As String, ByRef scale As Scale)
         ' A PdfDocument built with a file name is written to that file when it is closed.
-        _PDFDoc = New PdfSharp.Pdf.PdfDocument(PdfFile)
+        _PDFDoc = New Global.PdfSharp.Pdf.PdfDocument(PdfFile)
         _Filename = PdfFile
         ' Page state is reset before ScaleMode is set. No page exists until AddPage is called.
         ResetPage()
-        DefaultFont = New PdfSharp.Drawing.XFont("Arial", 10, XFontStyle.Regular)
-        DefaultBrush = PdfSharp.Drawing.XBrushes.Black
+        DefaultFont = New Global.PdfSharp.Drawing.XFont("Arial", 10, XFontStyle.Regular)
+        DefaultBrush = Global.PdfSharp.Drawing.XBrushes.Black
         ScaleMode = scale
         MARGINHORZ = 0
         MARGINVERT = 0
@@ -249,7 +249,7 @@ Public Class PDFSharpW
     ''' </summary>
     ''' <param name="pageSize">The pagesize (e.g. A4, Letter)</param>
     ''' <param name="pageOrientation">Page orientation by enumerated value e.g. Portrait or Landscape</param>
-    Public Sub AddPage(ByRef pageSize As PdfSharp.PageSize, ByRef pageOrientation As PdfSharp.PageOrientation)
+    Public Sub AddPage(ByRef pageSize As Global.PdfSharp.PageSize, ByRef pageOrientation As Global.PdfSharp.PageOrientation)
         currentPage = PDFDoc.AddPage
         currentPage.Size = pageSize
         currentPage.Orientation = pageOrientation
@@ -269,7 +269,7 @@ Public Class PDFSharpW
     Public Function AddPage(ByRef backgroundDoc As String, ByRef pageIndex As Integer) As Boolean
         If Not File.Exists(backgroundDoc) Then Throw New PdfSharpException("Background pdf document does not exist.")
         ' Pages can only be copied from a document opened in Import mode.
-        Using document As PdfSharp.Pdf.PdfDocument = PdfReader.Open(backgroundDoc, PdfDocumentOpenMode.Import)
+        Using document As Global.PdfSharp.Pdf.PdfDocument = PdfReader.Open(backgroundDoc, PdfDocumentOpenMode.Import)
             Try
                 ' pageIndex is 1-based; pageIndex 1 reads Pages(0). The method returns True or
                 ' throws, never False.
@@ -295,7 +295,7 @@ Public Class PDFSharpW
     ''' <param name="PDFFileToBeAppended">Full pathname of the PDF document to be appended.</param>
     Public Sub AppendPDF(ByRef PDFFileToBeAppended As String)
         If Not File.Exists(PDFFileToBeAppended) Then Throw New PdfSharpException("PDF file does not exist.")
-        Dim document As PdfSharp.Pdf.PdfDocument = Nothing
+        Dim document As Global.PdfSharp.Pdf.PdfDocument = Nothing
         Dim indx As Integer = 0
         Try
             document = PdfReader.Open(PDFFileToBeAppended, PdfDocumentOpenMode.Import)
@@ -329,14 +329,14 @@ Public Class PDFSharpW
         If font.Strikeout Then tmpStyle = tmpStyle Or XFontStyle.Strikeout
         ' Underline replaces every style set above instead of being combined with them.
         If font.Underline Then tmpStyle = XFontStyle.Underline
-        DefaultFont = New PdfSharp.Drawing.XFont(font.FontFamily, font.Size, tmpStyle)
+        DefaultFont = New Global.PdfSharp.Drawing.XFont(font.FontFamily, font.Size, tmpStyle)
     End Sub
 
     ''' <summary>
     ''' Only the style is taken from sourceFont; the family and size come from the other arguments.
     ''' </summary>
     Private Sub SetFont(ByRef sourceFont As System.Drawing.Font, ByRef fontFamilyName As String, ByRef fontSizeEm As Double)
-        DefaultFont = New PdfSharp.Drawing.XFont(fontFamilyName, fontSizeEm, sourceFont.Style)
+        DefaultFont = New Global.PdfSharp.Drawing.XFont(fontFamilyName, fontSizeEm, sourceFont.Style)
     End Sub
 
     ''' <summary>
@@ -366,7 +366,7 @@ Public Class PDFSharpW
             Dim style As XFontStyle = Nothing
             If FontBold Then style = XFontStyle.Bold
             If FontItalic Then style = style Or XFontStyle.Italic
-            DefaultFont = New PdfSharp.Drawing.XFont(FontFamilyName, FontSizeEm, style)
+            DefaultFont = New Global.PdfSharp.Drawing.XFont(FontFamilyName, FontSizeEm, style)
         End If
     End Sub
 
@@ -399,11 +399,11 @@ Public Class PDFSharpW
             If FontItalic Then tmpStyle = tmpStyle Or XFontStyle.Italic
             If FontStrikeout Then tmpStyle = tmpStyle Or XFontStyle.Strikeout
             If FontUnderline Then tmpStyle = XFontStyle.Underline
-            DefaultFont = New PdfSharp.Drawing.XFont(FontFamilyName, FontSizeEm, tmpStyle)
+            DefaultFont = New Global.PdfSharp.Drawing.XFont(FontFamilyName, FontSizeEm, tmpStyle)
         End If
         ' The brush colour applies to all later text until the next SetfontExtended call. SetFont
         ' does not change it.
-        DefaultBrush = New XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(FontColor.ToArgb))
+        DefaultBrush = New XSolidBrush(Global.PdfSharp.Drawing.XColor.FromArgb(FontColor.ToArgb))
     End Sub
 
     ''                                      TEXT DIMENSION METHODS
@@ -446,20 +446,20 @@ Public Class PDFSharpW
         ' The Default value, and any value combining several flags, matches no case and falls to
         ' XStringFormats.Default.
         Select Case a
-            Case AnchorPoint.TopLeft : Return PdfSharp.Drawing.XStringFormats.TopLeft
-            Case AnchorPoint.CenterLeft : Return PdfSharp.Drawing.XStringFormats.CenterLeft
-            Case AnchorPoint.BottomLeft : Return PdfSharp.Drawing.XStringFormats.BottomLeft
-            Case AnchorPoint.TopCenter : Return PdfSharp.Drawing.XStringFormats.TopCenter
-            Case AnchorPoint.Center : Return PdfSharp.Drawing.XStringFormats.Center
-            Case AnchorPoint.BottomCenter : Return PdfSharp.Drawing.XStringFormats.BottomCenter
-            Case AnchorPoint.TopRight : Return PdfSharp.Drawing.XStringFormats.TopRight
-            Case AnchorPoint.CenterRight : Return PdfSharp.Drawing.XStringFormats.CenterRight
-            Case AnchorPoint.BottomRight : Return PdfSharp.Drawing.XStringFormats.BottomRight
-            Case AnchorPoint.BaseLineLeft : Return PdfSharp.Drawing.XStringFormats.BaseLineLeft
-            Case AnchorPoint.BaseLineCenter : Return PdfSharp.Drawing.XStringFormats.BaseLineCenter
-            Case AnchorPoint.BaseLineRight : Return PdfSharp.Drawing.XStringFormats.BaseLineRight
+            Case AnchorPoint.TopLeft : Return Global.PdfSharp.Drawing.XStringFormats.TopLeft
+            Case AnchorPoint.CenterLeft : Return Global.PdfSharp.Drawing.XStringFormats.CenterLeft
+            Case AnchorPoint.BottomLeft : Return Global.PdfSharp.Drawing.XStringFormats.BottomLeft
+            Case AnchorPoint.TopCenter : Return Global.PdfSharp.Drawing.XStringFormats.TopCenter
+            Case AnchorPoint.Center : Return Global.PdfSharp.Drawing.XStringFormats.Center
+            Case AnchorPoint.BottomCenter : Return Global.PdfSharp.Drawing.XStringFormats.BottomCenter
+            Case AnchorPoint.TopRight : Return Global.PdfSharp.Drawing.XStringFormats.TopRight
+            Case AnchorPoint.CenterRight : Return Global.PdfSharp.Drawing.XStringFormats.CenterRight
+            Case AnchorPoint.BottomRight : Return Global.PdfSharp.Drawing.XStringFormats.BottomRight
+            Case AnchorPoint.BaseLineLeft : Return Global.PdfSharp.Drawing.XStringFormats.BaseLineLeft
+            Case AnchorPoint.BaseLineCenter : Return Global.PdfSharp.Drawing.XStringFormats.BaseLineCenter
+            Case AnchorPoint.BaseLineRight : Return Global.PdfSharp.Drawing.XStringFormats.BaseLineRight
         End Select
-        Return PdfSharp.Drawing.XStringFormats.Default
+        Return Global.PdfSharp.Drawing.XStringFormats.Default
     End Function
 
     ''' <summary>
@@ -534,17 +534,17 @@ Public Class PDFSharpW
     ''' <param name="width">The horizontal size of the bounding box</param>
     ''' <param name="_internalFont">The font to be referened against the bounding box when reducing.</param>
     ''' <returns></returns>
-    Private Function ReduceWidthFont(ByVal text As String, ByVal width As Double, ByRef _internalFont As PdfSharp.Drawing.XFont) As PdfSharp.Drawing.XFont
+    Private Function ReduceWidthFont(ByVal text As String, ByVal width As Double, ByRef _internalFont As Global.PdfSharp.Drawing.XFont) As Global.PdfSharp.Drawing.XFont
         'Warn: no line-wrap when text exceeds maximum length, so we may reduce font size as long as 
         'it hasn't reach zero.
-        Dim textFont As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(_internalFont.FontFamily.Name(), _internalFont.Size(), _internalFont.Style(), _internalFont.PdfOptions())
+        Dim textFont As Global.PdfSharp.Drawing.XFont = New Global.PdfSharp.Drawing.XFont(_internalFont.FontFamily.Name(), _internalFont.Size(), _internalFont.Style(), _internalFont.PdfOptions())
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             ' The size drops 1 point at a time. For example, a 10 pt font whose text needs 7 pt
             ' tries 10, 9, 8 and 7. The loop also stops once the size is no longer positive, which
             ' happens when width is zero or negative. VB And does not short-circuit, so the text
             ' is measured even at that size.
             While textFont.Size > 0 And g.MeasureString(text, textFont).Width > width
-                textFont = New PdfSharp.Drawing.XFont(textFont.FontFamily.Name(), textFont.Size - 1, textFont.Style(), textFont.PdfOptions())
+                textFont = New Global.PdfSharp.Drawing.XFont(textFont.FontFamily.Name(), textFont.Size - 1, textFont.Style(), textFont.PdfOptions())
             End While
         End Using
         Return textFont
@@ -557,10 +557,10 @@ Public Class PDFSharpW
     ''' <param name="text"></param>
     ''' <param name="height"></param>
     ''' <returns></returns>
-    Private Function MatchHeightFont(ByVal text As String, ByVal height As Double) As PdfSharp.Drawing.XFont
+    Private Function MatchHeightFont(ByVal text As String, ByVal height As Double) As Global.PdfSharp.Drawing.XFont
         'Warn: no line-wrap when text exceeds maximum length, so we may reduce font size as long as 
         'it hasn't reach zero.
-        Dim TScurrentFont As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(DefaultFont.FontFamily.Name, DefaultFont.Size, DefaultFont.Style, DefaultFont.PdfOptions)
+        Dim TScurrentFont As Global.PdfSharp.Drawing.XFont = New Global.PdfSharp.Drawing.XFont(DefaultFont.FontFamily.Name, DefaultFont.Size, DefaultFont.Style, DefaultFont.PdfOptions)
         ' A non-positive target keeps a copy of the default font unchanged.
         If 0 >= height Then Return TScurrentFont
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
@@ -568,10 +568,10 @@ Public Class PDFSharpW
             ' target, then shrinks in 0.1-point steps until it fits. For example, if 12 pt
             ' measures just under the target, it grows to 13 pt and then steps back by tenths.
             While g.MeasureString(text, TScurrentFont).Height < height
-                TScurrentFont = New PdfSharp.Drawing.XFont(TScurrentFont.FontFamily.Name(), TScurrentFont.Size + 1, TScurrentFont.Style(), TScurrentFont.PdfOptions())
+                TScurrentFont = New Global.PdfSharp.Drawing.XFont(TScurrentFont.FontFamily.Name(), TScurrentFont.Size + 1, TScurrentFont.Style(), TScurrentFont.PdfOptions())
             End While
             While TScurrentFont.Size > 0 And g.MeasureString(text, TScurrentFont).Height > height
-                TScurrentFont = New PdfSharp.Drawing.XFont(TScurrentFont.FontFamily.Name, TScurrentFont.Size - 0.1, TScurrentFont.Style, TScurrentFont.PdfOptions)
+                TScurrentFont = New Global.PdfSharp.Drawing.XFont(TScurrentFont.FontFamily.Name, TScurrentFont.Size - 0.1, TScurrentFont.Style, TScurrentFont.PdfOptions)
             End While
         End Using
         Return TScurrentFont
@@ -584,7 +584,7 @@ Public Class PDFSharpW
     ''' <param name="width">Bounding width</param>
     ''' <param name="internalFont">Reference font used in comparison to obtain the string width.</param>
     ''' <returns></returns>
-    Private Function TrimTextToWidth(ByVal text As String, ByVal width As Double, ByRef internalFont As PdfSharp.Drawing.XFont) As String
+    Private Function TrimTextToWidth(ByVal text As String, ByVal width As Double, ByRef internalFont As Global.PdfSharp.Drawing.XFont) As String
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             ' Characters are removed one at a time from the end. If even one character is too
             ' wide, the result is the empty string. And does not short-circuit, so the empty
@@ -630,13 +630,13 @@ Public Class PDFSharpW
     Public Sub PrintTextH(ByRef text As String, x As Double, y As Double, maximumHeight As Double)
         cX = CType(ScaleFrom(x), Double)
         cY = CType(ProcessRawY(y), Double)
-        Dim currentFont As PdfSharp.Drawing.XFont
+        Dim currentFont As Global.PdfSharp.Drawing.XFont
         currentFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
         PrintScaledText(text, -1, -1, AnchorPoint.TopLeft, currentFont)
     End Sub
 
     Public Sub PrintLeftTextReduceFontIfNeeded(ByRef text As String, ByRef x As Double, ByRef x2 As Double, ByRef y As Double)
-        Dim currentFont As PdfSharp.Drawing.XFont
+        Dim currentFont As Global.PdfSharp.Drawing.XFont
         currentFont = ReduceWidthFont(text, ScaleFrom(x2 - x), DefaultFont)
         ' When the font shrinks to zero nothing is printed, and cX and cY keep their earlier
         ' values.
@@ -664,7 +664,7 @@ Public Class PDFSharpW
     Public Sub PrintRightTextH(ByVal text As String, rightX As Double, y As Double, maximumHeight As Double)
         'e.g. usage (maximum height is .2cm)
         'test1.PrintRightTextH("This is a very long sentence", 2.75, 15, 0.2)
-        Dim currentFont As PdfSharp.Drawing.XFont
+        Dim currentFont As Global.PdfSharp.Drawing.XFont
         currentFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             cX = CType(ScaleFrom(rightX), Double) - g.MeasureString(text, currentFont).Width
@@ -684,7 +684,7 @@ Public Class PDFSharpW
     End Sub
 
     Public Sub PrintRightTextTrimIfNeededH(ByVal text As String, leftX As Double, rightX As Double, y As Double, maximumHeight As Double)
-        Dim currentFont As PdfSharp.Drawing.XFont
+        Dim currentFont As Global.PdfSharp.Drawing.XFont
         ' The height-matched font is chosen first, so trimming measures with that font.
         currentFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
         cX = CType(ScaleFrom(leftX), Double)
@@ -727,7 +727,7 @@ Public Class PDFSharpW
     End Sub
 
     Public Sub PrintCenteredTextReduceFontIfNeededH(ByRef text As String, minX As Double, maxX As Double, minY As Double, maximumHeight As Double)
-        Dim currentFont As PdfSharp.Drawing.XFont
+        Dim currentFont As Global.PdfSharp.Drawing.XFont
         currentFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
         cX = CType(ScaleFrom(minX), Double)
         cY = CType(ProcessRawY(minY), Double)
@@ -771,7 +771,7 @@ Public Class PDFSharpW
         PrintScaledText(text, -1, -1, anchor, DefaultFont)
     End Sub
 
-    Private Sub PrintScaledText(ByRef text As String, width As Double, height As Double, anchor As AnchorPoint, internalFont As PdfSharp.Drawing.XFont)
+    Private Sub PrintScaledText(ByRef text As String, width As Double, height As Double, anchor As AnchorPoint, internalFont As Global.PdfSharp.Drawing.XFont)
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             ' A negative width or height means "measure the text". The box is then exactly the
             ' text size, so the anchor has no spare room to move it.
@@ -781,23 +781,23 @@ Public Class PDFSharpW
             ' cY 100 and height 12 give nextY 118. Every text print updates it, including centred
             ' and right-aligned text.
             nextY = CType(cY + (height * 1.5), Double)
-            Dim pt As PdfSharp.Drawing.XRect = New PdfSharp.Drawing.XRect(cX, cY, width, height)
+            Dim pt As Global.PdfSharp.Drawing.XRect = New Global.PdfSharp.Drawing.XRect(cX, cY, width, height)
             Dim sf As XStringFormat = AnchorToFormat(anchor)
             g.DrawString(text, internalFont, DefaultBrush, pt, sf)
         End Using
     End Sub
 
-    Private Sub PrintScaledCenteredReduceFontIfNeeded(ByRef text As String, width As Double, height As Double, ByRef _internalFont As PdfSharp.Drawing.XFont)
+    Private Sub PrintScaledCenteredReduceFontIfNeeded(ByRef text As String, width As Double, height As Double, ByRef _internalFont As Global.PdfSharp.Drawing.XFont)
         ' A negative width throws. A zero width shrinks the font until nothing is printed.
         If 0 > width Then Throw New PdfSharpException(Lt("Cannot center text in a negative space."))
-        Dim textFont As PdfSharp.Drawing.XFont = ReduceWidthFont(text, width, _internalFont)
+        Dim textFont As Global.PdfSharp.Drawing.XFont = ReduceWidthFont(text, width, _internalFont)
         If textFont.Size = 0 Then Exit Sub
         PrintScaledText(text, width, height, AnchorPoint.Center, textFont)
     End Sub
 
     Private Sub PrintScaledRightReduceFontIfNeeded(ByRef text As String, width As Double, height As Double)
         If 0 > width Then Throw New PdfSharpException(Lt("Cannot center text in a negative space."))
-        Dim textFont As PdfSharp.Drawing.XFont = ReduceWidthFont(text, width, DefaultFont)
+        Dim textFont As Global.PdfSharp.Drawing.XFont = ReduceWidthFont(text, width, DefaultFont)
         If textFont.Size = 0 Then Exit Sub
         PrintScaledText(text, width, height, AnchorPoint.CenterRight, textFont)
     End Sub
@@ -920,7 +920,7 @@ Public Class PDFSharpW
     End Sub
 
     Public Sub PrintRotatedTextH(text As String, x As Double, y As Double, maximumHeight As Double, rotation As Double)
-        Dim currentFont As PdfSharp.Drawing.XFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
+        Dim currentFont As Global.PdfSharp.Drawing.XFont = MatchHeightFont(text, ScaleFrom(maximumHeight))
         cX = CType(ScaleFrom(x), Double)
         cY = CType(ScaleFrom(y), Double)
         PrintScaledRotatedText(ScaleFrom(x), ScaleFrom(y), text, rotation, AnchorPoint.TopLeft, currentFont)
@@ -930,13 +930,13 @@ Public Class PDFSharpW
     ''' PrintRotatedTextH uses this overload with explicit points; cX and cY are also set by the
     ''' caller.
     ''' </summary>
-    Private Sub PrintScaledRotatedText(x As Double, y As Double, ByRef text As String, ByRef rotation As Double, ByRef anchor As AnchorPoint, ByRef internalFont As PdfSharp.Drawing.XFont)
+    Private Sub PrintScaledRotatedText(x As Double, y As Double, ByRef text As String, ByRef rotation As Double, ByRef anchor As AnchorPoint, ByRef internalFont As Global.PdfSharp.Drawing.XFont)
         'e.g. usage
         'test1.PrintRotatedTextH("ABCDEFGHIJKLMNOPQRSTUVWXYZ", 1, 2, 0.2, 15)
         'test1.PrintRotatedText(mytext, 1.0, 12, 280, PDFSharpW.AnchorPoint.CenterRight)
         If String.IsNullOrWhiteSpace(text) Then Exit Sub
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim textForm As PdfSharp.Drawing.XForm
+            Dim textForm As Global.PdfSharp.Drawing.XForm
             ' The form is exactly the measured text size, and the text is drawn into it before the
             ' rotated form is placed on the page.
             textForm = New XForm(PDFDoc, g.MeasureString(text, internalFont).Width, g.MeasureString(text, internalFont).Height)
@@ -953,10 +953,10 @@ Public Class PDFSharpW
         End Using
     End Sub
 
-    Private Sub PrintScaledRotatedText(ByRef text As String, ByRef rotation As Double, ByRef anchor As AnchorPoint, ByRef internalFont As PdfSharp.Drawing.XFont)
+    Private Sub PrintScaledRotatedText(ByRef text As String, ByRef rotation As Double, ByRef anchor As AnchorPoint, ByRef internalFont As Global.PdfSharp.Drawing.XFont)
         If String.IsNullOrWhiteSpace(text) Then Exit Sub
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim textForm As PdfSharp.Drawing.XForm
+            Dim textForm As Global.PdfSharp.Drawing.XForm
             textForm = New XForm(PDFDoc, g.MeasureString(text, internalFont).Width, g.MeasureString(text, internalFont).Height)
             Using gform As XGraphics = XGraphics.FromForm(textForm)
                 gform.DrawString(text, internalFont, DefaultBrush, 0, 0, AnchorToFormat(anchor))
@@ -988,10 +988,10 @@ Public Class PDFSharpW
     End Sub
 
     Private Sub DrawLine(endX As Double, endY As Double, penWidth As Double, color As System.Drawing.Color)
-        Dim pen As PdfSharp.Drawing.XPen
+        Dim pen As Global.PdfSharp.Drawing.XPen
         ' The pen is a quarter of penWidth in points and is not scaled by ScaleMode. For example,
         ' penWidth 4 draws a 1 pt line.
-        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(color.ToArgb()), penWidth / 4)
+        pen = New Global.PdfSharp.Drawing.XPen(Global.PdfSharp.Drawing.XColor.FromArgb(color.ToArgb()), penWidth / 4)
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             g.DrawLine(pen, cX, cY, endX, endY)
         End Using
@@ -1027,9 +1027,9 @@ Public Class PDFSharpW
     End Sub
 
     Private Sub LineBoxScaledPenWidth(ByRef lenX As Double, ByRef lenY As Double, ByRef penWidth As Double, ByRef borderColor As System.Drawing.Color, ByRef fillColor As System.Drawing.Color)
-        Dim pen As PdfSharp.Drawing.XPen
-        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(borderColor.ToArgb), CType(penWidth / 4, Double))
-        Dim fillBrush As XBrush = New XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(fillColor.ToArgb))
+        Dim pen As Global.PdfSharp.Drawing.XPen
+        pen = New Global.PdfSharp.Drawing.XPen(Global.PdfSharp.Drawing.XColor.FromArgb(borderColor.ToArgb), CType(penWidth / 4, Double))
+        Dim fillBrush As XBrush = New XSolidBrush(Global.PdfSharp.Drawing.XColor.FromArgb(fillColor.ToArgb))
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             ' Only the known Color.Transparent skips the fill. A zero-alpha colour built another
             ' way does not compare equal to it and is drawn with the fill brush.
@@ -1054,11 +1054,11 @@ Public Class PDFSharpW
     End Sub
 
     Private Sub DrawElipse(ByRef width As Double, ByRef height As Double, ByRef penWidth As Double, ByRef borderColor As System.Drawing.Color, ByRef fillColor As System.Drawing.Color)
-        Dim pen As PdfSharp.Drawing.XPen
+        Dim pen As Global.PdfSharp.Drawing.XPen
         ' Ellipse borders use half of penWidth, unlike lines and boxes which use a quarter. For
         ' example, borderWidth 4 draws a 2 pt border.
-        pen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(borderColor.ToArgb), CType(penWidth / 2, Double))
-        Dim fillBrush As XBrush = New XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(fillColor.ToArgb))
+        pen = New Global.PdfSharp.Drawing.XPen(Global.PdfSharp.Drawing.XColor.FromArgb(borderColor.ToArgb), CType(penWidth / 2, Double))
+        Dim fillBrush As XBrush = New XSolidBrush(Global.PdfSharp.Drawing.XColor.FromArgb(fillColor.ToArgb))
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
             If fillColor = System.Drawing.Color.Transparent Then
                 g.DrawEllipse(pen, cX, cY, width, height)
@@ -1154,7 +1154,7 @@ Public Class PDFSharpW
 
     Private Sub DrawImage(image_stream As Stream, lenX As Double, lenY As Double)
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim img As PdfSharp.Drawing.XImage = XImage.FromStream(image_stream)
+            Dim img As Global.PdfSharp.Drawing.XImage = XImage.FromStream(image_stream)
             ' -1 in either dimension draws the image at its own size and ignores the other value.
             If -1 = lenX Or -1 = lenY Then
                 g.DrawImage(img, cX, cY)
@@ -1165,13 +1165,13 @@ Public Class PDFSharpW
 
     Private Sub DrawTransformedImage(ByRef image_pathname As String, ByRef rotation As Double)
         If Not File.Exists(image_pathname) Then Throw New IOException(Lt("Image file not found"))
-        Dim picture As PdfSharp.Drawing.XImage = XImage.FromFile(image_pathname)
+        Dim picture As Global.PdfSharp.Drawing.XImage = XImage.FromFile(image_pathname)
         ' The natural size in points comes from the pixel count and resolution. For example, 300
         ' pixels at 150 dpi gives 144 points.
         Dim imageWidth As Double = picture.PixelWidth() * 72 / picture.HorizontalResolution
         Dim imageHeight As Double = picture.PixelHeight() * 72 / picture.VerticalResolution
         Using g As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim imageForm As PdfSharp.Drawing.XForm = New XForm(PDFDoc, CType(imageWidth, XUnit), CType(imageHeight, XUnit))
+            Dim imageForm As Global.PdfSharp.Drawing.XForm = New XForm(PDFDoc, CType(imageWidth, XUnit), CType(imageHeight, XUnit))
             Using gform As XGraphics = XGraphics.FromForm(imageForm)
                 gform.DrawImage(picture, 0, 0, imageWidth, imageHeight)
             End Using
@@ -1184,7 +1184,7 @@ Public Class PDFSharpW
     ''                                  CONVERTERS
 
 
-    Public Shared Function ConvertPageSize(ByRef pageSizeShort As Short) As PdfSharp.PageSize
+    Public Shared Function ConvertPageSize(ByRef pageSizeShort As Short) As Global.PdfSharp.PageSize
         'PageSize is a short integer 
         Select Case pageSizeShort
             ' These are numeric paper codes of the older component. Any code not listed returns
@@ -1221,7 +1221,7 @@ Public Class PDFSharpW
         Return PageSize.Undefined
     End Function
 
-    Public Shared Function ConvertPageOrientation(ByRef pageOrientationShort As Short) As PdfSharp.PageOrientation
+    Public Shared Function ConvertPageOrientation(ByRef pageOrientationShort As Short) As Global.PdfSharp.PageOrientation
         Select Case pageOrientationShort
             Case 1 : Return PageOrientation.Portrait
             Case 2 : Return PageOrientation.Landscape
@@ -1315,7 +1315,7 @@ Public Class PDFSharpW
         Return CShort(2)
     End Function
 
-    Public Sub StartPage(pageSize As PdfSharp.PageSize, pageOrientation As PdfSharp.PageOrientation)
+    Public Sub StartPage(pageSize As Global.PdfSharp.PageSize, pageOrientation As Global.PdfSharp.PageOrientation)
         AddPage(pageSize, pageOrientation)
     End Sub
 

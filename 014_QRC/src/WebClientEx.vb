@@ -931,7 +931,7 @@ Public Class WebClientEx
         Return DownloadStringPbar(url, servlet, WebClientEx.HTTPMethodEnum.GET, paramData, silentErrorMode, Nothing, Nothing)
     End Function
     Friend Overloads Function Post(ByVal url As String, ByVal servlet As String,
-                          ByRef paramData As NameValueCollection, ByVal silentErrorMode As Boolean) As String
+                          ByRef paramData As NameValueCollection, Optional ByVal silentErrorMode As Boolean = False) As String
 
         Return DownloadStringPbar(url, servlet, WebClientEx.HTTPMethodEnum.POST, paramData, silentErrorMode, Nothing, Nothing)
     End Function

@@ -16,6 +16,19 @@ Module modGenericError
     mtWarningOKOnly
     mtWarningOKCancel
     mtFatal
+    ' Names that the callers in this part use for the kinds above.
+    Informational = mtInformation
+    Information = mtInformation
+    Operational = mtWarningOKOnly
+    Alert = mtWarningOKOnly
+    Warnings = mtWarningOKOnly
+    Expired = mtWarningOKOnly
+    Failure = mtWarningOKOnly
+    [Error] = mtWarningOKOnly
+    Errors = mtWarningOKOnly
+    Exception = mtWarningOKOnly
+    CriticalError = mtFatal
+    mtWarning = mtWarningOKOnly
   End Enum
 #End Region
 
@@ -50,32 +63,32 @@ Module modGenericError
     GenericException(ex, errorCode, Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
   End Sub
 
-  Public Sub GenericException(ByVal ex As Exception,
+  Public Function GenericException(ByVal ex As Exception,
                               ByVal errorCode As String,
-                              ByVal msg As String)
-    GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
-  End Sub
+                              ByVal msg As String) As MsgBoxResult
+    Return GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
+  End Function
 
-  Public Sub GenericException(ByVal ex As Exception,
+  Public Function GenericException(ByVal ex As Exception,
                               ByVal errorCode As String,
                               ByVal msg As String,
-                              ByVal title As String)
-    GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
-  End Sub
+                              ByVal title As String) As MsgBoxResult
+    Return GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
+  End Function
 
-  Public Sub GenericException(ByVal ex As Exception,
+  Public Function GenericException(ByVal ex As Exception,
                               ByVal errorCode As String,
                               ByVal msg As String,
                               ByVal title As String,
-                              ByVal style As modGenericError.MessageType)
+                              ByVal style As modGenericError.MessageType) As MsgBoxResult
     ' Without an exception the error code is dropped and only msg is shown.
     If ex IsNot Nothing Then
       msg = errorCode & Environment.NewLine & ex.Message & Environment.NewLine & msg
     End If
     ' Nothing is passed so the exception text is not repeated under an Error/Source header; silent
     ' mode is off here, so the dialog is always shown.
-    IAddressMessageExceptionNew(Nothing, style, msg, title, False)
-  End Sub
+    Return IAddressMessageExceptionNew(Nothing, style, msg, title, False)
+  End Function
 
 
   ''' <summary>

@@ -4,6 +4,8 @@ Imports System.Management
 Module modPrinting
     Public Enum ScaleModeConstants
         In2Px = 96
+        ' The VB6 scale mode for inches (VB6ScaleModeConstants.vbInches), as SetScaleMode takes it.
+        Inch = 5
     End Enum
     ''' <summary>
     ''' Several groups share numbers, so a Select Case on this type matches by value.

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text
 Imports QRC.modAcrobatStuff
 
-Module modQRCReport
+Partial Module modQRCReport
     ''' <summary>
     ''' Lines per text page in the PDF. The three header lines from GetReportHeader count toward it.
     ''' </summary>
@@ -46,7 +46,7 @@ Module modQRCReport
 
     Public Function DownloadReportData(ByRef campaignID As String) As String
         Using wc = New WebClientEx()
-            wc.AddParameters("campaignID=" + campaignID)
+            wc.AddParameters({"campaignID=" + campaignID})
             Return wc.Post(C.QR_URL, Le("QRCReport"), wc.GetParameters(), False)
         End Using
     End Function
@@ -126,7 +126,7 @@ Module modQRCReport
                 If File.Exists(picPath + CStr(ii) + ".png") Then Kill(picPath + CStr(ii) + ".png")
                 ' Six pies per page, so a new page starts at pies 0, 6, 12 and so on.
                 If (ii Mod 6 = 0) Then
-                    pdfX.AddPage(PdfSharp.PageSize.Letter, PdfSharp.PageOrientation.Portrait)
+                    pdfX.AddPage(Global.PdfSharp.PageSize.Letter, Global.PdfSharp.PageOrientation.Portrait)
                     pdfX.SetFont("COUR", 8, False, False)
                 End If
 
@@ -162,7 +162,7 @@ Module modQRCReport
                         reportData = GetReportHeader(CType(reports(ii - 1), QRReport))
                         ' The header is three lines, so 82 data lines fit on each page.
                         lineCount = 3
-                        pdfX.AddPage(PdfSharp.PageSize.Letter, PdfSharp.PageOrientation.Portrait)
+                        pdfX.AddPage(Global.PdfSharp.PageSize.Letter, Global.PdfSharp.PageOrientation.Portrait)
                         pdfX.SetFont("Courier New", 8, False, False)
                     End If
                     reportData &= lines(jj) & Environment.NewLine

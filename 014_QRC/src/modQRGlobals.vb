@@ -20,7 +20,7 @@ Module modQRGlobals
 
 
 End Module
-Class QRReport
+Public Class QRReport
 
     Property ReportName As String
         Get

@@ -5,6 +5,7 @@ Module modRegistration
     ''' <summary>
     ''' Every value in this module is stored under SECTION_IADDRESS with this subkey appended.
     ''' </summary>
+    Public Const SECTION_IADDRESS As String = REGISTRY_BASE_PATH & REGISTRY_APP_SECTION
     Public Const SECTION_REGISTRATION As String = "\Registration"
     Public Const CONST_KEY As String = "key"
     Public Const CONST_SERIAL As String = "serial"

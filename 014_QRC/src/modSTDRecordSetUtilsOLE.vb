@@ -20,6 +20,7 @@ Module modSTDRecordSetUtilsOLE
 	''' <summary>
 	''' DBNull converts to an empty string, so database nulls also give "".
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Function FVS(ByRef reader As OleDb.OleDbDataReader, ByVal fieldOrdinal As String) As String
 
 		Dim val As Object = FV(reader, fieldOrdinal)
@@ -34,6 +35,7 @@ Module modSTDRecordSetUtilsOLE
 	''' The DataRow overloads check IsNull first, which throws for an unknown column name rather
 	''' than returning a default.
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Function FVS(ByRef dr As DataRow, ByVal fieldOrdinal As String) As String
 
 		If dr.IsNull(fieldOrdinal) Then
@@ -121,6 +123,7 @@ Module modSTDRecordSetUtilsOLE
 	''' Text with a fraction or beyond Int32 range fails to parse and returns 0 rather than being
 	''' truncated, so "3.7" gives 0.
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Function FVI(ByRef reader As OleDb.OleDbDataReader, ByVal fieldOrdinal As String) As Integer
 
 		Dim val As Object = FV(reader, fieldOrdinal)
@@ -140,6 +143,7 @@ Module modSTDRecordSetUtilsOLE
 
 	End Function
 
+	<Runtime.CompilerServices.Extension>
 	Function FVI(ByRef dr As DataRow, ByVal fieldOrdinal As String) As Integer
 
 		If dr.IsNull(fieldOrdinal) Then Return 0

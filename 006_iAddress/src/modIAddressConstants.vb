@@ -1,0 +1,202 @@
+' modIAddressConstants: enumerations and constants that the files use and no file of the first
+' commit declares. Each value is the one that the code around its callers already uses as a number
+' or a text (named at each member).
+
+Public Module modIAddressConstants
+
+#Region "Job file (work file) tables and versions"
+    ''' <summary>The table that holds the job's records (the files also name it "addlist" directly).</summary>
+    Public Const ADDLIST_TABLE As String = "addlist"
+    ''' <summary>The job file's version table; modProject.3 reads it as VERSION with the field workfile.</summary>
+    Public Const TABLE_NAME_VERSION As String = "VERSION"
+    Public Const FLD_NAME_VERSION_VERSION As String = "VERSION"
+    Public Const FLD_NAME_VERSION_WORKFILE As String = "WORKFILE"
+    Public Const PJF64_EXTENSION As String = ".pjf64"
+
+    ''' <summary>Job file versions, upgraded one step at a time by modProject.6.</summary>
+    Public Const INVALID_VERSION As Short = -1
+    Public Const VERSION_0 As Short = 0
+    Public Const VERSION_1 As Short = 1
+    Public Const VERSION_2 As Short = 2
+    Public Const VERSION_4 As Short = 4
+    Public Const VERSION_5 As Short = 5
+    Public Const VERSION_6 As Short = 6
+    Public Const VERSION_7 As Short = 7
+    Public Const VERSION_8 As Short = 8
+    Public Const VERSION_9 As Short = 9
+    Public Const VERSION_10 As Short = 10
+#End Region
+
+#Region "Graphic analysis report names"
+    Public Const DETAILED_VALID_REPORT As String = "Detailed Validation Report"
+    Public Const DETAILED_ADDRESS_TYPE_REPORT As String = "Detailed Address Type Report"
+#End Region
+
+#Region "Canadian presort codes (the numbers modCASort.SetSortDetailsFromAutomation gives sortDetails)"
+    ''' <summary>sortDetails.mailType codes.</summary>
+    Public Enum MailingTypeConstant As Short
+        PUBLICOMMUNICATION_LCP = 2
+        PUBLICOMMUNICATION_NDG = 7
+        INNOVAPOST_MACHINEABLE = 11
+        PUBLICOMMUNICATION_MACHINEABLE = 12
+        SERPbilingual = 13
+        INNOVAPOST_SMARTMAIL = 15
+        PCT_MAN = 16
+        PCT_SH = 17
+        PCT_MACHINEABLE = 18
+    End Enum
+
+    ''' <summary>sortDetails.mailSize codes.</summary>
+    Public Enum MailingSizeConstant As Short
+        SL = 1001
+        Open_Size = 1002
+        Dimension_Mail = 1007
+    End Enum
+
+    ''' <summary>sortDetails.ContainerTypeID codes.</summary>
+    Public Enum ContainerConstant As Short
+        FLAT_TUB = 2004
+        LETTER_FLATAINER = 2005
+    End Enum
+
+    ''' <summary>sortDetails.Pallet codes (3001 is the default: neither).</summary>
+    Public Enum PalletConstant As Short
+        Rack = 3002
+        MonoTray = 3004
+    End Enum
+
+    ''' <summary>Where the OEL stars go (CASortOptions.OELStarsPosition, checked as a contiguous range by modConfigFile.5).</summary>
+    Public Enum OELStars As Short
+        first = 1
+        last = 2
+        first_and_last = 3
+    End Enum
+
+    ''' <summary>
+    ''' Mail descriptions that modLCPOCX.DoCASortAndUpdateState prices by: publications (7, priced
+    ''' by regional NDG level) and LCP publications (2, counted only). The other kinds are older
+    ''' descriptions that no current sort type gives (they need no pricing).
+    ''' </summary>
+    Public Enum CanadianMailDesc As Short
+        admailLCP = 2
+        catalogue = 3
+        admailCard = 4
+        samplesDoorOff = 5
+        addressedBusinessTickets = 6
+        pubMail = 7
+    End Enum
+#End Region
+
+#Region "US presort codes"
+    ''' <summary>USSortOptions.MailClass codes; each name carries its number.</summary>
+    Public Enum USPSMailClass As Short
+        Standard_100 = 100
+        Machinable_101 = 101
+        Periodicals_102 = 102
+        Parcel_103 = 103
+    End Enum
+
+    ''' <summary>
+    ''' USSortOptions.MailClass codes as modIMB names them: 100 First-Class, 101 Marketing (standard),
+    ''' 106 Priority Mail (the class-of-mail codes that jobWizUS writes). The flat and parcel
+    ''' variants have no class code of their own in the options (the piece type tells them apart),
+    ''' so no option selects them.
+    ''' </summary>
+    Public Enum MailClasses As Short
+        FirstClass = 100
+        StandardMail = 101
+        PriorityMail = 106
+        StandardFlat = -2
+        FirstClassFlat = -3
+        FirstClassParcel = -4
+    End Enum
+
+    ''' <summary>Language codes as modUSUtility.AddDollarSign compares them (the same numbers as belrorix's copy).</summary>
+    Public Enum LanguageEnum As Short
+        French = 1
+        Spanish = 2
+    End Enum
+#End Region
+
+#Region "Export and move update options"
+    ''' <summary>ExportOptions.order codes, as jobWiz's extended export form writes them.</summary>
+    Public Enum ExportOrderByENUM As Short
+        ID = 0
+        ReverseID = 1
+        AscListOrder = 2
+        DescListOrder = 3
+        FieldName = 4
+    End Enum
+
+    ''' <summary>The export kinds that the automation passes to SetupExportAndDoExport.</summary>
+    Public Enum EXPORTTYPES As Short
+        REGULAR_EXPORT = 0
+        DUPE_EXPORT = 1
+        COMMON_EXPORT = 2
+    End Enum
+
+    ''' <summary>moveUpdateOption.NcoaExportWhichExport codes (0 all, 1 nixies, 2 matches, as jobWizUS writes them).</summary>
+    Public Enum NcoaExportToShow As Short
+        All = 0
+        Nixies = 1
+        Matches = 2
+    End Enum
+
+    ''' <summary>moveUpdateOption.NcoaPrintTransactionReport: 0 none, bit 1 print, bit 2 save.</summary>
+    Public Enum PrintNcoaReportType As Short
+        None = 0
+    End Enum
+#End Region
+
+#Region "Old-style database signatures (modUtility.SigToInt)"
+    Public Enum DatabaseType As Short
+        UNKNOWN = 0
+        MDBe = 1
+        accdb = 2
+        dBaseIII = 3
+        dBaseIV = 4
+        dBase5 = 5
+        FoxPro2 = 6
+        FoxPro2_5 = 7
+        FoxPro2_6 = 8
+        FoxPro3_0 = 9
+        Paradox3_X = 10
+        Paradox4_X = 11
+        Paradox5_X = 12
+        Excel3_0 = 13
+        Excel4_0 = 14
+        Excel5_0 = 15
+        Excel12 = 16
+    End Enum
+#End Region
+
+#Region "Automation steps of the older address-process list"
+    ''' <summary>
+    ''' The step names of the default order that modAutomate.2 queues when a job's ProcessOrder is
+    ''' empty. The runner (modAutomate.3) acts on the AutomateSettings.PROCESS_ steps, which these
+    ''' numbers (from 100 on) do not overlap, so a default-order job runs none of them.
+    ''' </summary>
+    Public Enum AddressProcess As Short
+        processFirstName = 100
+        imLabelFormat
+        runSort
+        canProvincialTax
+        ControlZip4
+        postalPunctuation
+        controlRemoveExtra
+        processCrossW_CAN
+        runprocessRDI
+        canRetailInit
+        runPostalCanada
+        runExecuteGroups
+        geoGeocode
+        runBcoa2001tb
+        runADDBFormat
+        runADDBCleanup
+        canControlMovers
+        processCWKeepDom_CAN
+        runCASS
+    End Enum
+#End Region
+
+End Module
