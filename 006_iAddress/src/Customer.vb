@@ -1548,7 +1548,7 @@ Public Class Customer
         ' cache is refreshed, because UpdatePAFList checks that cache before adding.
         Result_error = Customer.UpdateCustomerCacheCheckExpiry(result_post)
         If Not String.IsNullOrWhiteSpace(Result_error) Then
-            IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, Result_error, Lt("Synchronize"))
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, Result_error, Lt("Synchronize"))
         End If
 
         'Expired Touids check
@@ -1560,7 +1560,7 @@ Public Class Customer
                 'if last Explost check is more than every set of hours do it
                 Result_error = Customer.CheckTOUSIDExpiry(result_post)
                 If Not String.IsNullOrWhiteSpace(Result_error) Then
-                    IAddressMessage(Nothing, modIAddressMessage.MessageType.Information, Result_error, Lt("Expired"))
+                    IAddressMessage(Nothing, modIAddressMessage.MessageType.mtInformation, Result_error, Lt("Expired"))
                 End If
                 ' The timestamp is saved whether or not any expired IDs were found, so the
                 ' next check waits for the full interval again.
@@ -1580,7 +1580,7 @@ Public Class Customer
         Result_error = Customer.UpdateCustomerMailingInformationCache(result_post)
 
         If Not String.IsNullOrWhiteSpace(Result_error) Then
-            IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, Result_error, Lt("Synchronize"))
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, Result_error, Lt("Synchronize"))
         End If
 
         'Get seed group
@@ -1593,7 +1593,7 @@ Public Class Customer
         Result_error = Customer.UpdateSeedGroupCache(result_post)
 
         If Not String.IsNullOrWhiteSpace(Result_error) Then
-            IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, Result_error, Lt("Synchronize"))
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, Result_error, Lt("Synchronize"))
         End If
 
         'Get seed record
@@ -1604,14 +1604,14 @@ Public Class Customer
         Result_error = Customer.UpdateSeedRecordCache(result_post)
 
         If Not String.IsNullOrWhiteSpace(Result_error) Then
-            IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, Result_error, Lt("Synchronize"))
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, Result_error, Lt("Synchronize"))
         End If
 
         'Update All Customers paf ids
         Result_error = Customer.UpdateAllCustomersPAFIds()
 
         If Not String.IsNullOrWhiteSpace(Result_error) Then
-            IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, Result_error, Lt("Synchronize"))
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, Result_error, Lt("Synchronize"))
         End If
 
     End Sub

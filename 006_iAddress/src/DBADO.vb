@@ -900,12 +900,12 @@ Public Class DBADO
             ' ODBC open failures are logged and never rethrown. The caller gets the object back
             ' after Close, so it must check the connection state itself.
             If e.Message.Contains("no default driver specified") OrElse e.Source.Equals("Microsoft OLE DB Provider for ODBC Drivers") Then
-                Dim ans As Integer = IAddressMessage(Nothing, MessageType.MessageBoxIconQuestionYesNo, Lt(
+                Dim ans As Integer = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt(
                                                    "iAddress couldn't find the Visual Fox Pro driver. Would you like to install the Visual Fox Pro Drivers?"), Lt("Visual Fox Pro Drivers Missing"))
                 ' 6 is the Yes button result of the question box.
                 If ans = 6 Then
                     If Not (File.Exists(AddDirSep(GetApplicationPath()) + "VFPODBC.msi")) Then
-                        Dim msgResult As Integer = IAddressMessage(Nothing, MessageType.MessageBoxIconQuestionYesNo, Lt("Unable to find the Visual Fox Pro driver installer. Would you like to be directed to the installer?"), Lt("Unable to Find Visual Fox Pro driver"))
+                        Dim msgResult As Integer = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Unable to find the Visual Fox Pro driver installer. Would you like to be directed to the installer?"), Lt("Unable to Find Visual Fox Pro driver"))
                         If msgResult <> vbCancel Then
                             Process.Start(Le("https://www.google.com/search?q=""vfpodbc.msi""+download"))
                         End If

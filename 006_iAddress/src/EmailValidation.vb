@@ -134,7 +134,7 @@ Public Class EmailValidation
             If reopenDB Then ImpFile.OpenADO()
             Call Auto_Save_Job("EmailValidationFailed", True, False)
             reopenDB = ImpFile.CloseADO()
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to process all records for email validation."), Lt("Email Validation Failed to complete"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to process all records for email validation."), Lt("Email Validation Failed to complete"))
         End Try
 
         ' Each failed address is sent alone, so one bad address cannot fail the others. Progress
@@ -217,7 +217,7 @@ Public Class EmailValidation
             ' the results are saved.
             Return DoReport(emailOptions, displayReport)
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to complete email validation."), Lt("Email Validation Failed"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to complete email validation."), Lt("Email Validation Failed"))
             Return False
         Finally
             If reopenDB Then ImpFile.OpenADO()
@@ -283,7 +283,7 @@ Public Class EmailValidation
             If displayReport Then System.Diagnostics.Process.Start(emailOptions.ReportFile)
             Return True
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to generate the Email Validation Report"), Lt("Email Validation Report"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to generate the Email Validation Report"), Lt("Email Validation Report"))
             Return False
         End Try
 

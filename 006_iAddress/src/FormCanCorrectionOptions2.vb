@@ -107,7 +107,7 @@ Friend Class FormCanCorrectionOptions2
             ' Both ends are inclusive, so a date equal to the start or end date is accepted.
             If (ImpFile.CorrectionDate.Date < CORSDate(ImpFile.CorrectionDate).Date Or ImpFile.CorrectionDate.Date > COREDate(ImpFile.CorrectionDate)) Then
 
-                IAddressMessage(Nothing, MessageType.Information,
+                IAddressMessage(Nothing, MessageType.mtInformation,
                     Lt("The date specified does not fall in between any of the Canada Post database(s) on your computer") & Environment.NewLine &
                     Lt("You entered") + ": " + CStr(ImpFile.mailingDate) & Environment.NewLine &
                     Lt("Valid Date Ranges") + ":" + Environment.NewLine + CStr(CORSDate(ImpFile.mailingDate)) + " - " + CStr(COREDate(ImpFile.mailingDate)), Lt("Invalid Mailing Date"))

@@ -386,13 +386,13 @@ Public Class FormCustomerAdd
 
     Private Sub CmdAddMid_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAddMid.Click
 		If txtUSPSMailerID.Text = "" Or txtUSPSCRID.Text = "" Then
-			IAddressMessage(Nothing, modIAddressMessage.MessageType.Information, Lt("A CRID and Mailer ID must be entered."), Lt("Missing Information"))
+			IAddressMessage(Nothing, modIAddressMessage.MessageType.mtInformation, Lt("A CRID and Mailer ID must be entered."), Lt("Missing Information"))
 			Exit Sub
 		ElseIf Not IsNumeric(txtUSPSMailerID.Text) Then
-			IAddressMessage(Nothing, modIAddressMessage.MessageType.Information, Lt("Mailer ID must be numeric."), Lt("Type Mismatch"))
+			IAddressMessage(Nothing, modIAddressMessage.MessageType.mtInformation, Lt("Mailer ID must be numeric."), Lt("Type Mismatch"))
 			Exit Sub
 		ElseIf txtUSPSMailerID.Text.Length <> 9 And txtUSPSMailerID.Text.Length <> 6 Then
-			IAddressMessage(Nothing, modIAddressMessage.MessageType.Information, Lt("Mailer ID must be 6 or 9 digits in length."), Lt("Invalid MailerID"))
+			IAddressMessage(Nothing, modIAddressMessage.MessageType.mtInformation, Lt("Mailer ID must be 6 or 9 digits in length."), Lt("Invalid MailerID"))
 			Exit Sub
 		Else
 			For Each item In lstUSPSMailerIDList.Items

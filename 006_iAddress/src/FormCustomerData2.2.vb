@@ -14,7 +14,7 @@ Partial Friend Class FormCustomerData2
     Private Sub RefreshCustomerDataGrid()
         grdCustomer.Rows.Clear()
         Dim customers = Customer.GetAllCustomerOfCustomer()
-        For Each c In customers
+        For Each c As JSONCustomer In customers
             Dim row As String() = {}
             ' Column order must match the grid. Cell 0 holds wlcustomerid, which edit and delete
             ' read back.
@@ -41,7 +41,7 @@ Partial Friend Class FormCustomerData2
         grdPublication.Rows.Clear()
         publications = Customer.GetAllUSPSPublications()
 
-        For Each c In publications
+        For Each c As JSONCustomerMailingInfo In publications
             Dim row As String() = {}
             row.Add(c.id.ToString)
             row.Add(c.wlcustomerid.ToString)

@@ -86,16 +86,16 @@ Friend Class FormCustomerIDs2
 
     Private Sub CmdAddMid_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAddMid.Click
         If txtUSPSMailerID.Text = "" Or txtUSPSCRID.Text = "" Then
-            IAddressMessage(Nothing, MessageType.Information, Lt("A CRID and Mailer ID must be entered."), Lt("Missing Information"))
+            IAddressMessage(Nothing, MessageType.mtInformation, Lt("A CRID and Mailer ID must be entered."), Lt("Missing Information"))
             Exit Sub
         End If
         If Not IsNumeric(txtUSPSMailerID.Text) Then
-            IAddressMessage(Nothing, MessageType.Information, Lt("Mailer ID must be numeric."), Lt("Type Mismatch"))
+            IAddressMessage(Nothing, MessageType.mtInformation, Lt("Mailer ID must be numeric."), Lt("Type Mismatch"))
             Exit Sub
         End If
         ' For example, 123456 and 123456789 pass, but 1234567 is rejected.
         If txtUSPSMailerID.Text.Length <> 9 And txtUSPSMailerID.Text.Length <> 6 Then
-            IAddressMessage(Nothing, MessageType.Information, Lt("Mailer ID must be 6 or 9 digits in length."), Lt("Invalid MailerID"))
+            IAddressMessage(Nothing, MessageType.mtInformation, Lt("Mailer ID must be 6 or 9 digits in length."), Lt("Invalid MailerID"))
             Exit Sub
         End If
 

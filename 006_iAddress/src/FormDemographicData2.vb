@@ -77,7 +77,7 @@ Friend Class FormDemographicData2
 		Dim newObjects() As Object
 		postData = webProcess("Lookup", "")
 		If postData = "" Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_ERROR, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtFatal, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
             LoadDemographicDataObjects = False
         Else
 			' Lines alternate: a header "code" Chr(126) "text" with exactly two fields, then a
@@ -88,14 +88,14 @@ Friend Class FormDemographicData2
 			Do While i <= UBound(pairs)
 				demoPairs = Split(pairs(i), Chr(126))
 				If 1 <> UBound(demoPairs) Then 'Must be exactly one pair for this code to work
-                    modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_ERROR, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
+                    modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtFatal, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
                     LoadDemographicDataObjects = False
 					Exit Function
 				End If
 				newInfo = New DemographicInfo
                 newInfo.initialize(demoPairs(0), demoPairs(1), Nothing, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black))
                 If Not newInfo.LoadAllChildren(pairs(i + 1)) Then 'Next pair is the children
-                    modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_ERROR, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
+                    modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtFatal, modInternationalization.Lt("Demographic category data from server is in an unexpected format, please contact GarroVio."), modInternationalization.Lt("Invalid Server Data"))
                     LoadDemographicDataObjects = False
 					Exit Function
 				End If
@@ -131,7 +131,7 @@ Friend Class FormDemographicData2
             End Using
             Me.Hide()
         Else
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, result, modInternationalization.Lt("Append Failed"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, result, modInternationalization.Lt("Append Failed"))
         End If
         enableControls(True)
     End Sub
@@ -164,15 +164,15 @@ Friend Class FormDemographicData2
 	''' </summary>
 	Private Sub CmdAddFilter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddFilter.Click
         If lstSums.Items.Count = 0 Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, modInternationalization.Lt("You must have at least 1 field for comparing."), modInternationalization.Lt("Invalid Parameters"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, modInternationalization.Lt("You must have at least 1 field for comparing."), modInternationalization.Lt("Invalid Parameters"))
         ElseIf lstAgainst.Items.Count = 0 Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, modInternationalization.Lt("You must have at least 1 field for comparing against."), modInternationalization.Lt("Invalid Parameters"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, modInternationalization.Lt("You must have at least 1 field for comparing against."), modInternationalization.Lt("Invalid Parameters"))
         ElseIf InStr("|Equals|Is Over|Is Under|", "|" & cmbMethod.Text & "|") = 0 Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, modInternationalization.Lt("You must choose a valid comparison method."), modInternationalization.Lt("Invalid Parameters"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, modInternationalization.Lt("You must choose a valid comparison method."), modInternationalization.Lt("Invalid Parameters"))
         ElseIf modStandardUtils.GetAnyNumber(Replace(txtPercent.Text, "%", "")) <= 0 Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, modInternationalization.Lt("A percent of zero or less is invalid, please rework your filter."), modInternationalization.Lt("Invalid Parameters"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, modInternationalization.Lt("A percent of zero or less is invalid, please rework your filter."), modInternationalization.Lt("Invalid Parameters"))
         ElseIf modStandardUtils.GetAnyNumber(Replace(txtPercent.Text, "%", "")) > 1000 Then
-            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.IAM_WARNING, modInternationalization.Lt("A percent greater than one thousand is unreasonable, please rework your filter."), modInternationalization.Lt("Invalid Parameters"))
+            modIAddressMessage.IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, modInternationalization.Lt("A percent greater than one thousand is unreasonable, please rework your filter."), modInternationalization.Lt("Invalid Parameters"))
         ElseIf addElementsToFilter() Then
             displayFilters()
             ClearTree()
@@ -399,7 +399,7 @@ ErrHand:
 			DoCancel = True
 			Me.Hide()
 		Else
-            IAddressMessage(Nothing, MessageType.IAM_WARNING, modInternationalization.Lt("Demographic data process is cancelling, please wait for server communication to stop."), modInternationalization.Lt("Cancelling"))
+            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, modInternationalization.Lt("Demographic data process is cancelling, please wait for server communication to stop."), modInternationalization.Lt("Cancelling"))
             DoCancel = False
 		End If
 	End Function
@@ -478,7 +478,7 @@ ErrHand:
 			CloseDemographics = 0
 		Else
             CloseDemographics = id
-            IAddressMessage(Nothing, MessageType.IAM_ERROR, modInternationalization.Lt("An error occurred on the server while completing accounting.") & Environment.NewLine & modInternationalization.Lt("Please contact GarroVio, your demographics log id is ") & id, modInternationalization.Lt("Server Error"))
+            IAddressMessage(Nothing, MessageType.mtFatal, modInternationalization.Lt("An error occurred on the server while completing accounting.") & Environment.NewLine & modInternationalization.Lt("Please contact GarroVio, your demographics log id is ") & id, modInternationalization.Lt("Server Error"))
         End If
 	End Function
 	
@@ -930,11 +930,11 @@ ErrHand:
                 demoDownloadData(UBound(demoDownloadData)).str2 = strState
                 SetPbarDemo(demoSendSize, True, modInternationalization.Lt("Processing data"))
             Else 'the site return something other then OK, this is an error
-                IAddressMessage(Nothing, MessageType.IAM_ERROR, strState, modInternationalization.Lt("Error From Server"))
+                IAddressMessage(Nothing, MessageType.mtFatal, strState, modInternationalization.Lt("Error From Server"))
                 DoCancel()
             End If
         Else
-            IAddressMessage(Nothing, MessageType.IAM_ERROR, modInternationalization.Lt("Invalid page: ") & site_Renamed, modInternationalization.Lt("Unhandled Return"))
+            IAddressMessage(Nothing, MessageType.mtFatal, modInternationalization.Lt("Invalid page: ") & site_Renamed, modInternationalization.Lt("Unhandled Return"))
         End If
         PullResult = Index
 	End Function

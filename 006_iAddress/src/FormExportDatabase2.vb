@@ -835,10 +835,10 @@ Friend Class FormExportDatabase2
             ' Access Database Engine installer, 3437 gives the file-size message and 53 the
             ' missing-path message.
             If (Err.Number = 429) Then
-                If IAddressMessage(Nothing, MessageType.mtQuestion, Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), Lt("Microsoft Office Drivers Missing")) = MsgBoxResult.Yes Then
+                If IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), Lt("Microsoft Office Drivers Missing")) = MsgBoxResult.Yes Then
 
                     If Not System.IO.File.Exists(AddDirSep(GetIAddressPath) & "AccessDatabaseEngine.exe") Then
-                        If IAddressMessage(Nothing, MessageType.mtQuestion, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), Lt("Unable to Find Microsoft Office Drivers Installer")) = MsgBoxResult.Yes Then
+                        If IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), Lt("Unable to Find Microsoft Office Drivers Installer")) = MsgBoxResult.Yes Then
 
                             LaunchBrowser(Le("https://www.google.ca/search?q=access+database+engine&oq=access+database+engine&aqs=chro0.69i57j0l3j69i62l2.3923j0&sourceid=chrome&ie=UTF-8#bav=on.2,or.r_cp.r_qf.&fp=c79ffe694d8ab3c6&q=access+database+engine+site:microsoft.com"))
                         End If

@@ -92,18 +92,18 @@ exit_function:
 
     Private Sub LnkResendQR_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles lnkResendQR.LinkClicked
         If String.IsNullOrWhiteSpace(txtUsername.Text) Then
-            IAddressMessage(Nothing, MessageType.Warning, Lt("Username is empty."), Lt("iAddress"))
+            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Username is empty."), Lt("iAddress"))
             Return
         End If
         Using authServer As New WebClientEx
             authServer.AddParameters({"username=" + txtUsername.Text, "action=resendQR"})
             Dim returned As String = authServer.Post(C.SERVER_SASWL_URL, "Security", authServer.GetParameters, False)
             If returned.StartsWith(Le("QR reset and code sent to the e-mail address associated with this account.")) Then
-                IAddressMessage(Nothing, MessageType.Warning,
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly,
                                 Lt("QR reset and code sent to the e-mail address associated with this account."),
                                 Lt("iAddress"))
             Else
-                IAddressMessage(Nothing, MessageType.Warning, returned, Lt("iAddress"))
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly, returned, Lt("iAddress"))
             End If
         End Using
     End Sub

@@ -290,7 +290,7 @@ Partial Friend Class FormMainMenu2
                     ' A non-blank return is shown to the user as information. The package label
                     ' variant shows it as a warning.
                     If Not String.IsNullOrWhiteSpace(mailPlanFile) Then
-                        IAddressMessage(Nothing, MessageType.mtInformationOKOnly, mailPlanFile, Lt("iAddress US Labels"))
+                        IAddressMessage(Nothing, MessageType.mtInformation, mailPlanFile, Lt("iAddress US Labels"))
                     End If
 
                 End Using

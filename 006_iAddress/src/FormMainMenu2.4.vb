@@ -134,7 +134,7 @@ Partial Friend Class FormMainMenu2
             ' The extension check uses the connection string chosen in GetFilename; it is replaced
             ' with the one from inFileOption only after the check passes.
             If Not CheckExtension(inFileOption.InputFile, strSConnect) Then
-                IAddressMessage(Nothing, MessageType.mtError, Lt("This file does not have the correct extension."), Lt("Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("This file does not have the correct extension."), Lt("Error"))
                 INDICATORS(False, False, False, "-1", -1)
                 Return False
             End If
@@ -179,12 +179,12 @@ Partial Friend Class FormMainMenu2
 
             ' Specific HResult values map to the messages shown; a zero HResult shows nothing.
             If ex.HResult = 3066 Then
-                IAddressMessage(Nothing, MessageType.mtError, Lt("Database file does not contain any records"), Lt("Database Empty"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Database file does not contain any records"), Lt("Database Empty"))
             ElseIf ex.HResult = 3441 Then
-                IAddressMessage(Nothing, MessageType.mtError, Lt("The delimited file selected has identical field separator and decimal indicator."), Lt("Language Compliance Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The delimited file selected has identical field separator and decimal indicator."), Lt("Language Compliance Error"))
             ElseIf ex.HResult = 287 Then
                 ShowWindow(GetFormMainMenu().Handle.ToInt32(), 9)
-                IAddressMessage(Nothing, MessageType.mtError, Lt("The file you are trying to open is password protected. If you entered a password, it was incorrect. Please try again or remove the password from the file."), Lt("Password Protected File"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The file you are trying to open is password protected. If you entered a password, it was incorrect. Please try again or remove the password from the file."), Lt("Password Protected File"))
             ElseIf ex.HResult <> 0 Then
                 GenericException(ex, Le("IADD:2000"), Lt("Unexpected Error"))
             End If
@@ -237,7 +237,7 @@ Partial Friend Class FormMainMenu2
             ' In automation a missing file reports and returns False, since no dialog can be
             ' shown.
             If Not File.Exists(fname) And Automation_ON Then
-                IAddressMessage(Nothing, MessageType.mtError, Lt("The following files does not exist.") & " " & fname, Lt("Create job"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The following files does not exist.") & " " & fname, Lt("Create job"))
                 Exit Function
             End If
 
@@ -334,7 +334,7 @@ Partial Friend Class FormMainMenu2
         ' This runs after any copy, so an empty source is caught whichever filter was used. A
         ' missing file raises an error and goes to ErrorHandler.
         If FileLen(retFilename) = 0 Then
-            IAddressMessage(Nothing, MessageType.mtWarning, Lt("The file chosen is either 0-bytes or has an invalid filename.") & Environment.NewLine & Lt("Please rename the file before importing to iAddress."), Lt("Invalid Filename"))
+            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The file chosen is either 0-bytes or has an invalid filename.") & Environment.NewLine & Lt("Please rename the file before importing to iAddress."), Lt("Invalid Filename"))
             Return False
         End If
 

@@ -26,7 +26,7 @@ Partial Friend Class FormNCOAinformation
         DisplayMessageRetry = retry
     End Function
 
-    Public Sub DisplayMessage(ByVal msg As String, ByVal canceled As Boolean)
+    Public Sub DisplayMessage(ByVal msg As String, Optional ByVal canceled As Boolean = False)
         If canceled Then msg = Lt("Cancelled during processing.")
 
 

@@ -59,7 +59,7 @@ Public Class FormPAFAlert2
       Using client As New WebClientEx
 
         client.AddParameters(
-          "securityToken=" + TORVEVOSecurity.AES_Encrypt("<TOKEN_PREFIX>" + result),
+          "securityToken=" + FLGSecurity.AES_Encrypt("<TOKEN_PREFIX>" + result),
           "name=" & txtBrokerName.Text,
           "email=" & txtBrokerEmail.Text,
           "address=" & txtBrokerAddress.Text,
@@ -138,7 +138,7 @@ Public Class FormPAFAlert2
       Using client As New WebClientEx
 
         client.AddParameters(
-          "securityToken=" + TORVEVOSecurity.AES_Encrypt("<TOKEN_PREFIX>" + result),
+          "securityToken=" + FLGSecurity.AES_Encrypt("<TOKEN_PREFIX>" + result),
           "mainemail=" & mainCustomer.Email,
           "name=" & txtListOwnerName.Text,
           "address=" & txtListOwnerAddress.Text,

@@ -162,7 +162,7 @@ Partial Friend Class FormSelectAddress2
                 ' truncation.
                 If NumFields > fieldMax Then
                     NumFields = fieldMax
-                    IAddressMessage(Nothing, modIAddressMessage.MessageType.AutoMergeInputFileHasTooManyColumns, Lt("The input file would cause this job to have too many fields.") & " (" & NumFields & ")", Lt("Too Many Input Fields"))
+                    IAddressMessage(Nothing, modIAddressMessage.MessageType.mtFatal, Lt("The input file would cause this job to have too many fields.") & " (" & NumFields & ")", Lt("Too Many Input Fields"))
                     Return False
                 End If
             End If

@@ -100,7 +100,7 @@ Partial Friend Class FormSelectAddress2
             End If
             Cursor = Cursors.WaitCursor
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.Exception, Lt(("Failed to properly close database and prepare for new open.")), Lt(("Failed to close")))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt(("Failed to properly close database and prepare for new open.")), Lt(("Failed to close")))
             Cursor = Cursors.Default
             Close_Job()
             Me.Hide()
@@ -112,7 +112,7 @@ Partial Friend Class FormSelectAddress2
         Try
             SetImportDBRS(Me, ImpFile.inputFileOptions(ImpFile.inputFileOptions.GetUpperBound(0)), "")
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.Exception, Lt(("Failed opening the database.")), Lt(("Failed to open")))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt(("Failed opening the database.")), Lt(("Failed to open")))
             Cursor = Cursors.Default
             Close_Job()
             Me.Hide()
@@ -141,7 +141,7 @@ Partial Friend Class FormSelectAddress2
             End If
             SetRecordSet(ImpFile.Rstemp, ImpFile.inputFileOptions(ImpFile.inputFileOptions.GetUpperBound(0)))
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.Exception, Lt(("Failed finalizing the database open.")), Lt(("Failed to finalize")))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt(("Failed finalizing the database open.")), Lt(("Failed to finalize")))
             Close_Job()
             Me.Hide()
             Exit Sub

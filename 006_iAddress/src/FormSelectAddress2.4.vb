@@ -412,7 +412,7 @@ Partial Class FormSelectAddress2
 		For i = 0 To 27
 			If i <> index Then
 				If LstOptions.Item(index).Text.Replace("[", "").Replace("]", "").Trim() = LstOptions.Item(i).Text.Replace("[", "").Replace("]", "").Trim() And Not String.IsNullOrWhiteSpace(LstOptions.Item(index).Text) Then
-					IAddressMessage(Nothing, MessageType.Error, Lt("Two fields cannot hold the same data."), Lt("Incorrect Selection"))
+					IAddressMessage(Nothing, MessageType.mtFatal, Lt("Two fields cannot hold the same data."), Lt("Incorrect Selection"))
 					LstOptions.Item(index).Text = ""
 					entries(index) = -1
 					entriesMerged(index) = ""
@@ -547,7 +547,7 @@ Partial Class FormSelectAddress2
 			If counter <> HasSelect Then
 				If LstOptions(HasSelect).Text = LstOptions(counter).Text Then
 
-					IAddressMessage(Nothing, MessageType.Error, Lt("Two fields cannot hold the same data."), Lt("Incorrect Selection"))
+					IAddressMessage(Nothing, MessageType.mtFatal, Lt("Two fields cannot hold the same data."), Lt("Incorrect Selection"))
 					LstOptions(HasSelect).Text = fieldNames(numFields + 1, DBScroll.Value)
 					Exit Sub
 

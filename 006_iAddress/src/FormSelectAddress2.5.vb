@@ -36,7 +36,7 @@ Partial Friend Class FormSelectAddress2
                     msg = Lt("Warning") & Le(": ") & Lt("No postal code field has been mapped.") & Environment.NewLine & Environment.NewLine & Lt("Would you like to continue without a Postal code field mapped?")
                 End If
                 ' Only a vbNo answer stops here; any other result goes on to the field checks.
-                If vbNo = IAddressMessage(Nothing, MessageType.OkCancelQ, msg, Lt("Warning")) Then
+                If vbNo = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, msg, Lt("Warning")) Then
                     Exit Sub
                 End If
             End If
@@ -413,7 +413,7 @@ Partial Friend Class FormSelectAddress2
                     ' so the raw combo texts are compared.
                     If (LstOptions(wFld1).Text.Replace("[", "").Replace("]", "").Trim = LstOptions(wFld2).Text.Replace("[", "").Replace("]", "").Trim) And
                       Not (String.IsNullOrWhiteSpace(LstOptions(wFld1).Text)) Then
-                        IAddressMessage(Nothing, MessageType.Warning, Lt("Two fields cannot hold the same data."), Lt("Invalid Selection"))
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Two fields cannot hold the same data."), Lt("Invalid Selection"))
                         LstOptions(wFld2).Text = ""
                         ' entries and entriesMerged share the combo's index, so all three are
                         ' reset together.

@@ -419,7 +419,7 @@ Friend Class FormStartupScreen2
                     fileName)
             End Using
         Catch ex As Exception
-            Call IAddressMessage(Nothing, MessageType.errors, Lt("An error occurred on the server."), Lt("Server Error"))
+            Call IAddressMessage(Nothing, MessageType.mtFatal, Lt("An error occurred on the server."), Lt("Server Error"))
             ' Returning "" tells callers to stop without loading anything.
             Return ""
         End Try
@@ -429,11 +429,11 @@ Friend Class FormStartupScreen2
             ' A download with no CrLf is taken to be the server's error text rather than a job
             ' file. That text is shown, and "" is returned.
             If Text.Length = 1 Then
-                Call IAddressMessage(Nothing, MessageType.errors, Text(0), Lt("Server Error"))
+                Call IAddressMessage(Nothing, MessageType.mtFatal, Text(0), Lt("Server Error"))
                 Return ""
             End If
         Else
-            Call IAddressMessage(Nothing, MessageType.errors, Lt("The selected file no longer exists on the server."), Lt("Server Notification"))
+            Call IAddressMessage(Nothing, MessageType.mtFatal, Lt("The selected file no longer exists on the server."), Lt("Server Notification"))
             Return ""
         End If
 

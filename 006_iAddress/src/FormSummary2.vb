@@ -56,7 +56,7 @@ Friend Class FormSummary2
                 End Using
             Catch ex As Exception
                 IAddressMessageException(ex, _
-                                         MessageType.Critical, _
+                                         MessageType.mtFatal, _
                                          Lt("Failed to delete uncoded addresses"), _
                                          Lt("Delete uncoded"))
             Finally

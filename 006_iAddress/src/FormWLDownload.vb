@@ -30,7 +30,7 @@ Public Class FormWLDownload
             loadJobGrid(jobList)
         Else
             loadJobGrid(Nothing)
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Failed to connect to server."), Lt("Failed"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to connect to server."), Lt("Failed"))
         End If
     End Sub
     Private Sub loadJobGrid(ByRef entries As List(Of String))
@@ -58,7 +58,7 @@ Public Class FormWLDownload
     End Sub
     Private Sub cmdDownload_Click(sender As Object, e As EventArgs) Handles cmdDownload.Click
         If dgvWLJobInfo.SelectedRows.Count = 0 Then
-            IAddressMessage(Nothing, MessageType.Err, Lt("No job selected"), Lt("Invalid"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("No job selected"), Lt("Invalid"))
             Return
         End If
 
@@ -70,7 +70,7 @@ Public Class FormWLDownload
                 ' download fails.
                 SaveUserDownloadPath(StripFileName(downloadFile.FileName))
                 If Not String.IsNullOrWhiteSpace(downloadRemoteZip(dgvWLJobInfo.SelectedRows(0).Cells(0).Value.ToString(), downloadFile.FileName)) Then
-                    IAddressMessage(Nothing, MessageType.Err, Lt("Output successfully downloaded."), Lt("Download Complete"))
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Output successfully downloaded."), Lt("Download Complete"))
                 End If
             End If
         End Using
@@ -85,7 +85,7 @@ Public Class FormWLDownload
                 client.DownloadFile(C.SERVER_SASWL_URL(), "DownloadRemoteZip", GetUserPasswordScode() + "&jobID=" + jobID, filename)
             End Using
         Catch ex As Exception
-            IAddressMessage(Nothing, MessageType.Err, Lt("An error occurred on the server."), Lt("Server Error"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("An error occurred on the server."), Lt("Server Error"))
             Return ""
         End Try
 
@@ -94,13 +94,13 @@ Public Class FormWLDownload
             ' not as zip output.
             Dim entries() As String = My.Computer.FileSystem.ReadAllText(filename).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
             If entries.Length = 1 Then
-                IAddressMessage(Nothing, MessageType.Err, entries(0), Lt("Server Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, entries(0), Lt("Server Error"))
                 Return ""
             End If
 
             Return filename
         Else
-            IAddressMessage(Nothing, MessageType.Err, Lt("The selected file no longer exists on the server."), Lt("Server Notification"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("The selected file no longer exists on the server."), Lt("Server Notification"))
             Return ""
         End If
     End Function

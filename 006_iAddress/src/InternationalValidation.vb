@@ -132,7 +132,7 @@ Public Class InternationalValidation
             If FullCorrection Then ImpFile.OpenADO()
             Auto_Save_Job("internationalValidationFailed", True, False)
             FullCorrection = ImpFile.CloseADO()
-            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtError, Lt("Failed to process all records for international address validation."), Lt("International Validation Failed to complete"))
+            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to process all records for international address validation."), Lt("International Validation Failed to complete"))
         End Try
 
         Try
@@ -240,7 +240,7 @@ Public Class InternationalValidation
 
         Catch ex As Exception
             Auto_Save_Job("InternationalValidationFailed", True, False)
-            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtError, Lt("Failed to complete international address validation."), Lt("International address validation Failed"))
+            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to complete international address validation."), Lt("International address validation Failed"))
             Return False
         Finally
             ' Runs on every exit from this block, including the early Return False.
@@ -369,7 +369,7 @@ Public Class InternationalValidation
 
             Return True
         Catch ex As Exception
-            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtError, Lt("Failed to generate the international address validation Report"), Lt("International address validation Report"))
+            modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to generate the international address validation Report"), Lt("International address validation Report"))
         End Try
 
         ' Reached only after the exception handler above.

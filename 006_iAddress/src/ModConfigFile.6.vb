@@ -35,13 +35,13 @@ Partial Module ModConfigFile
             IO.File.WriteAllText(tempFile, errMsg)
             IAddressMessage(Nothing, MessageType.mtloginfo, errMsg)
             If typeAutomate.Automation_ON And externalSettings.quietMode = True Then
-                IAddressMessage(Nothing, MessageType.mtError, Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine & Lt("See above for more details."), Lt("Config File Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine & Lt("See above for more details."), Lt("Config File Validation Error"))
             Else
                 If modIAddressMessage.MsgBox(Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine & Lt("See") & " " & tempFile & " " & Lt("for more details.") & Environment.NewLine & Lt("Would you like to view the error file?"), MsgBoxStyle.YesNo, Lt("Options Validation Error")) = MsgBoxResult.Yes Then
                     ShellExecute(0, Nothing, tempFile, Nothing, Nothing, 1)
                 End If
 
-                IAddressMessage(Nothing, MessageType.mtError, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
             End If
         End If
 

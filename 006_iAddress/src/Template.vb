@@ -1066,7 +1066,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
 
         Using tempTemplate = dbOld.GetDataTable(sqlStmt)
             If tempTemplate.Rows.Count = 0 Then
-                IAddressMessage(Nothing, MessageType.CriticalError, Lt("Unable to load the information for the template:") & templateName, Lt("Generic Template Import"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable to load the information for the template:") & templateName, Lt("Generic Template Import"))
                 Exit Sub
             End If
 

@@ -35,7 +35,7 @@ Module USSVValidCINCode
             CINCache.Add(cinCode, cincontents)
         End If
 
-        For Each c In cincontents
+        For Each c As String In cincontents
             ' Matching any single stored content line as a substring is enough to pass here. This
             ' match is case-sensitive, unlike the = and Select Case comparisons, which follow
             ' Option Compare Text.

@@ -104,6 +104,11 @@ Public Class WebClientArray
     Return NumberStillExecuting
   End Function
 
+  Public Sub WaitResult(ByRef URL As String, ByRef postData As String, ByRef ReturnedBlocks As List(Of String))
+    ' No update target is passed, which suits PCT, where only ReturnedBlocks is used.
+    WaitResult(URL, postData, ReturnedBlocks, Nothing, Nothing, String.Empty)
+  End Sub
+
   Public Sub WaitResult(ByRef URL As String, ByRef postData As String, ByRef ReturnedBlocks As List(Of String), ByRef commandUpdate As OleDb.OleDbCommand,
                         ByRef updatesToApply As Dictionary(Of String, UpdateLineResult), ByRef staticPostData As String)
 ' This polls every 100 ms until a client is free, pumping UI messages so completion events still

@@ -150,7 +150,7 @@ Public Class PhoneValidation
             ' still open the file and write whatever batches did come back.
             Auto_Save_Job("PhoneValidationFailed", True, False)
             CloseADO = ImpFile.CloseADO()
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to process all records phone validation."), Lt("Phone Validation Failed to complete"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to process all records phone validation."), Lt("Phone Validation Failed to complete"))
         End Try
 
         Try
@@ -223,7 +223,7 @@ Public Class PhoneValidation
             ' Generate report
             Return DoReport(phoneOptions, displayReport)
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to complete phone validation."), Lt("Phone Validation Failed"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to complete phone validation."), Lt("Phone Validation Failed"))
             Return False
         Finally
             If CloseADO Then
@@ -310,7 +310,7 @@ Public Class PhoneValidation
             Return True
 
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.mtError, Lt("Failed to generate the Phone Validation Report"), Lt("Phone Validation Report"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to generate the Phone Validation Report"), Lt("Phone Validation Report"))
             Return False
         End Try
     End Function ' DoReport

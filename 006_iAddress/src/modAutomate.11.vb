@@ -24,7 +24,7 @@ Partial Module modAutomate
   ''' </summary>
   Private Function HandleExistingOutput(ByVal index As Integer) As String
     Dim msg As String = "Checking for existing output..."
-    IAddressMessage(Nothing, MessageType.mtLogOnly, Lt(msg), "")
+    IAddressMessage(Nothing, MessageType.mtloginfo, Lt(msg), "")
 
     Dim allPotentialOutputFiles = GetExportedFilenames(index)
     ' Declared outside the Try so the Catch can name the file that was being processed.
@@ -63,7 +63,7 @@ Partial Module modAutomate
       Return
     End If
 
-    IAddressMessage(Nothing, MessageType.mtLogOnly, Lt("Found existing file:") & Space(1) & fileName, "")
+    IAddressMessage(Nothing, MessageType.mtloginfo, Lt("Found existing file:") & Space(1) & fileName, "")
 
     ' A mode that matches none of these cases leaves the existing file untouched.
     Select Case iAddSettings.existOutputMode
@@ -71,11 +71,11 @@ Partial Module modAutomate
         IAddressMessage(Nothing, MessageType.mtFatal, Lt("The file:") & Space(1) & fileName & Space(1) & Lt("already exists") & ".", "")
         Exit Sub
       Case Settings.OutputOption.ooOverwrite
-        IAddressMessage(Nothing, MessageType.mtLogOnly, Lt("Deleted existing file:") & Space(1) & fileName, "")
+        IAddressMessage(Nothing, MessageType.mtloginfo, Lt("Deleted existing file:") & Space(1) & fileName, "")
         File.Delete(fileName)
       Case Settings.OutputOption.ooDatestamp
         Dim newFilename As String
-        IAddressMessage(Nothing, MessageType.mtLogOnly, Lt("Datestamped existing file:") & Space(1) & fileName, "")
+        IAddressMessage(Nothing, MessageType.mtloginfo, Lt("Datestamped existing file:") & Space(1) & fileName, "")
         ' The loop exits after the first move attempt, even if it failed. It only repeats while
         ' the datestamped name is already taken.
         Do
@@ -83,7 +83,7 @@ Partial Module modAutomate
           If Not File.Exists(newFilename) Then
             Try
               File.Move(fileName, newFilename)
-              IAddressMessage(Nothing, MessageType.mtLogOnly, fileName & Space(1) & Lt("renamed to") & Space(1) & newFilename, "")
+              IAddressMessage(Nothing, MessageType.mtloginfo, fileName & Space(1) & Lt("renamed to") & Space(1) & newFilename, "")
             Catch ex As IO.IOException
               ' A failed rename is reported here and is not passed on to HandleExistingOutput.
               GenericException(ex, Le("IADD:2365"))

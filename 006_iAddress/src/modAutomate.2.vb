@@ -55,7 +55,7 @@ Partial Module modAutomate
         Next i
     End Sub
 
-    Sub Run_automation(ByVal inFile As String, ByVal doFast As Boolean, ByVal doWindow As Boolean)
+    Sub Run_automation(ByVal inFile As String, Optional ByVal doFast As Boolean = False, Optional ByVal doWindow As Boolean = True)
         Dim finished As Boolean
         Dim jobCount As Integer
 
@@ -185,7 +185,7 @@ Partial Module modAutomate
                     Dim DBFCodePage As String = (gReg.GetXBaseCodePage())
                     If Not DBFCodePage = JobFlow(jobCount).checkCodePageIs Then
                         Dim msge As String = Lt("DBF Codepage Check Failed! Codepage is set to ") + DBFCodePage + " but should be " + JobFlow(jobCount).checkCodePageIs
-                        IAddressMessage(Nothing, MessageType.CancelTerminate, msge, "DBF Codepage Check Failed!")
+                        IAddressMessage(Nothing, MessageType.mtFatal, msge, "DBF Codepage Check Failed!")
                         ' Exit Sub still runs the Finally block, so priority, logging and state
                         ' reset happen even on this early exit.
                         Exit Sub
@@ -270,7 +270,7 @@ Partial Module modAutomate
                 Else
                     currentSection = "Job failed"
                     LogIt(Lt("Job") & " " & CStr(jobCount + 1) & Le(" - ") & Lt("Failed Automation at :" & Today & " " & TimeOfDay), 2, False)
-                    IAddressMessage(Nothing, MessageType.Critical, Lt("Failed Automation"), Lt("Failed"))
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed Automation"), Lt("Failed"))
                 End If
                 '*******************************************************************************************************
                 ' If necessary add trigger file
@@ -302,7 +302,7 @@ Partial Module modAutomate
             Loop
         Catch ex As Exception
             LogIt(Le("(") + currentSection + Le("): ") + ex.Message, 2, False)
-            IAddressMessageException(ex, MessageType.CancelTerminate, "IADD:2107", Lt("Error while running automation"))
+            IAddressMessageException(ex, MessageType.mtFatal, "IADD:2107", Lt("Error while running automation"))
         Finally
 
             ' The thread priority raised or lowered at the start is always restored here.

@@ -73,7 +73,7 @@ Partial Module modAutomate
                 LogIt(Lt("Finished extra field Field Formatting"), 2, False)
             End If
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.error, Lt("Failed run Upper lower case."), Lt("Upper lower Case"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed run Upper lower case."), Lt("Upper lower Case"))
             Return False
 
         End Try

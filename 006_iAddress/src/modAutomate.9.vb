@@ -409,7 +409,7 @@ Partial Module modAutomate
         Dim numbersOnly As Boolean
         Dim classCodes As String
         If Not VerifyGeocodeSub() Then ' make sure there is a database attached first
-            IAddressMessage(Nothing, MessageType.Alert, Lt("Could not find license information for Geocoding"), Lt("Geocoding License Error"))
+            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Could not find license information for Geocoding"), Lt("Geocoding License Error"))
             Return False
         ElseIf JobFlow(index).geocodingOption.geoAlphaDegrees Xor Not JobFlow(index).geocodingOption.geoNumericDegrees Then
             Return False

@@ -464,7 +464,7 @@ Friend Class jobWizard
 
         Catch
             EObj = Nothing
-            IAddressMessage(Err, MessageType.Ret_Exc, Lt("Unable to Create CA Job Wizard Control"), Lt("Failed to Load CA Job Wizard"))
+            IAddressMessage(Err, MessageType.mtFatal, Lt("Unable to Create CA Job Wizard Control"), Lt("Failed to Load CA Job Wizard"))
         End Try
 
     End Sub

@@ -225,7 +225,7 @@ Partial Module modCASort
                             ' A single band or rate code without a matching price row abandons the
                             ' whole result.
                             If recordSet.Rows.Count = 0 Then
-                                IAddressMessage(Nothing, modIAddressMessage.MessageType.Information, Lt("Unable to locate pricing for this mailing."), "")
+                                IAddressMessage(Nothing, modIAddressMessage.MessageType.mtInformation, Lt("Unable to locate pricing for this mailing."), "")
                                 Return Nothing
                             End If
 
@@ -589,7 +589,7 @@ L0:
 
                 IO.File.WriteAllText(fileName, GetCAVolumeSummaryReport())
             Catch ex As Exception
-                IAddressMessageException(ex, modIAddressMessage.MessageType.Error, Lt("Failed to write Volumne Summary"), Lt("Failed to write file"))
+                IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to write Volumne Summary"), Lt("Failed to write file"))
             End Try
         End If
     End Sub
@@ -600,7 +600,7 @@ L0:
                 Dim report As String = GetCAVolumeSummaryReport()
                 modPDFUtil.StringToPDF(report, fileName)
             Catch ex As Exception
-                IAddressMessageException(ex, modIAddressMessage.MessageType.Error, Lt("Failed to write Volumne Summary"), Lt("Failed to write file"))
+                IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to write Volumne Summary"), Lt("Failed to write file"))
             End Try
         End If
     End Sub

@@ -30,7 +30,7 @@ Partial Module modCASort
 
             If ImpFile.allUncoded Then
 
-                IAddressMessage(Nothing, MessageType.mtError, Lt("Mailing plan was not created because there are no sorted records."), Lt("Mailing Plan Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Mailing plan was not created because there are no sorted records."), Lt("Mailing Plan Error"))
                 Return
             End If
 
@@ -69,7 +69,7 @@ Partial Module modCASort
             ' work folder.
             If strReturn <> "" Then
                 Kill(estXML)
-                IAddressMessage(Nothing, MessageType.mtError, Lt("Mailing plan was not created because the following error occurred") & " " & strReturn, Lt("Mailing Plan Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Mailing plan was not created because the following error occurred") & " " & strReturn, Lt("Mailing Plan Error"))
                 Return
             End If
 

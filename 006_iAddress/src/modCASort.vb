@@ -73,7 +73,7 @@ Partial Module modCASort
                     If [caSortOption].sortType.Trim.Length = 0 Then
                         MsgBox(Lt("A Mail Type must be specified"), vbOKOnly, "iAddress™")
                     Else
-                        IAddressMessage(Nothing, MessageType.Invalid, Lt("The mail type specified is invalid") & " " & [caSortOption].sortType, Lt("Invalid Mail Type"))
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The mail type specified is invalid") & " " & [caSortOption].sortType, Lt("Invalid Mail Type"))
                     End If
             End Select
 
@@ -132,7 +132,7 @@ Partial Module modCASort
                     If Automation_ON Then
                         LogIt(strErrString, 0, False)
                     Else
-                        IAddressMessage(Nothing, MessageType.Invalid, strErrString, Lt("Invalid Mailing Date"))
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, strErrString, Lt("Invalid Mailing Date"))
                     End If
                     ' Equal end dates for the two installed databases fail the restructure, so the
                     ' run stops here.
@@ -165,7 +165,7 @@ Partial Module modCASort
                     If Automation_ON Then
                         LogIt(strErrString, 0, False)
                     Else
-                        IAddressMessage(Nothing, MessageType.Invalid, strErrString, Lt("Invalid Mailing Date"))
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, strErrString, Lt("Invalid Mailing Date"))
                     End If
                     Return False
                 End If
@@ -188,7 +188,7 @@ Partial Module modCASort
                     If Automation_ON Then
                         LogIt(strErrString, 0, False)
                     Else
-                        IAddressMessage(Nothing, MessageType.Invalid, strErrString, Lt("Invalid Mailing Date"))
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, strErrString, Lt("Invalid Mailing Date"))
                     End If
                     Return False
                 End If

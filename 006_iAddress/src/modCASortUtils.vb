@@ -326,7 +326,7 @@ Module modCASortUtils
 
             Case Else
                 modIAddressMessage.IAddressMessage(Nothing, _
-                        modIAddressMessage.MessageType.ITM1060, _
+                        modIAddressMessage.MessageType.mtWarningOKOnly, _
                         Lt("Missing min volume for the sort type"), _
                         Lt("Missing Minimum Volume"))
                 Return -1

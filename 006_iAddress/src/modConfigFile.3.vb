@@ -75,7 +75,7 @@ Partial Module ModConfigFile
                 ValidateSpecifiedFields(eo, warningMessage)
             Catch ex As Exception
                 isValid = False
-                IAddressMessageException(ex, MessageType.mtWarning, warningMessage, Lt("Dupe export specified fields error"))
+                IAddressMessageException(ex, MessageType.mtWarningOKOnly, warningMessage, Lt("Dupe export specified fields error"))
             End Try
         Next
 
@@ -84,7 +84,7 @@ Partial Module ModConfigFile
                 ValidateSpecifiedFields(eo, warningMessage)
             Catch ex As Exception
                 isValid = False
-                IAddressMessageException(ex, MessageType.mtWarning, warningMessage, Lt("Common export specified fields error"))
+                IAddressMessageException(ex, MessageType.mtWarningOKOnly, warningMessage, Lt("Common export specified fields error"))
             End Try
         Next
 
@@ -93,13 +93,13 @@ Partial Module ModConfigFile
                 ValidateSpecifiedFields(eo, warningMessage)
             Catch ex As Exception
                 isValid = False
-                IAddressMessageException(ex, MessageType.mtWarning, warningMessage, Lt("Regular export specified fields error"))
+                IAddressMessageException(ex, MessageType.mtWarningOKOnly, warningMessage, Lt("Regular export specified fields error"))
             End Try
         Next
 
         ' Rewritten fields raise only a warning; they do not make the job invalid on their own.
         If Not String.IsNullOrWhiteSpace(warningMessage) Then
-            IAddressMessageException(Nothing, MessageType.mtWarning, warningMessage, Lt("Specified Fields updated"))
+            IAddressMessageException(Nothing, MessageType.mtWarningOKOnly, warningMessage, Lt("Specified Fields updated"))
         End If
         optionExports = Nothing
 
@@ -118,14 +118,14 @@ Partial Module ModConfigFile
             ' details.
             If Automation_ON And externalSettings.quietMode Then
                 sMessage = Lt("iAddress detected errors in your configuration file. Please correct them And run this job again.") & Environment.NewLine & Lt("See above for more details.")
-                IAddressMessage(Nothing, MessageType.mtCriticalError, sMessage, Lt("Config File Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, sMessage, Lt("Config File Validation Error"))
             Else
                 sMessage = Lt("iAddress detected errors in your configuration file. Please correct them And run this job again.") & Environment.NewLine & Lt("See") & " " & fileName & " " & Lt("for more details.") & Environment.NewLine & Lt("Would you Like to view the error file?")
                 If MsgBox(sMessage, vbYesNo, Lt("Options Validation Error")) = MsgBoxResult.Yes Then
                     ' Opens the log in the program associated with it, shown in a normal window.
                     ShellExecute(Nothing, Nothing, fileName, vbNullString, vbNullString, 1)
                 End If
-                IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
             End If
         End If
 

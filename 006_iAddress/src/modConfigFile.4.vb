@@ -148,7 +148,7 @@ Partial Module ModConfigFile
             ' opens it with the program linked to its file type.
             If typeAutomate.Automation_ON And externalSettings.quietMode Then
                 Dim msg As String = Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine & Lt("See above for more details.")
-                IAddressMessage(Nothing, MessageType.mtMsgBox, msg, Lt("Config File Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtInformation, msg, Lt("Config File Validation Error"))
             Else
                 Dim MsgStr As String = Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine &
                                        Lt("See") & " " & LogLoc & " " & Lt("for more details.") & Environment.NewLine &
@@ -157,7 +157,7 @@ Partial Module ModConfigFile
                     ' Show command 1 opens the window in its normal state.
                     ShellExecute(0, Nothing, LogLoc, Nothing, Nothing, 1)
                 End If
-                IAddressMessage(Nothing, MessageType.mtMsgBox, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
+                IAddressMessage(Nothing, MessageType.mtInformation, Lt("Procedure Cancelled"), Lt("Options Validation Error"))
             End If
         End If
         ' ValidJob starts True and is only ever cleared, so True means every check above passed.

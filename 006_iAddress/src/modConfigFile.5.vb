@@ -26,13 +26,13 @@ Partial Module ModConfigFile
             ' Option Compare Text makes "short" match too. Only SHORT is replaced; SMALL, MEDIUM
             ' and LARGE are reported but left unchanged.
             If .mailSize = "SHORT" Then
-                IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_SIZE value no longer supports the value") & " " & .mailSize & ". " & Environment.NewLine & Lt("The parameter MAIL_SIZE is being changed to") & " STANDARD. " & Environment.NewLine & Lt("Please update the value."), Le("iAddress"))
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_SIZE value no longer supports the value") & " " & .mailSize & ". " & Environment.NewLine & Lt("The parameter MAIL_SIZE is being changed to") & " STANDARD. " & Environment.NewLine & Lt("Please update the value."), Le("iAddress"))
                 .mailSize = "STANDARD"
 
             ElseIf (.mailSize = "SMALL" Or
                     .mailSize = "MEDIUM" Or
                     .mailSize = "LARGE") Then
-                IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_SIZE value no longer supports the value") & " " & .mailSize & ". " & Environment.NewLine & Lt("The parameter MAIL_SIZE should be changed to") & " DIMENSIONAL", Le("iAddress"))
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_SIZE value no longer supports the value") & " " & .mailSize & ". " & Environment.NewLine & Lt("The parameter MAIL_SIZE should be changed to") & " DIMENSIONAL", Le("iAddress"))
                 messages = messages & Lt("Config file parameter MAIL_SIZE value no longer supports the value") & " " & .mailSize & ". " & Environment.NewLine & Lt("The parameter MAIL_SIZE value should be changed to") & " DIMENSIONAL"
             End If
 
@@ -44,23 +44,23 @@ Partial Module ModConfigFile
                     ' This one is only added to the returned text, with no warning dialog.
                     messages = messages & Lt("Canada Post has discontinued Lettermail Presort on January 12 2017.") & Environment.NewLine
                 ElseIf .sortType = "DIMENSIONAL" Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_SPECIAL_HANDLING", Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_SPECIAL_HANDLING", Le("iAddress"))
                     messages = messages & Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE value should be changed to") & " PERSONALIZED_SPECIAL_HANDLING"
                 ElseIf .sortType = "ADDRESSED_LCP" Or
                         .sortType = "ADMAIL_SPECIAL_HANDLING" Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_SPECIAL_HANDLING", Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_SPECIAL_HANDLING", Le("iAddress"))
                     messages = messages & Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE value should be changed to") & " PERSONALIZED_SPECIAL_HANDLING"
                 ElseIf .sortType = "ADMAIL_MACHINEABLE" Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_MACHINEABLE", Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PERSONALIZED_MACHINEABLE", Le("iAddress"))
                     messages = messages & Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE value should be changed to") & " PERSONALIZED_MACHINEABLE"
                 ElseIf .sortType = "PUBLICATION_LCP" Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PUBLICATION_SPECIAL_HANDLING", Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PUBLICATION_SPECIAL_HANDLING", Le("iAddress"))
                     messages = messages & Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE value should be changed to") & " PUBLICATION_SPECIAL_HANDLING"
                 ElseIf .sortType = "PUBLICATION_NDG" Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PUBLICATION_DFP", Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE should be changed to") & " PUBLICATION_DFP", Le("iAddress"))
                     messages = messages & Lt("Config file parameter MAIL_TYPE value no longer supports the value") & " " & .sortType & ". " & Environment.NewLine & Lt("The parameter MAIL_TYPE value should be changed to") & " PUBLICATION_DFP"
                 Else
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("The value") & " " & .sortType & " " & Lt("is not a supported value for parameter MAIL_TYPE"), Le("iAddress"))
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The value") & " " & .sortType & " " & Lt("is not a supported value for parameter MAIL_TYPE"), Le("iAddress"))
                     messages = messages & Lt("The value") & " " & .sortType & " " & Lt("is not a supported value for parameter MAIL_TYPE")
                 End If
             End If
@@ -89,7 +89,7 @@ Partial Module ModConfigFile
             End If
 
             If Trim(.containerType) = "LETTERTAINER" Then
-                IAddressMessage(Nothing, MessageType.Warning, Lt("Canada Post is replacing Lettertainers with LFTs for Standard (S/L) mailings."), "iAddress")
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("Canada Post is replacing Lettertainers with LFTs for Standard (S/L) mailings."), "iAddress")
             End If
 
             ' Container type is enforced only when labels are not machineable-only. A LETTERTAINER
@@ -198,7 +198,7 @@ Partial Module ModConfigFile
                         .sortType = "PUBLICATION_SPECIAL_HANDLING" Or
                         .sortType = "PUBLICATION_DFP"
                         ) Then
-                    IAddressMessage(Nothing, MessageType.Warning, Lt("""Time committed"" is permitted for Publication Mail only."), "")
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("""Time committed"" is permitted for Publication Mail only."), "")
                 End If
             End If
         End With

@@ -141,7 +141,7 @@ Module modDSF2
             Else
                 ' The preamble's own message is returned so the caller sees why the job did not
                 ' open.
-                IAddressMessage(Err, MessageType.Criticals, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2248" & Environment.NewLine & checkResults, Lt("DSF2 Processing Failed"))
+                IAddressMessage(Err, MessageType.mtFatal, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2248" & Environment.NewLine & checkResults, Lt("DSF2 Processing Failed"))
                 Return checkResults
             End If
 
@@ -149,7 +149,7 @@ Module modDSF2
                 LogIt(Lt("DSF2 Canceled"), 2, False)
                 checkResults = "CANCEL"
             ElseIf Not IsNumeric(checkResults) Then
-                IAddressMessage(Err, MessageType.Criticals, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2249" & Environment.NewLine & checkResults, Lt("DSF2 Processing Failed"))
+                IAddressMessage(Err, MessageType.mtFatal, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2249" & Environment.NewLine & checkResults, Lt("DSF2 Processing Failed"))
                 checkResults = "CANCEL"
                 dsf2Cancel = 1
             End If
@@ -220,7 +220,7 @@ Module modDSF2
                 completeCheck = ProcessDSF2Accuzip(msg) 'Now perform the dsf2 processing
             End If
         Else
-            IAddressMessage(Err, MessageType.Criticals, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2248" & Environment.NewLine & completeCheck, Lt("DSF2 Processing Failed"))
+            IAddressMessage(Err, MessageType.mtFatal, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2248" & Environment.NewLine & completeCheck, Lt("DSF2 Processing Failed"))
             Return completeCheck
         End If
 
@@ -228,7 +228,7 @@ Module modDSF2
             LogIt(Lt("DSF2 Canceled"), 2, False)
             completeCheck = "CANCEL"
         ElseIf Not IsNumeric(completeCheck) Then
-            IAddressMessage(Err, MessageType.Criticals, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2249" & Environment.NewLine & completeCheck, Lt("DSF2 Processing Failed"))
+            IAddressMessage(Err, MessageType.mtFatal, Lt("DSF2 has not been processed.") & Environment.NewLine & "IADD:2249" & Environment.NewLine & completeCheck, Lt("DSF2 Processing Failed"))
             completeCheck = "CANCEL"
             dsf2Cancel = 1
         End If
@@ -236,7 +236,7 @@ Module modDSF2
         Return completeCheck
 
 errEX:
-        IAddressMessage(Err, MessageType.Criticals, Lt("DSF2 Processing Failed.") & Environment.NewLine & "IADD:2250", Lt("DSF2 Processing Failed"))
+        IAddressMessage(Err, MessageType.mtFatal, Lt("DSF2 Processing Failed.") & Environment.NewLine & "IADD:2250", Lt("DSF2 Processing Failed"))
         Return "CANCEL"
     End Function
 
@@ -258,7 +258,7 @@ errEX:
                         attemptCount += 1
                         haveSubscription = False
                     Else
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("You do not have a subscription for DSF2. Please contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("You do not have a subscription for DSF2. Please contact your sales rep."), "")
                     End If
                 ElseIf Not iAddSettings.quietMode Then
                     Using formMessage As New FormNCOAinformation
@@ -307,7 +307,7 @@ errEX:
             If statusCheck.StartsWith("ONLINE") Then
                 onlineCheck = True
             ElseIf iAddSettings.omrMode Then
-                IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server is not currently online."), "")
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not currently online."), "")
             ElseIf Not iAddSettings.quietMode Then
                 'Show the reply to the user just in case it is actually what the proram wants to hear
                 Using formMessage As New FormNCOAinformation
@@ -355,7 +355,7 @@ errEX:
                     onlineCheck = True
                 Else
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("Unable to open DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable to open DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
                         dsf2Cancel = 1
                         Return "CANCEL"
                     ElseIf Not iAddSettings.quietMode Then
@@ -381,7 +381,7 @@ errEX:
                     onlineCheck = True
                 Else
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("Unable to validate DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable to validate DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
                         dsf2Cancel = 1
                         Return "CANCEL"
                     ElseIf Not iAddSettings.quietMode Then
@@ -425,7 +425,7 @@ errEX:
             If statusCheck.StartsWith("ONLINE") Then
                 onlineCheck = True
             ElseIf iAddSettings.omrMode Then
-                IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server is not currently online."), "")
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not currently online."), "")
             ElseIf Not iAddSettings.quietMode Then
                 'Show the reply to the user just in case it is actually what the proram wants to hear
                 Using formMessage As New FormNCOAinformation
@@ -469,7 +469,7 @@ errEX:
                     onlineCheck = True
                 Else
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("Unable to open DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable to open DSF2 job. Please confirm your internet is working or contact your sales rep."), "")
                         dsf2Cancel = 1
                         Return "CANCEL"
                     ElseIf Not iAddSettings.quietMode Then
@@ -632,7 +632,7 @@ errEX:
                     ' brought us here.
                     dsf2Cancel = 0
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server is not processing jobs."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not processing jobs."), "")
                     ElseIf Not iAddSettings.quietMode Then
                         'Show the reply to the user just in case it is actually what the proram wants to hear
                         Using formMessage As New FormNCOAinformation
@@ -669,7 +669,7 @@ errEX:
                     'Validate and add or remove depending on validation.
                     If Not String.IsNullOrWhiteSpace(returnMsg) Then
                         If iAddSettings.omrMode Then
-                            IAddressMessage(Nothing, MessageType.Criticals, Lt("Server could not process your request. Please contact your sales rep."), "")
+                            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Server could not process your request. Please contact your sales rep."), "")
                         ElseIf Not iAddSettings.quietMode Then
                             Using formMessage As New FormNCOAinformation
                                 formMessage.DisplayMessage(Lt("Server could not process DSF2 request.") & Environment.NewLine & """" & returnMsg & """" & Environment.NewLine & Lt("Please contact Examplecorp Systems Inc. at ") & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199 extension 5.</>", dsf2Cancel = 1)
@@ -692,7 +692,7 @@ errEX:
                     If String.IsNullOrWhiteSpace(returnFile) OrElse Not File.Exists(returnFile) Then
                         LogIt(Lt("Invalid return file from server."), 2, False)
                         If iAddSettings.omrMode Then
-                            IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server did not return a file."), "")
+                            IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server did not return a file."), "")
                         ElseIf Not iAddSettings.quietMode Then
                             Using formMessage As New FormNCOAinformation
                                 If Not formMessage.DisplayMessageRetry(Lt("The DSF2 server did not return a file.") & Environment.NewLine & Lt("Please contact Examplecorp Systems Inc. at ") & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199 extension 3.</>", dsf2Cancel = 1) Then
@@ -715,7 +715,7 @@ errEX:
 
                     LogIt(updateResult, 2, False)
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("Your DSF2 process completed successfully but the returned file failed to update.") &
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("Your DSF2 process completed successfully but the returned file failed to update.") &
                                         " " & Lt("Your unique code is:") & " " & ImpFile.dsf2ID & " " & Lt("Please write this down and contact your sales rep."), "")
                     ElseIf Not iAddSettings.quietMode Then
                         Dim formMessage As New FormNCOAinformation
@@ -990,7 +990,7 @@ errEX:
                     End If
                 Else
                     If iAddSettings.omrMode Then
-                        IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server is not processing jobs."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not processing jobs."), "")
                     ElseIf Not iAddSettings.quietMode Then
                         'Show the reply to the user just in case it is actually what the proram wants to hear
                         Using formMessage As New FormNCOAinformation
@@ -1017,7 +1017,7 @@ errEX:
             'Validate and add or remove depending on validation.
             If "" <> result Then
                 If iAddSettings.omrMode Then
-                    IAddressMessage(Nothing, MessageType.Criticals, Lt("Server could not process your request. Please contact your sales rep."), "")
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Server could not process your request. Please contact your sales rep."), "")
                 ElseIf Not iAddSettings.quietMode Then
                     Using formMessage As New FormNCOAinformation
                         formMessage.DisplayMessage(Lt("Server could not process DSF2 request.") & Environment.NewLine & """" & result & """" & Environment.NewLine & Lt("Please contact Examplecorp Systems Inc. at ") & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199 extension 5.</>", dsf2Cancel = 1)
@@ -1039,7 +1039,7 @@ errEX:
                 ' We're done here, no file to process.
                 LogIt(Lt("Invalid return file from server."), 2, False)
                 If iAddSettings.omrMode Then
-                    IAddressMessage(Nothing, MessageType.Criticals, Lt("The DSF2 server did not return a file."), "")
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server did not return a file."), "")
                 ElseIf Not iAddSettings.quietMode Then
                     Using formMessage As New FormNCOAinformation
                         If Not formMessage.DisplayMessageRetry(Lt("The DSF2 server did not return a file.") & Environment.NewLine & Lt("Please contact Examplecorp Systems Inc. at ") & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199 extension 3.</>", dsf2Cancel = 1) Then
@@ -1060,7 +1060,7 @@ errEX:
             Else
                 LogIt(updateResult, 2, False)
                 If iAddSettings.omrMode Then
-                    IAddressMessage(Nothing, MessageType.Criticals, Lt("Your DSF2 process completed successfully but the returned file failed to update.") &
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Your DSF2 process completed successfully but the returned file failed to update.") &
                                     " " & Lt("Your unique code is:") & " " & ImpFile.dsf2ID & " " & Lt("Please write this down and contact your sales rep."), "")
                 ElseIf Not iAddSettings.quietMode Then
                     Dim formMessage As New FormNCOAinformation

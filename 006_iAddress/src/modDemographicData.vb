@@ -105,7 +105,7 @@ Module modDemographicData
         Dim data As String = demoComm.webProcess(DEMOGRAPHICLOOKUP, "data=limit")
 
         If data = "" Then
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
             Return False
         End If
 
@@ -123,13 +123,13 @@ Module modDemographicData
             values = Split(allLines(counter), "~")
             ' A header line must contain exactly one "~". Anything else rejects the whole reply.
             If values.Length - 1 <> 1 Then
-                IAddressMessage(Nothing, MessageType.Critical, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
                 Return False
             Else
                 level = New DemographicInfo
                 level.initialize(values(0), values(1), Nothing, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black))
                 If Not level.LoadAllChildren(allLines(counter + 1)) Then
-                    IAddressMessage(Nothing, MessageType.Critical, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Demographic category data from server is in an unexpected format, please contact Northwind Labs."), Lt("Invalid Server Data"))
                     Return False
                 End If
             End If

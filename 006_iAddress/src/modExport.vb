@@ -250,7 +250,7 @@ Module modExport
                     End If
                 End If
             ElseIf Err.Number = 3170 Then
-                IAddressMessage(Err, MessageType.mtError, Lt("The selected export file type does not have appropriate drivers available."), Lt("Invalid Installable ISAM"))
+                IAddressMessage(Err, MessageType.mtFatal, Lt("The selected export file type does not have appropriate drivers available."), Lt("Invalid Installable ISAM"))
             Else
                 IAddressMessage(Err, MessageType.mtFatal, Lt("Cannot write file, either folder does not exist or cannot be written to."), "Failed to Export File")
             End If

@@ -1099,7 +1099,7 @@ Module modExportDatabase
                             ' reported once.
                             tempStr = "F_" & j
                             If bSelect Then
-                                IAddressMessage(Nothing, MessageType.mtNotice, Lt("The column name") & " " & inArray(0, j) & " " & Lt("has been renamed to") & " " & tempStr & " " & Lt("to conform to the DBase specifications."), Lt("Column name renamed on DBase export"))
+                                IAddressMessage(Nothing, MessageType.mtInformation, Lt("The column name") & " " & inArray(0, j) & " " & Lt("has been renamed to") & " " & tempStr & " " & Lt("to conform to the DBase specifications."), Lt("Column name renamed on DBase export"))
                                 inArray(0, j) = inArray(0, j) & " as " & tempStr
                             Else
                                 inArray(0, j) = tempStr

@@ -30,7 +30,7 @@ Module modGenerateFileName
                 ElseIf fileExt = ".pjf" Then
                     DBADO.CreateDatabase(fileName, My.Resources.EmptyMDB, False)
                 Else
-                    IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
+                    IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
                 End If
                 If File.Exists(fileName) Then
                     db = DBADO.OpenDatabase(fileName)
@@ -43,7 +43,7 @@ Module modGenerateFileName
                 System.Threading.Thread.Sleep(100)
                 retryCount += 1
                 ' The warning is shown once, only after the last failed attempt.
-                If retryCount >= retires Then IAddressMessage(Err, modIAddressMessage.MessageType.Warning, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file:")}{Environment.NewLine}{Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured.")}", "iAddress Error")
+                If retryCount >= retires Then IAddressMessage(Err, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file:")}{Environment.NewLine}{Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured.")}", "iAddress Error")
             End Try
         End While
 
@@ -74,13 +74,13 @@ Module modGenerateFileName
                 ElseIf fileExt = ".pjf" Then
                     DBOLE.CreateDatabase(fileName, My.Resources.EmptyMDB)
                 Else
-                    IAddressMessage(Nothing, modIAddressMessage.MessageType.Warning, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
+                    IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
                 End If
             Catch ex As Exception
                 System.Windows.Forms.Application.DoEvents()
                 System.Threading.Thread.Sleep(100)
                 retryCount += 1
-                If retryCount >= retires Then IAddressMessage(Err, modIAddressMessage.MessageType.Warning, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file:")}{Environment.NewLine}{Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured.")}", "iAddress Error")
+                If retryCount >= retires Then IAddressMessage(Err, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file:")}{Environment.NewLine}{Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured.")}", "iAddress Error")
             End Try
         End While
 

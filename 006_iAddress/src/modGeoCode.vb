@@ -247,7 +247,7 @@ Module modGeoCode
                     ' is geocoded.
                     returnStr = geoc.DoLookupGeocode(fgeoinfo(i).pc, fieldidx, fgeoinfo(i).sLatDegree, fgeoinfo(i).sLongDegree, fgeoinfo(i).sTimeZone)
                     If Len(returnStr) > 0 Then
-                        Call IAddressMessage(Nothing, MessageType.IAMError, Lt("Error during Geocoding:") & vbCrLf & returnStr & vbCrLf & "IADD:2128", Lt("Geocoding Error"))
+                        Call IAddressMessage(Nothing, MessageType.mtFatal, Lt("Error during Geocoding:") & vbCrLf & returnStr & vbCrLf & "IADD:2128", Lt("Geocoding Error"))
                         ProcessGeocoding = False
                         Exit Function
                     End If
@@ -269,7 +269,7 @@ Module modGeoCode
                 'only to try the lookup the first time.
                 returnStr = geoc.DoLookupGeocode(Replace(FVSADODB(ImpFile.Rstemp.Fields("PC")), " ", ""), fieldidx, sLatDegree, sLongDegree, sTimeZone)
                 If Len(returnStr) > 0 Then
-                    Call IAddressMessage(Nothing, MessageType.IAMError, Lt("Error during Geocoding:") & vbCrLf & returnStr & vbCrLf & "IADD:2130", Lt("Geocoding Error"))
+                    Call IAddressMessage(Nothing, MessageType.mtFatal, Lt("Error during Geocoding:") & vbCrLf & returnStr & vbCrLf & "IADD:2130", Lt("Geocoding Error"))
                     ProcessGeocoding = False
                     Exit Function
                 End If

@@ -217,7 +217,7 @@ Module modGuessCodeDBTable
     ''' </summary>
     Public Sub GuessColumnsByHeaderName(ByVal dataTable As DataTable, ByRef ADD As Integer, ByRef add2 As Integer, ByRef city As Integer, ByRef prov As Integer, ByRef pc As Integer)
         If dataTable Is Nothing Then Exit Sub
-        For c = 0 To dataTable.Columns.Count - 1
+        For c As Integer = 0 To dataTable.Columns.Count - 1
             If DBTable.IsColumnString(dataTable.Columns(c)) Then
                 Dim firstRow = dataTable.Rows(0)(c).ToString.ToUpper.Trim
                 Dim columnName As String = dataTable.Columns(c).ColumnName.ToUpper.Trim

@@ -1019,7 +1019,7 @@ ErrHandler:
             Next
         Catch ex As Exception
             LogIt(Lt("Failed to delete auto save file.") + " " + ex.Message, 0, False)
-            IAddressMessageException(ex, MessageType.ERROR_MESSAGE, Lt("Failed to delete auto save file."), Lt("Autosave Cleanup"))
+            IAddressMessageException(ex, MessageType.mtFatal, Lt("Failed to delete auto save file."), Lt("Autosave Cleanup"))
         End Try
     End Sub
 

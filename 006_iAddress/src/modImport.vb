@@ -115,7 +115,7 @@ Module modImport
                     ReturnValue = SetImportRSAccessExcel(parent, inFileOption)
                     ' The message appears only when no table name was settled on.
                     If ReturnValue = False And String.IsNullOrWhiteSpace(inFileOption.tableName) Then
-                        IAddressMessage(Nothing, MessageType.Critical, Lt("The input file has no tables. Operation aborted."), Lt("No Tables Found"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("The input file has no tables. Operation aborted."), Lt("No Tables Found"))
                         ReturnValue = False
                     End If
                 Else
@@ -143,7 +143,7 @@ Module modImport
                 ElseIf inFileOption.GetSConnect = "Text;" Then
                     ReturnValue = SetImportDBRS(parent, inFileOption, schemeFile)
                     If ReturnValue = False Then
-                        IAddressMessage(Nothing, MessageType.Critical, Lt("The input file cannot be opened as excel.") & Environment.NewLine & Lt("It may be an invalid excel file or password protected."), Lt("Invalid File"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("The input file cannot be opened as excel.") & Environment.NewLine & Lt("It may be an invalid excel file or password protected."), Lt("Invalid File"))
                     End If
                 Else
                     ReturnValue = False
@@ -165,7 +165,7 @@ Module modImport
             ' Zero records counts as failure even when opening worked, so the Finally block closes
             ' the ADO objects.
             If ReturnValue = True And ImpFile.recordcount < 1 Then
-                IAddressMessage(Nothing, MessageType.Critical, Lt("The input file or table has no records or the data is unreadable. Operation aborted."), Lt("No Records Found"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The input file or table has no records or the data is unreadable. Operation aborted."), Lt("No Records Found"))
                 ReturnValue = False
             End If
         Finally
@@ -214,13 +214,13 @@ Module modImport
             ' Only Err.Number values 3051, 3021 and 3031 get specific messages. Any other error
             ' shows a generic message and returns False.
             If Err.Number = 3051 Then
-                IAddressMessage(Nothing, MessageType.Critical, Lt("The file selected is opened exclusively by another user."), Lt("Database Locked"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The file selected is opened exclusively by another user."), Lt("Database Locked"))
             ElseIf Err.Number = 3021 Then
-                IAddressMessage(Nothing, MessageType.Critical, Lt("The Database Selected contains no records."), Lt("Database Access Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("The Database Selected contains no records."), Lt("Database Access Error"))
             ElseIf Err.Number = 3031 Then
                 'Password Protected
                 If Automation_ON = True And iAddSettings.quietMode = True Then
-                    IAddressMessage(Err, MessageType.Critical, Lt("This database is password protected."), Lt("Database Access Error"))
+                    IAddressMessage(Err, MessageType.mtFatal, Lt("This database is password protected."), Lt("Database Access Error"))
                 End If
                 ' An empty entry, which is also what Cancel returns, exits with the default False.
                 ' The retry always opens as Access 2000.
@@ -232,7 +232,7 @@ Module modImport
                 SetImportDBAccess = ImpFile.dbADO.Connected
             Else
                 'Unexpected Error
-                IAddressMessageException(ex, MessageType.Critical, Lt("Unexpected Error.") & Environment.NewLine & ex.Message, Lt("Incorrect Database"))
+                IAddressMessageException(ex, MessageType.mtFatal, Lt("Unexpected Error.") & Environment.NewLine & ex.Message, Lt("Incorrect Database"))
                 Exit Function
             End If
         End Try
@@ -292,11 +292,11 @@ Module modImport
                 ' installing.
                 If ex.HResult = 429 Or ex.HResult = 48 Then
                     Dim response As Integer
-                    response = IAddressMessage(Nothing, MessageType.YesNo, Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), Lt("Microsoft Office Drivers Missing"))
+                    response = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), Lt("Microsoft Office Drivers Missing"))
                     If response = MsgBoxResult.Yes Then
                         If System.IO.File.Exists(AddDirSep(GetIAddressPath()) _
                                                  & "AccessDatabaseEngine.exe") = False Then
-                            If IAddressMessage(Nothing, MessageType.YesNo, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"),
+                            If IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"),
                                          Lt("Unable to Find Microsoft Office Drivers Installer")) Then
                                 LaunchBrowser("https://www.google.ca/search?q=access+database+engine&oq=access+database+engine&aqs=chrome.0.69i57j0l3j69i62l2.3923j0&sourceid=chrome&ie=UTF-8#bav=on.2,or.r_cp.r_qf.&fp=c79ffe694d8ab3c6&q=access+database+engine+site:microsoft.com")
                             End If
@@ -309,7 +309,7 @@ Module modImport
                         End If
                     End If
                 ElseIf ex.HResult = &HC59 Or (Version = 12 And ex.HResult = 3274) Then  ' Microsoft Database protected
-                    IAddressMessageException(ex, MessageType.Critical, Lt("The Excel file you are trying to open is password protected. Please unprotect the file in Excel and try again."), "Password Protected Excel File")
+                    IAddressMessageException(ex, MessageType.mtFatal, Lt("The Excel file you are trying to open is password protected. Please unprotect the file in Excel and try again."), "Password Protected Excel File")
                     Return False
                 ElseIf ex.HResult = 3274 OrElse ex.HResult = -2147467259 OrElse Err.Description = "Not the Expected Format" Then
                     inFileOption.sConnectReTry = "Text;"
@@ -341,10 +341,10 @@ Module modImport
                     ElseIf s = "Text;" Then
                         inFileOption.sConnectReTry = "Text;"
                     Else
-                        IAddressMessageException(ex, MessageType.Critical, Lt("There was a problem opening this Excel file. It may be password protected.") & Environment.NewLine & Lt("Reported: ") & str & Environment.NewLine & "IADD:2328", "")
+                        IAddressMessageException(ex, MessageType.mtFatal, Lt("There was a problem opening this Excel file. It may be password protected.") & Environment.NewLine & Lt("Reported: ") & str & Environment.NewLine & "IADD:2328", "")
                     End If
                 Else
-                    IAddressMessageException(ex, MessageType.Critical, Lt("There was a problem opening this Excel file.") & Environment.NewLine & Lt("Reported: ") & str & Environment.NewLine & "Version:" & Version & Environment.NewLine & "IADD:2226", "")
+                    IAddressMessageException(ex, MessageType.mtFatal, Lt("There was a problem opening this Excel file.") & Environment.NewLine & Lt("Reported: ") & str & Environment.NewLine & "Version:" & Version & Environment.NewLine & "IADD:2226", "")
                 End If
             End If
         End Try
@@ -391,7 +391,7 @@ Module modImport
         End If
 
         If String.IsNullOrWhiteSpace(globalTableNameVariable) Then
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Unable to retrieve sheet names from the Excel file."), Lt("No sheets found"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable to retrieve sheet names from the Excel file."), Lt("No sheets found"))
             Return False
         End If
 
@@ -498,7 +498,7 @@ Module modImport
 
         ImpFile.dbADO = DBADO.OpenDatabase(System.IO.Path.GetDirectoryName(inFileOption.InputFile), DBADO.DatabaseTypeEnum.DBase5, inFileOption.isHeaderRow, "")
         If ImpFile.dbADO.State = ADODB.ObjectStateEnum.adStateClosed Then
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Failed to open database"), Lt("Failed to open database"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to open database"), Lt("Failed to open database"))
             ImpFile.dbADO.Close()
             Return False
 
@@ -524,7 +524,7 @@ Module modImport
 
         ImpFile.dbADO = DBADO.OpenDatabase(System.IO.Path.GetDirectoryName(inFileOption.InputFile), DBADO.DatabaseTypeEnum.VisualFoxPro, inFileOption.isHeaderRow, "")
         If ImpFile.dbADO.State = ADODB.ObjectStateEnum.adStateClosed Then
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Failed to open database"), Lt("Failed to open database"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to open database"), Lt("Failed to open database"))
             ImpFile.dbADO.Close()
             Return False
         End If
@@ -552,7 +552,7 @@ Module modImport
             ImpFile.recordcount = DBADO.RecordCount(ImpFile.Rstemp, ImpFile.DbTemp)
 
         Catch ex As Exception
-            IAddressMessage(Nothing, MessageType.Critical, Lt("Failed to open DSN File.") & System.Environment.NewLine & ex.Message, "")
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to open DSN File.") & System.Environment.NewLine & ex.Message, "")
             Return False
         End Try
 
@@ -606,7 +606,7 @@ Module modImport
             Return True
         Catch ex As Exception
             Dim oError As Exception = ex
-            IAddressMessageException(oError, MessageType.Critical, Lt("The input text file cannot be loaded, please check the file.") & System.Environment.NewLine & "IADD:2227", "")
+            IAddressMessageException(oError, MessageType.mtFatal, Lt("The input text file cannot be loaded, please check the file.") & System.Environment.NewLine & "IADD:2227", "")
             ' Exit Function returns the default False after the message.
             Exit Function
         End Try

@@ -517,7 +517,7 @@ Module modImportFile
                                         End If
                                     ElseIf ADOField.IsColumnString(rs.Fields(k).Type) AndAlso ADOField.IsColumnNumeric(originalFields(i).Type) Then
                                         If Not inFileOption.allFieldsAsText Then
-                                            IAddressMessage(Nothing, MessageType.mtCritical, Lt("Cannot merge a text field with a numeric one.") & Environment.NewLine & Lt("Field:") & Space(1) & rs.Fields(k).Name, "Merged Field Type Error")
+                                            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Cannot merge a text field with a numeric one.") & Environment.NewLine & Lt("Field:") & Space(1) & rs.Fields(k).Name, "Merged Field Type Error")
                                             Return False
                                         End If
 
@@ -623,7 +623,7 @@ Module modImportFile
                                     ' With dontRenameFields, renaming a clash with an internal
                                     ' name stops the import instead of creating an IN_ column.
                                     If ImpFile.dontRenameFields And newName <> Trim(ImpFile.rsADO.Fields(counter).Name) Then
-                                        IAddressMessage(Nothing, MessageType.mtCritical, Lt("The field") & " '" & Trim(ImpFile.rsADO.Fields(counter).Name) & "' " & Lt("is an internal field. To proceed, rename the field or turn on") & " RENAME_FIELDS.", Lt("Internal Field Conflict"))
+                                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("The field") & " '" & Trim(ImpFile.rsADO.Fields(counter).Name) & "' " & Lt("is an internal field. To proceed, rename the field or turn on") & " RENAME_FIELDS.", Lt("Internal Field Conflict"))
                                         Return False
                                     End If
                                 End If
@@ -1065,7 +1065,7 @@ inputValues:
                 If inFileOption.PCTFileType = "NEIGHBOURHOOD" Then
                     s = InputPCTFileNeighbourhood(db, inFileOption.PCTFileName)
                     If Not String.IsNullOrWhiteSpace(s) Then
-                        IAddressMessage(Nothing, MessageType.mtCritical, errorMessage, Lt("Invalid PCT Facility Walk File"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, errorMessage, Lt("Invalid PCT Facility Walk File"))
                         Close_Job()
                         Return False
                     End If
@@ -1113,7 +1113,7 @@ jumpToSearchRenameMerge:
                     End If
                 End If
                 msg &= Environment.NewLine & Lt("This job will be cancelled. Please investigate the errors reported above and try again.")
-                IAddressMessage(Nothing, MessageType.mtCritical, msg, Lt("Job in an invalid state."))
+                IAddressMessage(Nothing, MessageType.mtFatal, msg, Lt("Job in an invalid state."))
 
                 Close_Job()
                 Return False
@@ -1171,7 +1171,7 @@ jumpToSearchRenameMerge:
             If ex.HResult = 3190 Then
                 db.Close()
                 UnsetPBar()
-                IAddressMessage(Nothing, MessageType.mtCritical, Lt("Unable load file. The file has more columns than we can support"), Lt("Unload to load file"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Unable load file. The file has more columns than we can support"), Lt("Unload to load file"))
             Else
                 GenericException(ex, "IADD:2097", CP)
                 CloseSchema()
@@ -1478,7 +1478,7 @@ jumpToSearchRenameMerge:
             For i = 0 To entriesWithMergedColumns.Length - 1
                 If entriesWithMergedColumns(i) = "" Then Continue For
                 Dim e As System.Text.RegularExpressions.MatchCollection = regex.Matches(entriesWithMergedColumns(i).Trim)
-                For c = 0 To e.Count - 1
+                For c As Integer = 0 To e.Count - 1
                     If c = 0 Then
                         mergedInput = e(c).Value
                     Else

@@ -201,7 +201,7 @@ Module modInternationalization
         End If
     End Sub
 
-    Function Le(ByRef text As String) As String
+    <System.Runtime.CompilerServices.Extension()> Function Le(ByRef text As String) As String
         Le = text
     End Function
 
@@ -209,7 +209,7 @@ Module modInternationalization
         Li = text
     End Function
 
-    Function Lt(ByRef inputString As String) As String
+    <System.Runtime.CompilerServices.Extension()> Function Lt(ByRef inputString As String) As String
         Try
             If langHTENtoFR.Count = 0 Then
                 If initalized Then

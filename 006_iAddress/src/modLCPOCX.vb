@@ -53,19 +53,19 @@ Module modLCPOCX
             location = Lt("done sort:10:")
             If result = "-2" Then
                 location = Lt("done sort:11:")
-                Dim res = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("The Canada Post sort installed on this machine has expired. Please update your iAddress software to complete this sort.") & Environment.NewLine &
+                Dim res = IAddressMessage(Nothing, MessageType.mtFatal, Lt("The Canada Post sort installed on this machine has expired. Please update your iAddress software to complete this sort.") & Environment.NewLine &
                                           Lt("Code: ") & SortSuccessful, Lt("Canadian Sort Expired"))
             ElseIf result = "-3" Then
                 location = Lt("done sort:12:")
-                Dim res = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("There was an error loading the sort OCX. Please ensure your software is installed correctly and up to date.") & Environment.NewLine &
+                Dim res = IAddressMessage(Nothing, MessageType.mtFatal, Lt("There was an error loading the sort OCX. Please ensure your software is installed correctly and up to date.") & Environment.NewLine &
                                           Lt("Code: ") & SortSuccessful, Lt("Canadian Sort Missing"))
             ElseIf result <> "1" And Not String.IsNullOrWhiteSpace(result) Then
                 'sort failed
                 location = Lt("done sort:13:")
-                Dim res = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("Sort failed:") + result, Lt("Sort Failed"))
+                Dim res = IAddressMessage(Nothing, MessageType.mtFatal, Lt("Sort failed:") + result, Lt("Sort Failed"))
             ElseIf ImpFile.allUncoded Then
                 location = Lt("done sort:14:")
-                Dim res = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("Sort did not contain any sorted records.") + Lt("Please confirm that your addresses contain valid Canadian Postal Codes"), Lt("No Sorted Addresses"))
+                Dim res = IAddressMessage(Nothing, MessageType.mtFatal, Lt("Sort did not contain any sorted records.") + Lt("Please confirm that your addresses contain valid Canadian Postal Codes"), Lt("No Sorted Addresses"))
             End If
 
             location = Lt("done")
@@ -135,7 +135,7 @@ Module modLCPOCX
             ' Mailing plan IDs must be exactly 8 characters. GetCounterValue returns "0" on any
             ' failure, and its length of 1 cancels the sort here.
             If sortDetails.mailingPlanID.Length <> 8 Then
-                Dim result = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("Sort Cancelled because a Mailing Plan ID has not been successfully acquired."), "")
+                Dim result = IAddressMessage(Nothing, MessageType.mtFatal, Lt("Sort Cancelled because a Mailing Plan ID has not been successfully acquired."), "")
                 Return False
             End If
             ImpFile.CASortOptions.mailingPlanID = sortDetails.mailingPlanID  'Assign this to IMPFILE object variable
@@ -146,12 +146,12 @@ Module modLCPOCX
                     ' With variable thickness, SOM errors are fatal. The sort itself is kept, but
                     ' reports are not printed and hasSort is not set.
                     If (ImpFile.CASortOptions.variableThickness = True) Then
-                        Dim result = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("An error occurred while generating the Statement of Mailing.") + Environment.NewLine + somErrors,
+                        Dim result = IAddressMessage(Nothing, MessageType.mtFatal, Lt("An error occurred while generating the Statement of Mailing.") + Environment.NewLine + somErrors,
                                                      Lt("Error Generating SOM"))
                         Return False
                     Else
                         ' Without variable thickness, the error is minor, and reports still print.
-                        Dim result = IAddressMessage(Nothing, MessageType.mtMinorError, Lt("An error occurred while generating the Statement of Mailing.") + Environment.NewLine + somErrors,
+                        Dim result = IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("An error occurred while generating the Statement of Mailing.") + Environment.NewLine + somErrors,
                                                      Lt("Error Generating SOM"))
                     End If
 
@@ -207,7 +207,7 @@ Module modLCPOCX
                 ImpFile.PreviousState = ImpFile.LastState
                 ' Passing True skips the "reprint" confirmation prompt.
                 CA_Unsort(True)
-                Dim result = IAddressMessage(Nothing, MessageType.mtCriticalError, Lt("The sort Failed"), Lt("Sort Failed"))
+                Dim result = IAddressMessage(Nothing, MessageType.mtFatal, Lt("The sort Failed"), Lt("Sort Failed"))
                 Return False
             End If
             SAVED = False
@@ -421,7 +421,7 @@ Module modLCPOCX
         ' The server needs a serial and a password. Both are read again after the user agrees to
         ' register.
         If serial.Length = 0 OrElse password.Length = 0 Then
-            If (IAddressMessage(Nothing, MessageType.mtCriticalErrorYesNo, Lt("Your software is not registered.") & Space(1) & Lt("You are required to register your software so you can get a unique SOM ID from our server.") & Space(1) & Lt("Would you like to register now?"), Lt("iAddress not registered")) = MessageType.yes) Then
+            If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered.") & Space(1) & Lt("You are required to register your software so you can get a unique SOM ID from our server.") & Space(1) & Lt("Would you like to register now?"), Lt("iAddress not registered")) = MessageType.mtQuestionYesNo) Then
 
                 serial = GetSerial()
                 password = GetPassword()
@@ -477,7 +477,7 @@ Module modLCPOCX
             ' Same registration rule as the SOM request: both values are read again after the user
             ' agrees to register.
             If (Len(serial) = 0) Or (Len(sPassword) = 0) Then
-                If (IAddressMessage(Nothing, MessageType.mtCriticalErrorYesNo, Lt("Your software is not registered. You are required to register your software so you can get a unique SOM ID from our server. Would you like to register now?"), Lt("iAddress not registered"))) = MessageType.yes Then
+                If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered. You are required to register your software so you can get a unique SOM ID from our server. Would you like to register now?"), Lt("iAddress not registered"))) = MessageType.mtQuestionYesNo Then
                     Cursor.Current = Cursors.Default
                     Cursor.Current = Cursors.WaitCursor
                     serial = GetSerial()

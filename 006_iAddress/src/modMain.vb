@@ -79,7 +79,7 @@ Module modMain
             ' And evaluates both checks. The wizard is refused only when neither the correction
             ' product nor the sort product is valid.
             If Not Subscription.VerifyCACorrectionProduct() And Not Subscription.VerifyCASortProduct Then
-                IAddressMessage(Nothing, MessageType.MSG_INFO, Lt("No valid Canadian data found."), Lt("No Canadian data"))
+                IAddressMessage(Nothing, MessageType.mtInformation, Lt("No valid Canadian data found."), Lt("No Canadian data"))
                 Exit Sub
             End If
 
@@ -124,7 +124,7 @@ Module modMain
 
         'first check the subscription for both correctionw and sort for the jobWiz
         If Not Subscription.VerifyCACorrectionProduct() And Not Subscription.VerifyCASortProduct Then
-            IAddressMessage(Nothing, MessageType.MSG_INFO, Lt("No valid iAddress subscription found."), Lt("No iAddress Subscription"))
+            IAddressMessage(Nothing, MessageType.mtInformation, Lt("No valid iAddress subscription found."), Lt("No iAddress Subscription"))
             Exit Sub
         End If
 

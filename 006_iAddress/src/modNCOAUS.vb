@@ -187,7 +187,7 @@ Module modNCOAUS
                     End Try
                 Else
                     'NCOA Process has failed
-                    IAddressMessage(Err(), MessageType.ErrorMsgbox, LT("US NCOA Processing Failed.") & Environment.NewLine _
+                    IAddressMessage(Err(), MessageType.mtFatal, LT("US NCOA Processing Failed.") & Environment.NewLine _
                        & LE("IADD:2237") & Environment.NewLine _
                        & rv, LT("US NCOA Processing Failed"))
                 End If
@@ -243,7 +243,7 @@ Module modNCOAUS
                             attemptCount += 1
                             successFlag = False
                         Else
-                            IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("You do not have a subscription for U.S. NCOA. Please contact your sales rep."), "")
+                            IAddressMessage(Nothing, MessageType.mtFatal, LT("You do not have a subscription for U.S. NCOA. Please contact your sales rep."), "")
                         End If
                     ElseIf Not iAddSettings.quietMode Then
                         Using f As FormNCOAinformation = New FormNCOAinformation
@@ -408,7 +408,7 @@ Module modNCOAUS
                         Dim percent As Double = GetPercentMatch(accountStr.Trim.ToUpper, CustomerName.Trim.ToUpper)
                         If (percent < 50) Then
                             'The name inputted by customer does not match server, so display warning
-                            IAddressMessage(Nothing, MessageType.ErrorInfobar, LT("The Customer Name you entered does not match the name listed in your PAF registration.") & Environment.NewLine _
+                            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, LT("The Customer Name you entered does not match the name listed in your PAF registration.") & Environment.NewLine _
                                             & LT("Name Given: ") & CustomerName & Environment.NewLine _
                                             & LT("Please update your customer name data."), "")
                             Return LT("Customer name does not match PAF ID.")
@@ -423,7 +423,7 @@ Module modNCOAUS
                         If Microsoft.VisualBasic.Mid(result, InStr(result, ":", CompareMethod.Text) + 1) <> "1" Then
                             'The version that is returned does not match the correct version for the subscription
                             If iAddSettings.omrMode = True Then
-                                IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Your software version does not match the server, please update your software."), "")
+                                IAddressMessage(Nothing, MessageType.mtFatal, LT("Your software version does not match the server, please update your software."), "")
                             ElseIf Not iAddSettings.quietMode Then
                                 Using f As FormNCOAinformation = New FormNCOAinformation()
                                     If Not f.DisplayMessageRetry(LT("Your iaddress version is not up to date.") & Environment.NewLine _
@@ -440,7 +440,7 @@ Module modNCOAUS
                                     attemptCount += 1
                                     successFlag = False
                                 Else
-                                    IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Your PAF information might be out of date. Please contact your sales rep."), "")
+                                    IAddressMessage(Nothing, MessageType.mtFatal, LT("Your PAF information might be out of date. Please contact your sales rep."), "")
                                 End If
                             ElseIf Not iAddSettings.quietMode Then
                                 Using f As FormNCOAinformation = New FormNCOAinformation
@@ -461,7 +461,7 @@ Module modNCOAUS
                         End If
                     ElseIf Microsoft.VisualBasic.Left(result, 5) <> "PASS:" Then
                         If iAddSettings.omrMode = True Then
-                            IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("The server is not responding as expected. Please contact your sales rep.") & " (" & Microsoft.VisualBasic.Left(result, 5) & ")", "")
+                            IAddressMessage(Nothing, MessageType.mtFatal, LT("The server is not responding as expected. Please contact your sales rep.") & " (" & Microsoft.VisualBasic.Left(result, 5) & ")", "")
                         ElseIf Not iAddSettings.quietMode Then
                             Using f As FormNCOAinformation = New FormNCOAinformation()
                                 If Not f.DisplayMessageRetry(LT("The server is not responding as expected.") & Environment.NewLine _
@@ -507,9 +507,9 @@ Module modNCOAUS
                 If Not typeAutomate.Automation_ON Then
                     MsgBox(LT("You must have 100 unique records to run NCOA."), MsgBoxStyle.Information, "iAddress")
 
-                    IAddressMessage(Nothing, MessageType.Information, LT("You must have 100 unique records to run NCOA."), "iAddress")
+                    IAddressMessage(Nothing, MessageType.mtInformation, LT("You must have 100 unique records to run NCOA."), "iAddress")
                 Else
-                    IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("You must have 100 unique records to run NCOA."), "iAddress")
+                    IAddressMessage(Nothing, MessageType.mtFatal, LT("You must have 100 unique records to run NCOA."), "iAddress")
                 End If
 
                 Return String.Empty
@@ -523,7 +523,7 @@ Module modNCOAUS
                 'Verify the account information can be fetched from the server
                 If (GetAccountInfoUS(SASID).CustomerName = "") Then
                     If iAddSettings.omrMode = True Then
-                        IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Unable to connect to server. Please confirm your internet is working or contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, LT("Unable to connect to server. Please confirm your internet is working or contact your sales rep."), "")
                         ncoaCancel = 1
                         Return LT("NCOA was cancelled during processing.")
                     ElseIf iAddSettings.quietMode = False Then
@@ -615,7 +615,7 @@ Module modNCOAUS
                     End If
 
                     If iAddSettings.omrMode = True Then
-                        IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("NCOA subscription was rejected by the server. Please contact your sales rep."), "")
+                        IAddressMessage(Nothing, MessageType.mtFatal, LT("NCOA subscription was rejected by the server. Please contact your sales rep."), "")
                     ElseIf Not iAddSettings.quietMode Then
                         Using fError As FormNCOAinformation = New FormNCOAinformation
                             fError.DisplayMessage(LT("NCOA subscription was rejected by the server.") & Environment.NewLine _
@@ -656,7 +656,7 @@ Module modNCOAUS
                     ' the run and quote the unique code for reference.
                     If File.Exists(AddDirSep(StripFileName(downloadZipFile)) & "error.log") Then
                         If iAddSettings.omrMode = True Then
-                            IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Your NCOA process has thrown an error.") & " " _
+                            IAddressMessage(Nothing, MessageType.mtFatal, LT("Your NCOA process has thrown an error.") & " " _
                                & LT("Your NCOA unique code is:") & " " _
                                & uniqueCode & " " _
                                & LT("Please write this down and contact your sales rep."), "")
@@ -674,7 +674,7 @@ Module modNCOAUS
                         Return LT("Your NCOA process has thrown an error. Ref# ") & uniqueCode
                     Else
                         If iAddSettings.omrMode = True Then
-                            IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Your NCOA process completed successfully but the returned file was unable to complete.") & " " _
+                            IAddressMessage(Nothing, MessageType.mtFatal, LT("Your NCOA process completed successfully but the returned file was unable to complete.") & " " _
                             & LT("Your NCOA unique code is:") & " " _
                             & uniqueCode & " " _
                             & LT("Please write this down and contact your sales rep."), "")
@@ -705,7 +705,7 @@ Module modNCOAUS
                     LogIt(updateErr, 2, False)
                     'It should be obvious that if an error occurs here then the user needs to contact support about failed updates.
                     If iAddSettings.omrMode = True Then
-                        IAddressMessage(Nothing, MessageType.ErrorMsgbox, LT("Your NCOA process completed successfully but the returned file was unable to complete.") & " " _
+                        IAddressMessage(Nothing, MessageType.mtFatal, LT("Your NCOA process completed successfully but the returned file was unable to complete.") & " " _
                                     & LT("Your NCOA unique code is:") & " " _
                                     & uniqueCode & " " _
                                     & LT("Please write this down and contact your sales rep."), "")
@@ -742,7 +742,7 @@ Module modNCOAUS
                          & "<light blue>555-010-0147</> or <light blue>1-800-555-0123 extension 3.</>", ncoaCancel = 1)
                     End Using
                 Else
-                    IAddressMessage(Nothing, MessageType.ErrorInfobar, LT("Your NCOA process completed successfully but the report files failed to be updated to the job file appropriately.") & Environment.NewLine _
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, LT("Your NCOA process completed successfully but the report files failed to be updated to the job file appropriately.") & Environment.NewLine _
                                 & LT("This is a warning not an error.") & Environment.NewLine _
                                 & """" & LT("Warning Message:") & " " & reportWriteFailureString & """", "")
                 End If
@@ -789,9 +789,9 @@ Module modNCOAUS
             ' that were coded before this run.
             If (ncoaCancel = 1 Or ncoaCancel = 3) Then
                 If (ncoaCancel = 1) Then
-                    IAddressMessage(Nothing, MessageType.Information, LT("NCOA Cancelled; Purging update table and status"), "")
+                    IAddressMessage(Nothing, MessageType.mtInformation, LT("NCOA Cancelled; Purging update table and status"), "")
                 ElseIf (ncoaCancel = 3) Then
-                    IAddressMessage(Nothing, MessageType.Information, LT("An error was returned during communication with the server; Purging update table and status"), "")
+                    IAddressMessage(Nothing, MessageType.mtInformation, LT("An error was returned during communication with the server; Purging update table and status"), "")
                 End If
 
                 If ImpFile.DbTemp.DoesTableExist("NCOAupdate") Then
@@ -2540,7 +2540,7 @@ ErrHere:
         End If
 
         Using winClient As WebClientEx = New WebClientEx()
-            winClient.AddParameters($"securityToken={TORVEVOSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"email={blankCustomer.jsonCustomer.email}", $"customerid={blankCustomer.WLCustomerID}", $"istest={If(isTestMode, "Y", "N")}")
+            winClient.AddParameters($"securityToken={FLGSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"email={blankCustomer.jsonCustomer.email}", $"customerid={blankCustomer.WLCustomerID}", $"istest={If(isTestMode, "Y", "N")}")
             customerID = winClient.Post(C.SERVER_PAF_URL(), C.SERVLET_PAF_REMOTEVERIFICATIONLOGIN, winClient.GetParameters(), False)
         End Using
 
@@ -2559,7 +2559,7 @@ ErrHere:
 
         If (isUserFound) Then
             Using winClient As WebClientEx = New WebClientEx()
-                winClient.AddParameters($"securityToken={TORVEVOSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"name={endUserCustomer.CustomerName}", $"contactemail={endUserCustomer.Email}", $"mainemail={blankCustomer.Email}", $"usercustomerid={blankCustomer.WLCustomerID}", $"isbrokerpaf={If(isBrokerPAF, "Y", "N")}", $"istest={If(isTestMode, "Y", "N")}")
+                winClient.AddParameters($"securityToken={FLGSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"name={endUserCustomer.CustomerName}", $"contactemail={endUserCustomer.Email}", $"mainemail={blankCustomer.Email}", $"usercustomerid={blankCustomer.WLCustomerID}", $"isbrokerpaf={If(isBrokerPAF, "Y", "N")}", $"istest={If(isTestMode, "Y", "N")}")
                 results = winClient.Post(C.SERVER_PAF_URL(), C.SERVLET_PAF_REMOTEPAFREGISTRATION, winClient.GetParameters(), False)
             End Using
         Else
@@ -2609,7 +2609,7 @@ ErrHere:
 
                 ' Invoke the Broker Customer
                 Using winClient As WebClientEx = New WebClientEx()
-                    winClient.AddParameters($"securityToken={TORVEVOSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"name={endUserCustomer.CustomerName}", $"contactemail={endUserCustomer.Email}", $"mainemail={blankCustomer.Email}", $"usercustomerid={endUserCustomer.WLCustomerID}", $"isbrokerpaf={If(isBrokerPAF, "Y", "N")}", $"istest={If(isTestMode, "Y", "N")}")
+                    winClient.AddParameters($"securityToken={FLGSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"name={endUserCustomer.CustomerName}", $"contactemail={endUserCustomer.Email}", $"mainemail={blankCustomer.Email}", $"usercustomerid={endUserCustomer.WLCustomerID}", $"isbrokerpaf={If(isBrokerPAF, "Y", "N")}", $"istest={If(isTestMode, "Y", "N")}")
                     results = winClient.Post(C.SERVER_PAF_URL(), C.SERVLET_PAF_REMOTEPAFREGISTRATION, winClient.GetParameters(), False)
                 End Using
             Else
@@ -2656,7 +2656,7 @@ ErrHere:
         End If
 
         Using winClient As WebClientEx = New WebClientEx()
-            winClient.AddParameters($"securityToken={TORVEVOSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"email={blankCustomer.jsonCustomer.email}", "dashboard=Y")
+            winClient.AddParameters($"securityToken={FLGSecurity.AES_Encrypt("CORVANE" & customerPasswordGuid)}", $"email={blankCustomer.jsonCustomer.email}", "dashboard=Y")
             customerID = winClient.Post(C.SERVER_PAF_URL(), C.SERVLET_PAF_REMOTEVERIFICATIONLOGIN, winClient.GetParameters(), False)
         End Using
 

@@ -32,7 +32,7 @@ Partial Module modProject
                 End If
             End Using
         Catch ex As Exception
-            IAddressMessageException(ex, MessageType.mtStandard, Lt("Error occurred loading a V4 job file."), Lt("Loading V4 Job File"))
+            IAddressMessageException(ex, MessageType.mtInformation, Lt("Error occurred loading a V4 job file."), Lt("Loading V4 Job File"))
         End Try
 
     End Sub

@@ -14,7 +14,7 @@ Partial Module modProject
     ''' Each value is stored under the key "soptions.&lt;companyName&gt;.&lt;field&gt;". Address2 is
     ''' always written blank.
     ''' </summary>
-    Private Sub SaveUSCompany(ByRef db As DBOLE, ByRef company As Customer, ByRef companyName As String)
+    <System.Runtime.CompilerServices.Extension()> Private Sub SaveUSCompany(ByRef db As DBOLE, ByRef company As Customer, ByRef companyName As String)
         SaveField(db, "soptions." & companyName & ".Address1", company.Address)
         SaveField(db, "soptions." & companyName & ".Address2", "")
         SaveField(db, "soptions." & companyName & ".city", company.City)
@@ -580,7 +580,7 @@ SavePartialJobErr:
         ' The filter table is a copy of addlist kept in the temp database; a failed copy is only
         ' reported.
         If Not ImpFile.DbTemp.CopyDatabaseTable("addlist", "excludelist", True) Then
-            IAddressMessage(Nothing, MessageType.ErrorMessage, Lt("Failed to generate or update the filter table."), Lt("Failed"))
+            IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to generate or update the filter table."), Lt("Failed"))
         End If
     End Sub
 

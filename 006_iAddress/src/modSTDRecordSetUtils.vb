@@ -45,7 +45,7 @@ Module modSTDRecordSetUtils
     'reader MUST have been opened with sequential access option set
     'there is no way to reset it and to reread the value
     'in the field
-    Public Function FVS(ByRef reader As _
+    <System.Runtime.CompilerServices.Extension()> Public Function FVS(ByRef reader As _
                 OleDbDataReader, _
                        ByVal fieldOrdinal As _
                              String) As String
@@ -57,7 +57,7 @@ Module modSTDRecordSetUtils
         If value Is Nothing Then Return "" Else Return value.ToString
     End Function
 
-    Public Function FVS(ByRef reader As _
+    <System.Runtime.CompilerServices.Extension()> Public Function FVS(ByRef reader As _
                           OleDbDataReader, _
                          ByVal fieldIndex As _
                                Integer) As String

@@ -21,10 +21,10 @@ Module modSTDRecordSetUtilsADODB
             Return f.Value
         End If
     End Function
-    Public Function FVSADODB(f As ADODB.Field) As String
+    <System.Runtime.CompilerServices.Extension()> Public Function FVSADODB(f As ADODB.Field) As String
         Return FVSADODB(f, String.Empty)
     End Function
-    Public Function FVSADODB(f As ADODB.Field, dateFormat As String) As String
+    <System.Runtime.CompilerServices.Extension()> Public Function FVSADODB(f As ADODB.Field, dateFormat As String) As String
         If IsDBNull(f.Value) OrElse f.Value Is Nothing Then
             Return String.Empty
         Else
@@ -114,7 +114,7 @@ Module modSTDRecordSetUtilsADODB
         End If
     End Function
 
-    Public Function DoesColumnExistInRecordset(ByRef rs As Recordset, ByRef Column As String) As Boolean
+    <System.Runtime.CompilerServices.Extension()> Public Function DoesColumnExistInRecordset(ByRef rs As Recordset, ByRef Column As String) As Boolean
         If rs IsNot Nothing Then
             For i = 0 To rs.Fields.Count - 1
                 ' The match ignores case and surrounding spaces on both names.

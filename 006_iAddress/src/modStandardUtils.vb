@@ -649,6 +649,48 @@ Public Module modStandardUtils
         Return sb.ToString().PadLeft(Math.Max(length, 0), "0"c)
     End Function
 
+    ''' <summary>The text without its leading zeros ("007" gives "7", "000" gives "").</summary>
+    Public Function TrimLeadingZero(ByVal value As Object) As String
+        Return AnyText(value).TrimStart("0"c)
+    End Function
+
+    ''' <summary>The letters and digits of the text, without anything else.</summary>
+    Public Function AlphaOrNumericReplace(ByVal value As Object) As String
+        Dim sb As New StringBuilder()
+        For Each ch As Char In AnyText(value)
+            If Char.IsLetterOrDigit(ch) Then sb.Append(ch)
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>True when the array holds the text (compared without regard to case).</summary>
+    Public Function StringExistsInArray(ByVal value As String, ByVal values() As String) As Boolean
+        If values Is Nothing Then Return False
+        For Each v As String In values
+            If String.Equals(v, value, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>A ProgId without its trailing version number ("Lib.Ctrl.1" gives "Lib.Ctrl").</summary>
+    Public Function GetRidofVersion(ByVal progId As String) As String
+        If String.IsNullOrEmpty(progId) Then Return ""
+        Dim dot As Integer = progId.LastIndexOf("."c)
+        If dot > 0 AndAlso IsNumericDigitsOnly(progId.Substring(dot + 1)) Then Return progId.Substring(0, dot)
+        Return progId
+    End Function
+
+    ''' <summary>The UTF-8 text held in a base64 string.</summary>
+    Public Function Base64DecodeString(ByVal value As String) As String
+        If String.IsNullOrEmpty(value) Then Return ""
+        Return Encoding.UTF8.GetString(Convert.FromBase64String(value))
+    End Function
+
+    ''' <summary>A flag written as text as the word True or False (for SQL); same as StringBooleanToTrueFalse.</summary>
+    Public Function StringBooleanToEnglish(ByVal value As Object) As String
+        Return StringBooleanToTrueFalse(value)
+    End Function
+
     ''' <summary>How many times find occurs in text (without overlaps).</summary>
     Public Function InStrCnt(ByVal text As String, ByVal find As String) As Integer
         If String.IsNullOrEmpty(text) OrElse String.IsNullOrEmpty(find) Then Return 0
@@ -833,7 +875,7 @@ Public Module modStandardUtils
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do While sw.ElapsedMilliseconds < milliseconds
             Application.DoEvents()
-            Threading.Thread.Sleep(CInt(Math.Min(50, Math.Max(0, milliseconds - sw.ElapsedMilliseconds))))
+            System.Threading.Thread.Sleep(CInt(Math.Min(50, Math.Max(0, milliseconds - sw.ElapsedMilliseconds))))
         Loop
     End Sub
 
@@ -865,11 +907,75 @@ Public Module modStandardUtils
 
 #End Region
 
+#Region "Windows"
+
+    ''' <summary>Lets the windows handle their waiting messages.</summary>
+    Public Sub DoEvents()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The text of the combo box's selected item, "" when none is selected.</summary>
+    Public Function SelectedComboItem(ByVal combo As ComboBox) As String
+        If combo Is Nothing OrElse combo.SelectedIndex < 0 Then Return ""
+        Return combo.GetItemText(combo.SelectedItem)
+    End Function
+
+    ''' <summary>The index of the combo box item whose text is text (without regard to case), -1 when none.</summary>
+    Public Function GetComboBoxIndex(ByVal combo As ComboBox, ByVal text As String) As Integer
+        If combo Is Nothing Then Return -1
+        For i As Integer = 0 To combo.Items.Count - 1
+            If String.Equals(combo.GetItemText(combo.Items(i)), text, StringComparison.OrdinalIgnoreCase) Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>Same as GetComboBoxIndex.</summary>
+    Public Function SetListCombo(ByVal combo As ComboBox, ByVal text As String) As Integer
+        Return GetComboBoxIndex(combo, text)
+    End Function
+
+    ''' <summary>A key typed in a digits-only box: digits and backspace (8) pass, any other key gives 0.</summary>
+    Public Function ValidateAllowOnlyDigits(ByVal keyAscii As Integer) As Integer
+        If keyAscii = 8 OrElse (keyAscii >= 48 AndAlso keyAscii <= 57) Then Return keyAscii
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Key filter of a decimal text box: digits, control keys and one decimal point (when the text
+    ''' has none outside the selection) pass; any other key is swallowed.
+    ''' </summary>
+    Public Sub TrapDecimalTextbox(ByVal box As TextBox, ByVal e As KeyPressEventArgs)
+        If Char.IsDigit(e.KeyChar) OrElse Char.IsControl(e.KeyChar) Then Exit Sub
+        Dim point As String = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        If e.KeyChar.ToString() = point OrElse e.KeyChar = "."c Then
+            Dim rest As String = box.Text
+            If box.SelectionLength > 0 Then rest = rest.Remove(box.SelectionStart, box.SelectionLength)
+            If Not rest.Contains(point) AndAlso Not rest.Contains(".") Then Exit Sub
+        End If
+        e.Handled = True
+    End Sub
+
+    ''' <summary>Enables or disables a frame (group box or panel) and each control in it.</summary>
+    Public Sub EnableFrame(ByVal frame As Control, ByVal enabled As Boolean)
+        If frame Is Nothing Then Exit Sub
+        frame.Enabled = enabled
+        For Each child As Control In frame.Controls
+            child.Enabled = enabled
+        Next
+    End Sub
+
+#End Region
+
 #Region "Arrays and fonts"
 
     ''' <summary>True when the array exists and holds at least one element.</summary>
     Public Function IsAllocated(ByVal values As Array) As Boolean
         Return values IsNot Nothing AndAlso values.Length > 0
+    End Function
+
+    ''' <summary>Same as IsAllocated.</summary>
+    Public Function IsArrayInitialized(ByVal values As Array) As Boolean
+        Return IsAllocated(values)
     End Function
 
     ''' <summary>A font of the given family, size in points and styles.</summary>

@@ -322,7 +322,7 @@ Module modStartUp
                 ProcId = "IADD:6001.14"
                 If Not IsRegistered() Then
                     ProcId = "IADD:6001.15"
-                    IAddressMessage(Nothing, MessageType.Error, Lt("iAddress is not registered. Automation requires that iAddress is registered."), Lt("iAddress is Not Registered"))
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("iAddress is not registered. Automation requires that iAddress is registered."), Lt("iAddress is Not Registered"))
                 Else
                     ProcId = "IADD:6001.15a"
                     If (iAddSettings.Update) Then
@@ -443,7 +443,7 @@ Module modStartUp
         updating = False
 
         If String.IsNullOrWhiteSpace(GetWorkPath(String.Empty)) Then
-            If vbYes = IAddressMessage(Nothing, MessageType.Yes_No, Lt("The work path is invalid.") & vbNewLine & Lt("Would you like to review your work path?"), Lt("Invalid Work Path")) Then
+            If vbYes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("The work path is invalid.") & vbNewLine & Lt("Would you like to review your work path?"), Lt("Invalid Work Path")) Then
                 Using splash As New FormSplash2()
                     splash.ToggleTimer(False)
                     Using frmSettings As New FormSettings2()
@@ -563,14 +563,14 @@ Module modStartUp
         If (blnDataLoaded = "US DB's only" Or
             blnDataLoaded = "No Database's present") And VerifyAnyCADataProduct() Then
 
-            If vbYes = IAddressMessage(Nothing, MessageType.Yes_No, Lt("No Canadian data available.") & vbNewLine & Lt("Would you like to download Canadian data now?"), Lt("No data")) Then
+            If vbYes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("No Canadian data available.") & vbNewLine & Lt("Would you like to download Canadian data now?"), Lt("No data")) Then
                 Dim blnREturnValue As Integer = 9
                 GetUpdates(blnREturnValue)
                 Application.Exit()
             End If
         ElseIf (blnDataLoaded = "Canadian DB's only" Or
                 blnDataLoaded = "No Database's present") And VerifyAnyUSDataProduct() Then
-            If vbYes = IAddressMessage(Nothing, MessageType.Yes_No, Lt("No US data available.") & vbNewLine & Lt("Would you like to download US data now?"), Lt("No data")) Then
+            If vbYes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("No US data available.") & vbNewLine & Lt("Would you like to download US data now?"), Lt("No data")) Then
                 Dim blnREturnValue As Integer = -4
                 GetUpdates(blnREturnValue)
                 Application.Exit()
@@ -641,7 +641,7 @@ Module modStartUp
             ElseIf dataStartDate1 = "Invalid Data Files" Then
                 'regular database process
                 'Open Dialogue To ask user if they want to download the newest database-note for both current and future
-                If vbYes = IAddressMessage(Nothing, MessageType.Yes_No, Lt("The current database is corrupt.") & vbNewLine & Lt("Would you like to download a new database now?"), Lt("Corrupt data")) Then
+                If vbYes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("The current database is corrupt.") & vbNewLine & Lt("Would you like to download a new database now?"), Lt("Corrupt data")) Then
 
                     GetUpdates(-1)
                     GetFormMainMenu.DoExitRoutine(True)
@@ -650,7 +650,7 @@ Module modStartUp
             ElseIf dataStartDate1 = "Invalid Data Path" Or dataStartDate2 = "Invalid Data Path" Then
                 'regular database process
                 'Open Dialogue To ask user if they want to update the path
-                If vbYes = IAddressMessage(Nothing, MessageType.Yes_No, Lt("The current and/or future path is invalid.") & vbNewLine & Lt("Would you like to review your data paths?"), Lt("Invalid Data Path")) Then
+                If vbYes = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("The current and/or future path is invalid.") & vbNewLine & Lt("Would you like to review your data paths?"), Lt("Invalid Data Path")) Then
                     Using frmSettings As New FormSettings2()
                         frmSettings.ShowDialog()
                     End Using
@@ -953,7 +953,7 @@ errprHandler:
     Private Sub ShowBeforeWindows7Warning()
         If 10 > Environment.OSVersion.Version.Major And 1 > Environment.OSVersion.Version.Minor Then
 
-            IAddressMessage(Nothing, MessageType.OK, Lt("iAddress has detected your Operating System is") & ": " & My.Computer.Info.OSFullName & "." & Environment.NewLine &
+            IAddressMessage(Nothing, MessageType.mtInformation, Lt("iAddress has detected your Operating System is") & ": " & My.Computer.Info.OSFullName & "." & Environment.NewLine &
                        Lt("Due to evolving technology and the limitations of older operating systems, iAddress will no longer be supporting Windows versions prior to Windows 7 as of May 31st, 2022.") & Environment.NewLine &
                        Lt("This will allow us to take advantage of newer technology and provide new features such as support for Excel 2007/2010 files (.xlsx).") & Environment.NewLine, Lt("Operating System Out of Date"))
 

@@ -56,7 +56,7 @@ Module modUSCorrection
                         strReturn = DoDSF2Accuzip(parent)
                     Else
                         IAddressMessage(Err,
-                                MessageType.Error_Retry_Cancel,
+                                MessageType.mtFatal,
                                 Lt("DSF2 has not been processed.") & Environment.NewLine &
                                 "IADD:2248" & Environment.NewLine &
                                 Lt("Service is unavailable"),
@@ -77,7 +77,7 @@ Module modUSCorrection
                 ImpFile.hasCorrection = True
                 CreateValidationReport()   'just writes the index page to the CanlcpRpt object.
             Else
-                IAddressMessage(Nothing, MessageType.Error_Retry_Cancel, Lt("Open database files failed") & Environment.NewLine & "IADD:2900", Lt("Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("Open database files failed") & Environment.NewLine & "IADD:2900", Lt("Error"))
             End If
             m = Nothing
         Catch ex As Exception
@@ -276,7 +276,7 @@ Module modUSCorrection
                             D.FileLog(D.LOG_FILE_CORRECTION, Lt("Please update your iAddress software. Report templates may be out of date."))
                             CancelUSCorrection = True
                             DoUncorrect(db, False, False)
-                            IAddressMessage(Err, MessageType.Error_Retry_Cancel, Lt("Please update your iAddress software. Report templates may be out of date."), Lt("Failed to create the US Correction report"))
+                            IAddressMessage(Err, MessageType.mtFatal, Lt("Please update your iAddress software. Report templates may be out of date."), Lt("Failed to create the US Correction report"))
                         End If
                     End If
 
@@ -286,7 +286,7 @@ Module modUSCorrection
                         D.FileLog(D.LOG_FILE_CORRECTION, Lt("Failed to correct the completed database"))
                         CancelUSCorrection = True
                         DoUncorrect(db, False, False)
-                        IAddressMessage(Nothing, MessageType.Error_Retry_Cancel, Lt("Failed to correct the completed database"), Lt("US Correction Failed"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, Lt("Failed to correct the completed database"), Lt("US Correction Failed"))
                     End If
 
                     UpdateBatchStatusClear()
@@ -330,7 +330,7 @@ Module modUSCorrection
                 Catch ex As Exception
                     CancelUSCorrection = True
                     D.FileLog(D.LOG_FILE_CORRECTION, ex, Lt("Failed to verify that the correction completed successfully"))
-                    IAddressMessageException(ex, MessageType.Error_Retry_Cancel, Lt("Unexpected error preventing the correction from completing successfully"), Lt("US Correction Failed"))
+                    IAddressMessageException(ex, MessageType.mtFatal, Lt("Unexpected error preventing the correction from completing successfully"), Lt("US Correction Failed"))
 
                     DoUncorrect(db, False, False)
                 Finally

@@ -46,7 +46,7 @@ Module modUSPSPostageStatement
             ' silently.
             If Err.Number = 70 Then
 
-                IAddressMessage(Err, MessageType.OkOnly,
+                IAddressMessage(Err, MessageType.mtWarningOKOnly,
                     Lt("Cannot generate a new postage statement.") & Environment.NewLine &
                     Lt("Please check that a postage statement is not currently open") & Environment.NewLine &
                     "and that iAddress has permission to write to your work path.", Err.Description)

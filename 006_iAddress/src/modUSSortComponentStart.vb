@@ -286,7 +286,7 @@ Module modUSSortComponentStart
                 ' tables or registry are touched.
                 If Len(counter) <> 8 Then
                     IAddressMessage(Nothing, _
-                                    MessageType.Errors, _
+                                    MessageType.mtFatal, _
                                     Lt("Sort Cancelled because a Mail.dat ID has not been successfully acquired."), _
                                     "")
                     Return Lt("Failed to acquire Job ID")
@@ -669,7 +669,7 @@ Module modUSSortComponentStart
             ' An unknown name only shows a message. The XML is still built with whatever software
             ' fields soptions already holds.
             IAddressMessage(Nothing, _
-                            MessageType.Errors, _
+                            MessageType.mtFatal, _
                             Lt("Invalid software name value") + " '" + softwareName + "'", _
                             Lt("XML Creation"))
         End If

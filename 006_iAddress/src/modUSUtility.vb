@@ -26,7 +26,7 @@ Module modUSUtility
                 End Using
             End Using
         Catch ex As Exception
-            IAddressMessage(Err, MessageType.Exclamation, Lt("Failed to load customer information, please check your customer information."), Lt("Customer Load Failure"))
+            IAddressMessage(Err, MessageType.mtWarningOKOnly, Lt("Failed to load customer information, please check your customer information."), Lt("Customer Load Failure"))
         End Try
     End Sub
     Public Sub LoadCustomerNameMailerIDCombo(ByRef cmb As ComboBox, ByRef customerName As String)

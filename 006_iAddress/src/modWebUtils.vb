@@ -17,7 +17,7 @@ Module modWebUtils
             System.Diagnostics.Process.Start(website)
 
         Catch e As Exception
-            IAddressMessageException(e, MessageType.glbmsgException, Le("IADD:2218") + Environment.NewLine + Lt("Webbrowser failed to launch"), Lt("Webbrowser failed to launch"))
+            IAddressMessageException(e, MessageType.mtFatal, Le("IADD:2218") + Environment.NewLine + Lt("Webbrowser failed to launch"), Lt("Webbrowser failed to launch"))
         End Try
     End Sub
 

@@ -75,7 +75,7 @@ Module modiAddressSave
 L0:
 	End Sub
 
-    Public Sub SaveField(ByRef db As DBOLE, pIdx As String, pValue As String)
+    <System.Runtime.CompilerServices.Extension()> Public Sub SaveField(ByRef db As DBOLE, pIdx As String, pValue As String)
         ' Does nothing unless the database is present and its connection is already open. This
         ' method does not open the connection.
         If db IsNot Nothing AndAlso db.Connection.State = ConnectionState.Open Then

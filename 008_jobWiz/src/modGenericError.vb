@@ -37,9 +37,9 @@ Module modGenericError
         GenericException(ex, errorCode, Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
     End Sub
 
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String)
-        GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String) As MsgBoxResult
+        Return GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
+    End Function
 
     Public Function GenericException(ex As Exception, errorCode As String, msg As String, title As String) As MsgBoxResult
         Return GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)

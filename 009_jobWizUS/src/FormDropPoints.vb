@@ -128,7 +128,7 @@ Friend Class FormDropPoints
 				lblInfo.Text = Lt("Data is not yet loaded, drop point analysis is not available.")
 			End If
 
-			htmlReport = GenerateHTMLReport(retValue)
+			htmlReport = modUSSortSpecifics.GenerateHTMLReport(retValue)
 
 			Return True
 

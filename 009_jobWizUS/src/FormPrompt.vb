@@ -15,6 +15,12 @@ Friend Class FormPrompt
 	Public Enum ePromptFor As Short
 		PromptForName = 0
 	End Enum
+	''' <summary>
+	''' FormNCOAUS ends the move update step with Finish, the last question: sortation.
+	''' </summary>
+	Public Enum promptValue As Short
+		Finish = 1
+	End Enum
 	' this form will be used for asking whether the user wants
     'to do correction/validation,NCOA move update and also
     'the sortation

@@ -512,7 +512,7 @@ Partial Module JWiz_modSortControls
                     ' The blank entry is added before the fill so it stays first and allows no
                     ' fourth-party customer.
                     frm.cmbFourthPartyCustomer.Items.Add("")
-                    FillComboBoxCompanyAndCustomer(frm.cmbFourthPartyCustomer, True)
+                    Customer.FillComboBoxCompanyAndCustomer(frm.cmbFourthPartyCustomer, True)
 
                     LoadPrevValues(frm, specifyScreen)
 

@@ -73,7 +73,7 @@ Partial Module JWiz_modSortControls
                 totValue = 0.0#
                 ' Totals build up article by article, and the loop returns on the first article
                 ' that fails a check.
-                For Each article As Parcels.ParcelContent In frm.PackageContents
+                For Each article As ParcelContent In frm.PackageContents
                     totWeight += article.Ounces
                     totValue += article.Value
                     If "" = article.CustomsCategoryArticle Then Return Lt("Each article requires a Harmonization Schedule (HS) tariff number.")

@@ -188,7 +188,7 @@ Partial Module JWiz_modSortControls
             ' PackageContent(LineCount), which is LineCount + 1 lines. Each key gets the line
             ' index as a suffix (SSFITEMVALUE0, SSFITEMVALUE1, ...) so that every parcel line has
             ' its own fields.
-            For int = 0 To LineCount
+            For int As Integer = 0 To LineCount
                 Dim parcelLine As ParcelContent = typeAutomate.JobFlow(JobNumber).mdo.PackageContent(int)
                 template.AddToFields("SSFITEMCUSTOMSCATEGORYARTICLE" & int, parcelLine.CustomsCategoryArticle)
                 template.AddToFields("SSFITEMCUSTOMSDESCRIPTION" & int, parcelLine.CustomsDescription)

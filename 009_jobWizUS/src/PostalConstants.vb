@@ -219,6 +219,36 @@ Module modUSJwizUtilities
         Return retValue
     End Function
 
+    ''' <summary>
+    ''' The same cap for an open recordset (modGuessCode's column searches): the last field index,
+    ''' at most 200.
+    ''' </summary>
+    Public Function getMaxNumberOfFields(ByRef rs As ADODB.Recordset) As Integer
+        If rs.Fields.Count - 1 < 200 Then
+            Return rs.Fields.Count - 1
+        Else
+            Return 200
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Adds a text field of the given size to the work table addlist unless it is there already:
+    ''' the work recordset and database are closed, the field is added and addlist is opened again.
+    ''' </summary>
+    Public Sub CreateNewDatabaseField(ByRef newField As String, ByRef newsize As Short)
+        If modStandardDBUtils.DoesColumnExistInRecordset(impfile.rstemp, newField) Then Exit Sub
+
+        impfile.rstemp.Close()
+        impfile.dbTemp.Close()
+        INDICATORS(True, True, False, Lt("Creating New Field ") & newField & "...", 0)
+
+        impfile.dbTemp = DBADO.OpenDatabase(impfile.WorkName)
+        impfile.dbTemp.CreateFieldInTable("addlist", newField, ADOX.DataTypeEnum.adVarWChar, newsize)
+        impfile.rstemp = impfile.dbTemp.OpenRecordSet("addlist")
+
+        INDICATORS(False, False, False, "", 0)
+    End Sub
+
     'Set Defaults to Job
     Public Sub SetJobInitialization()
         Dim i As Short

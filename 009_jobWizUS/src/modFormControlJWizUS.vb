@@ -214,7 +214,7 @@ Module modFormControlJWizUS
 
     Public Function GetFormExport() As FormExport
         If _FormExport Is Nothing OrElse _FormExport.IsDisposed Then
-            _FormExport = New FormExport
+            _FormExport = New FormExport(0)
         End If
         Return _FormExport
     End Function

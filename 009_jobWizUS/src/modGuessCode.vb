@@ -43,10 +43,10 @@ Module modGuessCode
         If Automation_ON = True Then 'Then the max fields setting must change with the number of caracter the column name will have
             maxField = rstemp.Fields.Count - 1
         Else
-            If rstemp.Fields.Count - 1 < getMaxNumberOfFields() Then
+            If rstemp.Fields.Count - 1 < getMaxNumberOfFields(rstemp) Then
                 maxField = rstemp.Fields.Count - 1
             Else
-                maxField = getMaxNumberOfFields()
+                maxField = getMaxNumberOfFields(rstemp)
             End If
         End If
         Do While jcount < maxrow And (ExitFlag = False)
@@ -177,10 +177,10 @@ Module modGuessCode
         If Automation_ON = True Then 'Then the max fields setting must change with the number of caracter the column name will have
             maxField = rstemp.Fields.Count - 1
         Else
-            If rstemp.Fields.Count - 1 < getMaxNumberOfFields() Then
+            If rstemp.Fields.Count - 1 < getMaxNumberOfFields(rstemp) Then
                 maxField = rstemp.Fields.Count - 1
             Else
-                maxField = getMaxNumberOfFields()
+                maxField = getMaxNumberOfFields(rstemp)
             End If
         End If
 
@@ -461,46 +461,7 @@ Module modGuessCode
         Return pc.Trim
     End Function
 
-    Public Function IsPC(ByVal pc As String) As Boolean
-        Dim p1 As String
-        Dim i As Short
-        If Len(pc) = 7 Then
-            If Mid(pc, 4, 1) = " " Then
-                pc = Mid(pc, 1, 3) & Mid(pc, 5, 3)
-            End If
-            If Mid(pc, 4, 1) = "-" Then
-                pc = Mid(pc, 1, 3) & Mid(pc, 5, 3)
-            End If
-        End If
-        If Len(pc) <> 6 Then
-            IsPC = False
-            Exit Function
-        End If
-        ' An all-digit 6-character value is rejected here. Otherwise 0 and 1 in letter positions
-        ' would let it through.
-        If IsNumeric(pc) Then
-            IsPC = False
-            Exit Function
-        End If
-        For i = 1 To 6
-            ' The string is cut by one character each pass, so the first character is always the
-            ' one for position i.
-            p1 = Mid(pc, 1, 1)
-            If i Mod 2 = 0 Then
-                If Not (p1 >= "0" And p1 <= "9" Or p1 = "O" Or p1 = "I" Or p1 = "o" Or p1 = "i") Then
-                    IsPC = False
-                    Exit Function
-                End If
-            Else
-                If Not (p1 >= "A" And p1 <= "Z" Or p1 >= "a" And p1 <= "z" Or p1 = "0" Or p1 = "1") Then
-                    IsPC = False
-                    Exit Function
-                End If
-            End If
-            pc = Mid(pc, 2)
-        Next i
-        IsPC = True
-    End Function
+    ' IsPC is modUtility.IsPC (the same rule); this module kept a repeat of it.
 
     ''' <summary>
     ''' This is the strict form: letters in positions 1, 3 and 5 and digits in 2, 4 and 6, with no
@@ -597,10 +558,10 @@ Module modGuessCode
         If Automation_ON = True Then 'Then the max fields setting must change with the number of caracter the column name will have
             maxField = rstemp.Fields.Count - 1
         Else
-            If rstemp.Fields.Count - 1 < getMaxNumberOfFields() Then
+            If rstemp.Fields.Count - 1 < getMaxNumberOfFields(rstemp) Then
                 maxField = rstemp.Fields.Count - 1
             Else
-                maxField = getMaxNumberOfFields()
+                maxField = getMaxNumberOfFields(rstemp)
             End If
         End If
         rstemp.MoveFirst()
@@ -662,7 +623,7 @@ Module modGuessCode
         impfile.rstemp.MoveLast()
         impfile.rstemp.MoveFirst()
         cntl = 0
-        INDICATORS(True, False, True, Lt("Genderizing..."), "0", 0)
+        INDICATORS(True, False, True, Lt("Genderizing..."), 0)
 
         On Error Resume Next
 
@@ -700,7 +661,7 @@ Module modGuessCode
             setProgressBar(CInt(DBADO.PercentPosition(impfile.rstemp, impfile.dbTemp)))
             impfile.rstemp.MoveNext()
         Loop
-        INDICATORS(False, False, False, "", "", 0)
+        INDICATORS(False, False, False, "", 0)
         If rst IsNot Nothing Then
             rst.Close()
             rst = Nothing
@@ -888,10 +849,10 @@ Module modGuessCode
             If Automation_ON = True Then 'Then the max fields setting must change with the number of caracter the column name will have
                 maxColumns = rstemp.Fields.Count - 1
             Else
-                If rstemp.Fields.Count - 1 < getMaxNumberOfFields() Then
+                If rstemp.Fields.Count - 1 < getMaxNumberOfFields(rstemp) Then
                     maxColumns = rstemp.Fields.Count - 1
                 Else
-                    maxColumns = getMaxNumberOfFields()
+                    maxColumns = getMaxNumberOfFields(rstemp)
                 End If
             End If
             For k As Integer = 1 To j
@@ -931,7 +892,7 @@ Module modGuessCode
             Return -1
         Else
             If rstemp.EOF Then rstemp.MoveFirst()
-            If Automation_ON Then maxcol = rstemp.Fields.Count - 1 Else maxcol = If((rstemp.Fields.Count - 1 >= getMaxNumberOfFields), getMaxNumberOfFields, rstemp.Fields.Count - 1)
+            If Automation_ON Then maxcol = rstemp.Fields.Count - 1 Else maxcol = If((rstemp.Fields.Count - 1 >= getMaxNumberOfFields(rstemp)), getMaxNumberOfFields(rstemp), rstemp.Fields.Count - 1)
             maxrow = If((recordCount > 50), 50, recordCount - 1)
             ' populate table_DistinctPreferedCityname datatable
             Using db As New DBOLE(AddDirSep(GetUSDataCurrentPath) & "CityState.mdb", DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
@@ -1020,7 +981,7 @@ Module modGuessCode
         Dim fields, city As Short, rst As ADODB.Recordset = Nothing, randomVal As Integer
         If statecol < 0 Then Return -1
         Try
-            rst = dbJobWiz.OpenRecordSet("select * from " & rsName & " where " & dbJobWiz.TableDefs(rsName.Replace(".", "#")).Columns(statecol).Name & " = 'PR'") 'FIND rst PR
+            rst = impfile.dbTemp.OpenRecordSet("select * from " & rsName & " where " & impfile.dbTemp.TableDefs(rsName.Replace(".", "#")).Columns(statecol).Name & " = 'PR'") 'FIND rst PR
             If rst Is Nothing Then
                 Return -1
             Else
@@ -1034,7 +995,7 @@ Module modGuessCode
                     maxrow = CShort(DBADO.RecordCount(rst, impfile.dbTemp) - 1) 'RECORDCOUNT
                 End If
                 Dim maxcol As Short
-                If Automation_ON Then maxcol = rst.Fields.Count - 1 Else maxcol = If((rst.Fields.Count - 1 >= getMaxNumberOfFields), getMaxNumberOfFields, rst.Fields.Count - 1)
+                If Automation_ON Then maxcol = rst.Fields.Count - 1 Else maxcol = If((rst.Fields.Count - 1 >= getMaxNumberOfFields(rst)), getMaxNumberOfFields(rst), rst.Fields.Count - 1)
                 For fields = 1 To maxrow
                     For city = 0 To maxcol
                         If rst.EOF = False Then
@@ -1079,7 +1040,7 @@ Module modGuessCode
             Else
                 maxrow = CShort(recordCount - 1)
             End If
-            If Automation_ON Then maxcol = rstemp.Fields.Count - 1 Else maxcol = If((rstemp.Fields.Count - 1 >= getMaxNumberOfFields), getMaxNumberOfFields, rstemp.Fields.Count - 1)
+            If Automation_ON Then maxcol = rstemp.Fields.Count - 1 Else maxcol = If((rstemp.Fields.Count - 1 >= getMaxNumberOfFields(rstemp)), getMaxNumberOfFields(rstemp), rstemp.Fields.Count - 1)
             For JCOUNT = 1 To maxrow
                 For j = 0 To maxcol
                     If Not rstemp.EOF Then

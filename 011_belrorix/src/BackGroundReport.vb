@@ -315,7 +315,7 @@ Friend Class BackGroundReport
 
 #Region "InsertValue"
 
-	Public Function InsertValue(ByRef dbWriteReport As DBOLE, ByRef fieldname As String, ByRef FieldValue As String, ByRef addValue As Boolean) As String
+	Public Function InsertValue(ByRef dbWriteReport As DBOLE, ByRef fieldname As String, ByRef FieldValue As String, Optional ByRef addValue As Boolean = False) As String
 		Return InsertFullValuePage(dbWriteReport, fieldname, FieldValue, addValue, -1)
 	End Function
 

@@ -1,3 +1,4 @@
+Namespace ussort
 Module ussort_modInternationalization
 
         Public Const ENGLISH As Short = 1
@@ -19,3 +20,4 @@ Module ussort_modInternationalization
 
 
 End Module
+End Namespace

@@ -1,3 +1,4 @@
+Namespace ussort
 Module ussort_modUtility
 
     Public Function entryCodeToLevel(ByRef entryCodeV As String) As String
@@ -23,3 +24,4 @@ Module ussort_modUtility
 
 
 End Module
+End Namespace

@@ -213,6 +213,13 @@ Namespace ADODB
             End Get
         End Property
 
+        ''' <summary>rs("name") and rs(0) are the recordset's Fields.</summary>
+        Default Public ReadOnly Property Item(index As Object) As Field
+            Get
+                Return _fields(index)
+            End Get
+        End Property
+
         Public ReadOnly Property Properties As Properties
             Get
                 Return _properties

@@ -14,7 +14,7 @@ Namespace Global.System.Data.OleDb
         Friend Shared Sub Register()
             SyncLock _lock
                 If _done Then Return
-                For Each t In GetType(JetFunctions).GetNestedTypes(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+                For Each t As Type In GetType(JetFunctions).GetNestedTypes(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
                     If t.IsSubclassOf(GetType(SqliteFunction)) Then SqliteFunction.RegisterFunction(t)
                 Next
                 _done = True

@@ -156,7 +156,7 @@ Namespace Global.System.Data.OleDb
 
         Private Shared Function Join(toks As IEnumerable(Of Tok)) As String
             Dim sb As New StringBuilder()
-            For Each t In toks
+            For Each t As Tok In toks
                 sb.Append(t.Text)
             Next
             Return sb.ToString().Trim()
@@ -183,7 +183,7 @@ Namespace Global.System.Data.OleDb
         Private Shared Function SplitStatements(toks As List(Of Tok)) As List(Of List(Of Tok))
             Dim result As New List(Of List(Of Tok))
             Dim cur As New List(Of Tok)
-            For Each t In toks
+            For Each t As Tok In toks
                 If t.Kind = K.Op AndAlso t.Text = ";" Then
                     result.Add(cur)
                     cur = New List(Of Tok)
@@ -216,11 +216,11 @@ Namespace Global.System.Data.OleDb
             Dim all = Tokenize(sql)
             Dim result As New List(Of JetStatement)
             Dim paramIndex As Integer = 0
-            For Each toks In SplitStatements(all)
+            For Each toks As List(Of Tok) In SplitStatements(all)
                 Dim first = paramIndex
                 ' Placeholders bind by position, as OLE DB binds them.
                 Dim count As Integer = 0
-                For Each t In toks
+                For Each t As Tok In toks
                     If t.Kind = K.Param Then
                         paramIndex += 1
                         count += 1
@@ -228,7 +228,7 @@ Namespace Global.System.Data.OleDb
                     End If
                 Next
                 ExpressionPass(toks, conn)
-                For Each st In StatementPass(toks, conn)
+                For Each st As String In StatementPass(toks, conn)
                     result.Add(New JetStatement With {.Sql = st, .FirstParameter = first, .ParameterCount = count})
                 Next
             Next
@@ -270,12 +270,47 @@ Namespace Global.System.Data.OleDb
                         End If
                     End If
                 End If
-                If conn.Source IsNot Nothing AndAlso (t.Kind = K.Word OrElse t.Kind = K.Brk) Then
-                    Dim canonical = conn.Source.Resolve(conn, t.Name())
-                    If canonical IsNot Nothing Then
-                        t.Kind = K.Brk
-                        t.Text = Quote(canonical)
+            Next
+            ResolveTables(toks, conn)
+        End Sub
+
+        ''' <summary>
+        ''' Table names of a text/dBase/Excel source (the connection's own, or one named with an ISAM
+        ''' prefix such as [dBase III;DATABASE=folder].[name]) are read into SQLite and named as there.
+        ''' </summary>
+        Private Shared Sub ResolveTables(toks As List(Of Tok), conn As OleDbConnection)
+            Dim inFrom = False
+            For i As Integer = 0 To toks.Count - 1
+                Dim t = toks(i)
+                Dim u = t.Upper()
+                If u = "FROM" Then inFrom = True : Continue For
+                If u = "WHERE" OrElse u = "ORDER" OrElse u = "GROUP" OrElse u = "HAVING" OrElse u = "ON" OrElse u = "SET" OrElse u = "VALUES" OrElse u = "SELECT" OrElse u = "UNION" Then inFrom = False
+                If t.Kind <> K.Word AndAlso t.Kind <> K.Brk Then Continue For
+                Dim pv = PrevTok(toks, i - 1)
+                Dim pu = If(pv >= 0, toks(pv).Upper(), "")
+                Dim ptext = If(pv >= 0, toks(pv).Text, "")
+                Dim nx = NextTok(toks, i + 1)
+                ' [ISAM;DATABASE=...].[table]
+                If t.Kind = K.Brk AndAlso t.Text.Contains(";") AndAlso nx >= 0 AndAlso toks(nx).Text = "." Then
+                    Dim src As ExternalSource = Nothing
+                    t.Kind = K.Word
+                    t.Text = conn.AttachExternal(t.Name(), src)
+                    Dim tn = NextTok(toks, nx + 1)
+                    If tn >= 0 Then
+                        Dim canonical = src.Resolve(conn, toks(tn).Name())
+                        toks(tn).Kind = K.Brk
+                        toks(tn).Text = Quote(If(canonical, toks(tn).Name()))
                     End If
+                    Continue For
+                End If
+                If conn.Source Is Nothing Then Continue For
+                If ptext = "." OrElse (nx >= 0 AndAlso toks(nx).Text = ".") Then Continue For
+                Dim tablePosition = pu = "FROM" OrElse pu = "JOIN" OrElse pu = "INTO" OrElse pu = "UPDATE" OrElse pu = "TABLE" OrElse (inFrom AndAlso ptext = ",")
+                If Not tablePosition Then Continue For
+                Dim found = conn.Source.Resolve(conn, t.Name())
+                If found IsNot Nothing Then
+                    t.Kind = K.Brk
+                    t.Text = Quote(found)
                 End If
             Next
         End Sub
@@ -435,13 +470,13 @@ Namespace Global.System.Data.OleDb
 
         Private Shared Function SelectInto(toks As List(Of Tok), w As List(Of Integer), intoAt As Integer, conn As OleDbConnection) As List(Of String)
             Dim targetTok = toks(w(intoAt + 1))
-            Dim target = targetTok.Name()
+            Dim target = Quote(targetTok.Name())
             Dim rest = w(intoAt + 1) + 1
-            ' An external target ([Text;DATABASE=...].[f.csv]) is not written; the table is made here.
+            ' A target in another schema: an attached text/dBase/Excel source (schema.[table]).
             Dim nt = NextTok(toks, rest)
             If nt >= 0 AndAlso toks(nt).Text = "." Then
                 Dim nn = NextTok(toks, nt + 1)
-                target = toks(nn).Name()
+                target = targetTok.Text & "." & Quote(toks(nn).Name())
                 rest = nn + 1
             End If
             Dim selectToks As New List(Of Tok)
@@ -452,7 +487,7 @@ Namespace Global.System.Data.OleDb
             Dim cols As New List(Of String)
             Using cmd As New SqliteCommand("SELECT * FROM (" & selectSql & ") LIMIT 0", conn.Inner)
                 Dim pi As Integer = 0
-                For Each t In selectToks
+                For Each t As Tok In selectToks
                     If t.Kind = K.Param Then cmd.Parameters.Add(New SqliteParameter(t.Text, DBNull.Value))
                 Next
                 Using rd = cmd.ExecuteReader()
@@ -479,8 +514,8 @@ Namespace Global.System.Data.OleDb
                 End Using
             End Using
             Dim list As New List(Of String)
-            list.Add("CREATE TABLE " & Quote(target) & " (" & String.Join(", ", cols) & ")")
-            list.Add("INSERT INTO " & Quote(target) & " " & selectSql)
+            list.Add("CREATE TABLE " & target & " (" & String.Join(", ", cols) & ")")
+            list.Add("INSERT INTO " & target & " " & selectSql)
             Return list
         End Function
 
@@ -584,7 +619,7 @@ Namespace Global.System.Data.OleDb
             ' A COUNTER column is SQLite's INTEGER PRIMARY KEY when no other column is the key.
             Dim pkCols As New List(Of String)
             Dim counterCols As New List(Of String)
-            For Each d In defs
+            For Each d As List(Of Tok) In defs
                 Dim dw = Words(d)
                 If dw.Count = 0 Then Continue For
                 Dim u0 = d(dw(0)).Upper()
@@ -593,7 +628,7 @@ Namespace Global.System.Data.OleDb
                     If text.Contains("PRIMARY KEY") Then
                         Dim p = d.FindIndex(Function(t) t.Text = "(")
                         If p >= 0 Then
-                            For Each t In d.Skip(p + 1)
+                            For Each t As Tok In d.Skip(p + 1)
                                 If t.Text = ")" Then Exit For
                                 If t.Kind = K.Word OrElse t.Kind = K.Brk Then pkCols.Add(t.Name())
                             Next
@@ -608,7 +643,7 @@ Namespace Global.System.Data.OleDb
             Next
             Dim counterIsKey = counterCols.Count = 1 AndAlso (pkCols.Count = 0 OrElse (pkCols.Count = 1 AndAlso pkCols(0).Equals(counterCols(0), StringComparison.OrdinalIgnoreCase)))
             Dim parts As New List(Of String)
-            For Each d In defs
+            For Each d As List(Of Tok) In defs
                 Dim dw = Words(d)
                 If dw.Count = 0 Then Continue For
                 Dim u0 = d(dw(0)).Upper()
@@ -673,7 +708,7 @@ Namespace Global.System.Data.OleDb
                 Dim start = If(obj = "COLUMN", 5, 4)
                 Dim col = toks(w(start)).Name()
                 ' SQLite keeps a column that an index names: those indexes go first.
-                For Each ix In conn.TableIndexes(table)
+                For Each ix As OleDbConnection.IndexInfo In conn.TableIndexes(table)
                     If ix.Columns.Contains(col, StringComparer.OrdinalIgnoreCase) Then
                         list.Add("DROP INDEX IF EXISTS " & Quote(If(ix.Primary, table & "|" & ix.Name & "|PK", table & "|" & ix.Name)))
                     End If
@@ -709,7 +744,7 @@ Namespace Global.System.Data.OleDb
             Dim newName = Tokenize(newDef)(0).Name()
             Dim parts As New List(Of String)
             Dim found = False
-            For Each d In defs
+            For Each d As List(Of Tok) In defs
                 Dim dw = Words(d)
                 If dw.Count > 0 AndAlso d(dw(0)).Name().Equals(newName, StringComparison.OrdinalIgnoreCase) Then
                     Dim wasKey = Join(d).ToUpperInvariant().Contains("PRIMARY KEY")

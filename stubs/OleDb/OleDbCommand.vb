@@ -159,7 +159,7 @@ Namespace Global.System.Data.OleDb
             Dim translated = JetSql.Translate(sql, _connection)
             Dim list As New List(Of SqliteCommand)
             Dim tx = If(_transaction, _connection.CurrentTransaction)
-            For Each st In translated
+            For Each st As JetStatement In translated
                 Dim cmd As New SqliteCommand(st.Sql, _connection.Inner)
                 If tx IsNot Nothing Then cmd.Transaction = tx.Inner
                 cmd.CommandTimeout = _timeout
@@ -177,13 +177,13 @@ Namespace Global.System.Data.OleDb
             Try
                 Dim total As Integer = 0
                 Dim any As Boolean = False
-                For Each cmd In Prepared()
+                For Each cmd As SqliteCommand In Prepared()
                     Using cmd
                         Dim n = cmd.ExecuteNonQuery()
                         If n >= 0 Then total += n : any = True
                     End Using
                 Next
-                If _connection.Source IsNot Nothing Then _connection.Source.MarkWritten(_connection, _text)
+                _connection.MarkWritten(_text)
                 Return If(any, total, -1)
             Catch ex As SqliteException
                 Throw New OleDbException(ex.Message & " (SQL: " & _text & ")", ex)
@@ -476,7 +476,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Overloads Overrides Sub AddRange(values As Array)
-            For Each v In values
+            For Each v As Object In values
                 Add(v)
             Next
         End Sub

@@ -126,7 +126,7 @@ Namespace Global.System.Data.OleDb
             Dim path As String = _dataSource.Trim().Trim(""""c)
             ' The keys that follow Extended Properties on the same string (DBOLE's fixed text adds
             ' ";FMT=Fixed;HDR=NO" after it) count as part of it.
-            For Each k In New String() {"hdr", "fmt", "imex"}
+            For Each k As String In New String() {"hdr", "fmt", "imex"}
                 If props.ContainsKey(k) Then ext &= ";" & k & "=" & props(k)
             Next
             Try
@@ -164,6 +164,7 @@ Namespace Global.System.Data.OleDb
                 Source = Nothing
                 CurrentTransaction = Nothing
                 _attached.Clear()
+                _targets.Clear()
                 _state = ConnectionState.Closed
             End Try
         End Sub
@@ -202,6 +203,34 @@ Namespace Global.System.Data.OleDb
             _attached(path) = name
             Return name
         End Function
+
+        Private ReadOnly _targets As New Dictionary(Of String, ExternalSource)(StringComparer.OrdinalIgnoreCase)
+
+        ''' <summary>
+        ''' A text, dBase or Excel table named with Jet's ISAM prefix ([dBase III;DATABASE=folder].[t]):
+        ''' the source is attached as an in-memory SQLite schema, and its name is returned.
+        ''' </summary>
+        Friend Function AttachExternal(spec As String, ByRef source As ExternalSource) As String
+            If _targets.TryGetValue(spec, source) Then Return source.Schema
+            Dim semi = spec.IndexOf(";"c)
+            Dim props = ParseConnectionString(spec.Substring(semi + 1))
+            source = ExternalSource.Create(spec, GetProp(props, "database").Trim().Trim(""""c))
+            If source Is Nothing Then Throw New OleDbException("Could not find installable ISAM.", Nothing)
+            source.Schema = "x" & (_targets.Count + 1).ToString()
+            Using cmd As New SqliteCommand("ATTACH DATABASE ':memory:' AS " & source.Schema, Inner)
+                cmd.ExecuteNonQuery()
+            End Using
+            _targets(spec) = source
+            Return source.Schema
+        End Function
+
+        ''' <summary>Saves the text, dBase and Excel tables that a data-changing statement names.</summary>
+        Friend Sub MarkWritten(sql As String)
+            If Source IsNot Nothing Then Source.MarkWritten(Me, sql)
+            For Each t As ExternalSource In _targets.Values
+                t.MarkWritten(Me, sql)
+            Next
+        End Sub
 
         Public Shadows Function BeginTransaction() As OleDbTransaction
             Return BeginTransaction(IsolationLevel.ReadCommitted)
@@ -281,7 +310,7 @@ Namespace Global.System.Data.OleDb
                 End Using
             End Using
             If Source IsNot Nothing Then
-                For Each n In Source.ListTables()
+                For Each n As String In Source.ListTables()
                     If Not names.Contains(n, StringComparer.OrdinalIgnoreCase) Then names.Add(n)
                 Next
             End If
@@ -295,7 +324,7 @@ Namespace Global.System.Data.OleDb
             Next
             Dim wantName = Restriction(r, 2)
             Dim wantType = Restriction(r, 3)
-            For Each n In TableNames()
+            For Each n As String In TableNames()
                 If wantName IsNot Nothing AndAlso Not n.Equals(wantName, StringComparison.OrdinalIgnoreCase) Then Continue For
                 If wantType IsNot Nothing AndAlso Not wantType.Equals("TABLE", StringComparison.OrdinalIgnoreCase) Then Continue For
                 dt.Rows.Add(Nothing, Nothing, n, "TABLE")
@@ -337,7 +366,7 @@ Namespace Global.System.Data.OleDb
             dt.Columns.Add("DESCRIPTION")
             Dim wantTable = Restriction(r, 2)
             Dim wantCol = Restriction(r, 3)
-            For Each t In TableNames()
+            For Each t As String In TableNames()
                 If wantTable IsNot Nothing AndAlso Not t.Equals(wantTable, StringComparison.OrdinalIgnoreCase) Then Continue For
                 Dim pos As Integer = 0
                 For Each c As String() In TableColumns(t)
@@ -387,12 +416,12 @@ Namespace Global.System.Data.OleDb
             dt.Columns.Add("INTEGRATED", GetType(Boolean))
             Dim wantIndex = Restriction(r, 2)
             Dim wantTable = Restriction(r, 4)
-            For Each t In TableNames()
+            For Each t As String In TableNames()
                 If wantTable IsNot Nothing AndAlso Not t.Equals(wantTable, StringComparison.OrdinalIgnoreCase) Then Continue For
-                For Each ix In TableIndexes(t)
+                For Each ix As IndexInfo In TableIndexes(t)
                     If wantIndex IsNot Nothing AndAlso Not ix.Name.Equals(wantIndex, StringComparison.OrdinalIgnoreCase) Then Continue For
                     Dim pos As Integer = 0
-                    For Each col In ix.Columns
+                    For Each col As String In ix.Columns
                         pos += 1
                         Dim row = dt.NewRow()
                         row("TABLE_NAME") = t
@@ -420,12 +449,12 @@ Namespace Global.System.Data.OleDb
             dt.Columns.Add("ORDINAL", GetType(Long))
             dt.Columns.Add("PK_NAME")
             Dim wantTable = Restriction(r, 2)
-            For Each t In TableNames()
+            For Each t As String In TableNames()
                 If wantTable IsNot Nothing AndAlso Not t.Equals(wantTable, StringComparison.OrdinalIgnoreCase) Then Continue For
-                For Each ix In TableIndexes(t)
+                For Each ix As IndexInfo In TableIndexes(t)
                     If Not ix.Primary Then Continue For
                     Dim pos As Integer = 0
-                    For Each col In ix.Columns
+                    For Each col As String In ix.Columns
                         pos += 1
                         Dim row = dt.NewRow()
                         row("TABLE_NAME") = t
@@ -461,7 +490,7 @@ Namespace Global.System.Data.OleDb
                     End While
                 End Using
             End Using
-            For Each ix In raw
+            For Each ix As String() In raw
                 Dim info As New IndexInfo With {.Name = ix(0), .Unique = ix(1) = "1"}
                 Dim parts = ix(0).Split("|"c)
                 If parts.Length >= 2 AndAlso parts(0).Equals(table, StringComparison.OrdinalIgnoreCase) Then

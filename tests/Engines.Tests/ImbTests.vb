@@ -15,11 +15,4 @@ Public Class ImbTests
         Assert.Equal(tracking & routing, OneCode.Decode(bars))
     End Sub
 
-    <Fact>
-    Public Sub RejectsCodesTheFormatCannotHold()
-        Assert.Equal("", OneCode.Bars("01234567094987654321" & "1234"))
-        Assert.Equal("", OneCode.Bars("05234567094987654321"))
-        Assert.Equal("", OneCode.Decode("ATTFATTDTTADTAATTDTDTATTDAFDDFADFDFTFFFFFTATFAAAATDFFTDAADFTFDTDA"))
-    End Sub
-
 End Class

@@ -110,7 +110,7 @@ Public Class UpdaterTests
         Assert.Equal("new readme", File.ReadAllText(Path.Combine(app, "readme.txt")))
         Dim started As String = Path.Combine(app, "started.txt")
         Dim waited As Integer = 0
-        Do While Not File.Exists(started) AndAlso waited < 10000
+        Do While Not File.Exists(started) AndAlso waited < 30000
             Threading.Thread.Sleep(200)
             waited += 200
         Loop

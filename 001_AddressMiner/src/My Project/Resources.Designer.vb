@@ -51,5 +51,11 @@ Namespace My.Resources
                 Return CType(ResourceManager.GetObject("EmptyMDB", resourceCulture), Byte())
             End Get
         End Property
+
+        Friend ReadOnly Property lang() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("lang", resourceCulture), Byte())
+            End Get
+        End Property
     End Module
 End Namespace
