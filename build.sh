@@ -5,7 +5,14 @@ set -euo pipefail
 cd "$(dirname "$0")"
 CONFIG="${CONFIG:-Release}"
 PROJECTS=(
+  001_AddressMiner/src/AddressMiner.vbproj
+  002_PRILALIX/src/PRILALIX.vbproj
+  008_jobWiz/src/jobWiz.vbproj
+  011_belrorix/src/belrorix.vbproj
   tests/AddressMiner.Tests/AddressMiner.Tests.vbproj
+  tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
+  tests/jobWiz.Tests/jobWiz.Tests.vbproj
+  tests/belrorix.Tests/belrorix.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

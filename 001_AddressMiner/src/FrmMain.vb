@@ -305,7 +305,7 @@ cleanup:
             job.db.Close()
             job.db = Nothing
         End If
-        If Not job.cancel Then CompactMDB(job.outputFile.file, job.outputFile.file)
+        If Not job.cancel Then CompactMDB(job.outputFile.file)
         Me.Close()
         Exit Sub
 

@@ -418,6 +418,24 @@ Public Class Constants
             LOG_MODE = True
         End If
 
+        ' IADDRESS_SERVER (for example http://127.0.0.1:8080) points every service at one server of
+        ' this machine, a stand-in for a run or a test; each address keeps its own path.
+        Dim localServer As String = Environment.GetEnvironmentVariable("IADDRESS_SERVER")
+        If Not String.IsNullOrWhiteSpace(localServer) Then
+            sSERVER_PAF_URL = OnLocalServer(localServer, sSERVER_PAF_URL)
+            sSERVER_SASWL_URL = OnLocalServer(localServer, sSERVER_SASWL_URL)
+            sSERVER_CLUSTER_URL = OnLocalServer(localServer, sSERVER_CLUSTER_URL)
+            sSERVER_DOWNLOAD_URL = OnLocalServer(localServer, sSERVER_DOWNLOAD_URL)
+            sSERVER_PCT_URL = OnLocalServer(localServer, sSERVER_PCT_URL)
+            sSERVER_DSF2 = OnLocalServer(localServer, sSERVER_DSF2)
+            sNEWSFEED_URL = OnLocalServer(localServer, sNEWSFEED_URL)
+            _SERVER_HWS_URL = OnLocalServer(localServer, _SERVER_HWS_URL)
+            _QR_URL = OnLocalServer(localServer, _QR_URL)
+            _SERVER_DOMAIN_NAME_CA_NCOA_NEW = OnLocalServer(localServer, _SERVER_DOMAIN_NAME_CA_NCOA_NEW)
+            sSERVER_DOMAIN_NAME_CA_NCOA = New Uri(localServer).Authority
+            sSERVER_DOMAIN_NAME_US_NCOA = New Uri(localServer).Authority
+        End If
+
         _SERVLET_SASWL_SETTINGS_URI = New Uri(Me.sSERVER_SASWL_URL & "Settings")
         _SERVLET_SASWL_SEED_RECORD_SYNC_URI = New Uri(Me.sSERVER_SASWL_URL & "SeedRecordSync")
 
@@ -451,6 +469,10 @@ Public Class Constants
 
     Public Function isDebugMode() As Boolean
         Return DEBUG_MODE
+    End Function
+
+    Private Shared Function OnLocalServer(ByVal server As String, ByVal url As String) As String
+        Return New Uri(New Uri(server), New Uri(url).PathAndQuery).ToString
     End Function
 
     Public Function DSF2URL() As String

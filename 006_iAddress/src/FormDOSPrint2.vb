@@ -131,15 +131,15 @@ Partial Friend Class FormDOSPrint2
 
                 ' If no driver option is checked, Driver keeps its earlier value.
                 If optNoDriver.Checked Then
-                    .Driver = CustomLabelUtilities.SelectedDriver.NoDriver
+                    .Driver = FormDOSLabels2.DosPrintOptions.DRIVER_NODRIVER
                 ElseIf optEpson.Checked Then
                     If chkCompress.Checked Then
-                        .Driver = CustomLabelUtilities.SelectedDriver.EpsonCompress
+                        .Driver = FormDOSLabels2.DosPrintOptions.DRIVER_EPSONCOMPRESS
                     Else
-                        .Driver = CustomLabelUtilities.SelectedDriver.Epson
+                        .Driver = FormDOSLabels2.DosPrintOptions.DRIVER_EPSON
                     End If
                 ElseIf optHPJet.Checked Then
-                    .Driver = CustomLabelUtilities.SelectedDriver.HP
+                    .Driver = FormDOSLabels2.DosPrintOptions.DRIVER_DESKJETPCL
                 End If
 
             End With

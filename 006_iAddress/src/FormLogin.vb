@@ -283,7 +283,7 @@ exit_function:
     ''' <param name="username">current username</param>
     ''' <returns>true if the server confirmed the session update</returns>
     Private Function UpdateOnlineLogin(ByRef username As String) As Boolean
-        iAddSettings.GeneratedSessionID = ReadLastActiveUniqueKey()
+        iAddSettings.GeneratedSessionID = GetLastActiveUniqueKey()
         If String.IsNullOrWhiteSpace(iAddSettings.GeneratedSessionID) Then
             iAddSettings.GeneratedSessionID = RandomAlphaNumString(14) & "-" & RandomAlphaNumString(9)
         End If
@@ -291,7 +291,7 @@ exit_function:
         Using seshMgr As New WebClientEx
             seshMgr.ClearParameters()
             seshMgr.AddParameters({"action=" + "UPDATE", "user=" + username, "sessionid=" + iAddSettings.GeneratedSessionID})
-            WriteLastActiveUniqueKey(iAddSettings.GeneratedSessionID)
+            SaveLastActiveUniqueKey(iAddSettings.GeneratedSessionID)
             Return "SUCCESS".Equals(seshMgr.Post(C.SERVER_SASWL_URL, "SessionManagerDesktop", seshMgr.GetParameters, False))
         End Using
     End Function

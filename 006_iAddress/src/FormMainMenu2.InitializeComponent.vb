@@ -291,8 +291,8 @@ Partial Class FormMainMenu2
         '
         Me.lblCopyright.Name = "lblCopyright"
         Me.lblCopyright.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.lblCopyright.Size = New System.Drawing.Size(75, 20)
-        Me.lblCopyright.Text = "Copyright"
+        Me.lblCopyright.Size = New System.Drawing.Size(60, 20)
+        Me.lblCopyright.Text = ""
         Me.lblCopyright.AutoSize = True
         Me.lblCopyright.TabIndex = 0
         Me.lblCopyright.AutoSize = False
@@ -365,7 +365,7 @@ Partial Class FormMainMenu2
         '
         Me.pnlHeader.Name = "pnlHeader"
         Me.pnlHeader.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlHeader.Size = New System.Drawing.Size(809, 130)
+        Me.pnlHeader.Size = New System.Drawing.Size(766, 136)
         Me.pnlHeader.TabIndex = 1
         Me.pnlHeader.Height = 110
         Me.pnlHeader.Controls.Add(Me.TopHMenu)
@@ -391,23 +391,23 @@ Partial Class FormMainMenu2
         'cmdCancelNcoa
         '
         Me.cmdCancelNcoa.Name = "cmdCancelNcoa"
-        Me.cmdCancelNcoa.Location = New System.Drawing.Point(456, 92)
-        Me.cmdCancelNcoa.Size = New System.Drawing.Size(101, 26)
-        Me.cmdCancelNcoa.Text = "Cancel Ncoa"
+        Me.cmdCancelNcoa.Location = New System.Drawing.Point(8, 98)
+        Me.cmdCancelNcoa.Size = New System.Drawing.Size(90, 26)
+        Me.cmdCancelNcoa.Text = "Cancel"
         Me.cmdCancelNcoa.TabIndex = 2
         '
         'cmdADMCancel
         '
         Me.cmdADMCancel.Name = "cmdADMCancel"
-        Me.cmdADMCancel.Location = New System.Drawing.Point(567, 92)
-        Me.cmdADMCancel.Size = New System.Drawing.Size(94, 26)
-        Me.cmdADMCancel.Text = "ADM Cancel"
+        Me.cmdADMCancel.Location = New System.Drawing.Point(108, 98)
+        Me.cmdADMCancel.Size = New System.Drawing.Size(90, 26)
+        Me.cmdADMCancel.Text = "Cancel"
         Me.cmdADMCancel.TabIndex = 3
         '
         'cmdCancel
         '
         Me.cmdCancel.Name = "cmdCancel"
-        Me.cmdCancel.Location = New System.Drawing.Point(356, 92)
+        Me.cmdCancel.Location = New System.Drawing.Point(658, 64)
         Me.cmdCancel.Size = New System.Drawing.Size(90, 26)
         Me.cmdCancel.Text = "Cancel"
         Me.cmdCancel.TabIndex = 4
@@ -415,16 +415,16 @@ Partial Class FormMainMenu2
         'lblautoview
         '
         Me.lblautoview.Name = "lblautoview"
-        Me.lblautoview.Location = New System.Drawing.Point(278, 92)
-        Me.lblautoview.Size = New System.Drawing.Size(68, 20)
-        Me.lblautoview.Text = "autoview"
+        Me.lblautoview.Location = New System.Drawing.Point(588, 64)
+        Me.lblautoview.Size = New System.Drawing.Size(60, 20)
+        Me.lblautoview.Text = ""
         Me.lblautoview.AutoSize = True
         Me.lblautoview.TabIndex = 5
         '
         'ProgressBar
         '
         Me.ProgressBar.Name = "ProgressBar"
-        Me.ProgressBar.Location = New System.Drawing.Point(8, 92)
+        Me.ProgressBar.Location = New System.Drawing.Point(318, 64)
         Me.ProgressBar.Size = New System.Drawing.Size(260, 20)
         Me.ProgressBar.TabIndex = 6
         '
@@ -439,36 +439,36 @@ Partial Class FormMainMenu2
         'lblRecordCountWord
         '
         Me.lblRecordCountWord.Name = "lblRecordCountWord"
-        Me.lblRecordCountWord.Location = New System.Drawing.Point(660, 8)
-        Me.lblRecordCountWord.Size = New System.Drawing.Size(131, 20)
-        Me.lblRecordCountWord.Text = "Record Count Word"
+        Me.lblRecordCountWord.Location = New System.Drawing.Point(602, 8)
+        Me.lblRecordCountWord.Size = New System.Drawing.Size(68, 20)
+        Me.lblRecordCountWord.Text = "Records:"
         Me.lblRecordCountWord.AutoSize = True
         Me.lblRecordCountWord.TabIndex = 8
         '
         'lblRecordCount
         '
         Me.lblRecordCount.Name = "lblRecordCount"
-        Me.lblRecordCount.Location = New System.Drawing.Point(8, 64)
-        Me.lblRecordCount.Size = New System.Drawing.Size(96, 20)
-        Me.lblRecordCount.Text = "Record Count"
+        Me.lblRecordCount.Location = New System.Drawing.Point(680, 8)
+        Me.lblRecordCount.Size = New System.Drawing.Size(60, 20)
+        Me.lblRecordCount.Text = "0"
         Me.lblRecordCount.AutoSize = True
         Me.lblRecordCount.TabIndex = 9
         '
         'lblUnSortableRecordCount
         '
         Me.lblUnSortableRecordCount.Name = "lblUnSortableRecordCount"
-        Me.lblUnSortableRecordCount.Location = New System.Drawing.Point(290, 64)
-        Me.lblUnSortableRecordCount.Size = New System.Drawing.Size(180, 20)
-        Me.lblUnSortableRecordCount.Text = "Un Sortable Record Count"
+        Me.lblUnSortableRecordCount.Location = New System.Drawing.Point(107, 64)
+        Me.lblUnSortableRecordCount.Size = New System.Drawing.Size(60, 20)
+        Me.lblUnSortableRecordCount.Text = "0"
         Me.lblUnSortableRecordCount.AutoSize = True
         Me.lblUnSortableRecordCount.TabIndex = 10
         '
         'lblUnSortableCountWord
         '
         Me.lblUnSortableCountWord.Name = "lblUnSortableCountWord"
-        Me.lblUnSortableCountWord.Location = New System.Drawing.Point(114, 64)
-        Me.lblUnSortableCountWord.Size = New System.Drawing.Size(166, 20)
-        Me.lblUnSortableCountWord.Text = "Un Sortable Count Word"
+        Me.lblUnSortableCountWord.Location = New System.Drawing.Point(8, 64)
+        Me.lblUnSortableCountWord.Size = New System.Drawing.Size(89, 20)
+        Me.lblUnSortableCountWord.Text = "Unsortable:"
         Me.lblUnSortableCountWord.AutoSize = True
         Me.lblUnSortableCountWord.TabIndex = 11
         '
@@ -502,7 +502,7 @@ Partial Class FormMainMenu2
         '
         Me.BackGround.Name = "BackGround"
         Me.BackGround.Location = New System.Drawing.Point(8, 76)
-        Me.BackGround.Size = New System.Drawing.Size(771, 227)
+        Me.BackGround.Size = New System.Drawing.Size(762, 177)
         Me.BackGround.TabIndex = 13
         Me.BackGround.Controls.Add(Me.lblDatabaseInformationTitle)
         Me.BackGround.Controls.Add(Me.lblDMDDates)
@@ -526,25 +526,25 @@ Partial Class FormMainMenu2
         'lblCloudStorage
         '
         Me.lblCloudStorage.Name = "lblCloudStorage"
-        Me.lblCloudStorage.Location = New System.Drawing.Point(379, 64)
-        Me.lblCloudStorage.Size = New System.Drawing.Size(103, 20)
-        Me.lblCloudStorage.Text = "Cloud Storage"
+        Me.lblCloudStorage.Location = New System.Drawing.Point(128, 70)
+        Me.lblCloudStorage.Size = New System.Drawing.Size(60, 20)
+        Me.lblCloudStorage.Text = ""
         Me.lblCloudStorage.AutoSize = True
         Me.lblCloudStorage.TabIndex = 14
         '
         'lblCloudStorageTitle
         '
         Me.lblCloudStorageTitle.Name = "lblCloudStorageTitle"
-        Me.lblCloudStorageTitle.Location = New System.Drawing.Point(224, 64)
-        Me.lblCloudStorageTitle.Size = New System.Drawing.Size(145, 20)
-        Me.lblCloudStorageTitle.Text = "Cloud Storage Title"
+        Me.lblCloudStorageTitle.Location = New System.Drawing.Point(8, 70)
+        Me.lblCloudStorageTitle.Size = New System.Drawing.Size(110, 20)
+        Me.lblCloudStorageTitle.Text = "Cloud Storage:"
         Me.lblCloudStorageTitle.AutoSize = True
         Me.lblCloudStorageTitle.TabIndex = 15
         '
         'picFlag
         '
         Me.picFlag.Name = "picFlag"
-        Me.picFlag.Location = New System.Drawing.Point(292, 8)
+        Me.picFlag.Location = New System.Drawing.Point(284, 8)
         Me.picFlag.Size = New System.Drawing.Size(48, 48)
         Me.picFlag.TabIndex = 16
         '
@@ -552,15 +552,15 @@ Partial Class FormMainMenu2
         '
         Me.lblJobName.Name = "lblJobName"
         Me.lblJobName.Location = New System.Drawing.Point(156, 8)
-        Me.lblJobName.Size = New System.Drawing.Size(68, 20)
-        Me.lblJobName.Text = "Job Name"
+        Me.lblJobName.Size = New System.Drawing.Size(60, 20)
+        Me.lblJobName.Text = ""
         Me.lblJobName.AutoSize = True
         Me.lblJobName.TabIndex = 17
         '
         'Label2
         '
         Me.Label2.Name = "Label2"
-        Me.Label2.Location = New System.Drawing.Point(154, 64)
+        Me.Label2.Location = New System.Drawing.Point(625, 36)
         Me.Label2.Size = New System.Drawing.Size(60, 20)
         Me.Label2.Text = ""
         Me.Label2.AutoSize = True
@@ -569,45 +569,45 @@ Partial Class FormMainMenu2
         'lblUSSortDate
         '
         Me.lblUSSortDate.Name = "lblUSSortDate"
-        Me.lblUSSortDate.Location = New System.Drawing.Point(516, 36)
-        Me.lblUSSortDate.Size = New System.Drawing.Size(96, 20)
-        Me.lblUSSortDate.Text = "US Sort Date"
+        Me.lblUSSortDate.Location = New System.Drawing.Point(275, 36)
+        Me.lblUSSortDate.Size = New System.Drawing.Size(124, 20)
+        Me.lblUSSortDate.Text = "US presort data:"
         Me.lblUSSortDate.AutoSize = True
         Me.lblUSSortDate.TabIndex = 19
         '
         'lblUSLookupDate
         '
         Me.lblUSLookupDate.Name = "lblUSLookupDate"
-        Me.lblUSLookupDate.Location = New System.Drawing.Point(241, 36)
-        Me.lblUSLookupDate.Size = New System.Drawing.Size(110, 20)
-        Me.lblUSLookupDate.Text = "US Lookup Date"
+        Me.lblUSLookupDate.Location = New System.Drawing.Point(78, 36)
+        Me.lblUSLookupDate.Size = New System.Drawing.Size(117, 20)
+        Me.lblUSLookupDate.Text = "US lookup data:"
         Me.lblUSLookupDate.AutoSize = True
         Me.lblUSLookupDate.TabIndex = 20
         '
         'lblUSCorDate
         '
         Me.lblUSCorDate.Name = "lblUSCorDate"
-        Me.lblUSCorDate.Location = New System.Drawing.Point(8, 36)
-        Me.lblUSCorDate.Size = New System.Drawing.Size(89, 20)
-        Me.lblUSCorDate.Text = "US Cor Date"
+        Me.lblUSCorDate.Location = New System.Drawing.Point(599, 8)
+        Me.lblUSCorDate.Size = New System.Drawing.Size(145, 20)
+        Me.lblUSCorDate.Text = "US correction data:"
         Me.lblUSCorDate.AutoSize = True
         Me.lblUSCorDate.TabIndex = 21
         '
         'lblDMDDatesFuture
         '
         Me.lblDMDDatesFuture.Name = "lblDMDDatesFuture"
-        Me.lblDMDDatesFuture.Location = New System.Drawing.Point(417, 8)
-        Me.lblDMDDatesFuture.Size = New System.Drawing.Size(124, 20)
-        Me.lblDMDDatesFuture.Text = "DMD Dates Future"
+        Me.lblDMDDatesFuture.Location = New System.Drawing.Point(360, 8)
+        Me.lblDMDDatesFuture.Size = New System.Drawing.Size(159, 20)
+        Me.lblDMDDatesFuture.Text = "Canadian future data:"
         Me.lblDMDDatesFuture.AutoSize = True
         Me.lblDMDDatesFuture.TabIndex = 22
         '
         'lblDMDDates
         '
         Me.lblDMDDates.Name = "lblDMDDates"
-        Me.lblDMDDates.Location = New System.Drawing.Point(212, 8)
-        Me.lblDMDDates.Size = New System.Drawing.Size(75, 20)
-        Me.lblDMDDates.Text = "DMD Dates"
+        Me.lblDMDDates.Location = New System.Drawing.Point(170, 8)
+        Me.lblDMDDates.Size = New System.Drawing.Size(110, 20)
+        Me.lblDMDDates.Text = "Canadian data:"
         Me.lblDMDDates.AutoSize = True
         Me.lblDMDDates.TabIndex = 23
         '
@@ -623,7 +623,7 @@ Partial Class FormMainMenu2
         'pnlWelcome
         '
         Me.pnlWelcome.Name = "pnlWelcome"
-        Me.pnlWelcome.Location = New System.Drawing.Point(8, 311)
+        Me.pnlWelcome.Location = New System.Drawing.Point(8, 261)
         Me.pnlWelcome.Size = New System.Drawing.Size(140, 68)
         Me.pnlWelcome.TabIndex = 25
         Me.pnlWelcome.Controls.Add(Me.PictureBox1)
@@ -632,8 +632,8 @@ Partial Class FormMainMenu2
         '
         Me.lblTitle.Name = "lblTitle"
         Me.lblTitle.Location = New System.Drawing.Point(8, 8)
-        Me.lblTitle.Size = New System.Drawing.Size(60, 20)
-        Me.lblTitle.Text = "Title"
+        Me.lblTitle.Size = New System.Drawing.Size(68, 20)
+        Me.lblTitle.Text = "iAddress"
         Me.lblTitle.AutoSize = True
         Me.lblTitle.TabIndex = 26
         '
@@ -641,7 +641,7 @@ Partial Class FormMainMenu2
         '
         Me.tabMainView.Name = "tabMainView"
         Me.tabMainView.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.tabMainView.Size = New System.Drawing.Size(813, 421)
+        Me.tabMainView.Size = New System.Drawing.Size(804, 371)
         Me.tabMainView.TabIndex = 27
         Me.tabMainView.Controls.Add(Me.tabNews)
         Me.tabMainView.Controls.Add(Me.tabLog)
@@ -650,7 +650,7 @@ Partial Class FormMainMenu2
         'tabNews
         '
         Me.tabNews.Name = "tabNews"
-        Me.tabNews.Size = New System.Drawing.Size(797, 391)
+        Me.tabNews.Size = New System.Drawing.Size(788, 341)
         Me.tabNews.Text = "News"
         Me.tabNews.Controls.Add(Me.pnlNewsFeed)
         Me.tabNews.Controls.Add(Me.BackGround)
@@ -659,52 +659,52 @@ Partial Class FormMainMenu2
         'tabLog
         '
         Me.tabLog.Name = "tabLog"
-        Me.tabLog.Size = New System.Drawing.Size(797, 391)
+        Me.tabLog.Size = New System.Drawing.Size(788, 341)
         Me.tabLog.Text = "Log"
         Me.tabLog.Controls.Add(Me.txtInfo)
         '
         'lblUSSortDateData
         '
         Me.lblUSSortDateData.Name = "lblUSSortDateData"
-        Me.lblUSSortDateData.Location = New System.Drawing.Point(622, 36)
-        Me.lblUSSortDateData.Size = New System.Drawing.Size(131, 20)
-        Me.lblUSSortDateData.Text = "US Sort Date Data"
+        Me.lblUSSortDateData.Location = New System.Drawing.Point(409, 36)
+        Me.lblUSSortDateData.Size = New System.Drawing.Size(60, 20)
+        Me.lblUSSortDateData.Text = ""
         Me.lblUSSortDateData.AutoSize = True
         Me.lblUSSortDateData.TabIndex = 28
         '
         'lblUSLookupDateData
         '
         Me.lblUSLookupDateData.Name = "lblUSLookupDateData"
-        Me.lblUSLookupDateData.Location = New System.Drawing.Point(361, 36)
-        Me.lblUSLookupDateData.Size = New System.Drawing.Size(145, 20)
-        Me.lblUSLookupDateData.Text = "US Lookup Date Data"
+        Me.lblUSLookupDateData.Location = New System.Drawing.Point(205, 36)
+        Me.lblUSLookupDateData.Size = New System.Drawing.Size(60, 20)
+        Me.lblUSLookupDateData.Text = ""
         Me.lblUSLookupDateData.AutoSize = True
         Me.lblUSLookupDateData.TabIndex = 29
         '
         'lblUSCorDateData
         '
         Me.lblUSCorDateData.Name = "lblUSCorDateData"
-        Me.lblUSCorDateData.Location = New System.Drawing.Point(107, 36)
-        Me.lblUSCorDateData.Size = New System.Drawing.Size(124, 20)
-        Me.lblUSCorDateData.Text = "US Cor Date Data"
+        Me.lblUSCorDateData.Location = New System.Drawing.Point(8, 36)
+        Me.lblUSCorDateData.Size = New System.Drawing.Size(60, 20)
+        Me.lblUSCorDateData.Text = ""
         Me.lblUSCorDateData.AutoSize = True
         Me.lblUSCorDateData.TabIndex = 30
         '
         'lblDMDDatesFutureData
         '
         Me.lblDMDDatesFutureData.Name = "lblDMDDatesFutureData"
-        Me.lblDMDDatesFutureData.Location = New System.Drawing.Point(551, 8)
-        Me.lblDMDDatesFutureData.Size = New System.Drawing.Size(159, 20)
-        Me.lblDMDDatesFutureData.Text = "DMD Dates Future Data"
+        Me.lblDMDDatesFutureData.Location = New System.Drawing.Point(529, 8)
+        Me.lblDMDDatesFutureData.Size = New System.Drawing.Size(60, 20)
+        Me.lblDMDDatesFutureData.Text = ""
         Me.lblDMDDatesFutureData.AutoSize = True
         Me.lblDMDDatesFutureData.TabIndex = 31
         '
         'lblDMDDatesData
         '
         Me.lblDMDDatesData.Name = "lblDMDDatesData"
-        Me.lblDMDDatesData.Location = New System.Drawing.Point(297, 8)
-        Me.lblDMDDatesData.Size = New System.Drawing.Size(110, 20)
-        Me.lblDMDDatesData.Text = "DMD Dates Data"
+        Me.lblDMDDatesData.Location = New System.Drawing.Point(290, 8)
+        Me.lblDMDDatesData.Size = New System.Drawing.Size(60, 20)
+        Me.lblDMDDatesData.Text = ""
         Me.lblDMDDatesData.AutoSize = True
         Me.lblDMDDatesData.TabIndex = 32
         '
@@ -712,8 +712,8 @@ Partial Class FormMainMenu2
         '
         Me.lblDatabaseInformationTitle.Name = "lblDatabaseInformationTitle"
         Me.lblDatabaseInformationTitle.Location = New System.Drawing.Point(8, 8)
-        Me.lblDatabaseInformationTitle.Size = New System.Drawing.Size(194, 20)
-        Me.lblDatabaseInformationTitle.Text = "Database Information Title"
+        Me.lblDatabaseInformationTitle.Size = New System.Drawing.Size(152, 20)
+        Me.lblDatabaseInformationTitle.Text = "Database Information"
         Me.lblDatabaseInformationTitle.AutoSize = True
         Me.lblDatabaseInformationTitle.TabIndex = 33
         '
@@ -730,8 +730,8 @@ Partial Class FormMainMenu2
         '
         Me.lblNewsFeedTitle.Name = "lblNewsFeedTitle"
         Me.lblNewsFeedTitle.Dock = System.Windows.Forms.DockStyle.Top
-        Me.lblNewsFeedTitle.Size = New System.Drawing.Size(117, 20)
-        Me.lblNewsFeedTitle.Text = "News Feed Title"
+        Me.lblNewsFeedTitle.Size = New System.Drawing.Size(60, 20)
+        Me.lblNewsFeedTitle.Text = "News"
         Me.lblNewsFeedTitle.AutoSize = True
         Me.lblNewsFeedTitle.TabIndex = 35
         '
@@ -752,9 +752,9 @@ Partial Class FormMainMenu2
         'lblTitleTM
         '
         Me.lblTitleTM.Name = "lblTitleTM"
-        Me.lblTitleTM.Location = New System.Drawing.Point(78, 8)
-        Me.lblTitleTM.Size = New System.Drawing.Size(68, 20)
-        Me.lblTitleTM.Text = "Title TM"
+        Me.lblTitleTM.Location = New System.Drawing.Point(86, 8)
+        Me.lblTitleTM.Size = New System.Drawing.Size(60, 20)
+        Me.lblTitleTM.Text = "TM"
         Me.lblTitleTM.AutoSize = True
         Me.lblTitleTM.TabIndex = 37
         '
@@ -772,7 +772,7 @@ Partial Class FormMainMenu2
         'mnuFileMenu
         '
         Me.mnuFileMenu.Name = "mnuFileMenu"
-        Me.mnuFileMenu.Text = "File Menu"
+        Me.mnuFileMenu.Text = "File"
         Me.mnuFileMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCreateJob, Me.mnuCreatePCTJob, Me.mnuADM, Me.mnuCreateFixedJob, Me.mnuCreateODBCJob, Me.line1, Me.mnuOpenJob, Me.mnuOpenRecentJobs, Me.mnuFileOnline, Me.mnuSaveJob, Me.mnuSaveAsOldJob, Me.mnuMergeJob, Me.pd, Me.mnuJobWizard, Me.pd2, Me.mnuViewDatabase, Me.mnuExportDatabase, Me.mnuFileExtendedExport, Me.space_Renamed, Me.mnuCompanyInformation, Me.mnuPreferences, Me.ToolStripSeparator1, Me.mnuExit})
         '
         'mnuCreateJob
@@ -783,17 +783,17 @@ Partial Class FormMainMenu2
         'mnuADM
         '
         Me.mnuADM.Name = "mnuADM"
-        Me.mnuADM.Text = "ADM"
+        Me.mnuADM.Text = "Create Job with AddressMiner"
         '
         'mnuCreateFixedJob
         '
         Me.mnuCreateFixedJob.Name = "mnuCreateFixedJob"
-        Me.mnuCreateFixedJob.Text = "Create Fixed Job"
+        Me.mnuCreateFixedJob.Text = "Create Job from Fixed Length File"
         '
         'mnuCreateODBCJob
         '
         Me.mnuCreateODBCJob.Name = "mnuCreateODBCJob"
-        Me.mnuCreateODBCJob.Text = "Create ODBC Job"
+        Me.mnuCreateODBCJob.Text = "Create Job from ODBC Source"
         '
         'mnuOpenJob
         '
@@ -824,17 +824,17 @@ Partial Class FormMainMenu2
         'mnuJobWizardCanada
         '
         Me.mnuJobWizardCanada.Name = "mnuJobWizardCanada"
-        Me.mnuJobWizardCanada.Text = "Job Wizard Canada"
+        Me.mnuJobWizardCanada.Text = "Canada"
         '
         'mnuJobWizardUnitedStates
         '
         Me.mnuJobWizardUnitedStates.Name = "mnuJobWizardUnitedStates"
-        Me.mnuJobWizardUnitedStates.Text = "Job Wizard United States"
+        Me.mnuJobWizardUnitedStates.Text = "United States"
         '
         'mnuJobWizardRun
         '
         Me.mnuJobWizardRun.Name = "mnuJobWizardRun"
-        Me.mnuJobWizardRun.Text = "Job Wizard Run"
+        Me.mnuJobWizardRun.Text = "Run Saved Job"
         '
         'mnuViewDatabase
         '
@@ -849,7 +849,7 @@ Partial Class FormMainMenu2
         'mnuFileExtendedExport
         '
         Me.mnuFileExtendedExport.Name = "mnuFileExtendedExport"
-        Me.mnuFileExtendedExport.Text = "File Extended Export"
+        Me.mnuFileExtendedExport.Text = "Extended Export"
         '
         'mnuCompanyInformation
         '
@@ -869,13 +869,13 @@ Partial Class FormMainMenu2
         'mnuAddressmanagement
         '
         Me.mnuAddressmanagement.Name = "mnuAddressmanagement"
-        Me.mnuAddressmanagement.Text = "Addressmanagement"
+        Me.mnuAddressmanagement.Text = "Address Management"
         Me.mnuAddressmanagement.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCorrectionValidation, Me.mnuValidation, Me.mnuValidationReport, Me.mnuCASSForm, Me.mnuAddMgtUnCorrect, Me.ToolStripSeparator2, Me.mnuPriorityDupe, Me.mnuUpperLower, Me.mnuValidGenderization, Me.mnuDemographics, Me.mnuAddressmanagementPCT, Me.mnuFilterMailing, Me.mnuSplitDatabase, Me.mnuObscenityExtraction, Me.ToolStripSeparator6, Me.mnuEmailValidation, Me.mnuPhoneValidation})
         '
         'mnuCorrectionValidation
         '
         Me.mnuCorrectionValidation.Name = "mnuCorrectionValidation"
-        Me.mnuCorrectionValidation.Text = "Correction Validation"
+        Me.mnuCorrectionValidation.Text = "Correction and Validation"
         '
         'mnuValidation
         '
@@ -895,12 +895,12 @@ Partial Class FormMainMenu2
         'mnuAddMgtUnCorrect
         '
         Me.mnuAddMgtUnCorrect.Name = "mnuAddMgtUnCorrect"
-        Me.mnuAddMgtUnCorrect.Text = "Add Mgt Un Correct"
+        Me.mnuAddMgtUnCorrect.Text = "Undo Correction"
         '
         'mnuPriorityDupe
         '
         Me.mnuPriorityDupe.Name = "mnuPriorityDupe"
-        Me.mnuPriorityDupe.Text = "Priority Dupe"
+        Me.mnuPriorityDupe.Text = "Duplicates"
         '
         'mnuDemographics
         '
@@ -910,17 +910,17 @@ Partial Class FormMainMenu2
         'mnuUpperLower
         '
         Me.mnuUpperLower.Name = "mnuUpperLower"
-        Me.mnuUpperLower.Text = "Upper Lower"
+        Me.mnuUpperLower.Text = "Upper Lower Case"
         '
         'mnuAddressmanagementPCT
         '
         Me.mnuAddressmanagementPCT.Name = "mnuAddressmanagementPCT"
-        Me.mnuAddressmanagementPCT.Text = "Addressmanagement PCT"
+        Me.mnuAddressmanagementPCT.Text = "Precision Targeter"
         '
         'mnuValidGenderization
         '
         Me.mnuValidGenderization.Name = "mnuValidGenderization"
-        Me.mnuValidGenderization.Text = "Valid Genderization"
+        Me.mnuValidGenderization.Text = "Genderization"
         '
         'mnuFilterMailing
         '
@@ -946,12 +946,12 @@ Partial Class FormMainMenu2
         'mnuLookupAddress
         '
         Me.mnuLookupAddress.Name = "mnuLookupAddress"
-        Me.mnuLookupAddress.Text = "Lookup Address"
+        Me.mnuLookupAddress.Text = "Canadian Address Lookup"
         '
         'mnuAddressLookUpUS
         '
         Me.mnuAddressLookUpUS.Name = "mnuAddressLookUpUS"
-        Me.mnuAddressLookUpUS.Text = "Address Look Up US"
+        Me.mnuAddressLookUpUS.Text = "US Address Lookup"
         '
         'mnuMoveUpdate
         '
@@ -962,200 +962,200 @@ Partial Class FormMainMenu2
         'mnuMoveUpdateProcess
         '
         Me.mnuMoveUpdateProcess.Name = "mnuMoveUpdateProcess"
-        Me.mnuMoveUpdateProcess.Text = "Move Update Process"
+        Me.mnuMoveUpdateProcess.Text = "Process"
         Me.mnuMoveUpdateProcess.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateCMAOnly, Me.mnuMoveUpdateCDLOnly})
         '
         'mnuMoveUpdateCMAOnly
         '
         Me.mnuMoveUpdateCMAOnly.Name = "mnuMoveUpdateCMAOnly"
-        Me.mnuMoveUpdateCMAOnly.Text = "Move Update CMA Only"
+        Me.mnuMoveUpdateCMAOnly.Text = "CMA Only"
         '
         'mnuMoveUpdateCDLOnly
         '
         Me.mnuMoveUpdateCDLOnly.Name = "mnuMoveUpdateCDLOnly"
-        Me.mnuMoveUpdateCDLOnly.Text = "Move Update CDL Only"
+        Me.mnuMoveUpdateCDLOnly.Text = "CDL Only"
         '
         'mnuMoveUpdateExport
         '
         Me.mnuMoveUpdateExport.Name = "mnuMoveUpdateExport"
-        Me.mnuMoveUpdateExport.Text = "Move Update Export"
+        Me.mnuMoveUpdateExport.Text = "Export"
         Me.mnuMoveUpdateExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateExportAudit, Me.mnuMoveUpdateExportDatabase})
         '
         'mnuMoveUpdateExportAudit
         '
         Me.mnuMoveUpdateExportAudit.Name = "mnuMoveUpdateExportAudit"
-        Me.mnuMoveUpdateExportAudit.Text = "Move Update Export Audit"
+        Me.mnuMoveUpdateExportAudit.Text = "Audit"
         '
         'mnuMoveUpdateExportDatabase
         '
         Me.mnuMoveUpdateExportDatabase.Name = "mnuMoveUpdateExportDatabase"
-        Me.mnuMoveUpdateExportDatabase.Text = "Move Update Export Database"
+        Me.mnuMoveUpdateExportDatabase.Text = "Database"
         '
         'mnuMoveUpdateview
         '
         Me.mnuMoveUpdateview.Name = "mnuMoveUpdateview"
-        Me.mnuMoveUpdateview.Text = "Move Updateview"
+        Me.mnuMoveUpdateview.Text = "View"
         '
         'mnuMoveUpdateReports
         '
         Me.mnuMoveUpdateReports.Name = "mnuMoveUpdateReports"
-        Me.mnuMoveUpdateReports.Text = "Move Update Reports"
+        Me.mnuMoveUpdateReports.Text = "Reports"
         Me.mnuMoveUpdateReports.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateReportsTransaction, Me.mnuMoveUpdateReportsMatchessummary, Me.mnuMoveUpdateReportsCountsbykey, Me.mnuMoveUpdateReportsEffectivemovedatedistribution, Me.mnuMoveUpdateReportsFootnote, Me.mnuMoveUpdateReportsMatchesbystate, Me.mnuMoveUpdateReportsMovetypebymonth, Me.mnuMoveUpdateReportsMovesbygenderandmonth, Me.mnuMoveUpdateReportsMoveswithinstate, Me.mnuMoveUpdateReportsNationaldeliveryindex, Me.mnuMoveUpdateReportsSummarybykey})
         '
         'lblMergedFilesHeader
         '
         Me.lblMergedFilesHeader.Name = "lblMergedFilesHeader"
-        Me.lblMergedFilesHeader.Location = New System.Drawing.Point(492, 64)
-        Me.lblMergedFilesHeader.Size = New System.Drawing.Size(145, 20)
-        Me.lblMergedFilesHeader.Text = "Merged Files Header"
+        Me.lblMergedFilesHeader.Location = New System.Drawing.Point(198, 70)
+        Me.lblMergedFilesHeader.Size = New System.Drawing.Size(96, 20)
+        Me.lblMergedFilesHeader.Text = "Merged Files"
         Me.lblMergedFilesHeader.AutoSize = True
         Me.lblMergedFilesHeader.TabIndex = 39
         '
         'lblSortedRecordCount
         '
         Me.lblSortedRecordCount.Name = "lblSortedRecordCount"
-        Me.lblSortedRecordCount.Location = New System.Drawing.Point(621, 64)
-        Me.lblSortedRecordCount.Size = New System.Drawing.Size(145, 20)
-        Me.lblSortedRecordCount.Text = "Sorted Record Count"
+        Me.lblSortedRecordCount.Location = New System.Drawing.Point(248, 64)
+        Me.lblSortedRecordCount.Size = New System.Drawing.Size(60, 20)
+        Me.lblSortedRecordCount.Text = "0"
         Me.lblSortedRecordCount.AutoSize = True
         Me.lblSortedRecordCount.TabIndex = 40
         '
         'lblSortedCountWord
         '
         Me.lblSortedCountWord.Name = "lblSortedCountWord"
-        Me.lblSortedCountWord.Location = New System.Drawing.Point(480, 64)
-        Me.lblSortedCountWord.Size = New System.Drawing.Size(131, 20)
-        Me.lblSortedCountWord.Text = "Sorted Count Word"
+        Me.lblSortedCountWord.Location = New System.Drawing.Point(177, 64)
+        Me.lblSortedCountWord.Size = New System.Drawing.Size(61, 20)
+        Me.lblSortedCountWord.Text = "Sorted:"
         Me.lblSortedCountWord.AutoSize = True
         Me.lblSortedCountWord.TabIndex = 41
         '
         'mnuMoveUpdateReportsTransaction
         '
         Me.mnuMoveUpdateReportsTransaction.Name = "mnuMoveUpdateReportsTransaction"
-        Me.mnuMoveUpdateReportsTransaction.Text = "Move Update Reports Transaction"
+        Me.mnuMoveUpdateReportsTransaction.Text = "Transaction"
         '
         'mnuMoveUpdateReportsMatchessummary
         '
         Me.mnuMoveUpdateReportsMatchessummary.Name = "mnuMoveUpdateReportsMatchessummary"
-        Me.mnuMoveUpdateReportsMatchessummary.Text = "Move Update Reports Matchessummary"
+        Me.mnuMoveUpdateReportsMatchessummary.Text = "Matches Summary"
         '
         'mnuMoveUpdateReportsCountsbykey
         '
         Me.mnuMoveUpdateReportsCountsbykey.Name = "mnuMoveUpdateReportsCountsbykey"
-        Me.mnuMoveUpdateReportsCountsbykey.Text = "Move Update Reports Countsbykey"
+        Me.mnuMoveUpdateReportsCountsbykey.Text = "Counts by Key"
         '
         'mnuMoveUpdateReportsEffectivemovedatedistribution
         '
         Me.mnuMoveUpdateReportsEffectivemovedatedistribution.Name = "mnuMoveUpdateReportsEffectivemovedatedistribution"
-        Me.mnuMoveUpdateReportsEffectivemovedatedistribution.Text = "Move Update Reports Effectivemovedatedistribution"
+        Me.mnuMoveUpdateReportsEffectivemovedatedistribution.Text = "Effective Move Date Distribution"
         '
         'mnuMoveUpdateReportsFootnote
         '
         Me.mnuMoveUpdateReportsFootnote.Name = "mnuMoveUpdateReportsFootnote"
-        Me.mnuMoveUpdateReportsFootnote.Text = "Move Update Reports Footnote"
+        Me.mnuMoveUpdateReportsFootnote.Text = "Footnote"
         '
         'mnuMoveUpdateReportsMatchesbystate
         '
         Me.mnuMoveUpdateReportsMatchesbystate.Name = "mnuMoveUpdateReportsMatchesbystate"
-        Me.mnuMoveUpdateReportsMatchesbystate.Text = "Move Update Reports Matchesbystate"
+        Me.mnuMoveUpdateReportsMatchesbystate.Text = "Matches by State"
         '
         'mnuMoveUpdateReportsMovetypebymonth
         '
         Me.mnuMoveUpdateReportsMovetypebymonth.Name = "mnuMoveUpdateReportsMovetypebymonth"
-        Me.mnuMoveUpdateReportsMovetypebymonth.Text = "Move Update Reports Movetypebymonth"
+        Me.mnuMoveUpdateReportsMovetypebymonth.Text = "Move Type by Month"
         '
         'mnuMoveUpdateReportsMovesbygenderandmonth
         '
         Me.mnuMoveUpdateReportsMovesbygenderandmonth.Name = "mnuMoveUpdateReportsMovesbygenderandmonth"
-        Me.mnuMoveUpdateReportsMovesbygenderandmonth.Text = "Move Update Reports Movesbygenderandmonth"
+        Me.mnuMoveUpdateReportsMovesbygenderandmonth.Text = "Moves by Gender and Month"
         '
         'mnuMoveUpdateReportsMoveswithinstate
         '
         Me.mnuMoveUpdateReportsMoveswithinstate.Name = "mnuMoveUpdateReportsMoveswithinstate"
-        Me.mnuMoveUpdateReportsMoveswithinstate.Text = "Move Update Reports Moveswithinstate"
+        Me.mnuMoveUpdateReportsMoveswithinstate.Text = "Moves within State"
         '
         'mnuMoveUpdateReportsNationaldeliveryindex
         '
         Me.mnuMoveUpdateReportsNationaldeliveryindex.Name = "mnuMoveUpdateReportsNationaldeliveryindex"
-        Me.mnuMoveUpdateReportsNationaldeliveryindex.Text = "Move Update Reports Nationaldeliveryindex"
+        Me.mnuMoveUpdateReportsNationaldeliveryindex.Text = "National Delivery Index"
         '
         'mnuMoveUpdateReportsSummarybykey
         '
         Me.mnuMoveUpdateReportsSummarybykey.Name = "mnuMoveUpdateReportsSummarybykey"
-        Me.mnuMoveUpdateReportsSummarybykey.Text = "Move Update Reports Summarybykey"
+        Me.mnuMoveUpdateReportsSummarybykey.Text = "Summary by Key"
         '
         'mnuMoveUpdateundo
         '
         Me.mnuMoveUpdateundo.Name = "mnuMoveUpdateundo"
-        Me.mnuMoveUpdateundo.Text = "Move Updateundo"
+        Me.mnuMoveUpdateundo.Text = "Undo"
         '
         'mnuMoveUpdateAccountStatus
         '
         Me.mnuMoveUpdateAccountStatus.Name = "mnuMoveUpdateAccountStatus"
-        Me.mnuMoveUpdateAccountStatus.Text = "Move Update Account Status"
+        Me.mnuMoveUpdateAccountStatus.Text = "Account Status"
         '
         'mnuMoveUpdateActivity
         '
         Me.mnuMoveUpdateActivity.Name = "mnuMoveUpdateActivity"
-        Me.mnuMoveUpdateActivity.Text = "Move Update Activity"
+        Me.mnuMoveUpdateActivity.Text = "Activity"
         Me.mnuMoveUpdateActivity.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateActivityCA, Me.mnuMoveUpdateActivityUS})
         '
         'mnuMoveUpdateActivityCA
         '
         Me.mnuMoveUpdateActivityCA.Name = "mnuMoveUpdateActivityCA"
-        Me.mnuMoveUpdateActivityCA.Text = "Move Update Activity CA"
+        Me.mnuMoveUpdateActivityCA.Text = "Canada"
         Me.mnuMoveUpdateActivityCA.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateActivityCASummary, Me.mnuMoveUpdateActivityCA1Month, Me.mnuMoveUpdateActivityCA3Month, Me.mnuMoveUpdateActicityCA1Year})
         '
         'mnuMoveUpdateActivityCASummary
         '
         Me.mnuMoveUpdateActivityCASummary.Name = "mnuMoveUpdateActivityCASummary"
-        Me.mnuMoveUpdateActivityCASummary.Text = "Move Update Activity CA Summary"
+        Me.mnuMoveUpdateActivityCASummary.Text = "Summary"
         '
         'mnuMoveUpdateActivityCA1Month
         '
         Me.mnuMoveUpdateActivityCA1Month.Name = "mnuMoveUpdateActivityCA1Month"
-        Me.mnuMoveUpdateActivityCA1Month.Text = "Move Update Activity CA1 Month"
+        Me.mnuMoveUpdateActivityCA1Month.Text = "1 Month"
         '
         'mnuMoveUpdateActivityCA3Month
         '
         Me.mnuMoveUpdateActivityCA3Month.Name = "mnuMoveUpdateActivityCA3Month"
-        Me.mnuMoveUpdateActivityCA3Month.Text = "Move Update Activity CA3 Month"
+        Me.mnuMoveUpdateActivityCA3Month.Text = "3 Months"
         '
         'mnuMoveUpdateActicityCA1Year
         '
         Me.mnuMoveUpdateActicityCA1Year.Name = "mnuMoveUpdateActicityCA1Year"
-        Me.mnuMoveUpdateActicityCA1Year.Text = "Move Update Acticity CA1 Year"
+        Me.mnuMoveUpdateActicityCA1Year.Text = "1 Year"
         '
         'mnuMoveUpdateActivityUS
         '
         Me.mnuMoveUpdateActivityUS.Name = "mnuMoveUpdateActivityUS"
-        Me.mnuMoveUpdateActivityUS.Text = "Move Update Activity US"
+        Me.mnuMoveUpdateActivityUS.Text = "United States"
         Me.mnuMoveUpdateActivityUS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMoveUpdateActivityUSSummary, Me.mnuMoveUpdateActivityUS1Month, Me.mnuMoveUpdateActivityUS3Month, Me.mnuMoveUpdateActicityUS1Year})
         '
         'mnuMoveUpdateActivityUSSummary
         '
         Me.mnuMoveUpdateActivityUSSummary.Name = "mnuMoveUpdateActivityUSSummary"
-        Me.mnuMoveUpdateActivityUSSummary.Text = "Move Update Activity US Summary"
+        Me.mnuMoveUpdateActivityUSSummary.Text = "Summary"
         '
         'mnuMoveUpdateActivityUS1Month
         '
         Me.mnuMoveUpdateActivityUS1Month.Name = "mnuMoveUpdateActivityUS1Month"
-        Me.mnuMoveUpdateActivityUS1Month.Text = "Move Update Activity US1 Month"
+        Me.mnuMoveUpdateActivityUS1Month.Text = "1 Month"
         '
         'mnuMoveUpdateActivityUS3Month
         '
         Me.mnuMoveUpdateActivityUS3Month.Name = "mnuMoveUpdateActivityUS3Month"
-        Me.mnuMoveUpdateActivityUS3Month.Text = "Move Update Activity US3 Month"
+        Me.mnuMoveUpdateActivityUS3Month.Text = "3 Months"
         '
         'mnuMoveUpdateActicityUS1Year
         '
         Me.mnuMoveUpdateActicityUS1Year.Name = "mnuMoveUpdateActicityUS1Year"
-        Me.mnuMoveUpdateActicityUS1Year.Text = "Move Update Acticity US1 Year"
+        Me.mnuMoveUpdateActicityUS1Year.Text = "1 Year"
         '
         'mnuMoveUpdateOrderForm
         '
         Me.mnuMoveUpdateOrderForm.Name = "mnuMoveUpdateOrderForm"
-        Me.mnuMoveUpdateOrderForm.Text = "Move Update Order Form"
+        Me.mnuMoveUpdateOrderForm.Text = "Order Form"
         '
         'mnuGeocoding
         '
@@ -1166,12 +1166,12 @@ Partial Class FormMainMenu2
         'mnuGeocodingRun
         '
         Me.mnuGeocodingRun.Name = "mnuGeocodingRun"
-        Me.mnuGeocodingRun.Text = "Geocoding Run"
+        Me.mnuGeocodingRun.Text = "Run"
         '
         'mnuMachineableAddon
         '
         Me.mnuMachineableAddon.Name = "mnuMachineableAddon"
-        Me.mnuMachineableAddon.Text = "Machineable Addon"
+        Me.mnuMachineableAddon.Text = "Machineable Add-on"
         '
         'mnuPresort
         '
@@ -1187,7 +1187,7 @@ Partial Class FormMainMenu2
         'mnuUnSort
         '
         Me.mnuUnSort.Name = "mnuUnSort"
-        Me.mnuUnSort.Text = "Un Sort"
+        Me.mnuUnSort.Text = "Unsort"
         '
         'mnuPrintAllLabels
         '
@@ -1198,22 +1198,22 @@ Partial Class FormMainMenu2
         'mnuPrintAllLabelsNewLables
         '
         Me.mnuPrintAllLabelsNewLables.Name = "mnuPrintAllLabelsNewLables"
-        Me.mnuPrintAllLabelsNewLables.Text = "Print All Labels New Lables"
+        Me.mnuPrintAllLabelsNewLables.Text = "New Labels"
         '
         'mnuPrintAllLabelsNewLablesStackable
         '
         Me.mnuPrintAllLabelsNewLablesStackable.Name = "mnuPrintAllLabelsNewLablesStackable"
-        Me.mnuPrintAllLabelsNewLablesStackable.Text = "Print All Labels New Lables Stackable"
+        Me.mnuPrintAllLabelsNewLablesStackable.Text = "New Labels Stackable"
         '
         'mnuExportLabelsToDatabase
         '
         Me.mnuExportLabelsToDatabase.Name = "mnuExportLabelsToDatabase"
-        Me.mnuExportLabelsToDatabase.Text = "Export Labels To Database"
+        Me.mnuExportLabelsToDatabase.Text = "Export Labels to Database"
         '
         'mnuUSContainer
         '
         Me.mnuUSContainer.Name = "mnuUSContainer"
-        Me.mnuUSContainer.Text = "US Container"
+        Me.mnuUSContainer.Text = "Tray and Sack Labels"
         '
         'mnuContainerBagLabels
         '
@@ -1224,59 +1224,59 @@ Partial Class FormMainMenu2
         'mnuContainersNewLabels
         '
         Me.mnuContainersNewLabels.Name = "mnuContainersNewLabels"
-        Me.mnuContainersNewLabels.Text = "Containers New Labels"
+        Me.mnuContainersNewLabels.Text = "Standard Letter (4/pg)"
         '
         'mnuContainersNewLabelsStackable
         '
         Me.mnuContainersNewLabelsStackable.Name = "mnuContainersNewLabelsStackable"
-        Me.mnuContainersNewLabelsStackable.Text = "Containers New Labels Stackable"
+        Me.mnuContainersNewLabelsStackable.Text = "Stackable Letter (4/pg)"
         '
         'mnuPresortContainerStandardLegal
         '
         Me.mnuPresortContainerStandardLegal.Name = "mnuPresortContainerStandardLegal"
-        Me.mnuPresortContainerStandardLegal.Text = "Presort Container Standard Legal"
+        Me.mnuPresortContainerStandardLegal.Text = "Standard Legal (6/pg)"
         '
         'mnuPresortContainerStackableLegal
         '
         Me.mnuPresortContainerStackableLegal.Name = "mnuPresortContainerStackableLegal"
-        Me.mnuPresortContainerStackableLegal.Text = "Presort Container Stackable Legal"
+        Me.mnuPresortContainerStackableLegal.Text = "Stackable Legal (6/pg)"
         '
         'mnuUSPackageLabel
         '
         Me.mnuUSPackageLabel.Name = "mnuUSPackageLabel"
-        Me.mnuUSPackageLabel.Text = "US Package Label"
+        Me.mnuUSPackageLabel.Text = "Package Labels"
         '
         'mnuBundleLables
         '
         Me.mnuBundleLables.Name = "mnuBundleLables"
-        Me.mnuBundleLables.Text = "Bundle Lables"
+        Me.mnuBundleLables.Text = "Bundle Labels"
         Me.mnuBundleLables.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBundleNewLabels, Me.mnuBundleNewLabelsStackable})
         '
         'mnuBundleNewLabels
         '
         Me.mnuBundleNewLabels.Name = "mnuBundleNewLabels"
-        Me.mnuBundleNewLabels.Text = "Bundle New Labels"
+        Me.mnuBundleNewLabels.Text = "New Labels"
         '
         'mnuBundleNewLabelsStackable
         '
         Me.mnuBundleNewLabelsStackable.Name = "mnuBundleNewLabelsStackable"
-        Me.mnuBundleNewLabelsStackable.Text = "Bundle New Labels Stackable"
+        Me.mnuBundleNewLabelsStackable.Text = "New Labels Stackable"
         '
         'mnuMonoPalletLabels
         '
         Me.mnuMonoPalletLabels.Name = "mnuMonoPalletLabels"
-        Me.mnuMonoPalletLabels.Text = "Mono Pallet Labels"
+        Me.mnuMonoPalletLabels.Text = "Pallet Labels"
         Me.mnuMonoPalletLabels.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPalletStandard, Me.mnuPalletLegalSize})
         '
         'mnuPalletStandard
         '
         Me.mnuPalletStandard.Name = "mnuPalletStandard"
-        Me.mnuPalletStandard.Text = "Pallet Standard"
+        Me.mnuPalletStandard.Text = "Standard"
         '
         'mnuPalletLegalSize
         '
         Me.mnuPalletLegalSize.Name = "mnuPalletLegalSize"
-        Me.mnuPalletLegalSize.Text = "Pallet Legal Size"
+        Me.mnuPalletLegalSize.Text = "Legal Size"
         '
         'mnuPrintAllReports
         '
@@ -1286,49 +1286,49 @@ Partial Class FormMainMenu2
         'mnuValidationReport2
         '
         Me.mnuValidationReport2.Name = "mnuValidationReport2"
-        Me.mnuValidationReport2.Text = "Validation Report2"
+        Me.mnuValidationReport2.Text = "Validation Report"
         '
         'mnuStatementofMailing
         '
         Me.mnuStatementofMailing.Name = "mnuStatementofMailing"
-        Me.mnuStatementofMailing.Text = "Statementof Mailing"
+        Me.mnuStatementofMailing.Text = "Statement of Mailing"
         '
         'mnuCAStatementOfMailing
         '
         Me.mnuCAStatementOfMailing.Name = "mnuCAStatementOfMailing"
-        Me.mnuCAStatementOfMailing.Text = "CA Statement Of Mailing"
+        Me.mnuCAStatementOfMailing.Text = "Statement of Mailing"
         Me.mnuCAStatementOfMailing.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCASom, Me.mnuCaSomOld})
         '
         'mnuCASom
         '
         Me.mnuCASom.Name = "mnuCASom"
-        Me.mnuCASom.Text = "CA Som"
+        Me.mnuCASom.Text = "Statement of Mailing"
         '
         'mnuCaSomOld
         '
         Me.mnuCaSomOld.Name = "mnuCaSomOld"
-        Me.mnuCaSomOld.Text = "Ca Som Old"
+        Me.mnuCaSomOld.Text = "Statement of Mailing (Text)"
         '
         'mnuPresortUSQualReports
         '
         Me.mnuPresortUSQualReports.Name = "mnuPresortUSQualReports"
-        Me.mnuPresortUSQualReports.Text = "Presort US Qual Reports"
+        Me.mnuPresortUSQualReports.Text = "Qualification Reports"
         Me.mnuPresortUSQualReports.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPresortReportsQualification, Me.mnuPresortReportProduction})
         '
         'mnuPresortReportsQualification
         '
         Me.mnuPresortReportsQualification.Name = "mnuPresortReportsQualification"
-        Me.mnuPresortReportsQualification.Text = "Presort Reports Qualification"
+        Me.mnuPresortReportsQualification.Text = "Qualification"
         '
         'mnuPresortReportProduction
         '
         Me.mnuPresortReportProduction.Name = "mnuPresortReportProduction"
-        Me.mnuPresortReportProduction.Text = "Presort Report Production"
+        Me.mnuPresortReportProduction.Text = "Production"
         '
         'mnuBagandBundle
         '
         Me.mnuBagandBundle.Name = "mnuBagandBundle"
-        Me.mnuBagandBundle.Text = "Bagand Bundle"
+        Me.mnuBagandBundle.Text = "Container and Bundle Report"
         Me.mnuBagandBundle.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PDFToolStripMenuItem, Me.TextToolStripMenuItem})
         '
         'mnuDeliveryOfficeVolumeSummary
@@ -1340,12 +1340,12 @@ Partial Class FormMainMenu2
         'mnuPostageStatementFax
         '
         Me.mnuPostageStatementFax.Name = "mnuPostageStatementFax"
-        Me.mnuPostageStatementFax.Text = "Postage Statement Fax"
+        Me.mnuPostageStatementFax.Text = "Postage Statement"
         '
         'mnuPresortOutsideCountyReports
         '
         Me.mnuPresortOutsideCountyReports.Name = "mnuPresortOutsideCountyReports"
-        Me.mnuPresortOutsideCountyReports.Text = "Presort Outside County Reports"
+        Me.mnuPresortOutsideCountyReports.Text = "Outside County Reports"
         '
         'mnuPartialMailing
         '
@@ -1361,38 +1361,38 @@ Partial Class FormMainMenu2
         'mnuSortMailingPlanXML
         '
         Me.mnuSortMailingPlanXML.Name = "mnuSortMailingPlanXML"
-        Me.mnuSortMailingPlanXML.Text = "Sort Mailing Plan XML"
+        Me.mnuSortMailingPlanXML.Text = "Uncompressed (.xml/.txt)"
         '
         'mnuSortMailingPlanZip
         '
         Me.mnuSortMailingPlanZip.Name = "mnuSortMailingPlanZip"
-        Me.mnuSortMailingPlanZip.Text = "Sort Mailing Plan Zip"
+        Me.mnuSortMailingPlanZip.Text = "Compressed (.zip)"
         '
         'mnuPresortElectronicfiles
         '
         Me.mnuPresortElectronicfiles.Name = "mnuPresortElectronicfiles"
-        Me.mnuPresortElectronicfiles.Text = "Presort Electronicfiles"
+        Me.mnuPresortElectronicfiles.Text = "Electronic Files"
         Me.mnuPresortElectronicfiles.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPresortElectronicfilesEST, Me.mnuPresortElectronicfilesHyphen, Me.mnuPresortElectronicfilesPDX, Me.mnuPresortElectronicfilesSSF, Me.mnuPresortElectronicfilesMaildat})
         '
         'mnuPresortElectronicfilesEST
         '
         Me.mnuPresortElectronicfilesEST.Name = "mnuPresortElectronicfilesEST"
-        Me.mnuPresortElectronicfilesEST.Text = "Presort Electronicfiles EST"
+        Me.mnuPresortElectronicfilesEST.Text = "eST"
         '
         'mnuPresortElectronicfilesPDX
         '
         Me.mnuPresortElectronicfilesPDX.Name = "mnuPresortElectronicfilesPDX"
-        Me.mnuPresortElectronicfilesPDX.Text = "Presort Electronicfiles PDX"
+        Me.mnuPresortElectronicfilesPDX.Text = "PDX"
         '
         'mnuPresortElectronicfilesSSF
         '
         Me.mnuPresortElectronicfilesSSF.Name = "mnuPresortElectronicfilesSSF"
-        Me.mnuPresortElectronicfilesSSF.Text = "Presort Electronicfiles SSF"
+        Me.mnuPresortElectronicfilesSSF.Text = "Shipping Services File"
         '
         'mnuPresortElectronicfilesMaildat
         '
         Me.mnuPresortElectronicfilesMaildat.Name = "mnuPresortElectronicfilesMaildat"
-        Me.mnuPresortElectronicfilesMaildat.Text = "Presort Electronicfiles Maildat"
+        Me.mnuPresortElectronicfilesMaildat.Text = "Mail.dat"
         '
         'mnuPrint
         '
@@ -1403,22 +1403,22 @@ Partial Class FormMainMenu2
         'mnuLetterLables
         '
         Me.mnuLetterLables.Name = "mnuLetterLables"
-        Me.mnuLetterLables.Text = "Letter Lables"
+        Me.mnuLetterLables.Text = "Letter Labels"
         '
         'mnuWindowsPrint
         '
         Me.mnuWindowsPrint.Name = "mnuWindowsPrint"
-        Me.mnuWindowsPrint.Text = "Windows Print"
+        Me.mnuWindowsPrint.Text = "Windows Labels"
         '
         'mnuDOSPrint
         '
         Me.mnuDOSPrint.Name = "mnuDOSPrint"
-        Me.mnuDOSPrint.Text = "DOS Print"
+        Me.mnuDOSPrint.Text = "DOS Labels"
         '
         'mnuiEnvelope
         '
         Me.mnuiEnvelope.Name = "mnuiEnvelope"
-        Me.mnuiEnvelope.Text = "i Envelope"
+        Me.mnuiEnvelope.Text = "iEnvelope"
         '
         'mnuTools
         '
@@ -1429,22 +1429,22 @@ Partial Class FormMainMenu2
         'mnuToolsEDIMB
         '
         Me.mnuToolsEDIMB.Name = "mnuToolsEDIMB"
-        Me.mnuToolsEDIMB.Text = "Tools EDIMB"
+        Me.mnuToolsEDIMB.Text = "Encode IMb"
         '
         'mnuToolsAcronyms
         '
         Me.mnuToolsAcronyms.Name = "mnuToolsAcronyms"
-        Me.mnuToolsAcronyms.Text = "Tools Acronyms"
+        Me.mnuToolsAcronyms.Text = "Acronyms"
         '
         'mnuToolsUserAcronyms
         '
         Me.mnuToolsUserAcronyms.Name = "mnuToolsUserAcronyms"
-        Me.mnuToolsUserAcronyms.Text = "Tools User Acronyms"
+        Me.mnuToolsUserAcronyms.Text = "User Acronyms"
         '
         'mnuToolsGender
         '
         Me.mnuToolsGender.Name = "mnuToolsGender"
-        Me.mnuToolsGender.Text = "Tools Gender"
+        Me.mnuToolsGender.Text = "Gender"
         '
         'mnuUserGender
         '
@@ -1454,55 +1454,55 @@ Partial Class FormMainMenu2
         'mnuToolsQRC
         '
         Me.mnuToolsQRC.Name = "mnuToolsQRC"
-        Me.mnuToolsQRC.Text = "Tools QRC"
+        Me.mnuToolsQRC.Text = "QR Codes"
         Me.mnuToolsQRC.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuToolsQRCCreate, Me.mnuToolsQRCEncoder, Me.mnuToolsQRCReports, Me.mnuToolsQRCAllReports})
         '
         'mnuToolsQRCCreate
         '
         Me.mnuToolsQRCCreate.Name = "mnuToolsQRCCreate"
-        Me.mnuToolsQRCCreate.Text = "Tools QRC Create"
+        Me.mnuToolsQRCCreate.Text = "Create"
         '
         'mnuToolsQRCReports
         '
         Me.mnuToolsQRCReports.Name = "mnuToolsQRCReports"
-        Me.mnuToolsQRCReports.Text = "Tools QRC Reports"
+        Me.mnuToolsQRCReports.Text = "Reports"
         '
         'mnuToolsQRCEncoder
         '
         Me.mnuToolsQRCEncoder.Name = "mnuToolsQRCEncoder"
-        Me.mnuToolsQRCEncoder.Text = "Tools QRC Encoder"
+        Me.mnuToolsQRCEncoder.Text = "Encoder"
         '
         'mnuPostalRatesView
         '
         Me.mnuPostalRatesView.Name = "mnuPostalRatesView"
-        Me.mnuPostalRatesView.Text = "Postal Rates View"
+        Me.mnuPostalRatesView.Text = "Postal Rates"
         Me.mnuPostalRatesView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPostalRates, Me.mnuViewPostalRatesUS})
         '
         'mnuPostalRates
         '
         Me.mnuPostalRates.Name = "mnuPostalRates"
-        Me.mnuPostalRates.Text = "Postal Rates"
+        Me.mnuPostalRates.Text = "Canada Post"
         Me.mnuPostalRates.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LetterMailToolStripMenuItem, Me.PersonalizedMailToolStripMenuItem, Me.PublicationMailToolStripMenuItem, Me.ALLToolStripMenuItem})
         '
         'mnuViewPostalRatesUS
         '
         Me.mnuViewPostalRatesUS.Name = "mnuViewPostalRatesUS"
-        Me.mnuViewPostalRatesUS.Text = "View Postal Rates US"
+        Me.mnuViewPostalRatesUS.Text = "USPS"
         '
         'mnuToolsiFuse
         '
         Me.mnuToolsiFuse.Name = "mnuToolsiFuse"
-        Me.mnuToolsiFuse.Text = "Toolsi Fuse"
+        Me.mnuToolsiFuse.Text = "iFuse"
         '
         'mnuDownload
         '
         Me.mnuDownload.Name = "mnuDownload"
-        Me.mnuDownload.Text = "Download"
+        Me.mnuDownload.Text = "Download Updates"
         '
         'mnuHelpBar
         '
         Me.mnuHelpBar.Name = "mnuHelpBar"
-        Me.mnuHelpBar.Text = "Help Bar"
+        Me.mnuHelpBar.Text = "Help"
         Me.mnuHelpBar.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuHelp, Me.ToolStripSeparator3, Me.mnuEmailSupport, Me.EmailSupportToolStripMenuItem, Me.RemoteSupportToolStripMenuItem, Me.mnuHelpRemoteSupport, Me.EmailSuggestionsToolStripMenuItem, Me.ToolStripSeparator4, Me.mnuVersion, Me.mnuAboutHyphen, Me.mnuAbout})
         '
         'mnuHelp
@@ -1514,7 +1514,7 @@ Partial Class FormMainMenu2
         'mnuHelpContent
         '
         Me.mnuHelpContent.Name = "mnuHelpContent"
-        Me.mnuHelpContent.Text = "Help Content"
+        Me.mnuHelpContent.Text = "Contents"
         '
         'mnuNewsletter
         '
@@ -1529,7 +1529,7 @@ Partial Class FormMainMenu2
         'mnuHelpRemoteSupport
         '
         Me.mnuHelpRemoteSupport.Name = "mnuHelpRemoteSupport"
-        Me.mnuHelpRemoteSupport.Text = "Help Remote Support"
+        Me.mnuHelpRemoteSupport.Text = "Remote Support"
         '
         'mnuVersion
         '
@@ -1544,7 +1544,7 @@ Partial Class FormMainMenu2
         'LetterMailToolStripMenuItem
         '
         Me.LetterMailToolStripMenuItem.Name = "LetterMailToolStripMenuItem"
-        Me.LetterMailToolStripMenuItem.Text = "Letter Mail"
+        Me.LetterMailToolStripMenuItem.Text = "Lettermail"
         '
         'PersonalizedMailToolStripMenuItem
         '
@@ -1554,17 +1554,17 @@ Partial Class FormMainMenu2
         'PublicationMailToolStripMenuItem
         '
         Me.PublicationMailToolStripMenuItem.Name = "PublicationMailToolStripMenuItem"
-        Me.PublicationMailToolStripMenuItem.Text = "Publication Mail"
+        Me.PublicationMailToolStripMenuItem.Text = "Publications Mail"
         '
         'ALLToolStripMenuItem
         '
         Me.ALLToolStripMenuItem.Name = "ALLToolStripMenuItem"
-        Me.ALLToolStripMenuItem.Text = "ALL"
+        Me.ALLToolStripMenuItem.Text = "All"
         '
         'mnuCreatePCTJob
         '
         Me.mnuCreatePCTJob.Name = "mnuCreatePCTJob"
-        Me.mnuCreatePCTJob.Text = "Create PCT Job"
+        Me.mnuCreatePCTJob.Text = "Create Job from Precision Targeter File"
         Me.mnuCreatePCTJob.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPCTFileCPC, Me.mnuPCTFileNighbourhood})
         '
         'EmailSuggestionsToolStripMenuItem
@@ -1575,28 +1575,28 @@ Partial Class FormMainMenu2
         'mnuIconGear
         '
         Me.mnuIconGear.Name = "mnuIconGear"
-        Me.mnuIconGear.Text = "Icon Gear"
+        Me.mnuIconGear.Text = "Settings"
         '
         'mnuIconQuestion
         '
         Me.mnuIconQuestion.Name = "mnuIconQuestion"
-        Me.mnuIconQuestion.Text = "Icon Question"
+        Me.mnuIconQuestion.Text = "Help"
         '
         'mnuIconFace
         '
         Me.mnuIconFace.Name = "mnuIconFace"
-        Me.mnuIconFace.Text = "Icon Face"
+        Me.mnuIconFace.Text = "Account"
         Me.mnuIconFace.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOnlineLoginToCloud, Me.mnuOnlineLogintoManager, Me.ManageSerialNumbersToolStripMenuItem, Me.toolSeparator, Me.mnuHideNewsFeed, Me.LogoutToolStripMenuItem})
         '
         'mnuIconEN
         '
         Me.mnuIconEN.Name = "mnuIconEN"
-        Me.mnuIconEN.Text = "Icon EN"
+        Me.mnuIconEN.Text = "EN"
         '
         'mnuIconFR
         '
         Me.mnuIconFR.Name = "mnuIconFR"
-        Me.mnuIconFR.Text = "Icon FR"
+        Me.mnuIconFR.Text = "FR"
         '
         'mnuHideNewsFeed
         '
@@ -1611,7 +1611,7 @@ Partial Class FormMainMenu2
         'mnuFileOnline
         '
         Me.mnuFileOnline.Name = "mnuFileOnline"
-        Me.mnuFileOnline.Text = "File Online"
+        Me.mnuFileOnline.Text = "Online Jobs"
         Me.mnuFileOnline.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DownloadOnlineJobToolStripMenuItem})
         '
         'DownloadOnlineJobToolStripMenuItem
@@ -1627,52 +1627,52 @@ Partial Class FormMainMenu2
         'mnuToolsQRCAllReports
         '
         Me.mnuToolsQRCAllReports.Name = "mnuToolsQRCAllReports"
-        Me.mnuToolsQRCAllReports.Text = "Tools QRC All Reports"
+        Me.mnuToolsQRCAllReports.Text = "All Reports"
         '
         'Standard3UpToolStripMenuItem
         '
         Me.Standard3UpToolStripMenuItem.Name = "Standard3UpToolStripMenuItem"
-        Me.Standard3UpToolStripMenuItem.Text = "Standard3 Up"
+        Me.Standard3UpToolStripMenuItem.Text = "Standard 3 Up"
         '
         'mnuPresortUSManifestReport
         '
         Me.mnuPresortUSManifestReport.Name = "mnuPresortUSManifestReport"
-        Me.mnuPresortUSManifestReport.Text = "Presort US Manifest Report"
+        Me.mnuPresortUSManifestReport.Text = "Manifest Report"
         '
         'mnuPresortUSDropShipReport
         '
         Me.mnuPresortUSDropShipReport.Name = "mnuPresortUSDropShipReport"
-        Me.mnuPresortUSDropShipReport.Text = "Presort US Drop Ship Report"
+        Me.mnuPresortUSDropShipReport.Text = "Drop Ship Report"
         '
         'RemoteSupportToolStripMenuItem
         '
         Me.RemoteSupportToolStripMenuItem.Name = "RemoteSupportToolStripMenuItem"
-        Me.RemoteSupportToolStripMenuItem.Text = "Remote Support"
+        Me.RemoteSupportToolStripMenuItem.Text = "Email Support"
         '
         'EmailSupportToolStripMenuItem
         '
         Me.EmailSupportToolStripMenuItem.Name = "EmailSupportToolStripMenuItem"
-        Me.EmailSupportToolStripMenuItem.Text = "Email Support"
+        Me.EmailSupportToolStripMenuItem.Text = "Remote Support"
         '
         'mnuMoveUpdateOrderCA
         '
         Me.mnuMoveUpdateOrderCA.Name = "mnuMoveUpdateOrderCA"
-        Me.mnuMoveUpdateOrderCA.Text = "Move Update Order CA"
+        Me.mnuMoveUpdateOrderCA.Text = "Order"
         '
         'mnuMoveUpdateManagePAF
         '
         Me.mnuMoveUpdateManagePAF.Name = "mnuMoveUpdateManagePAF"
-        Me.mnuMoveUpdateManagePAF.Text = "Move Update Manage PAF"
+        Me.mnuMoveUpdateManagePAF.Text = "Manage PAF"
         '
         'mnuPresortFilter
         '
         Me.mnuPresortFilter.Name = "mnuPresortFilter"
-        Me.mnuPresortFilter.Text = "Presort Filter"
+        Me.mnuPresortFilter.Text = "Filter"
         '
         'lblImportFile
         '
         Me.lblImportFile.Name = "lblImportFile"
-        Me.lblImportFile.Location = New System.Drawing.Point(350, 8)
+        Me.lblImportFile.Location = New System.Drawing.Point(342, 8)
         Me.lblImportFile.Size = New System.Drawing.Size(180, 22)
         Me.lblImportFile.TabIndex = 42
         Me.lblImportFile.ReadOnly = True
@@ -1681,12 +1681,12 @@ Partial Class FormMainMenu2
         'mnuSaveAsOldJob
         '
         Me.mnuSaveAsOldJob.Name = "mnuSaveAsOldJob"
-        Me.mnuSaveAsOldJob.Text = "Save As Old Job"
+        Me.mnuSaveAsOldJob.Text = "Save Job in Old Format"
         '
         'tabReleaseNotes
         '
         Me.tabReleaseNotes.Name = "tabReleaseNotes"
-        Me.tabReleaseNotes.Size = New System.Drawing.Size(797, 391)
+        Me.tabReleaseNotes.Size = New System.Drawing.Size(788, 341)
         Me.tabReleaseNotes.Text = "Release Notes"
         Me.tabReleaseNotes.Controls.Add(Me.pnlReleaseNotes)
         '
@@ -1724,7 +1724,7 @@ Partial Class FormMainMenu2
         'cmdDownloadUpdates
         '
         Me.cmdDownloadUpdates.Name = "cmdDownloadUpdates"
-        Me.cmdDownloadUpdates.Location = New System.Drawing.Point(8, 64)
+        Me.cmdDownloadUpdates.Location = New System.Drawing.Point(479, 36)
         Me.cmdDownloadUpdates.Size = New System.Drawing.Size(136, 26)
         Me.cmdDownloadUpdates.Text = "Download Updates"
         Me.cmdDownloadUpdates.TabIndex = 45
@@ -1732,9 +1732,9 @@ Partial Class FormMainMenu2
         'lblLoggedInUser
         '
         Me.lblLoggedInUser.Name = "lblLoggedInUser"
-        Me.lblLoggedInUser.Location = New System.Drawing.Point(540, 8)
-        Me.lblLoggedInUser.Size = New System.Drawing.Size(110, 20)
-        Me.lblLoggedInUser.Text = "Logged In User"
+        Me.lblLoggedInUser.Location = New System.Drawing.Point(532, 8)
+        Me.lblLoggedInUser.Size = New System.Drawing.Size(60, 20)
+        Me.lblLoggedInUser.Text = ""
         Me.lblLoggedInUser.AutoSize = True
         Me.lblLoggedInUser.TabIndex = 46
         '
@@ -1745,24 +1745,24 @@ Partial Class FormMainMenu2
         'mnuOnlineLoginToCloud
         '
         Me.mnuOnlineLoginToCloud.Name = "mnuOnlineLoginToCloud"
-        Me.mnuOnlineLoginToCloud.Text = "Online Login To Cloud"
+        Me.mnuOnlineLoginToCloud.Text = "Login to Cloud"
         '
         'mnuOnlineLogintoManager
         '
         Me.mnuOnlineLogintoManager.Name = "mnuOnlineLogintoManager"
-        Me.mnuOnlineLogintoManager.Text = "Online Loginto Manager"
+        Me.mnuOnlineLogintoManager.Text = "Login to Manager"
         '
         'imgMergedFileExpand
         '
         Me.imgMergedFileExpand.Name = "imgMergedFileExpand"
-        Me.imgMergedFileExpand.Location = New System.Drawing.Point(647, 64)
+        Me.imgMergedFileExpand.Location = New System.Drawing.Point(304, 70)
         Me.imgMergedFileExpand.Size = New System.Drawing.Size(48, 48)
         Me.imgMergedFileExpand.TabIndex = 47
         '
         'lbxMergedFilesList
         '
         Me.lbxMergedFilesList.Name = "lbxMergedFilesList"
-        Me.lbxMergedFilesList.Location = New System.Drawing.Point(8, 120)
+        Me.lbxMergedFilesList.Location = New System.Drawing.Point(362, 70)
         Me.lbxMergedFilesList.Size = New System.Drawing.Size(220, 95)
         Me.lbxMergedFilesList.TabIndex = 48
         '
@@ -1817,7 +1817,7 @@ Partial Class FormMainMenu2
         'mnuGeoCodingReport
         '
         Me.mnuGeoCodingReport.Name = "mnuGeoCodingReport"
-        Me.mnuGeoCodingReport.Text = "Geo Coding Report"
+        Me.mnuGeoCodingReport.Text = "Report"
         '
         'HeatMapToolStripMenuItem
         '
@@ -1827,17 +1827,17 @@ Partial Class FormMainMenu2
         'mnuPCTFileCPC
         '
         Me.mnuPCTFileCPC.Name = "mnuPCTFileCPC"
-        Me.mnuPCTFileCPC.Text = "PCT File CPC"
+        Me.mnuPCTFileCPC.Text = "Canada Post Precision Targeter File"
         '
         'mnuPCTFileNighbourhood
         '
         Me.mnuPCTFileNighbourhood.Name = "mnuPCTFileNighbourhood"
-        Me.mnuPCTFileNighbourhood.Text = "PCT File Nighbourhood"
+        Me.mnuPCTFileNighbourhood.Text = "Neighbourhood Mail File"
         '
         'picChangeJobName
         '
         Me.picChangeJobName.Name = "picChangeJobName"
-        Me.picChangeJobName.Location = New System.Drawing.Point(234, 8)
+        Me.picChangeJobName.Location = New System.Drawing.Point(226, 8)
         Me.picChangeJobName.Size = New System.Drawing.Size(48, 48)
         Me.picChangeJobName.TabIndex = 49
         '

@@ -124,7 +124,7 @@ Partial Friend Class FormSelectAddress2
                                Lt("to map all the fields in this new db to fields that are already in the job file.") & Environment.NewLine &
                                Lt("Example: FNAM,LNAM,ADD1 ..."), vbInformation, "iAddress™")
                     Else
-                        If ImpFile.jobLoaded Or ImpFile.LastState <> LoadState.None Then
+                        If ImpFile.jobLoaded Or ImpFile.LastState <> modSetProgramState.StateBeforeJob Then
                             Dim MsgTitle = "Truncate File"
                             Dim TruncateMsg = Lt("The current job already has") & Space(1) & ImpFile.fieldCount - 1 & "." & Environment.NewLine &
                                 Lt("The file you are trying to merge in has") & Space(1) & NumFields & Lt(". This totals") & Space(1) & ImpFile.fieldCount + NumFields & "." &
@@ -341,7 +341,7 @@ Partial Friend Class FormSelectAddress2
         ' Enumerate all ADO columns to create the ADO data table
         For fieldCounter As Integer = 0 To rs.Fields.Count - 1
             Dim dc As New DataColumn()
-            dc.DataType = Type.GetType("System.String")
+            dc.DataType = System.Type.GetType("System.String")
             dc.ColumnName = rs.Fields(fieldCounter).Name
             dc.[ReadOnly] = True
             dc.Unique = False

@@ -70,7 +70,7 @@ Partial Friend Class FormWindowsLabels2
         cmbMailingType.Items.Clear()
         ' Every language other than English uses the French names. Both queries alias the column
         ' to "name", so the loop reads column 0 either way.
-        If currentLanguage = Language.English Then
+        If currentLanguage = ENGLISH Then
             sql = "SELECT IndiciaName as name FROM indiciaCanada ORDER BY IndiciaName"
         Else
             sql = "SELECT IndiciaNameFrench as name FROM indiciaCanada ORDER BY IndiciaNameFrench"

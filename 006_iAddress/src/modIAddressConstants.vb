@@ -199,4 +199,28 @@ Public Module modIAddressConstants
     End Enum
 #End Region
 
+#Region "Other names of the US mail class codes"
+    ''' <summary>The mail class codes as USSortVerify.8 and USPaveVerifyDT name them; each name carries its number (ParcelPost: 108, Parcel Select, which replaced it).</summary>
+    Public Enum MailClass As Short
+        bound_printed_100 = 100
+        Parcel_102 = 102
+        BPM_103 = 103
+        ParcelPost = 108
+    End Enum
+
+    ''' <summary>The US mail class codes as USPaveVerifyVB names them (111: USPS Ground Advantage, as jobWizUS writes it).</summary>
+    Public NotInheritable Class MailingUS
+        Public Enum MailClass As Short
+            USGroundAdvantage = 111
+        End Enum
+    End Class
+#End Region
+
+#Region "Canadian presort engine actions"
+    ''' <summary>The ACTION of a deposit-office request to the presort engine (2: check an office by province, city, postal code and outlet).</summary>
+    Public Enum CASortActions As Short
+        validateOfficeOutlet = 2
+    End Enum
+#End Region
+
 End Module

@@ -38,7 +38,7 @@ Module modSAS
 
             ' The form is disposed as soon as LoadSpecific returns.
             Using myform As New FormEmailSupport2
-                Dim activeForm As Form = FormControl.GetFormMainMenu
+                Dim activeForm As Form = modFormControl.GetFormMainMenu
                 myform.LoadSpecific(activeForm, False, False, False, False, Le(toAddress), subject, message, True, cfgFile)
             End Using
 
@@ -96,7 +96,7 @@ Module modSAS
                 "CFG File: " & cfgFile
 
             Using myform As New FormEmailSupport2
-                Dim activeForm As Form = FormControl.GetFormMainMenu
+                Dim activeForm As Form = modFormControl.GetFormMainMenu
                 myform.LoadSpecific(activeForm, False, False, False, False, Le(toAddress), subject, message, True, cfgFile)
             End Using
 
@@ -494,7 +494,7 @@ L0:
     ''' Every other state, including none, gives "Start". hasNCOA only matters in the GeoReady case.
     ''' </summary>
     Function FindWLState(ByRef hasNCOA As Boolean) As String
-        If IMPFile.LastState = ImportFileInfo.ProcessingState.GeoReady Then
+        If IMPFile.LastState = modSetProgramState.StateAfterValidation Then
             If hasNCOA Then
                 Return "NCOA"
             End If
@@ -502,7 +502,7 @@ L0:
             Return "Correction"
         End If
 
-        If IMPFile.LastState = iAddress.ImportFileInfo.ProcessingState.ImportFlat Then
+        If IMPFile.LastState = modSetProgramState.StateAfterSort Then
             Return "Sort"
         End If
         Return "Start"

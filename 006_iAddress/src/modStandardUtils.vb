@@ -408,6 +408,25 @@ Public Module modStandardUtils
         Return SciRound(ounces / 16.0, digits)
     End Function
 
+    ''' <summary>True when a and b are equal once rounded to digits decimals.</summary>
+    Public Function SafeCompare(ByVal a As Double, ByVal b As Double, ByVal digits As Integer) As Boolean
+        Return SciRound(a, digits) = SciRound(b, digits)
+    End Function
+
+    ''' <summary>True when a and b differ by at most one unit of the last of digits decimals (0.01 for 2).</summary>
+    Public Function compareWithPrecisionFlexibility(ByVal a As Double, ByVal b As Double, ByVal digits As Integer) As Boolean
+        Dim unit As Double = Math.Pow(10, -Math.Max(digits, 0))
+        Return Math.Abs(a - b) <= unit * (1 + 0.000000001)
+    End Function
+
+    ''' <summary>The digits after the decimal point of a number: 0.05 gives "05", 1.5 gives "5", 2 gives "".</summary>
+    Public Function DecimalValues(ByVal value As Double) As String
+        Dim text As String = CDec(value).ToString(CultureInfo.InvariantCulture)
+        Dim dot As Integer = text.IndexOf("."c)
+        If dot < 0 Then Return ""
+        Return text.Substring(dot + 1)
+    End Function
+
     ''' <summary>True when the text holds digits only (spaces around them are ignored).</summary>
     Public Function IsDecimal(ByVal value As Object) As Boolean
         Dim s As String = ValueText(value)
@@ -661,6 +680,19 @@ Public Module modStandardUtils
             If Char.IsLetterOrDigit(ch) Then sb.Append(ch)
         Next
         Return sb.ToString()
+    End Function
+
+    ''' <summary>The letters and digits of the text (as AlphaOrNumericReplace).</summary>
+    Public Function TrimNonAlphaNumeric(ByVal value As Object) As String
+        Return AlphaOrNumericReplace(value)
+    End Function
+
+    ''' <summary>The first whole number (a run of digits) in the text, -1 when there is none.</summary>
+    Public Function StringToLong(ByVal value As Object) As Long
+        Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(AnyText(value), "[0-9]+")
+        Dim result As Long
+        If m.Success AndAlso Long.TryParse(m.Value, NumberStyles.None, CultureInfo.InvariantCulture, result) Then Return result
+        Return -1
     End Function
 
     ''' <summary>True when the array holds the text (compared without regard to case).</summary>

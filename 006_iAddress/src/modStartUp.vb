@@ -11,6 +11,7 @@ Module modStartUp
     Public lclCommand As String
     Private Const SW_HIDE As Short = 0
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    Public Declare Function ShowWindow Lib "user32" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
 
     Private updating As Boolean = False
     Public CurrentTheme As Theme

@@ -214,7 +214,7 @@ Module modUtility
 
         ' A comma passes only under the French locale. The period and Backspace always pass, and
         ' other keys pass only if the single character is numeric.
-        If GetCurrentSystemLocal() = SystemLocale.France And KeyAscii = Asc(",") Then
+        If GetCurrentSystemLocal() = FRENCH And KeyAscii = Asc(",") Then
             TrapInvalidKey = KeyAscii
         ElseIf KeyAscii <> Asc(".") And KeyAscii <> Keys.Back Then
             If Not IsNumeric(valNumeric) Then

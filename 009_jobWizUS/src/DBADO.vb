@@ -419,6 +419,23 @@ Public Class DBADO
     ''' <param name="databaseName">Existing file name</param>
     ''' <returns>Open database object.</returns>
     ''' <remarks>If the file does not exist, NOTHING will be returned.  To create new file, use CREATE</remarks>
+    ''' <summary>
+    ''' OpenDatabase with three attempts one second apart (a work file that another step still
+    ''' holds); the third failure is rethrown. JobInformationDB.OpenADO opens the job file with it.
+    ''' </summary>
+    Public Shared Function OpenDatabaseRetry(databaseName As String) As DBADO
+        Dim retryCount As Integer = 0
+        Do
+            retryCount += 1
+            Try
+                Return OpenDatabase(databaseName)
+            Catch ex As Exception
+                If 3 = retryCount Then Throw New Exception(ex.Message, ex)
+                Threading.Thread.Sleep(1000)
+            End Try
+        Loop While retryCount < 3
+        Return Nothing
+    End Function
     Public Shared Function OpenDatabase(databaseName As String) As DBADO
         Dim result As New DBADO
         ' US_DB mode sends every file name here, including .pjf64. OpenADODB then keeps Access2000
@@ -462,7 +479,7 @@ Public Class DBADO
     Public Shared Function OpenDatabaseEnvset() As DBADO
         Dim result As New DBADO
         ' envset True makes the LENIENT path open the file read/write instead of exclusively.
-        result.OpenADODB(GetEnvsetFile(), DatabaseTypeEnum.Access2000, False, "", True, OpenTypeEnum.LENIENT)
+        result.OpenADODB(GetSettingsFile(), DatabaseTypeEnum.Access2000, False, "", True, OpenTypeEnum.LENIENT)
         Return result
     End Function
 

@@ -26,6 +26,10 @@ Friend Class FormSelectFields
 	''' </summary>
 	Public backButtonTriggered As Boolean = False
 	''' <summary>
+	''' The field count of a tab-delimited file, as FormSelectTextFormat counts it in its preview.
+	''' </summary>
+	Public numberOfTabs As Integer
+	''' <summary>
 	''' Chr(0) keystrokes are swallowed; every other key passes through.
 	''' </summary>
 	Private Sub CmbField1_KeyPress(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cmbField1.KeyPress

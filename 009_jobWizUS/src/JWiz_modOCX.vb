@@ -28,6 +28,14 @@ Module JWiz_modOCX
         End Select
     End Sub
 
+    ''' <summary>
+    ''' The form that the linked shared files call (message, where, clear, overwrite): the wizard
+    ''' logs as LogIt(message, where) does.
+    ''' </summary>
+    Public Sub LogIt(ByVal message As String, ByVal printWhere As Short, ByVal clear As Boolean, ByVal overwriteFile As Boolean)
+        LogIt(message, printWhere)
+    End Sub
+
     Public Sub SetHourGlass()
 
     End Sub

@@ -74,6 +74,24 @@ Partial Module JWiz_modSortControls
     End Function
 
     ''' <summary>
+    ''' The handlings that GetHandlingDisplay names for a piece type (display text), class and tray,
+    ''' in its order: merged, co-tray, automation, non-automation. Pieces it names none for (the
+    ''' Ground Advantage parcels) are presorted.
+    ''' </summary>
+    Friend Function GetHandlingOptions(pieceType As String, mailClass As Short, trayType As String) As List(Of String)
+        Dim options As New List(Of String)
+        For Each handling As String In New String() {
+                GetHandlingDisplay(pieceType, mailClass, trayType, True, False, False, False),
+                GetHandlingDisplay(pieceType, mailClass, trayType, False, True, False, False),
+                GetHandlingDisplay(pieceType, mailClass, trayType, False, False, True, False),
+                GetHandlingDisplay(pieceType, mailClass, trayType, False, False, False, True)}
+            If handling <> String.Empty AndAlso Not options.Contains(handling) Then options.Add(handling)
+        Next
+        If options.Count = 0 Then options.Add(DISPLAY_HANDLING_PRESORT)
+        Return options
+    End Function
+
+    ''' <summary>
     ''' Picks the handling label for a piece type and mail class. Flags are tested in a fixed order
     ''' (merged, co-tray, auto, non-auto), so when several are true the earliest one wins. Unlisted
     ''' piece types, unlisted classes, or no matching flag return String.Empty.

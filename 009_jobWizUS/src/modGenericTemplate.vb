@@ -331,7 +331,7 @@ Module modGenericTemplate
 
     Public Sub DeleteTemplate(ByVal templateName As String, ByVal formName As String)
 
-        Using setConnection As DBOLE = New DBOLE(GetEnvsetFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
+        Using setConnection As DBOLE = New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
             ' OLE DB binds parameters by position, not by name, so the Add calls below must stay
             ' in placeholder order: form name first, then template name.
             Using templateCommand As OleDbCommand = New OleDbCommand("DELETE FROM GenericTemplate WHERE Formname=@formname and Templatename=@templatename", setConnection.connection)

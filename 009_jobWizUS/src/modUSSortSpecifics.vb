@@ -131,9 +131,9 @@ EndSub:
 
 
         If trs.EOF = False Then
-            MinPieces = RsGetInteger(trs.Fields("MinPieces"), 0)
-            MinWeight = RsGetInteger(trs.Fields("MinWeight"), 0)
-            MinPercent = RsGetSingle(trs.Fields("MinPercent"), 0)
+            MinPieces = FVIADODB(trs.Fields("MinPieces"), 0)
+            MinWeight = FVIADODB(trs.Fields("MinWeight"), 0)
+            MinPercent = FVSingleADODB(trs.Fields("MinPercent"), 0)
             traytypeName = FVSADODB(trs.Fields("Name"))
         End If
         trs.Close()
@@ -199,9 +199,9 @@ EndSub:
         SQL = "SELECT * FROM Containers WHERE name='FLAT_TRAY'"
         trs = db.OpenRecordSet(SQL)
         If trs.EOF Then GoTo EndSub
-        flatTraySPI = RsGetSingle(trs.Fields("Height"), 0)
-        flatTrayMailPieceHeight = RsGetSingle(trs.Fields("Width"), 0)
-        flatTrayMailPieceLength = RsGetSingle(trs.Fields("Length"), 0)
+        flatTraySPI = FVSingleADODB(trs.Fields("Height"), 0)
+        flatTrayMailPieceHeight = FVSingleADODB(trs.Fields("Width"), 0)
+        flatTrayMailPieceLength = FVSingleADODB(trs.Fields("Length"), 0)
         numberOfStacks = GetFlatTrayNumberOfStacks( _
                                                 soptions.PieceHeight, _
                                                 soptions.PieceLength, _

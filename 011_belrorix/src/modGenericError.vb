@@ -14,6 +14,13 @@ Friend Module modGenericError
         mtWarningOKOnly = 4
         mtWarningOKCancel = 5
         mtFatal = 6
+        ' Names that the callers in this part and its linked files use for the kinds above.
+        Informational = mtInformation
+        Expired = mtWarningOKOnly
+        mtError = mtWarningOKOnly
+        ERROR_MESSAGE = mtWarningOKOnly
+        CustomError = mtWarningOKOnly
+        FatalError = mtFatal
     End Enum
 
     Public Structure moduleType
@@ -36,33 +43,33 @@ Friend Module modGenericError
     ''' These overloads fill in the defaults: code IADD:0000, the text "Unexpected exception", the
     ''' product title and a warning with only an OK button.
     ''' </summary>
-    Public Sub GenericException(ex As Exception)
-        GenericException(ex, Le("IADD:0000"), Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception) As MsgBoxResult
+        Return GenericException(ex, Le("IADD:0000"), Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
+    End Function
 
-    Public Sub GenericException(ex As Exception, errorCode As String)
-        GenericException(ex, errorCode, Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception, errorCode As String) As MsgBoxResult
+        Return GenericException(ex, errorCode, Lt("Unexpected exception"), "iAddress™", MessageType.mtWarningOKOnly)
+    End Function
 
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String)
-        GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String) As MsgBoxResult
+        Return GenericException(ex, errorCode, msg, "iAddress™", MessageType.mtWarningOKOnly)
+    End Function
 
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String, title As String)
-        GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
-    End Sub
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String, title As String) As MsgBoxResult
+        Return GenericException(ex, errorCode, msg, title, MessageType.mtWarningOKOnly)
+    End Function
 
     ''' <summary>
     ''' The error code is only added when ex is given; with no exception, only msg is shown.
     ''' </summary>
-    Public Sub GenericException(ex As Exception, errorCode As String, msg As String, title As String, style As MessageType)
+    Public Function GenericException(ex As Exception, errorCode As String, msg As String, title As String, style As MessageType) As MsgBoxResult
         If ex IsNot Nothing Then
             msg = errorCode & System.Environment.NewLine & ex.Message & System.Environment.NewLine & msg
         End If
         ' Nothing is passed as the exception because its message is already in msg, so the
         ' exception's Source line is not shown.
-        IAddressMessageExceptionNew(Nothing, style, msg, title)
-    End Sub
+        Return IAddressMessageExceptionNew(Nothing, style, msg, title)
+    End Function
 
     '
     ' MsgBox function Parameters

@@ -28,6 +28,9 @@ namespace AxLCPUS2017QSLib {
     }
 
     public virtual string doSort(string xmlConfig) {
+      if(ocx == null) {
+        AttachStandIn();
+      }
       // ocx stays null until AttachInterfaces succeeds, and any failure there is swallowed, so
       // this check turns a missing control into a clear ActiveX state error instead of a null
       // dereference.
@@ -64,6 +67,17 @@ namespace AxLCPUS2017QSLib {
       }
       catch(Exception) {
       }
+    }
+
+    /// <summary>
+    /// Where no ActiveX control can be created (no COM here), the stand-in of the control
+    /// (stubs/LCPUS2017Q) takes its place, its status events routed through the multicaster.
+    /// </summary>
+    private void AttachStandIn() {
+      LCPUS2017QS.Lcpus2017qsCtrl standIn = new LCPUS2017QS.Lcpus2017qsCtrl();
+      eventMulticaster = new AxLcpus2017qsEventMulticaster(this);
+      standIn.Advise(eventMulticaster);
+      ocx = standIn;
     }
 
     internal void RaiseOnCurrentStatus(object sender, _DLcpus2017qsEvents_CurrentStatusEvent e) {

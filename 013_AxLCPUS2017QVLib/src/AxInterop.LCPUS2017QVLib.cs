@@ -62,6 +62,10 @@ namespace AxLCPUS2017QVLib
         
         virtual public string doSortVerify(string xmlConfig)
         {
+            if ((this.ocx == null))
+            {
+                this.AttachStandIn();
+            }
             // ocx stays null until AttachInterfaces has succeeded, and also when the cast there
             // failed silently, so calls before the control is created end here.
             if ((this.ocx == null))
@@ -108,6 +112,18 @@ namespace AxLCPUS2017QVLib
             }
         }
         
+        /// <summary>
+        /// Where no ActiveX control can be created (no COM here), the stand-in of the control
+        /// (stubs/LCPUS2017Q) takes its place, its status events routed through the multicaster.
+        /// </summary>
+        private void AttachStandIn()
+        {
+            LCPUS2017QV.Lcpus2017qvCtrl standIn = new LCPUS2017QV.Lcpus2017qvCtrl();
+            this.eventMulticaster = new AxLcpus2017qvEventMulticaster(this);
+            standIn.Advise(this.eventMulticaster);
+            this.ocx = standIn;
+        }
+
         internal void RaiseOnCurrentStatus(object sender, _DLcpus2017qvEvents_CurrentStatusEvent e)
         {
             // Handlers are read from the field twice, so a concurrent remove of the last handler

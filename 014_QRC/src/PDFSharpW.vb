@@ -349,7 +349,7 @@ Public Class PDFSharpW
     ''' <param name="FontBold">Is the font to be bolded</param>
     ''' <param name="FontItalic">Is the font to be italic</param>
     Public Sub SetFont(FontFamilyName As String, FontSizeEm As Double,
-                       FontBold As Boolean, FontItalic As Boolean)
+                       FontBold As Boolean, Optional FontItalic As Boolean = False)
         ' A blank name falls back to Courier New and a size of exactly zero to 8. A negative size
         ' is passed through unchanged.
         If String.IsNullOrWhiteSpace(FontFamilyName) Then FontFamilyName = "Courier New"

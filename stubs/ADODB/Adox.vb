@@ -173,8 +173,9 @@ Namespace ADOX
             Dim defs = t.Columns.Items.Select(Function(c) c.ToSql()).ToList()
             If defs.Count = 0 Then Throw New InvalidOperationException("A table must have at least one column.")
             _catalog.Execute("CREATE TABLE [" & t.Name & "] (" & String.Join(", ", defs) & ")")
+            Dim pending = t.Indexes.Items.ToList()
             t.Stored = True
-            For Each ix In t.Indexes.Items
+            For Each ix In pending
                 t.Indexes.Create(ix)
             Next
             Refresh()
@@ -278,7 +279,7 @@ Namespace ADOX
             If def IsNot Nothing AndAlso def.Value IsNot Nothing AndAlso Not TypeOf def.Value Is DBNull Then
                 Dim v = def.Value
                 If TypeOf v Is Boolean Then
-                    sql &= " DEFAULT " & If(CBool(v), "1", "0")
+                    sql &= " DEFAULT " & If(CBool(v), "-1", "0")
                 ElseIf TypeOf v Is String Then
                     Dim s = CStr(v)
                     If s.Length >= 2 AndAlso (s.StartsWith("""") AndAlso s.EndsWith("""") OrElse s.StartsWith("'") AndAlso s.EndsWith("'")) Then s = s.Substring(1, s.Length - 2)

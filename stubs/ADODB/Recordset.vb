@@ -385,6 +385,7 @@ Namespace ADODB
             _table = dt
             For Each c As DataColumn In dt.Columns
                 c.ReadOnly = False
+                c.AutoIncrement = False
                 c.AllowDBNull = True
                 c.MaxLength = -1
             Next

@@ -24,6 +24,7 @@ Namespace Global.CanPocadCLI
         Friend Function Execute(command As String) As String
             Dim action As String = TagValue(command, "ACTION").Trim.ToUpperInvariant
             If TagValue(command, "DBPATH") <> "" AndAlso action <> "GEOCODEPCLOOKUP" AndAlso action <> "GEOCODEDISTANCEMETER" Then
+                If dataPath <> TagValue(command, "DBPATH") OrElse rootPath <> TagValue(command, "ROOTDBPATH") Then records = Nothing
                 dataPath = TagValue(command, "DBPATH")
                 rootPath = TagValue(command, "ROOTDBPATH")
             End If

@@ -147,7 +147,8 @@ Namespace Global.CanlcpCLI
         ''' Sorts the pieces: coded pieces in postal-code order, grouped by forward sortation area (the
         ''' first three characters) into bundles of at most MAXBUNDLE pieces; bundles of one province
         ''' into containers of at most MAXCONTAINER pieces and MAXCONTAINERWIEGHTGRAMS grams; with
-        ''' PALLET, containers onto pallets of at most MAXPALLETWEIGHTGRAMS grams. Pieces without a
+        ''' a pallet type (PALLET 3002 or 3004), containers onto pallets of at most MAXPALLETWEIGHTGRAMS
+        ''' grams and the containers-per-pallet maximum of the container type. Pieces without a
         ''' valid postal code go last, as residue. Writes the per-piece results to ADDLISTRESULTFILE
         ''' (iaddressid,buntype,dmc,pc,listorder,pallet,bun,bag,bagbun,breaks,oel,price) and fills the
         ''' save, pallet, tray and bundle tables.
@@ -164,8 +165,13 @@ Namespace Global.CanlcpCLI
             Dim maxBundle As Integer = IntValue(command, "MAXBUNDLE", 0)
             Dim maxContainer As Integer = IntValue(command, "MAXCONTAINER", 0)
             Dim maxContainerWeight As Double = NumValue(command, "MAXCONTAINERWIEGHTGRAMS", 0)
-            Dim palletized As Boolean = IntValue(command, "PALLET", 0) <> 0
+            ' PALLET is the pallet type: 3002 pallet, 3004 monotainer; 3001 (or none) sorts without pallets.
+            Dim palletType As Integer = IntValue(command, "PALLET", 0)
+            Dim palletized As Boolean = palletType = 3002 OrElse palletType = 3004
             Dim maxPalletWeight As Double = NumValue(command, "MAXPALLETWEIGHTGRAMS", 0)
+            ' Containers per pallet: the letterflatainer limit for container type 2005, else the flat tub limit.
+            Dim maxPalletContainers As Integer = If(IntValue(command, "CONTAINERTYPE", 0) = 2005,
+                                                    IntValue(command, "PALLETLETTERFLATAINERMAX", 0), IntValue(command, "PALLETFLATTUBMAX", 0))
             Dim spaceInPC As Boolean = IntValue(command, "SPACEINPC", 0) <> 0
             Dim resultFile As String = TagValue(command, "ADDLISTRESULTFILE")
             Dim depotPC As String = TagValue(command, "PCOFDEPOSIT")
@@ -231,7 +237,8 @@ Namespace Global.CanlcpCLI
                 Dim load As List(Of Container) = Nothing
                 Dim loadWeight As Double = 0
                 For Each c As Container In containers
-                    If load Is Nothing OrElse (maxPalletWeight > 0 AndAlso loadWeight + c.Weight > maxPalletWeight) Then
+                    If load Is Nothing OrElse (maxPalletWeight > 0 AndAlso loadWeight + c.Weight > maxPalletWeight) _
+                        OrElse (maxPalletContainers > 0 AndAlso load.Count >= maxPalletContainers) Then
                         load = New List(Of Container)
                         pallets.Add(load)
                         loadWeight = 0

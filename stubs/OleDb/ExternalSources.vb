@@ -7,7 +7,7 @@
 '   named file#ext as Jet names them. Written tables are saved back as delimited text.
 ' - dBase (III/IV): the .dbf files of the folder, read and written (types C, N, F, D, L).
 ' - Excel (.xls, .xlsx, .xlsb): read with the ExcelDataReader package; sheets are "Name$".
-'   No served package is used to write Excel files here: writing one raises an OleDbException.
+'   A written table becomes a sheet of the workbook through the NPOI package (.xls or .xlsx).
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -105,7 +105,7 @@ Namespace Global.System.Data.OleDb
                         For i As Integer = 0 To dt.Columns.Count - 1
                             Dim v = r(i)
                             If TypeOf v Is DateTime Then v = JetSql.DateText(CDate(v))
-                            If TypeOf v Is Boolean Then v = If(CBool(v), 1L, 0L)
+                            If TypeOf v Is Boolean Then v = If(CBool(v), -1L, 0L)
                             cmd.Parameters(i).Value = v
                         Next
                         cmd.ExecuteNonQuery()
@@ -140,7 +140,7 @@ Namespace Global.System.Data.OleDb
                 End Using
             End Using
             For Each n As String In names
-                If sql.IndexOf(n, StringComparison.OrdinalIgnoreCase) < 0 AndAlso sql.IndexOf(n.Replace("#", "."), StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
+                If Not IsTarget(sql, n) AndAlso Not IsTarget(sql, n.Replace("#", ".")) AndAlso Not IsTarget(sql, n.TrimEnd("$"c)) Then Continue For
                 Dim dt As New DataTable(n)
                 Dim declared As New List(Of String)
                 Using cmd As New SqliteCommand("PRAGMA " & Prefix() & "table_info(" & JetSql.Quote(n) & ")", conn.Inner)
@@ -159,6 +159,16 @@ Namespace Global.System.Data.OleDb
                 Loaded.Add(n)
             Next
         End Sub
+
+        ''' <summary>Whether the statement writes the table: INSERT INTO / SELECT ... INTO / UPDATE / CREATE / ALTER / DROP TABLE / DELETE FROM it.</summary>
+        Private Shared Function IsTarget(sql As String, name As String) As Boolean
+            Dim pattern = "\b(INTO|UPDATE|TABLE|FROM)\s+(?:\[[^\]]*\]\s*\.\s*)?[\[`]?" & Text.RegularExpressions.Regex.Escape(name) & "[\]`]?(?=\W|$)"
+            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(sql, pattern, Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If Not m.Groups(1).Value.Equals("FROM", StringComparison.OrdinalIgnoreCase) Then Return True
+                If sql.TrimStart().StartsWith("DELETE", StringComparison.OrdinalIgnoreCase) Then Return True
+            Next
+            Return False
+        End Function
 
         Friend Sub Flush(conn As OleDbConnection)
         End Sub
@@ -742,8 +752,52 @@ Namespace Global.System.Data.OleDb
             Return dt
         End Function
 
+        ''' <summary>Writes the table as a sheet (header row, then the rows) with the NPOI package; other sheets stay.</summary>
         Protected Overrides Sub WriteTable(name As String, table As DataTable, declared As List(Of String))
-            Throw New OleDbException("Writing Excel workbooks is not available here (no served package writes them): " & _file, Nothing)
+            Dim wb As NPOI.SS.UserModel.IWorkbook
+            Dim xlsx = Not _file.EndsWith(".xls", StringComparison.OrdinalIgnoreCase)
+            If File.Exists(_file) AndAlso New FileInfo(_file).Length > 0 Then
+                Using fs As New FileStream(_file, FileMode.Open, FileAccess.Read)
+                    wb = NPOI.SS.UserModel.WorkbookFactory.Create(fs)
+                End Using
+            ElseIf xlsx Then
+                wb = New NPOI.XSSF.UserModel.XSSFWorkbook()
+            Else
+                wb = New NPOI.HSSF.UserModel.HSSFWorkbook()
+            End If
+            Dim sheetName = name.TrimEnd("$"c)
+            Dim at = wb.GetSheetIndex(sheetName)
+            If at >= 0 Then wb.RemoveSheetAt(at)
+            Dim sheet = wb.CreateSheet(sheetName)
+            Dim dateStyle = wb.CreateCellStyle()
+            dateStyle.DataFormat = wb.CreateDataFormat().GetFormat("m/d/yyyy h:mm")
+            Dim head = sheet.CreateRow(0)
+            For i As Integer = 0 To table.Columns.Count - 1
+                head.CreateCell(i).SetCellValue(table.Columns(i).ColumnName)
+            Next
+            For r As Integer = 0 To table.Rows.Count - 1
+                Dim row = sheet.CreateRow(r + 1)
+                For i As Integer = 0 To table.Columns.Count - 1
+                    Dim v = table.Rows(r)(i)
+                    If v Is Nothing OrElse TypeOf v Is DBNull Then Continue For
+                    Dim cell = row.CreateCell(i)
+                    Select Case Type.GetTypeCode(v.GetType())
+                        Case TypeCode.Int16, TypeCode.Int32, TypeCode.Int64, TypeCode.Byte, TypeCode.Single, TypeCode.Double, TypeCode.Decimal
+                            cell.SetCellValue(Convert.ToDouble(v))
+                        Case TypeCode.Boolean
+                            cell.SetCellValue(CBool(v))
+                        Case TypeCode.DateTime
+                            cell.SetCellValue(CDate(v))
+                            cell.CellStyle = dateStyle
+                        Case Else
+                            cell.SetCellValue(Convert.ToString(v))
+                    End Select
+                Next
+            Next
+            Using fs As New FileStream(_file, FileMode.Create, FileAccess.Write)
+                wb.Write(fs)
+            End Using
+            _sheets = Nothing
         End Sub
     End Class
 

@@ -123,7 +123,7 @@ Namespace Global.System.Data.OleDb
         Friend Class JetCBool : Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object
                 If IsNull(args(0)) Then Return DBNull.Value
-                Return If(ValOf(args(0)) <> 0, 1L, 0L)
+                Return If(ValOf(args(0)) <> 0, -1L, 0L)
             End Function
         End Class
 
@@ -138,7 +138,7 @@ Namespace Global.System.Data.OleDb
         <SqliteFunction(Name:="JETISNULL", Arguments:=1, FuncType:=FunctionType.Scalar)>
         Friend Class JetIsNull : Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object
-                Return If(IsNull(args(0)), 1L, 0L)
+                Return If(IsNull(args(0)), -1L, 0L)
             End Function
         End Class
 
@@ -146,7 +146,7 @@ Namespace Global.System.Data.OleDb
         Friend Class JetIsNumeric : Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object
                 Dim d As Double
-                Return If(Not IsNull(args(0)) AndAlso Double.TryParse(Str(args(0)), NumberStyles.Any, CultureInfo.InvariantCulture, d), 1L, 0L)
+                Return If(Not IsNull(args(0)) AndAlso Double.TryParse(Str(args(0)), NumberStyles.Any, CultureInfo.InvariantCulture, d), -1L, 0L)
             End Function
         End Class
 
@@ -186,9 +186,42 @@ Namespace Global.System.Data.OleDb
                     Dim n As Double
                     If Double.TryParse(CStr(v), NumberStyles.Any, CultureInfo.InvariantCulture, n) Then v = n
                 End If
-                Return Microsoft.VisualBasic.Strings.Format(v, Str(args(1)))
+                Dim fmt = Str(args(1))
+                If TypeOf v Is DateTime Then fmt = DateFormat(fmt)
+                Return Microsoft.VisualBasic.Strings.Format(v, fmt)
             End Function
         End Class
+
+        ''' <summary>A VBA date pattern in .NET's letters: m is the month (minutes after h), n the minutes.</summary>
+        Friend Shared Function DateFormat(fmt As String) As String
+            Select Case fmt.ToLowerInvariant()
+                Case "general date", "long date", "medium date", "short date", "long time", "medium time", "short time" : Return fmt
+            End Select
+            Dim sb As New Text.StringBuilder()
+            Dim afterHour = False
+            Dim i = 0
+            While i < fmt.Length
+                Dim ch = fmt(i)
+                If fmt.Substring(i).StartsWith("am/pm", StringComparison.OrdinalIgnoreCase) Then
+                    sb.Append("tt") : i += 5 : Continue While
+                End If
+                Select Case ch
+                    Case "m"c, "M"c
+                        sb.Append(If(afterHour, "m"c, "M"c))
+                    Case "n"c, "N"c
+                        sb.Append("m"c)
+                    Case "h"c, "H"c
+                        sb.Append("H"c) : afterHour = True : i += 1 : Continue While
+                    Case "y"c, "Y"c, "d"c, "D"c
+                        sb.Append(Char.ToLowerInvariant(ch)) : afterHour = False
+                    Case Else
+                        sb.Append(ch)
+                End Select
+                If ch <> ":"c AndAlso ch <> "m"c AndAlso ch <> "M"c Then afterHour = afterHour AndAlso (ch = " "c)
+                i += 1
+            End While
+            Return sb.ToString()
+        End Function
 
         <SqliteFunction(Name:="JETNOW", Arguments:=0, FuncType:=FunctionType.Scalar)>
         Friend Class JetNow : Inherits SqliteFunction

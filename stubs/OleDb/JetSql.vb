@@ -86,6 +86,12 @@ Namespace Global.System.Data.OleDb
                     End While
                     list.Add(New Tok(K.Str, "'" & sb.ToString().Replace("'", "''") & "'"))
                     i = j + 1
+                ElseIf c = "`"c Then
+                    ' Jet also quotes names with back-ticks.
+                    Dim j = sql.IndexOf("`"c, i + 1)
+                    If j < 0 Then j = n - 1
+                    list.Add(New Tok(K.Brk, "[" & sql.Substring(i + 1, j - i - 1) & "]"))
+                    i = j + 1
                 ElseIf c = "["c Then
                     Dim j = sql.IndexOf("]"c, i)
                     If j < 0 Then j = n - 1
@@ -227,6 +233,7 @@ Namespace Global.System.Data.OleDb
                         t.Text = "@p" & paramIndex.ToString()
                     End If
                 Next
+                QuoteKeywordNames(toks)
                 ExpressionPass(toks, conn)
                 For Each st As String In StatementPass(toks, conn)
                     result.Add(New JetStatement With {.Sql = st, .FirstParameter = first, .ParameterCount = count})
@@ -239,6 +246,23 @@ Namespace Global.System.Data.OleDb
             Next
             Return result
         End Function
+
+        ''' <summary>
+        ''' Column names that Jet takes bare but SQLite reserves (ADD outside ALTER TABLE, UPDATE
+        ''' after the start of the statement) are bracketed.
+        ''' </summary>
+        Private Shared Sub QuoteKeywordNames(toks As List(Of Tok))
+            Dim first = NextTok(toks, 0)
+            If first < 0 Then Return
+            Dim head = toks(first).Upper()
+            For i As Integer = first + 1 To toks.Count - 1
+                Dim u = toks(i).Upper()
+                If (u = "ADD" AndAlso head <> "ALTER") OrElse u = "UPDATE" Then
+                    toks(i).Kind = K.Brk
+                    toks(i).Text = "[" & toks(i).Text & "]"
+                End If
+            Next
+        End Sub
 
         Private Shared Sub ExpressionPass(toks As List(Of Tok), conn As OleDbConnection)
             For i As Integer = 0 To toks.Count - 1
@@ -259,6 +283,9 @@ Namespace Global.System.Data.OleDb
                             ' DATE( and LEFT( etc. only where the word is a function call, not "LEFT JOIN".
                             t.Text = mapped
                         End If
+                    ElseIf (u = "TRUE" OrElse u = "FALSE") AndAlso PrevTok(toks, i - 1) >= 0 AndAlso toks(PrevTok(toks, i - 1)).Text <> "." Then
+                        ' Jet's True is -1.
+                        t.Text = If(u = "TRUE", "-1", "0")
                     ElseIf u = "MOD" Then
                         t.Text = "%"
                     ElseIf u = "DISTINCTROW" Then
@@ -293,8 +320,9 @@ Namespace Global.System.Data.OleDb
                 ' [ISAM;DATABASE=...].[table]
                 If t.Kind = K.Brk AndAlso t.Text.Contains(";") AndAlso nx >= 0 AndAlso toks(nx).Text = "." Then
                     Dim src As ExternalSource = Nothing
+                    Dim spec = t.Name()
                     t.Kind = K.Word
-                    t.Text = conn.AttachExternal(t.Name(), src)
+                    t.Text = conn.AttachExternal(spec, src)
                     Dim tn = NextTok(toks, nx + 1)
                     If tn >= 0 Then
                         Dim canonical = src.Resolve(conn, toks(tn).Name())
@@ -353,6 +381,7 @@ Namespace Global.System.Data.OleDb
                         If tx = ")" Then depth -= 1
                         If depth = 0 AndAlso toks(w(k)).Upper() = "INTO" Then intoAt = k : Exit For
                     Next
+                    MoveOrderByAfterUnion(toks)
                     If intoAt > 0 AndAlso intoAt + 1 < w.Count Then
                         result.AddRange(SelectInto(toks, w, intoAt, conn))
                     Else
@@ -392,6 +421,37 @@ Namespace Global.System.Data.OleDb
             End Select
             Return result
         End Function
+
+        ''' <summary>
+        ''' SELECT ... ORDER BY a UNION SELECT ...: SQLite takes ORDER BY only at the end of the
+        ''' compound, by result names, so the clause moves there without its table prefixes.
+        ''' </summary>
+        Private Shared Sub MoveOrderByAfterUnion(toks As List(Of Tok))
+            Dim depth = 0
+            Dim orderAt = -1, orderEnd = -1, lastUnion = -1
+            For i As Integer = 0 To toks.Count - 1
+                Dim tx = toks(i).Text
+                If tx = "(" Then depth += 1
+                If tx = ")" Then depth -= 1
+                If depth <> 0 Then Continue For
+                Dim u = toks(i).Upper()
+                If u = "ORDER" AndAlso orderAt < 0 Then orderAt = i
+                If u = "UNION" Then
+                    lastUnion = i
+                    If orderAt >= 0 AndAlso orderEnd < 0 Then orderEnd = i
+                End If
+            Next
+            If orderAt < 0 OrElse orderEnd < 0 OrElse orderAt > lastUnion Then Return
+            Dim clause = toks.GetRange(orderAt, orderEnd - orderAt)
+            toks.RemoveRange(orderAt, orderEnd - orderAt)
+            For j As Integer = clause.Count - 2 To 0 Step -1
+                If (clause(j).Kind = K.Word OrElse clause(j).Kind = K.Brk) AndAlso clause(j + 1).Text = "." Then
+                    clause(j).Text = "" : clause(j + 1).Text = ""
+                End If
+            Next
+            toks.Add(New Tok(K.Ws, " "))
+            toks.AddRange(clause)
+        End Sub
 
         Private Shared Function IndexExists(conn As OleDbConnection, name As String) As Boolean
             Using cmd As New SqliteCommand("SELECT count(*) FROM sqlite_master WHERE type='index' AND name=@n COLLATE NOCASE", conn.Inner)
@@ -717,8 +777,18 @@ Namespace Global.System.Data.OleDb
             ElseIf verb = "ALTER" Then
                 Dim start = If(obj = "COLUMN", w(4) + 1, w(3) + 1)
                 Dim isC As Boolean
-                Dim def = ColumnDef(toks.GetRange(start, toks.Count - start), False, isC)
-                AlterColumn(conn, table, def)
+                Dim colToks = toks.GetRange(start, toks.Count - start)
+                Dim cw = Words(colToks)
+                Dim def As String
+                If cw.Count >= 2 AndAlso (colToks(cw(1)).Upper() = "SET" OrElse colToks(cw(1)).Upper() = "DROP") Then
+                    ' ALTER COLUMN c SET DEFAULT x / DROP DEFAULT: the column keeps its type.
+                    def = Nothing
+                    Dim newDefault = If(colToks(cw(1)).Upper() = "SET" AndAlso cw.Count >= 4, Join(colToks.GetRange(cw(3), colToks.Count - cw(3))), Nothing)
+                    AlterColumn(conn, table, colToks(cw(0)).Name(), newDefault)
+                Else
+                    def = ColumnDef(colToks, False, isC)
+                    AlterColumn(conn, table, def)
+                End If
                 list.Add("SELECT 0 WHERE 0")
             Else
                 list.Add(Join(toks))
@@ -731,6 +801,22 @@ Namespace Global.System.Data.OleDb
         ''' definition is replaced in the table's stored CREATE statement (its rows stay as they are).
         ''' </summary>
         Private Shared Sub AlterColumn(conn As OleDbConnection, table As String, newDef As String)
+            Dim newName = Tokenize(newDef)(0).Name()
+            RewriteColumn(conn, table, newName, Function(old) newDef)
+        End Sub
+
+        ''' <summary>ALTER COLUMN c SET DEFAULT x (or DROP DEFAULT, x Nothing): only the column's DEFAULT changes.</summary>
+        Private Shared Sub AlterColumn(conn As OleDbConnection, table As String, column As String, newDefault As String)
+            RewriteColumn(conn, table, column,
+                Function(old)
+                    Dim ot = Tokenize(old)
+                    Dim at = ot.FindIndex(Function(t) t.Upper() = "DEFAULT")
+                    Dim keep = If(at < 0, ot, ot.GetRange(0, at))
+                    Return Join(keep) & If(newDefault IsNot Nothing, " DEFAULT " & newDefault, "")
+                End Function)
+        End Sub
+
+        Private Shared Sub RewriteColumn(conn As OleDbConnection, table As String, newName As String, makeDef As Func(Of String, String))
             Dim createSql As String
             Using cmd As New SqliteCommand("SELECT sql FROM sqlite_master WHERE type='table' AND name=@n COLLATE NOCASE", conn.Inner)
                 cmd.Parameters.Add(New SqliteParameter("@n", table))
@@ -741,14 +827,13 @@ Namespace Global.System.Data.OleDb
             Dim openAt = toks.FindIndex(Function(t) t.Kind = K.Op AndAlso t.Text = "(")
             Dim closeAt As Integer
             Dim defs = SplitDefs(toks, openAt, closeAt)
-            Dim newName = Tokenize(newDef)(0).Name()
             Dim parts As New List(Of String)
             Dim found = False
             For Each d As List(Of Tok) In defs
                 Dim dw = Words(d)
                 If dw.Count > 0 AndAlso d(dw(0)).Name().Equals(newName, StringComparison.OrdinalIgnoreCase) Then
                     Dim wasKey = Join(d).ToUpperInvariant().Contains("PRIMARY KEY")
-                    parts.Add(If(wasKey, Join(d), newDef))
+                    parts.Add(If(wasKey, Join(d), makeDef(Join(d))))
                     found = True
                 Else
                     parts.Add(Join(d))
@@ -873,6 +958,8 @@ Namespace Global.System.Data.OleDb
         Friend Shared Function Coerce(value As Object, t As Type) As Object
             If value Is Nothing OrElse TypeOf value Is DBNull OrElse t Is Nothing OrElse t Is GetType(Object) Then Return value
             If value.GetType() Is t Then Return value
+            ' A blank text where a number, date or yes/no is declared reads as Null.
+            If TypeOf value Is String AndAlso CStr(value).Trim() = "" AndAlso t IsNot GetType(String) AndAlso t IsNot GetType(Byte()) Then Return DBNull.Value
             Try
                 If t Is GetType(String) Then
                     If TypeOf value Is Byte() Then Return Encoding.UTF8.GetString(CType(value, Byte()))

@@ -372,7 +372,7 @@ Namespace Global.System.Data.OleDb
                         If TypeOf v Is String Then Return Convert.ToDouble(v)
                         If TypeOf v Is Decimal Then Return Convert.ToDouble(v)
                     Case OleDbType.Boolean
-                        Return If(Convert.ToBoolean(v), 1L, 0L)
+                        Return If(Convert.ToBoolean(v), -1L, 0L)
                     Case OleDbType.Date, OleDbType.DBDate, OleDbType.DBTimeStamp
                         If TypeOf v Is String Then Return JetSql.DateText(Convert.ToDateTime(v))
                     Case OleDbType.VarWChar, OleDbType.VarChar, OleDbType.WChar, OleDbType.Char, OleDbType.LongVarChar, OleDbType.LongVarWChar, OleDbType.BSTR
@@ -382,7 +382,7 @@ Namespace Global.System.Data.OleDb
                 Throw New OleDbException("Data type mismatch in criteria expression.", ex)
             End Try
             If TypeOf v Is DateTime Then Return JetSql.DateText(CDate(v))
-            If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
+            If TypeOf v Is Boolean Then Return If(CBool(v), -1L, 0L)
             If TypeOf v Is Decimal Then Return Convert.ToDouble(v)
             If TypeOf v Is Char Then Return v.ToString()
             Return v

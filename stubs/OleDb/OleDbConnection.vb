@@ -369,7 +369,14 @@ Namespace Global.System.Data.OleDb
             For Each t As String In TableNames()
                 If wantTable IsNot Nothing AndAlso Not t.Equals(wantTable, StringComparison.OrdinalIgnoreCase) Then Continue For
                 Dim pos As Integer = 0
-                For Each c As String() In TableColumns(t)
+                Dim cols As List(Of String())
+                Try
+                    cols = TableColumns(t)
+                Catch ex As Exception When Source IsNot Nothing
+                    ' A file of the folder that does not read as a table has no columns.
+                    Continue For
+                End Try
+                For Each c As String() In cols
                     pos += 1
                     If wantCol IsNot Nothing AndAlso Not c(0).Equals(wantCol, StringComparison.OrdinalIgnoreCase) Then Continue For
                     Dim size As Integer = 0

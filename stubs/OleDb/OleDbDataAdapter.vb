@@ -219,10 +219,12 @@ Namespace Global.System.Data.OleDb
 
         Protected Overrides Sub SetRowUpdatingHandler(adapter As DbDataAdapter)
             Dim a = CType(adapter, OleDbDataAdapter)
+            ' The base class calls this for the adapter it drops (still its DataAdapter) and for
+            ' the one it takes (not yet its DataAdapter).
             If a Is MyBase.DataAdapter Then
-                AddHandler a.RowUpdating, AddressOf OnRowUpdating
-            Else
                 RemoveHandler a.RowUpdating, AddressOf OnRowUpdating
+            Else
+                AddHandler a.RowUpdating, AddressOf OnRowUpdating
             End If
         End Sub
 

@@ -37,7 +37,11 @@ Namespace Global.System.Data.OleDb
                     Catch
                     End Try
                     t(i) = JetSql.NetTypeOfDeclared(decl)
-                    If t(i) Is Nothing Then t(i) = _inner.GetFieldType(i)
+                    If t(i) Is Nothing Then
+                        ' An expression (Count(*), a sum of whole numbers ...) is a Long in Jet: Int32.
+                        t(i) = _inner.GetFieldType(i)
+                        If t(i) Is GetType(Long) Then t(i) = GetType(Integer)
+                    End If
                 Next
                 _types = t
             End If
@@ -148,7 +152,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Overrides Function IsDBNull(ordinal As Integer) As Boolean
-            Return _inner.IsDBNull(ordinal)
+            Return TypeOf GetValue(ordinal) Is DBNull
         End Function
 
         Public Overrides Function GetBoolean(ordinal As Integer) As Boolean

@@ -16,8 +16,13 @@ Namespace Global.PdfSharp.Pdf
 
         ''' <summary>A document that is saved to <paramref name="filename"/> when it is closed.</summary>
         Public Sub New(filename As String)
-            Me.New(New Core.Pdf.PdfDocument(filename))
+            Me.New(New Core.Pdf.PdfDocument())
+            outputFile = filename
         End Sub
+
+        ' The file that Close writes (the package does not take it in its constructor).
+        Private ReadOnly outputFile As String
+        Private closed As Boolean
 
         Friend Sub New(inner As Core.Pdf.PdfDocument)
             Me.Inner = inner
@@ -72,8 +77,15 @@ Namespace Global.PdfSharp.Pdf
             Inner.Save(stream, closeStream)
         End Sub
 
+        ''' <summary>Writes the document to the file given to the constructor, if any, and closes it.</summary>
         Public Sub Close()
-            Inner.Close()
+            If closed Then Return
+            closed = True
+            If Not String.IsNullOrEmpty(outputFile) AndAlso Inner.PageCount > 0 Then
+                Inner.Save(outputFile)
+            Else
+                Inner.Close()
+            End If
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

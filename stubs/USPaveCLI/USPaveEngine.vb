@@ -1,5 +1,21 @@
 ' Stand-in for the native US presort/verification engine: the work behind USPave and USPaveVerify.
-Imports EngineStandIn.EngineCommand
+' It reads the command's XML (the job database, the table, the bundle and tray groups, the serial
+' start) and works on the job database itself (an SQLite file at the path the program uses, as the
+' OleDb stand-in keeps it):
+' - the sort puts the addressed pieces into ZIP order and groups them: a 5-digit ZIP with at least the
+'   bundle minimum of pieces is a "5D" destination, then a 3-digit ZIP prefix with at least that many
+'   of the pieces left is a "3D" destination, the rest is mixed ("MD"); each destination is cut into
+'   bundles of at most the bundle maximum and trays of at most the one-foot tray maximum (group 0 and
+'   group 1 of the command; no limit when 0). It writes list order, tray, bundle, rate level and IMb
+'   serial back into the pieces (rate code PRESORT) and fills the TRAY, BUNDLE and Qual_Report_Body
+'   tables (each bundle's piece count also in its level's 5D/3D/MD column).
+' - the verification checks what the sort wrote: list orders 1..n without gaps, every sorted piece in
+'   a tray and a bundle, and each tray's piece count; "V" when it holds, else the first fault.
+' Pallets, prices, entry discounts and carrier-route sequencing are not computed.
+Imports System.Data
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports Mono.Data.Sqlite
 
 Namespace Global.USPaveCLI
 
@@ -15,14 +31,253 @@ Namespace Global.USPaveCLI
             If callback IsNot Nothing Then callback(position)
         End Sub
 
+        Private Class Piece
+            Public Id As Long
+            Public Zip As String
+            Public ListOrder As Integer
+            Public Tray As Integer
+            Public Bundle As Integer
+            Public Level As String
+        End Class
+
+        Private Class Destination
+            Public Level As String
+            Public Code As String
+            Public Pieces As New List(Of Piece)
+        End Class
+
+        ''' <summary>Sorts the job's pieces; "" when the sort is written, else the reason it is not.</summary>
         Friend Function Execute(command As String) As String
+            Dim database As String = XmlValue(command, "database")
+            If database = "" OrElse Not IO.File.Exists(database) Then Return "F Job database not found: " & database
+            Dim table As String = XmlValue(command, "tablename")
+            If table = "" Then table = "addlist"
+            Dim groups As List(Of Integer()) = GroupLimits(command)
+            Dim bundleMin As Integer = If(groups.Count > 0 AndAlso groups(0)(0) > 0, groups(0)(0), 10)
+            Dim bundleMax As Integer = If(groups.Count > 0, groups(0)(1), 0)
+            Dim trayMax As Integer = If(groups.Count > 1, groups(1)(1), 0)
+            Dim serialStart As Long = 0
+            Long.TryParse(XmlValue(command, "serialStart"), serialStart)
+            Progress(0)
+
+            Using conn As New SqliteConnection("Data Source=" & database & ";Version=3;")
+                conn.Open()
+                Dim columns As HashSet(Of String) = TableColumns(conn, table)
+                If Not columns.Contains("IADDRESSID") OrElse Not columns.Contains("ZIP") Then Return "F The table " & table & " has no iAddressID or ZIP."
+
+                Dim pieces As New List(Of Piece)
+                Dim order As String = "ZIP" & If(columns.Contains("ZIP_4"), ", ZIP_4", "") & ", iAddressID"
+                Using cmd As New SqliteCommand("SELECT iAddressID, ZIP FROM [" & table & "] ORDER BY " & order, conn)
+                    Using r = cmd.ExecuteReader()
+                        While r.Read()
+                            Dim zip As String = If(r.IsDBNull(1), "", r.GetValue(1).ToString().Trim())
+                            If zip.Length >= 5 AndAlso zip.Substring(0, 5).All(Function(c) Char.IsDigit(c)) Then
+                                pieces.Add(New Piece With {.Id = Convert.ToInt64(r.GetValue(0)), .Zip = zip.Substring(0, 5)})
+                            End If
+                        End While
+                    End Using
+                End Using
+                If pieces.Count = 0 Then Return "F No pieces with a ZIP Code to sort."
+                Progress(0.2F)
+
+                ' Destinations: 5-digit, then 3-digit, then mixed.
+                Dim destinations As New List(Of Destination)
+                Dim left As New List(Of Piece)
+                For Each g In pieces.GroupBy(Function(p) p.Zip)
+                    If g.Count() >= bundleMin Then
+                        destinations.Add(New Destination With {.Level = "5D", .Code = g.Key, .Pieces = g.ToList()})
+                    Else
+                        left.AddRange(g)
+                    End If
+                Next
+                Dim mixed As New Destination With {.Level = "MD", .Code = ""}
+                For Each g In left.GroupBy(Function(p) p.Zip.Substring(0, 3))
+                    If g.Count() >= bundleMin Then
+                        destinations.Add(New Destination With {.Level = "3D", .Code = g.Key, .Pieces = g.ToList()})
+                    Else
+                        mixed.Pieces.AddRange(g)
+                    End If
+                Next
+                If mixed.Pieces.Count > 0 Then destinations.Add(mixed)
+
+                Dim listOrder As Integer = 0, tray As Integer = 0, bundle As Integer = 0
+                Dim trayRows As New List(Of Dictionary(Of String, Object))
+                Dim bundleRows As New List(Of Dictionary(Of String, Object))
+                Dim qualRows As New List(Of Dictionary(Of String, Object))
+                For Each d As Destination In destinations
+                    Dim trayRow As Dictionary(Of String, Object) = Nothing
+                    Dim remaining As New Queue(Of Piece)(d.Pieces)
+                    While remaining.Count > 0
+                        Dim size As Integer = If(bundleMax > 0, Math.Min(bundleMax, remaining.Count), remaining.Count)
+                        If trayMax > 0 Then size = Math.Min(size, trayMax)
+                        If trayRow Is Nothing OrElse (trayMax > 0 AndAlso CInt(trayRow("PRESORT_PIECES")) + size > trayMax) Then
+                            tray += 1
+                            trayRow = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                                {"ENTRYSORT", 0}, {"sortNumber", tray}, {"Pallet_ID", 0}, {"TRAY_NUM", tray}, {"ORDER_REPORT", tray},
+                                {"TRAY_ORIGIN", "N"}, {"TRAY_SIZE", 1}, {"TRAY_LEVEL", d.Level}, {"TRAY_LEVEL_CODE", LevelCode(d.Level)},
+                                {"TRAY_ZIP", d.Code}, {"PKG_DEST", d.Code}, {"PRESORT_PIECES", 0}, {"BUNDLES_PER_TRAY", 0},
+                                {"TRAY_LINE1", Trim(d.Level & " " & d.Code)}, {"Automation_or_Presort", "PRESORT"}, {"Rate_Level", d.Level},
+                                {"Rate_Code", "PRESORT"}, {"Rate_Code_Entry_Point", "PRESORT"}, {"Price", 0.0}}
+                            trayRows.Add(trayRow)
+                        End If
+                        bundle += 1
+                        Dim first As Integer = listOrder + 1
+                        For i As Integer = 1 To size
+                            Dim p As Piece = remaining.Dequeue()
+                            listOrder += 1
+                            p.ListOrder = listOrder
+                            p.Tray = tray
+                            p.Bundle = bundle
+                            p.Level = d.Level
+                        Next
+                        trayRow("PRESORT_PIECES") = CInt(trayRow("PRESORT_PIECES")) + size
+                        trayRow("BUNDLES_PER_TRAY") = CInt(trayRow("BUNDLES_PER_TRAY")) + 1
+                        bundleRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", bundle}, {"containerSortNumber", tray}, {"Pallet_ID", 0},
+                            {"ORDER_REPORT", bundle}, {"TRAY_NUM", tray}, {"BundleNum", bundle}, {"zip", d.Code}, {"PKG_DEST", d.Code},
+                            {"PRESORT_PIECES", size}, {"Automation_or_Presort", "PRESORT"}, {"BunType", d.Level}, {"Rate_Level", d.Level},
+                            {"Rate_Code", "PRESORT"}, {"Rate_Code_Entry_Point", "PRESORT"}, {"Price", 0.0}})
+                        qualRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", bundle}, {"containerSortNumber", tray}, {"PALLET_ID", 0},
+                            {"ORDER_REPORT", bundle}, {"BundleNum", bundle}, {"BundlePartNum", bundle}, {"TRAY_NUM", tray}, {"TRAY_SIZE", 1},
+                            {"PIECE_COUNT", size}, {"PIECE_FIRST_ID", first}, {"PIECE_LAST_ID", listOrder}, {"TRAY_LEVEL", d.Level},
+                            {"Tray_DEST", d.Code}, {"Bundle_Dest", d.Code}, {"Piece_Dest", d.Code}, {"Piece_Zip", d.Code}, {"BunType", d.Level}, {d.Level, size}})
+                    End While
+                Next
+                Progress(0.6F)
+
+                Using tx As SqliteTransaction = conn.BeginTransaction()
+                    For Each name As String In {"TRAY", "BUNDLE", "Qual_Report_Body"}
+                        If TableColumns(conn, name).Count > 0 Then
+                            Using del As New SqliteCommand("DELETE FROM [" & name & "]", conn, tx)
+                                del.ExecuteNonQuery()
+                            End Using
+                        End If
+                    Next
+                    InsertRows(conn, tx, "TRAY", trayRows)
+                    InsertRows(conn, tx, "BUNDLE", bundleRows)
+                    InsertRows(conn, tx, "Qual_Report_Body", qualRows)
+
+                    Dim sets As New List(Of String)
+                    Dim setValues As New Dictionary(Of String, Func(Of Piece, Object))(StringComparer.OrdinalIgnoreCase) From {
+                        {"ListOrder", Function(p) p.ListOrder}, {"PALLET", Function(p) 0}, {"TRAY_NUM", Function(p) p.Tray},
+                        {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) p.Tray},
+                        {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) "PRESORT"},
+                        {"Rate_Code_Entry_Point", Function(p) "PRESORT"}, {"Rate_Level", Function(p) p.Level},
+                        {"USPS_IMB_SERIAL", Function(p) (p.ListOrder + serialStart - 1).ToString()}}
+                    Dim used = setValues.Where(Function(kv) columns.Contains(kv.Key.ToUpperInvariant())).ToList()
+                    Using upd As New SqliteCommand("UPDATE [" & table & "] SET " & String.Join(", ", used.Select(Function(kv, i) "[" & kv.Key & "]=@p" & i)) & " WHERE iAddressID=@id", conn, tx)
+                        For Each p As Piece In pieces
+                            upd.Parameters.Clear()
+                            For i As Integer = 0 To used.Count - 1
+                                upd.Parameters.AddWithValue("@p" & i, used(i).Value(p))
+                            Next
+                            upd.Parameters.AddWithValue("@id", p.Id)
+                            upd.ExecuteNonQuery()
+                        Next
+                    End Using
+                    tx.Commit()
+                End Using
+            End Using
             Progress(1)
             Return ""
         End Function
 
+        ''' <summary>"V" when the sort written into the job database holds together, else the first fault.</summary>
         Friend Function Verify(command As String) As String
+            Dim database As String = XmlValue(command, "database")
+            If database = "" OrElse Not IO.File.Exists(database) Then Return "Job database not found: " & database
+            Dim table As String = XmlValue(command, "tablename")
+            If table = "" Then table = "addlist"
+            Progress(0)
+            Using conn As New SqliteConnection("Data Source=" & database & ";Version=3;")
+                conn.Open()
+                Dim orders As New List(Of Integer)
+                Dim trayCounts As New Dictionary(Of Integer, Integer)
+                Using cmd As New SqliteCommand("SELECT ListOrder, TRAY_NUM, BundleNum FROM [" & table & "] WHERE ListOrder IS NOT NULL", conn)
+                    Using r = cmd.ExecuteReader()
+                        While r.Read()
+                            orders.Add(Convert.ToInt32(r.GetValue(0)))
+                            If r.IsDBNull(1) OrElse r.IsDBNull(2) Then Return "Piece " & r.GetValue(0).ToString() & " has no tray or bundle."
+                            Dim t As Integer = Convert.ToInt32(r.GetValue(1))
+                            trayCounts(t) = If(trayCounts.ContainsKey(t), trayCounts(t), 0) + 1
+                        End While
+                    End Using
+                End Using
+                If orders.Count = 0 Then Return "No sorted pieces."
+                orders.Sort()
+                For i As Integer = 0 To orders.Count - 1
+                    If orders(i) <> i + 1 Then Return "List order " & (i + 1) & " is missing or repeated."
+                Next
+                Progress(0.5F)
+                If TableColumns(conn, "TRAY").Count > 0 Then
+                    Using cmd As New SqliteCommand("SELECT TRAY_NUM, PRESORT_PIECES FROM TRAY", conn)
+                        Using r = cmd.ExecuteReader()
+                            While r.Read()
+                                Dim t As Integer = Convert.ToInt32(r.GetValue(0))
+                                Dim n As Integer = If(trayCounts.ContainsKey(t), trayCounts(t), 0)
+                                If n <> Convert.ToInt32(r.GetValue(1)) Then Return "Tray " & t & " holds " & n & " pieces, not " & r.GetValue(1).ToString() & "."
+                            End While
+                        End Using
+                    End Using
+                End If
+            End Using
             Progress(1)
             Return "V"
+        End Function
+
+        Private Shared Function LevelCode(level As String) As Integer
+            Select Case level
+                Case "5D" : Return 1
+                Case "3D" : Return 2
+                Case Else : Return 3
+            End Select
+        End Function
+
+        Private Shared Sub InsertRows(conn As SqliteConnection, tx As SqliteTransaction, table As String, rows As List(Of Dictionary(Of String, Object)))
+            Dim columns As HashSet(Of String) = TableColumns(conn, table)
+            If columns.Count = 0 OrElse rows.Count = 0 Then Return
+            For Each row In rows
+                Dim used = row.Where(Function(kv) columns.Contains(kv.Key.ToUpperInvariant())).ToList()
+                Using ins As New SqliteCommand("INSERT INTO [" & table & "] (" & String.Join(", ", used.Select(Function(kv) "[" & kv.Key & "]")) &
+                                               ") VALUES (" & String.Join(", ", used.Select(Function(kv, i) "@p" & i)) & ")", conn, tx)
+                    For i As Integer = 0 To used.Count - 1
+                        ins.Parameters.AddWithValue("@p" & i, used(i).Value)
+                    Next
+                    ins.ExecuteNonQuery()
+                End Using
+            Next
+        End Sub
+
+        ''' <summary>The table's column names in upper case; empty when there is no such table.</summary>
+        Private Shared Function TableColumns(conn As SqliteConnection, table As String) As HashSet(Of String)
+            Dim result As New HashSet(Of String)
+            Using cmd As New SqliteCommand("PRAGMA table_info([" & table & "])", conn)
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        result.Add(r.GetValue(1).ToString().ToUpperInvariant())
+                    End While
+                End Using
+            End Using
+            Return result
+        End Function
+
+        ''' <summary>Min and Max of each &lt;Groups&gt; block, in order (0 bundle, 1 one-foot tray, 2 two-foot tray, 3 pallet).</summary>
+        Private Shared Function GroupLimits(command As String) As List(Of Integer())
+            Dim result As New List(Of Integer())
+            For Each m As Match In Regex.Matches(command, "<Groups>(.*?)</Groups>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+                Dim min, max As Integer
+                Integer.TryParse(XmlValue(m.Groups(1).Value, "Min"), min)
+                Integer.TryParse(XmlValue(m.Groups(1).Value, "Max"), max)
+                result.Add({min, max})
+            Next
+            Return result
+        End Function
+
+        ''' <summary>The text of the first &lt;tag&gt; element (XML-escaped in the command).</summary>
+        Private Shared Function XmlValue(command As String, tag As String) As String
+            Dim m As Match = Regex.Match(If(command, ""), "<" & tag & ">(.*?)</" & tag & ">", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value).Trim(), "")
         End Function
 
     End Class

@@ -109,7 +109,7 @@ Module modSetProgramState
                 .mnuJobWizardUnitedStates.Enabled = Subscription.VerifyAnyUSDataProduct()
                 .ManageSerialNumbersToolStripMenuItem.Enabled = GetLoggedInManager()
                 .mnuOnlineLogintoManager.Enabled = GetLoggedInManager()
-                .mnuOnlineLoginToCloud.Enabled = Subscription.VerifyAnyzalbeRiaOnlineProduct()
+                .mnuOnlineLoginToCloud.Enabled = Subscription.VerifyAnyiAddressOnlineProduct()
             End With
         End If
     End Sub

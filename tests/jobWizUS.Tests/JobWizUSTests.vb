@@ -1,0 +1,156 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports Xunit
+
+''' <summary>
+''' The US job wizard as the program runs it (jobWizUS.member), on a small US job database, with the
+''' settings database (customers, mailer IDs, permits) and the US data files (label list dates,
+''' ZIP to city, drop point label lists) it reads, all made here as SQLite files.
+''' </summary>
+Public Class JobWizUSTests
+
+    Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "jwus" & Guid.NewGuid.ToString("N"))
+    Private Shared ReadOnly JobDb As String = Path.Combine(Root, "job.mdb")
+    Private ReadOnly Log As New List(Of String)
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Root, "config"))
+        Dim dataPath As String = Path.Combine(Root, "us")
+        Directory.CreateDirectory(dataPath)
+        modSettings.forceUSDataPath = dataPath
+        gReg.WriteRegistryKey("HKEY_LOCAL_MACHINE\SOFTWARE\Flagship\iAddress\Options", "IMB_ENCODE", "YES")
+
+        Directory.CreateDirectory(Path.GetDirectoryName(GetSettingsFile()))
+        Sql(GetSettingsFile(),
+            "CREATE TABLE wlcustomer (wlcustomerid INTEGER, xcustomerid INTEGER, customername TEXT, contactname TEXT, address TEXT, city TEXT, prov TEXT, pc TEXT, country TEXT, officepc TEXT, officeofdeposit TEXT, officesitenumber TEXT, telephonenum TEXT, email TEXT, type TEXT, tousid TEXT, cpcexpiredate TEXT, updatedate TEXT, taxrate REAL)",
+            "INSERT INTO wlcustomer VALUES (1, 1, 'Acme Mailing', 'Ann', '1 Main St', 'Albany', 'NY', '12207', 'US', '', '', '', '5185550100', 'ann@acme.test', 'I', '', '', '', 0)",
+            "CREATE TABLE wlcustomerlistmailinginfo (id INTEGER, wlcustomerid INTEGER, type TEXT, value TEXT, pubtitle TEXT, issuefrequency TEXT, updatedate TEXT)",
+            "INSERT INTO wlcustomerlistmailinginfo VALUES (1, 1, 'M', '123456789-87654321', '', '', '')",
+            "INSERT INTO wlcustomerlistmailinginfo VALUES (2, 1, 'N', '4321-12207', '', '', '')",
+            "CREATE TABLE GenericTemplate (Formname TEXT, Templatename TEXT, Fieldname TEXT, theValue TEXT, TYPE INTEGER)")
+        Sql(Path.Combine(dataPath, "pave.mdb"),
+            "CREATE TABLE dateVerify (BeginDate TEXT, EndDate TEXT)",
+            "INSERT INTO dateVerify VALUES ('2000-01-01', '2999-12-31')")
+        Sql(Path.Combine(dataPath, "CityState.mdb"),
+            "CREATE TABLE Detail_Records (Zipcode TEXT, Prefered_City_Name TEXT, State_Abbrev TEXT)",
+            "INSERT INTO Detail_Records VALUES ('12207', 'ALBANY', 'NY')")
+        Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)"}
+        For i As Integer = 1 To 12
+            rows.Add("INSERT INTO addresses VALUES ('Resident " & i & "', '" & i & " State St', 'Albany', 'NY', '1220" & (i Mod 3 + 5) & "')")
+        Next
+        Sql(JobDb, rows.ToArray)
+    End Sub
+
+    Private Shared Sub Sql(file As String, ParamArray statements As String())
+        Using c As New SqliteConnection("Data Source=" & file)
+            c.Open()
+            For Each s As String In statements
+                Using cmd As New SqliteCommand(s, c)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+#Region "Driving the wizard's dialogs"
+    ''' <summary>
+    ''' Called on each tick with the open dialog on top; the test's script fills it and clicks.
+    ''' </summary>
+    Private Script As Action(Of Form)
+
+    Private Sub Drive(sender As Object, e As EventArgs)
+        Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
+        If top Is Nothing Then Return
+        If top.GetType.FullName.Contains("MessageBox") Then
+            ' A message box is a failed check of the wizard: note its text and close it.
+            Log.Add(String.Join(" ", AllControls(top).OfType(Of Label).Select(Function(l) l.Text)))
+            top.Close()
+            Return
+        End If
+        Script(top)
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Private Shared Sub Pick(cmb As ComboBox, text As String)
+        cmb.SelectedIndex = cmb.Items.IndexOf(text)
+    End Sub
+
+    Private Function Run(Of T)(work As Func(Of T), script As Action(Of Form)) As T
+        Me.Script = script
+        Dim ticker As New Timer With {.Interval = 150}
+        AddHandler ticker.Tick, AddressOf Drive
+        ticker.Start()
+        Try
+            Return work()
+        Finally
+            ticker.Stop()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Answers the sort form's screens: the Acme permit holder, First-Class automation letters
+    ''' in MM trays, a 1 oz 9 x 4 x 0.01 inch letter mailed from Albany, permit imprint, then the
+    ''' summary.
+    ''' </summary>
+    Private Sub SortScreens(f As Form)
+        Dim s = TryCast(f, FormSortation)
+        If s IsNot Nothing Then
+            If s.frameMailerInformation.Visible Then
+                Pick(s.cmbPermitHolder, "Acme Mailing")
+                s.chkElectronicFiles.Checked = False
+            ElseIf s.frmClassAndPiece.Visible Then
+                Pick(s.cmbMailClass, DISPLAY_MAILCLASS_FCM)
+                Pick(s.cmbPieceType, DISPLAY_PIECETYPE_LTR)
+                Pick(s.cmbContainerType, DISPLAY_CONTAINERTYPE_MM)
+                Pick(s.cmbMailHandling, DISPLAY_HANDLING_AUTO)
+                s.optMachinable.Checked = True
+            ElseIf s.frmPieceInfo.Visible Then
+                s.txtPieceWeight.Text = "1" : s.txtPieceLength.Text = "9" : s.txtPieceHeight.Text = "4" : s.txtPieceThickness.Text = "0.01"
+                s.txtOrigZip.Text = "12207" : s.txtOriginCity.Text = "Albany" : s.txtOrigState.Text = "NY"
+            ElseIf s.frmFacilityType.Visible Then
+                Pick(s.cmbPostageType, DISPLAY_POSTAGETYPE_PERMITIMPRINT)
+            End If
+            s.cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormSortSummaryScreen Then
+            DirectCast(f, FormSortSummaryScreen).cmdNext.PerformClick()
+        End If
+    End Sub
+#End Region
+
+    <Fact>
+    Public Sub SortPartReturnsTheSortConfiguration()
+        Dim options As String = "<MAIN><DATABASE>" & JobDb & "</DATABASE><TABLE>addresses</TABLE><JOBNAME>Spring</JOBNAME>" &
+                                "<RECORDCOUNT>12</RECORDCOUNT><JOBDATE>" & Now.AddDays(7).ToString("yyyy-MM-dd") & "</JOBDATE></MAIN>"
+        Dim config As String = Run(Function() New member().ExecutePart(3, options, New Drawing.Point(400, 300)), AddressOf SortScreens)
+
+        Assert.True(config.Contains("MAIL_CLASS"), String.Join(Environment.NewLine, Log) & Environment.NewLine & config)
+        Assert.Contains("JOB_NAME=Spring", config)
+    End Sub
+
+    <Fact>
+    Public Sub ScreenOrderSkipsTheScreensTheSortOptionsDoNotNeed()
+        clearJobFlow()
+        JobNumber = 0
+        With JobFlow(0).USSortOptions
+            .MailClass = 101
+            .DoMailDat = False
+            .DoShippingServicesFile = False
+            ' Marketing Mail without electronic files: no publication screen, no file screens.
+            Assert.Equal(12S, GetScreenNum(1, 4, 4))
+            Assert.Equal(4S, GetScreenNum(-1, 12, 12))
+            ' Periodicals have the publication screen; Mail.dat brings its two screens.
+            .MailClass = 102
+            Assert.Equal(5S, GetScreenNum(1, 4, 4))
+            .DoMailDat = True
+            Assert.Equal(6S, GetScreenNum(1, 5, 5))
+            Assert.Equal(7S, GetScreenNum(1, 6, 6))
+            Assert.Equal(12S, GetScreenNum(1, 7, 7))
+            ' Back from the pallet screen returns to the screen in progression.
+            Assert.Equal(4S, GetScreenNum(-1, 4, 99))
+        End With
+    End Sub
+End Class
