@@ -5,14 +5,23 @@ set -euo pipefail
 cd "$(dirname "$0")"
 CONFIG="${CONFIG:-Release}"
 PROJECTS=(
+  004_LCPUS2017QSLib/src/LCPUS2017QSLib.csproj
+  005_USPS4CBWLib/src/USPS4CBWLib.csproj
+  007_LCPUS2017QVLib/src/LCPUS2017QVLib.csproj
+  012_AxLCPUS2017QSLib/src/AxLCPUS2017QSLib.csproj
+  013_AxLCPUS2017QVLib/src/AxLCPUS2017QVLib.csproj
+  014_QRC/src/QRC.vbproj
   001_AddressMiner/src/AddressMiner.vbproj
   002_PRILALIX/src/PRILALIX.vbproj
   008_jobWiz/src/jobWiz.vbproj
   011_belrorix/src/belrorix.vbproj
+  003_Update/src/App.vbproj
+  tests/Stubs.Tests/Stubs.Tests.vbproj
+  tests/Engines.Tests/Engines.Tests.vbproj
+  tests/QRC.Tests/QRC.Tests.vbproj
   tests/AddressMiner.Tests/AddressMiner.Tests.vbproj
   tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
-  tests/jobWiz.Tests/jobWiz.Tests.vbproj
-  tests/belrorix.Tests/belrorix.Tests.vbproj
+  tests/Update.Tests/Update.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

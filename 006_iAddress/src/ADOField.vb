@@ -81,7 +81,7 @@ Public Class ADOField
     Private _Precision As String
     Private _Counter As Boolean
 
-    Public Sub New(ByVal name As String, ByVal type As Integer, ByVal size As Integer, ByVal defaultValue As String)
+    Public Sub New(ByVal name As String, ByVal type As Integer, ByVal size As Integer, Optional ByVal defaultValue As String = Nothing)
         Me._Name = name
         Me._Type = type
         Me._Size = size

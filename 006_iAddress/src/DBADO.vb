@@ -136,7 +136,7 @@ Public Class DBADO
     ''' <summary>
     ''' The table name is not bracketed, so names with spaces must arrive already bracketed.
     ''' </summary>
-    Public Sub CreateTable(tableName As String, ByRef fieldList As List(Of ADOField), primaryKey As String)
+    Public Sub CreateTable(tableName As String, ByRef fieldList As List(Of ADOField), Optional primaryKey As String = Nothing)
         If _adoConn Is Nothing Then Throw New ObjectDisposedException(Lt("ADO connection is closed."))
 
         Dim fieldStatement As String

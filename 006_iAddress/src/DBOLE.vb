@@ -64,7 +64,7 @@ Public Class DBOLE : Implements IDisposable
         End Get
     End Property
 
-    Public Sub New(fileName As String, dbtype As DatabaseTypeEnum, openMode As OpenModeEnum, header As Boolean, password As String)
+    Public Sub New(fileName As String, dbtype As DatabaseTypeEnum, openMode As OpenModeEnum, Optional header As Boolean = False, Optional password As String = "")
         Me._Filename = fileName
         Me._RecordsAffected = 0
         Dim primaryString As String = Nothing
@@ -599,7 +599,7 @@ Public Class DBOLE : Implements IDisposable
         End Try
     End Sub
 
-    Public Sub CreateTable(tableName As String, ByRef fieldList As List(Of ADOField), primaryKey As String)
+    Public Sub CreateTable(tableName As String, ByRef fieldList As List(Of ADOField), Optional primaryKey As String = Nothing)
         ' primaryKey serves as both the constraint name and its column list, so it must be a
         ' single column name.
         If connection Is Nothing Then Throw New ObjectDisposedException("OLE connection is closed.")

@@ -68,7 +68,7 @@ Friend Class FormBagBunReport2
         Dim prnObject As New OBJPrinter
         Dim prnParam As New OBJPrinterParam
         Dim VariableY As Double, innerY As Double      ' VariableY is used for tracking Y axis
-        prnParam.objType = OBJPrinterType.PTPictureBox
+        prnParam.objType = OBJPrinter.PICTURE_PRINTER
         prnObject.Constructor(prnParam)
         prnObject.SetScaleMode(0)
         prnObject.SetRealObject(args.Graphics)

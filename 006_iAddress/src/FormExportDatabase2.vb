@@ -516,7 +516,7 @@ Friend Class FormExportDatabase2
 
             Dim allcolumns = New List(Of String)
 
-            Using dbOLE = New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE, True, "")
+            Using dbOLE As New Global.iAddress.DBOLE(ImpFile.WorkName, Global.iAddress.DBOLE.DatabaseTypeEnum.Accdb, Global.iAddress.DBOLE.OpenModeEnum.READWRITE, True, "")
                 Dim schemaTable As Data.DataTable
 
                 Using cmd = New OleDbCommand("SELECT * FROM [addlist] WHERE 1=0", dbOLE.connection)

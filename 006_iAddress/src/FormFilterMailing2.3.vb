@@ -27,7 +27,7 @@ Partial Friend Class FormFilterMailing2
         If Not chkWinNewLine.Checked AndAlso Not chkLineFeed.Checked AndAlso Not chkTab.Checked AndAlso Not chkFormFeed.Checked AndAlso Not chkCarriageRet.Checked AndAlso Not chkDBLSpace.Checked AndAlso Not chkNonBreakingSpace.Checked AndAlso Not chkNonvisibleControlCharacters.Checked Then
             ' In automation mode no message box is shown, and the method still returns without
             ' changes.
-            If Not iAddress.Automate.typeAutomate.Automation_ON Then
+            If Not typeAutomate.Automation_ON Then
                 MsgBox(Lt("No replace options have been selected"), MsgBoxStyle.OkOnly, "iAddress™")
             End If
             Exit Sub
@@ -149,7 +149,7 @@ Partial Friend Class FormFilterMailing2
                     End Using
                 End Using
 
-                If Not iAddress.Automate.typeAutomate.Automation_ON Then
+                If Not typeAutomate.Automation_ON Then
                     MsgBox(recordCount & Lt(" values were updated.") & Environment.NewLine & Environment.NewLine & _
                            Lt("Replace completed successfully."), MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "iAddress™")
                 End If
@@ -451,7 +451,7 @@ message_1:
         ' Recounts addlist, which also refreshes ImpFile.recordcount when a job is loaded.
         SetRandomSelectLabel()
         txtNumberOfRecords.Text = ""
-        If Not iAddress.Automate.typeAutomate.Automation_ON Then
+        If Not typeAutomate.Automation_ON Then
             MsgBox(Lt("Done!"), CShort(0), Lt("Filter Mailing"))
             pbRandom.Value = 100
             pbRandom.Update()

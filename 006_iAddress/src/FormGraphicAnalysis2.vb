@@ -52,7 +52,7 @@ Friend Class FormGraphicAnalysis2
         Dim printer As New OBJPrinter
         Dim prnparam As New OBJPrinterParam
         Dim realPrinter As Object
-        prnparam.objType = PrnType.Paper
+        prnparam.objType = OBJPrinter.GRAPHICS_PRINTER
 
         printer.Constructor(prnparam)
         ' Printing in the text box font keeps the printout laid out like the screen.

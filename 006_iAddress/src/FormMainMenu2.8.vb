@@ -1,6 +1,7 @@
 ' FormMainMenu2: the main window's members that its code calls and no file of the first commit
 ' holds: the Load work (LoadMainMenuForm), the data-date rows (ForceReLoadDates), the news feed
-' (DisplayNewsFeed, refreshed by NewsTimer), the release notes tab (DisplayReleaseNotes) and the
+' (DisplayNewsFeed, refreshed by NewsTimer), the release notes tab (DisplayReleaseNotes), the Download
+' Updates button (CheckDownloadUpdates) and the
 ' US correction entry that the automation calls on the form (DoCorrectionValidation).
 Partial Class FormMainMenu2
 
@@ -87,6 +88,14 @@ Partial Class FormMainMenu2
         Catch ex As Exception
             D.FileLog(D.LOG_FILE_GENERIC, ex, "DisplayReleaseNotes")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The Download Updates button: hands a full update (software and data) to the downloader, as
+    ''' the red data-date rows do for damaged data (GetUpdates(-1)).
+    ''' </summary>
+    Private Sub CheckDownloadUpdates()
+        GetUpdates(-1)
     End Sub
 
     ''' <summary>The automation's US correction of the open job (first correction, not a re-correction).</summary>

@@ -271,7 +271,7 @@ NextOne:
 
 
       If nme & "$" = Name_Renamed Then
-        pos = InStr(Me.lstTables.Items(I).SubItems(0).Text, nme, 1)
+        pos = InStr(Me.lstTables.Items(I).SubItems(0).Text, nme, CompareMethod.Text)
         If pos > 0 Then
           Me.lstTables.Items(I).SubItems(0).Text = nme & "$" & Mid(Me.lstTables.Items(I).SubItems(0).Text, pos + Len(nme))
         End If

@@ -202,7 +202,7 @@ Partial Friend Class FormSettings2
         ' Failures from launching Explorer go to GenericError with this code instead of escaping
         ' the click handler.
         On Error GoTo ErrCond
-        VB.Shell("explorer " & GetWorkPath(sJob), VB.AppWinStyle.NormalFocus)
+        VB.Shell("explorer " & GetWorkPath(String.Empty), VB.AppWinStyle.NormalFocus)
         Exit Sub
 ErrCond:
         Call GenericError(Err, "IADD:2007")

@@ -143,7 +143,7 @@ PrintErr:
 
         On Error GoTo ErrHandler
 
-        CommonDialog1Printer = New FormPrinterSelect
+        Dim CommonDialog1Printer As New FormPrinterSelect
 
         Dim reportFormsOption As New PrintFileType()
 

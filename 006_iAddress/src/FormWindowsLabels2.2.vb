@@ -54,7 +54,7 @@ Partial Friend Class FormWindowsLabels2
             Else
                 ' Positions are 0-based and pages are 1-based. With 30 labels per page, position
                 ' 65 gives Floor(65 / 30) + 1 = page 3.
-                _CurrentPage = CInt(Math.Floor(CDouble(CurrentPosition) / CDouble(GetNumberOfLabelsPerPage()))) + 1
+                _CurrentPage = CInt(Math.Floor(CDbl(CurrentPosition) / CDbl(GetNumberOfLabelsPerPage()))) + 1
             End If
 
         End Set

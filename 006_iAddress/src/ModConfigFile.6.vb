@@ -33,7 +33,7 @@ Partial Module ModConfigFile
             Dim tempFile As String = GetWorkPath(Le("automationErrors.log"))
             If IO.File.Exists(tempFile) = True Then IO.File.Delete(tempFile)
             IO.File.WriteAllText(tempFile, errMsg)
-            IAddressMessage(Nothing, MessageType.mtloginfo, errMsg)
+            IAddressMessage(Nothing, MessageType.mtloginfo, errMsg, String.Empty)
             If typeAutomate.Automation_ON And externalSettings.quietMode = True Then
                 IAddressMessage(Nothing, MessageType.mtFatal, Lt("iAddress detected errors in your configuration file. Please correct them and run this job again.") & Environment.NewLine & Lt("See above for more details."), Lt("Config File Validation Error"))
             Else

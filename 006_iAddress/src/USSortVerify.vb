@@ -59,9 +59,9 @@ Partial Module USSortVerify
         If soptions.MailClass = 103 Then
             ' Class 103 counts rows with a ListOrder. Other classes count rows presorted as 5D,
             ' 3D, AD or MD, compared without case under Option Compare Text.
-            _listcount = dtm.Addlist.Where(Function(r) Not r.IsNull("ListOrder")).Count
+            _listcount = dtm.Addlist.AsEnumerable().Where(Function(r) Not r.IsNull("ListOrder")).Count
         Else
-            _listcount = dtm.Addlist.Where(Function(r) EFI(r.Item("PRESORT")) = "5D" OrElse EFI(r.Item("PRESORT")) = "3D" _
+            _listcount = dtm.Addlist.AsEnumerable().Where(Function(r) EFI(r.Item("PRESORT")) = "5D" OrElse EFI(r.Item("PRESORT")) = "3D" _
                         OrElse EFI(r.Item("PRESORT")) = "AD" OrElse EFI(r.Item("PRESORT")) = "MD").Count()
         End If
         CbCPP(0.05)

@@ -49,12 +49,12 @@ Public Class WebClientEx
         Me.ParameterCollection.Clear()
     End Sub
 
-    Public Sub AddParameters(ByVal strData() As String, ByVal otherStrData() As String)
+    Public Sub AddParameters(ByVal strData() As String, ByVal ParamArray otherStrData() As String)
         AddParameters(strData)
         AddParameters(otherStrData)
     End Sub
 
-    Public Sub AddParameters(ByVal strData() As String)
+    Public Sub AddParameters(ByVal ParamArray strData() As String)
         For Each mData As String In strData
             ' The split is at the first "=", so "a=b=c" gives a and "b=c", and "flag" gives flag
             ' with an empty value. A repeated name is added again, and NameValueCollection then

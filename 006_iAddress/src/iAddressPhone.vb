@@ -304,7 +304,7 @@ Public Class PhoneValidation
 
             If displayReport Then
                 ' The PDF opens in whatever program Windows has associated with the file type.
-                Process.Start(phoneOptions.ReportFile)
+                System.Diagnostics.Process.Start(phoneOptions.ReportFile)
             End If
 
             Return True

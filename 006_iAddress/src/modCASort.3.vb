@@ -502,7 +502,7 @@ Partial Module modCASort
             ' This runs after the report and the database are disposed. Any text returned by an
             ' insert is logged and turned into a single failure message.
             If strBuilderErrors.Length > 0 Then
-                LogIt(strBuilderErrors.ToString, enumLVAlert, False)
+                LogIt(strBuilderErrors.ToString, LogType.LogType_Both, False)
 
                 Return Lt("Failed to generate the Statement of Mailing. An expected field was not mapped.")
             End If

@@ -17,4 +17,11 @@ Module modDebug
         Msg = s & Environment.NewLine
         Call OutputDebugString(Msg)
     End Sub
+    ''' <summary>
+    ''' The trace line that modGuessCode writes while it looks for the data; it goes to the debug
+    ''' output like DebugPrint (no file of the first commit holds Trace itself).
+    ''' </summary>
+    Public Sub Trace(ByVal s As String)
+        DebugPrint(s)
+    End Sub
 End Module

@@ -1350,7 +1350,7 @@ handler:
                     SetPBar(Lt("Setting Precorrection for Duplicates"))
                     If ImpFile.currentCountryMode = "CA_DB" Then
                         ' correct the file
-                        GetFormMainMenu().ReportProgress(1, Lt("Processing Dupes (Normalization / Correction)"))
+                        MovePBarCaption(1, Lt("Processing Dupes (Normalization / Correction)"))
                         err_handle = PCADCorrectDBForDupe()
 
                         If correctionCACancelled Then

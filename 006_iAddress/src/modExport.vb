@@ -161,9 +161,9 @@ Module modExport
                 Else
                     ImpFile.rsADO = ImpFile.dbADO.OpenRecordSet("addlist")
                     If .exportType = "MS Access ACCDB" Or .exportType = "Excel 2007 (XLSX)" Or .exportType = "Excel 2007 (XLSB)" Then
-                        dbe = ImpFile.dbADO()
+                        dbe = ImpFile.dbADO
                     Else
-                        dbe = ImpFile.dbADO()
+                        dbe = ImpFile.dbADO
                     End If
                 End If
 

@@ -223,4 +223,38 @@ Public Module modIAddressConstants
     End Enum
 #End Region
 
+#Region "Products, allowed serials and outside constants"
+    ''' <summary>Subscription product identifiers as modNCOAUS names them: 14 is US NCOA (the American NCOA row of FormNCOAaccount2 checks product 14).</summary>
+    Public NotInheritable Class ProductEnums
+        Public Enum Products As Short
+            USNCOA = 14
+        End Enum
+    End Class
+
+    ''' <summary>
+    ''' The demographic data product of FormDemographicAccount2. Its real identifier belongs to the
+    ''' licensing service and is not in the code; this number stands for it, so no subscription
+    ''' file matches it and the check keeps failing closed.
+    ''' </summary>
+    Public Enum eProductAccess As Short
+        IADDRRESS_DEMOGRAPHIC = 212
+    End Enum
+
+    ''' <summary>
+    ''' Serial prefixes that may not order DSF2 (FormDSF2 lets an order go ahead only when the
+    ''' serial's first six characters are not in this list, and the subscription allows it). No
+    ''' serial is listed.
+    ''' </summary>
+    Public Const ProductAllowlist As String = ""
+
+    ''' <summary>Excel's XlDirection.xlDown, for the late-bound Excel call in modIaddUtilities.</summary>
+    Public Const xlDown As Integer = -4121
+
+    ''' <summary>
+    ''' The split state that modAutomate.3 resets to "open" before field formatting. No code puts a
+    ''' job in it (the job states are modSetProgramState's 1 to 4).
+    ''' </summary>
+    Public Const STATE_SPLIT As Short = 5
+#End Region
+
 End Module

@@ -287,7 +287,7 @@ Module modIAddressMessage
     '''   Visual Basic 6 with the GenericError, and retain the same source, to know now what is the source
     '''   we could attempt using the stacktrace object, but may not work on 64 bits [to be determined].
     ''' </summary>
-    Function GenericException(ByVal ex As Exception, ByVal msg As String) As DialogResult
+    <System.Runtime.CompilerServices.Extension()> Function GenericException(ByVal ex As Exception, ByVal msg As String) As DialogResult
         ' ex must not be Nothing here, because ex.Source is read before the null check in the
         ' five-parameter overload.
         Return GenericException(ex, ex.Source, msg, "iAddress™", MessageType.mtFatal)

@@ -127,7 +127,7 @@ Module modPCT
         End If
 
         If Not String.IsNullOrWhiteSpace(ErrInfo) Then
-            IAddressMessage(, MessageType.mtWarningOKOnly, ErrInfo, Lt("Invalid Entries"))
+            IAddressMessage(Nothing, MessageType.mtWarningOKOnly, ErrInfo, Lt("Invalid Entries"))
         End If
 
         Return pageToOpen
@@ -203,7 +203,7 @@ Module modPCT
             retString = GetPOCIList(frmMain, frmPCT, p, pct, mlgid)
 
             If Not String.IsNullOrWhiteSpace(retString) Then
-                IAddressMessage(, MessageType.mtFatal, retString, Lt("Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, retString, Lt("Error"))
                 ' Exit Try still runs Finally, and the function then returns the message held in
                 ' retString.
                 Exit Try
@@ -225,7 +225,7 @@ Module modPCT
             End If
 
             If Not retString = "" Then
-                IAddressMessage(, MessageType.mtFatal, retString, Lt("Error"))
+                IAddressMessage(Nothing, MessageType.mtFatal, retString, Lt("Error"))
                 Exit Try
             End If
 
@@ -540,7 +540,7 @@ Module modPCT
 
                 retString = BuildString(POCIlist)
                 If retString = "" Then
-                    IAddressMessage(, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
+                    IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
                                     Lt("Invalid return"))
                     p.HasError = True
                     Return Lt("The server returned an unexpected result, the process did not complete.")
@@ -548,7 +548,7 @@ Module modPCT
                 ' A numeric result is the summed postal-code total. Anything else is error text
                 ' from the server or from the status code.
                 If Not IsNumeric(retString) Then
-                    IAddressMessage(, MessageType.mtFatal, Lt("Server reported issues with postal code list: ") & retString, Lt("Server Error"))
+                    IAddressMessage(Nothing, MessageType.mtFatal, Lt("Server reported issues with postal code list: ") & retString, Lt("Server Error"))
                     p.HasError = True
                     Return Lt("Server reported issues with postal code list: ") & retString
                 End If
@@ -669,13 +669,13 @@ Module modPCT
 
                     retString = BuildString(SeedBlocks)
                     If retString = "" Then
-                        IAddressMessage(, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
                                         Lt("Invalid return"))
                         p.HasError = True
                         Return Lt("The server returned an unexpected result, the process did not complete.")
                     End If
                     If Not IsNumeric(retString) Then
-                        IAddressMessage(, MessageType.mtFatal, retString, Lt("Server Error"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, retString, Lt("Server Error"))
                         p.HasError = True
                         Return Lt("Server Error")
                     End If
@@ -836,13 +836,13 @@ Module modPCT
 
                     retString = BuildString(SeedBlocks)
                     If retString = "" Then
-                        IAddressMessage(, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
+                        IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The server returned an unexpected result, the process did not complete."),
                                         Lt("Invalid return"))
                         p.HasError = True
                         Return Lt("The server returned an unexpected result, the process did not complete.")
                     End If
                     If Not IsNumeric(retString) Then
-                        IAddressMessage(, MessageType.mtFatal, retString, Lt("Server Error"))
+                        IAddressMessage(Nothing, MessageType.mtFatal, retString, Lt("Server Error"))
                         p.HasError = True
                         Return Lt("Server Error")
                     End If

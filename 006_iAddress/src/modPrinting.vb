@@ -3,6 +3,12 @@ Imports System.Drawing.Printing
 Imports System.Management
 
 Module modPrinting
+    ''' <summary>
+    ''' The print-progress window's stop request (PrintProgressForm sets it to "1" on Cancel or
+    ''' close) and its closing flag. No file of the first commit declares them.
+    ''' </summary>
+    Public CancelPrint As String = String.Empty
+    Public FormIsUnloading As Boolean
 #Region " Printing Functions related to properties, size (type) and string formats "
     ''' <summary>
     ''' These flags are module-wide, so one guard covers every printer or bin combo while a list is

@@ -145,6 +145,14 @@ Module modSTDRecordSetUtils
             Return Nothing
         End Try
     End Function
+    ''' <summary>
+    ''' A row's field value as text, "" for a null field (USSortVerify reads the PRESORT codes with
+    ''' it; no file of the first commit holds it).
+    ''' </summary>
+    Public Function EFI(ByVal value As Object) As String
+        If value Is Nothing OrElse IsDBNull(value) Then Return String.Empty
+        Return value.ToString
+    End Function
     Public Function FVI(ByRef row As DataRow, _
                         ByVal colNumber As Integer) As Integer
         Try

@@ -344,7 +344,7 @@ Module modSettings
     ''' failed folder creation is also ignored. A non-empty filename is added to the work-path
     ''' register as well.
     ''' </summary>
-    Public Function GetWorkPath(filename As String) As String
+    Public Function GetWorkPath(Optional filename As String = "") As String
         Dim dirpath As String = String.Empty
         Try
             dirpath = gReg.ReadRegistryKey(SECTION_WORK, path, GetDefaultWorkPath(), False)

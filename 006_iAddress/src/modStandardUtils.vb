@@ -13,6 +13,7 @@ Public Module modStandardUtils
     ''' <summary>
     ''' Returns the path with one directory separator at its end. An empty path stays empty.
     ''' </summary>
+    <Extension()>
     Public Function AddDirSep(ByVal path As String) As String
         If String.IsNullOrEmpty(path) Then Return ""
         If path.EndsWith("\") OrElse path.EndsWith("/") Then Return path
@@ -81,6 +82,7 @@ Public Module modStandardUtils
     End Function
 
     ''' <summary>The folder part of a path, without the last separator ("C:\in\list.csv" gives "C:\in").</summary>
+    <Extension()>
     Public Function StripFileName(ByVal fileName As String) As String
         If String.IsNullOrEmpty(fileName) Then Return ""
         Dim cut As Integer = Math.Max(fileName.LastIndexOf("\"c), fileName.LastIndexOf("/"c))
@@ -197,6 +199,31 @@ Public Module modStandardUtils
         Catch ex As Exception
         End Try
         Return Encoding.Default
+    End Function
+
+    ''' <summary>
+    ''' The full path of a program file found under the program folders (Program Files, both 64- and
+    ''' 32-bit), searching their subfolders; "" when it is not there.
+    ''' </summary>
+    Public Function ScanWindowsPath(ByVal fileName As String) As String
+        If String.IsNullOrEmpty(fileName) Then Return ""
+        For Each root As String In {Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86)}
+            If String.IsNullOrEmpty(root) OrElse Not Directory.Exists(root) Then Continue For
+            Dim pending As New Stack(Of String)
+            pending.Push(root)
+            Do While pending.Count > 0
+                Dim dir As String = pending.Pop()
+                Try
+                    Dim candidate As String = Path.Combine(dir, fileName)
+                    If File.Exists(candidate) Then Return candidate
+                    For Each subDir As String In Directory.GetDirectories(dir)
+                        pending.Push(subDir)
+                    Next
+                Catch ex As Exception
+                End Try
+            Loop
+        Next
+        Return ""
     End Function
 
     Private Function SafeFileNamePart(ByVal part As String) As String
@@ -325,6 +352,7 @@ Public Module modStandardUtils
     ''' give True; "N", "NO", "FALSE", "F", "OFF", "UNCHECKED" and 0 give False; anything else
     ''' (blank included) gives defaultValue.
     ''' </summary>
+    <Extension()>
     Public Function GetAnyBoolean(ByVal value As Object, Optional ByVal defaultValue As Boolean = False) As Boolean
         If value IsNot Nothing AndAlso TypeOf value Is Boolean Then Return CBool(value)
         Dim s As String = ValueText(value).ToUpperInvariant()
@@ -598,6 +626,20 @@ Public Module modStandardUtils
             If CharUnicodeInfo.GetUnicodeCategory(ch) <> UnicodeCategory.NonSpacingMark Then sb.Append(ch)
         Next
         Return sb.ToString().Normalize(NormalizationForm.FormC)
+    End Function
+
+    ''' <summary>True when the word is an English article: a, an or the (any case).</summary>
+    Public Function WordIsArticle(ByVal word As Object) As Boolean
+        Select Case AnyText(word).Trim().ToUpperInvariant()
+            Case "A", "AN", "THE"
+                Return True
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>Accented letters replaced by their plain letters (as StripAccents).</summary>
+    Public Function ReplaceAccents1(ByVal value As Object) As String
+        Return StripAccents(value)
     End Function
 
     ''' <summary>True when the text is not empty and holds letters only.</summary>

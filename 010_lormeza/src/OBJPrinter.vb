@@ -4,7 +4,7 @@ Imports System.IO
 ''' Wraps one output backend chosen by objType and forwards each drawing, text and page call to it.
 ''' The calls are late-bound, so a member the backend lacks fails only at run time.
 ''' </summary>
-Friend Class OBJPrinter
+Public Class OBJPrinter
     Implements IDisposable
 
     ''' <summary>

@@ -89,6 +89,8 @@ Public Class RawPrinterHelper
 
     ' Raw Data Base Printing Methods:
     Public Shared Function SendBytesToPrinter(ByVal szPrinterName As String, ByVal pBytes As IntPtr, ByVal dwCount As Int32) As Boolean
+        ' Off Windows there is no spooler (Winspool.drv): the job goes to the system's queue instead.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return SendBytesToQueue(szPrinterName, pBytes, dwCount)
 
         'Open Current Printer:
         Dim hPrinter As IntPtr
@@ -206,6 +208,33 @@ Public Class RawPrinterHelper
         ' Always returns True, whatever SendBytesToPrinter reports.
         Return True
     End Function ' SendStringToPrinter()
+
+    ''' <summary>
+    ''' The raw job where the Windows spooler is missing (Mono on Linux): a name that is a file path
+    ''' gets the bytes appended to that file; any other name is a print queue of the system, fed
+    ''' unchanged through "lp -d name -o raw". Returns False when the file or the queue refuses them.
+    ''' </summary>
+    Private Shared Function SendBytesToQueue(ByVal szPrinterName As String, ByVal pBytes As IntPtr, ByVal dwCount As Int32) As Boolean
+        Dim bytes(dwCount - 1) As Byte
+        Marshal.Copy(pBytes, bytes, 0, dwCount)
+        Try
+            If szPrinterName.Contains("/") Then
+                Using fs As New IO.FileStream(szPrinterName, IO.FileMode.Append)
+                    fs.Write(bytes, 0, dwCount)
+                End Using
+                Return True
+            End If
+            Dim psi As New ProcessStartInfo("lp", "-d """ & szPrinterName & """ -o raw") With {.UseShellExecute = False, .RedirectStandardInput = True}
+            Using queue As Process = Process.Start(psi)
+                queue.StandardInput.BaseStream.Write(bytes, 0, dwCount)
+                queue.StandardInput.Close()
+                queue.WaitForExit()
+                Return queue.ExitCode = 0
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 
     Private Shared Function GetPrinterDataType(ByVal hPrinter As IntPtr) As String
         Dim handle As IntPtr

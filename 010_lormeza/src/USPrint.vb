@@ -86,9 +86,9 @@ Public Class USPrint
     End Function
 
     ''' <summary>
-    ''' Pallet placards from the PALLET table: the full-service layout when the sort is full
-    ''' service, the basic one otherwise. PaperSize 1 is a 4x6 label, 5 a letter sheet. Returns the
-    ''' PDF file name, or "Failed".
+    ''' Pallet placards from the PALLET table, two copies of each. PaperSize 1 is a 4x6 label, 5 a
+    ''' letter sheet. Returns the PDF file name (the file is not written when the mailing has no
+    ''' pallets), or "Failed".
     ''' </summary>
     Public Function PrintPalletLabel(ByRef words As String, ByRef PaperSize As Short, ByRef isAutomation As Boolean) As String
         Dim info As New LabelInfo
@@ -103,12 +103,9 @@ Public Class USPrint
         If String.IsNullOrWhiteSpace(fileName) Then Return Le("Failed")
 
         SetCurrentStatus(Lt("Generating Pallet Labels"), 0)
-        Dim result As String
-        If soptions.IsFullService Then
-            result = DoSavePalletLabelsToPDFFS(dbPath, fileName, isAutomation, PaperSize)
-        Else
-            result = DoSavePalletLabelsToPDFBasic(dbPath, fileName, isAutomation, PaperSize)
-        End If
+        ' The PDFsharp variant, which answers with the file name or "Failed", as the program reads
+        ' the answer.
+        Dim result As String = DoSavePalletLabelsToPDFFS(dbPath, fileName, isAutomation, PaperSize)
         SetCurrentStatus(Lt("Generating Pallet Labels"), 100)
         Return result
     End Function

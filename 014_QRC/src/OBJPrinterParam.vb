@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Fields start empty or zero. The second constructor sets only objType.
 ''' </summary>
-Class OBJPrinterParam
+Public Class OBJPrinterParam
     Public fileName As String = String.Empty
     Public printerName As String = String.Empty
     Public printerTray As Short = 0

@@ -349,7 +349,7 @@ Public Class PDFSharpW
     ''' <param name="FontBold">Is the font to be bolded</param>
     ''' <param name="FontItalic">Is the font to be italic</param>
     Public Sub SetFont(FontFamilyName As String, FontSizeEm As Double,
-                       FontBold As Boolean, Optional FontItalic As Boolean = False)
+                       Optional FontBold As Boolean = False, Optional FontItalic As Boolean = False)
         ' A blank name falls back to Courier New and a size of exactly zero to 8. A negative size
         ' is passed through unchanged.
         If String.IsNullOrWhiteSpace(FontFamilyName) Then FontFamilyName = "Courier New"
@@ -1315,7 +1315,7 @@ Public Class PDFSharpW
         Return CShort(2)
     End Function
 
-    Public Sub StartPage(pageSize As Global.PdfSharp.PageSize, pageOrientation As Global.PdfSharp.PageOrientation)
+    Public Sub StartPage(Optional pageSize As Global.PdfSharp.PageSize = Global.PdfSharp.PageSize.Letter, Optional pageOrientation As Global.PdfSharp.PageOrientation = Global.PdfSharp.PageOrientation.Portrait)
         AddPage(pageSize, pageOrientation)
     End Sub
 

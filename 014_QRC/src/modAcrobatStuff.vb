@@ -32,8 +32,14 @@ Module modAcrobatStuff
 
     ' The viewer is started on a background thread, so the caller does not wait and exit is not
     ' held up.
+    ' Where no viewer is registered for PDF files (Mono opens no document by its type), the
+    ' launch fails; the file stays written, and the failure must not end the program from this
+    ' thread.
     Dim t As System.Threading.Thread = New System.Threading.Thread(Sub()
-                                                                     Process.Start(filename)
+                                                                     Try
+                                                                       Process.Start(filename)
+                                                                     Catch ex As System.ComponentModel.Win32Exception
+                                                                     End Try
                                                                    End Sub)
     t.IsBackground = True
     t.Start()

@@ -216,7 +216,7 @@ Module modQR
                 End Using
             End Using
         End Using
-
+        Return True
     End Function
     ''' <summary>
     ''' Each [Field] is replaced by that column's value in the current row, and the text outside

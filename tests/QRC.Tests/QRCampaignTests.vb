@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' The QR campaign jobs as the program runs them through QRC.Controller, on a small job database
 ''' (an SQLite file at the .accdb path, as the OleDb stand-in reads it) and against a stand-in of
-''' the QR service on 127.0.0.1, reached through the IADDRESS_QR_URL setting.
+''' the QR service on 127.0.0.1, reached through the IADDRESS_SERVER setting.
 ''' </summary>
 Public Class QRCampaignTests
     Implements IDisposable
@@ -28,7 +28,7 @@ Public Class QRCampaignTests
                 cmd.ExecuteNonQuery()
             End Using
         End Using
-        Environment.SetEnvironmentVariable("IADDRESS_QR_URL", service.Url)
+        Environment.SetEnvironmentVariable("IADDRESS_SERVER", service.Server)
         ' The campaign calls post the signed-in user's credentials, kept in the registry at sign-in.
         Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Flagship\iAddress\Registration").
             SetValue("loggedInKey", ("tester" & ChrW(0) & "secret").EncryptCipher())
@@ -76,13 +76,14 @@ Public Class QRCampaignTests
 
         Dim reports As New List(Of QRReport) From {
             New QRReport With {.ReportName = "Full Response Rate", .ReportSQL = "select count(*) as cnt from QRResponse"}}
+        ' The report goes to the work folder under the user's application data.
         Dim started = DateTime.Now.AddSeconds(-2)
         Using form As New FormQRCReports(), pic As New Windows.Forms.PictureBox()
             form.LoadQRCTable(dbPath)
             modQRCReport.DoPrintQRToPDF(dbPath, form, 3, reports, pic)
         End Using
 
-        Dim pdf = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "QRReport*.pdf", SearchOption.AllDirectories).
+        Dim pdf = Directory.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "iAddress"), "QRReport*.pdf", SearchOption.AllDirectories).
             Where(Function(f) File.GetLastWriteTime(f) >= started).Single()
         Using doc = UglyToad.PdfPig.PdfDocument.Open(pdf)
             Dim text = String.Join(" ", doc.GetPages().Select(Function(p) p.Text))
@@ -99,11 +100,13 @@ Public Class QRCampaignTests
         Implements IDisposable
         Private ReadOnly listener As New HttpListener()
         Public ReadOnly Requests As New Dictionary(Of String, String)
+        Public ReadOnly Server As String
         Public ReadOnly Url As String
 
         Public Sub New()
             Dim port = New Random().Next(20000, 40000)
-            Url = "http://127.0.0.1:" & port & "/Q"
+            Server = "http://127.0.0.1:" & port
+            Url = Server & "/Q"
             listener.Prefixes.Add(Url & "/")
             listener.Start()
             listener.BeginGetContext(AddressOf Answer, Nothing)

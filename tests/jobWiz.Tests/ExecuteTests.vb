@@ -20,6 +20,19 @@ Public Class ExecuteTests
                                              W.Find(Of TextBox)(f, "txtJobName").Text = "Spring"
                                              W.Click(f, "cmdNext")
                                          End Sub)
+        driver.OnForm("FormSelectFields", Sub(f) W.Click(f, "cmdNext"))
+        driver.OnForm("FormSelectWizardOptions", Sub(f)
+                                                     For Each c As String In {"chkFieldFormatting", "chkCorrection", "chkDuplicates", "chkMoveUpdate", "chkGeocoding", "chkFilterMailing", "chkGenderize", "chkExport", "chkEmail", "chkPhone"}
+                                                         W.Find(Of CheckBox)(f, c).Checked = False
+                                                     Next
+                                                     W.Find(Of CheckBox)(f, "chkSort").Checked = True
+                                                     W.Click(f, "cmdNext")
+                                                 End Sub)
+        driver.OnForm("FormSaveJob", Sub(f) W.Click(f, "cmdNext"))
+        driver.OnForm("FormComplete", Sub(f)
+                                          driver.FileToPick = cfg
+                                          W.Click(f, "cmdSave")
+                                      End Sub)
         Dim ok As Boolean
         driver.Run(Sub()
                        Dim m As New jobWiz.member

@@ -62,6 +62,7 @@ Public Class JobWizUSTests
     Private Sub Drive(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
         If top Is Nothing Then Return
+        If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("TICK " & top.GetType.FullName & " | " & top.Text & " | " & String.Join(" / ", AllControls(top).OfType(Of Label).Where(Function(l) l.Visible).Select(Function(l) l.Text).Take(3)))
         If top.GetType.FullName.Contains("MessageBox") Then
             ' A message box is a failed check of the wizard: note its text and close it.
             Log.Add(String.Join(" ", AllControls(top).OfType(Of Label).Select(Function(l) l.Text)))
@@ -124,7 +125,7 @@ Public Class JobWizUSTests
     <Fact>
     Public Sub SortPartReturnsTheSortConfiguration()
         Dim options As String = "<MAIN><DATABASE>" & JobDb & "</DATABASE><TABLE>addresses</TABLE><JOBNAME>Spring</JOBNAME>" &
-                                "<RECORDCOUNT>12</RECORDCOUNT><JOBDATE>" & Now.AddDays(7).ToString("yyyy-MM-dd") & "</JOBDATE></MAIN>"
+                                "<RECORDCOUNT>600</RECORDCOUNT><JOBDATE>" & Now.AddDays(7).ToString("yyyy-MM-dd") & "</JOBDATE></MAIN>"
         Dim config As String = Run(Function() New member().ExecutePart(3, options, New Drawing.Point(400, 300)), AddressOf SortScreens)
 
         Assert.True(config.Contains("MAIL_CLASS"), String.Join(Environment.NewLine, Log) & Environment.NewLine & config)

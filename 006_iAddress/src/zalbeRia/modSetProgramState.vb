@@ -70,7 +70,7 @@ Module modSetProgramState
 
         If Not iAddSettings.quietMode Then
             GetFormMainMenu.Cursor = Cursors.Default
-            GetFormMainMenu.ReloadCADataDisplay()
+            GetFormMainMenu.ForceReLoadDates()
         End If
 
         ' A LastState value other than the four stage codes re-applies nothing. Setup_After_Save
