@@ -1,7 +1,7 @@
 ' modAutomationDisplay: the automation log. No file of the first commit holds it; it is written from
 ' its callers: LogIt(message, where, clear) writes a line to the automation report file
 ' (iAddSettings.logfile, which modSAS zips with the job) and/or to the automation window's log box
-' (FormAutomation.txtInfo); StartAutomateLog starts a new report, ClearAutomateLogString empties the
+' (FormAutomation.txtInfo, while an automation runs); StartAutomateLog starts a new report, ClearAutomateLogString empties the
 ' text kept in memory before the job wizard runs.
 Imports System.IO
 Imports System.Text
@@ -60,7 +60,7 @@ Public Module modAutomationDisplay
                 End Try
             End If
         End SyncLock
-        If where <> LogType.systemtext Then
+        If where <> LogType.systemtext AndAlso typeAutomate.Automation_ON Then
             Dim frm As FormAutomation = GetFormAutomation()
             If frm.InvokeRequired Then
                 frm.BeginInvoke(New Action(Sub() ShowLine(frm, line, clear)))

@@ -352,7 +352,6 @@ Public Module modStandardUtils
     ''' give True; "N", "NO", "FALSE", "F", "OFF", "UNCHECKED" and 0 give False; anything else
     ''' (blank included) gives defaultValue.
     ''' </summary>
-    <Extension()>
     Public Function GetAnyBoolean(ByVal value As Object, Optional ByVal defaultValue As Boolean = False) As Boolean
         If value IsNot Nothing AndAlso TypeOf value Is Boolean Then Return CBool(value)
         Dim s As String = ValueText(value).ToUpperInvariant()
@@ -364,6 +363,15 @@ Public Module modStandardUtils
         End Select
         If s <> "" AndAlso IsNumeric(s) Then Return CDbl(s) <> 0
         Return defaultValue
+    End Function
+
+    ''' <summary>
+    ''' GetAnyBoolean on text, also callable as text.GetAnyBoolean(). (Only the String form is an
+    ''' extension: one on Object would bind an unqualified call inside any class as Me.GetAnyBoolean.)
+    ''' </summary>
+    <Extension()>
+    Public Function GetAnyBoolean(ByVal value As String, Optional ByVal defaultValue As Boolean = False) As Boolean
+        Return GetAnyBoolean(CObj(value), defaultValue)
     End Function
 
     ''' <summary>A stored flag as a check state; blank gives defaultValue.</summary>

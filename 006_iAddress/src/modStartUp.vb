@@ -20,7 +20,7 @@ Module modStartUp
 
     Public Sub Main()
         Dim appAutomation = False
-        Threading.Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
+        If Threading.Thread.CurrentThread.GetApartmentState() <> ApartmentState.STA Then Threading.Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
         Dim ProcId As String = "IADD:6001.0"
         Dim commandLineArgs As New List(Of String)
         Dim autoMode As FLGSecurity.AutomationMode

@@ -368,9 +368,9 @@ EventExitSub:
 	End Sub
 
 	Private Sub TxtOfficeOfDepositPC_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtOfficeOfDepositPC.TextChanged
-		' Setting Text raises this handler again, but by then there are no spaces left, so it
-		' stops.
-		txtOfficeOfDepositPC.Text = Replace(txtOfficeOfDepositPC.Text, " ", "")
+		' Text is set only while it holds a space: setting Text raises this handler again (also
+		' with an unchanged value on Mono), and the second pass finds no space and stops.
+		If txtOfficeOfDepositPC.Text.Contains(" ") Then txtOfficeOfDepositPC.Text = Replace(txtOfficeOfDepositPC.Text, " ", "")
 	End Sub
 
 	Private Sub TxtPieceHeight_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtPieceHeight.TextChanged

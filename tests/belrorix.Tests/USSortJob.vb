@@ -21,19 +21,25 @@ Public Class USSortJob
         End Get
     End Property
 
-    ' Two trays of 5-digit pieces and one tray of 3-digit pieces, one bundle each.
+    ' Automation letters: two 5-digit trays and one AADC tray, one bundle each.
     Public Shared ReadOnly Pieces As String(,) = {
-        {"10001", "5D", "1"}, {"10001", "5D", "1"}, {"10001", "5D", "1"},
-        {"10002", "5D", "2"}, {"10002", "5D", "2"},
-        {"10103", "3D", "3"}, {"10104", "3D", "3"}}
+        {"10001", "5B", "1"}, {"10001", "5B", "1"}, {"10001", "5B", "1"},
+        {"10002", "5B", "2"}, {"10002", "5B", "2"},
+        {"10103", "AB", "3"}, {"10104", "AB", "3"}}
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Root, "us"))
         Directory.CreateDirectory(MailDatFolder)
         ' An empty file is an empty database to the OleDb stand-in (SQLite), as a new .mdb made by ADOX.
         File.WriteAllBytes(Database, {})
+        ' The data files that the build copies beside the library.
+        Dim data As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+        File.Copy(Path.Combine(data, "BackGroundReport.mdb"), Path.Combine(Root, "BackGroundReport.mdb"))
+        For Each f As String In Directory.GetFiles(Path.Combine(data, "us"))
+            File.Copy(f, Path.Combine(Root, "us", Path.GetFileName(f)))
+        Next
         Using db As New DBOLE(Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
-            db.Execute("CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [NAME] varchar(50), [ADD] varchar(50), [CITY] varchar(30), [STATE] varchar(2), [ZIP] varchar(5), [ZIP_4] varchar(4), [DELIVERY_POINT] varchar(3), [CARRIER_ROUTE] varchar(4), [BARCODE] varchar(65), [USPS_IMB_SERIAL] varchar(9), [ListOrder] integer, [PALLET] integer, [TRAY_NUM] integer, [BundleNum] integer, [QUALID] integer, [BAGBUN] varchar(20), [bundleSortNumber] integer, [containerSortNumber] integer, [RATE_CODE] varchar(55), [Rate_Code_Entry_Point] varchar(55), [Rate_Level] varchar(55), [Price] double, [Zone] varchar(5), [OEL] varchar(254), [Keyline] varchar(50), [JobDetailsID] integer, [US_WEIGHT_OZ] double, [US_THICKNESS_IN] double)")
+            db.Execute("CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [NAME] varchar(50), [ADD] varchar(50), [CITY] varchar(30), [STATE] varchar(2), [ZIP] varchar(5), [ZIP_4] varchar(4), [DELIVERY_POINT] varchar(3), [CARRIER_ROUTE] varchar(4), [BARCODE] varchar(65), [USPS_IMB_SERIAL] varchar(9), [ListOrder] integer, [PALLET] integer, [TRAY_NUM] integer, [BundleNum] integer, [QUALID] integer, [BAGBUN] varchar(20), [bundleSortNumber] integer, [containerSortNumber] integer, [RATE_CODE] varchar(55), [Rate_Code_Entry_Point] varchar(55), [Rate_Level] varchar(55), [Price] double, [Piece_Price] double, [Pound_Price] double, [Zone] varchar(5), [OEL] varchar(254), [Keyline] varchar(50), [JobDetailsID] integer, [US_WEIGHT_OZ] double, [US_THICKNESS_IN] double)")
             db.Execute("CREATE TABLE TRAY ([id] AUTOINCREMENT PRIMARY KEY, [ENTRYSORT] integer, [sortNumber] integer, [Pallet_ID] integer, [TRAY_NUM] integer, [ORDER_REPORT] integer, [TRAY_ORIGIN] varchar(1), [TRAY_SIZE] integer, [CONTAINER_TYPE] varchar(3), [TRAY_LEVEL] varchar(6), [TRAY_LEVEL_CODE] integer, [TRAY_ZIP] varchar(5), [PKG_DEST] varchar(9), [PRESORT_PIECES] integer, [BUNDLES_PER_TRAY] integer, [TRAY_LINE1] varchar(70), [Cin_Code] integer, [CIN_Verbiage] varchar(50), [Tray_process_code] varchar(5), [Automation_or_Presort] varchar(25), [CARRIER_ROUTE] varchar(10), [Rate_Level] varchar(10), [MailStreamSplitIndicator] varchar(6), [Rate_Code] varchar(10), [Rate_Code_Entry_Point] varchar(17), [Qual_piece_postage] double, [Price] double, [Label_List_Source] varchar(10), [Dest_entry_ans] varchar(2), [Barcode] varchar(65), [convertedBOP] varchar(1), [DEntryCode] varchar(1))")
             db.Execute("CREATE TABLE BUNDLE ([ENTRYSORT] integer, [bundleSortNumber] integer, [containerSortNumber] integer, [Pallet_ID] long, [ORDER_REPORT] integer, [TRAY_NUM] integer, [BundleNum] integer, [BunSource] varchar(10), [zip] varchar(5), [PKG_DEST] varchar(9), [CARRIER_ROUTE] varchar(10), [PRESORT_PIECES] integer, [BundleNumAuto] AUTOINCREMENT, [Group_Pack_Indicator] varchar(10), [Automation_or_Presort] varchar(25), [ReducedOverflow] varchar(5), [BunType] varchar(50), [OEL] varchar(75), [Zone] varchar(2), [Rate_Level] varchar(10), [Rate_Code] varchar(10), [Rate_Code_Entry_Point] varchar(17), [Qual_piece_postage] double, [Price] double, [BMC_PRICE] double, [MailStreamSplitIndicator] varchar(5), [Dest_entry_ans] varchar(2), [Dest_entry_zips] varchar(5), [ENTRY_RATE] varchar(5), [Pallet_Realloc_Level] varchar(5), [Barcode] varchar(65), [FIRM] varchar(5))")
             db.Execute("CREATE TABLE Pallet ([ENTRYSORT] integer, [sortNumber] integer, [Pallet_ID] integer PRIMARY KEY, [Pallet_line1] varchar(100), [Pallet_line2] varchar(100), [MailStreamSplitIndicator] varchar(5), [Pallet_Level] varchar(100), [Pallet_Level_Code] integer, [Pallet_Dest] varchar(100), [PRESORT_PIECES] integer, [Price] double, [ORIGIN] varchar(5), [Barcode] varchar(65), [Courtesy] varchar(1), [DEntryCode] varchar(1))")
@@ -49,22 +55,23 @@ Public Class USSortJob
             db.Execute("INSERT INTO SubSortDetails (sortNumber, mailClass, sortType, pieceType, BundleMin, BundleMax) VALUES (?, ?, ?, ?, ?, ?)", 1, "100", 2, "LETTER", 2, 50)
             db.Execute("INSERT INTO Job_Sort_Details (MailClass, PieceType, PieceWeight, PieceThick, PieceLength, PieceHeight, OriginZip, OriginCity, OriginState, ID, Presort_Automation, MailingDate, PieceCount, TraySize1Max, TraySize1Min, TraySize2Max, TraySize2Min, BundleMax, BundleMin, ProfitNonProfit) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                        100, "LETTER", 1.0, 0.1, 9.0, 4.0, "10001", "NEW YORK", "NY", 1, "AUTOMATION", "2026/06/01", Pieces.GetLength(0), 300, 150, 600, 300, 50, 2, "PROFIT")
-            db.Execute("INSERT INTO Pallet (ENTRYSORT, sortNumber, Pallet_ID, Pallet_Level, PRESORT_PIECES) VALUES (?, ?, ?, ?, ?)", 0, 1, 0, "", Pieces.GetLength(0))
+            ' Trays that stand on no pallet sit on pallet 0, whose level code (9 or more) marks the residue.
+            db.Execute("INSERT INTO Pallet (ENTRYSORT, sortNumber, Pallet_ID, Pallet_Level, Pallet_Level_Code, PRESORT_PIECES) VALUES (?, ?, ?, ?, ?, ?)", 0, 1, 0, "", 9, Pieces.GetLength(0))
             For tray As Integer = 1 To 3
-                Dim lvl As String = If(tray < 3, "5D", "3D")
+                Dim lvl As String = If(tray < 3, "5D", "AADC"), rate As String = If(tray < 3, "5B", "AB")
                 Dim zip As String = If(tray = 1, "10001", If(tray = 2, "10002", "101"))
                 Dim n As Integer = If(tray = 1, 3, 2)
                 db.Execute("INSERT INTO TRAY (ENTRYSORT, sortNumber, Pallet_ID, TRAY_NUM, ORDER_REPORT, TRAY_ORIGIN, TRAY_SIZE, CONTAINER_TYPE, TRAY_LEVEL, TRAY_LEVEL_CODE, TRAY_ZIP, PKG_DEST, PRESORT_PIECES, BUNDLES_PER_TRAY, TRAY_LINE1, Cin_Code, Automation_or_Presort, Rate_Level, Rate_Code, Rate_Code_Entry_Point, Price) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                           0, 1, 0, tray, tray, "N", 1, "1", lvl, If(tray < 3, 1, 2), zip, zip, n, 1, "FCM LTR " & lvl & " " & zip, 201, "AUTOMATION", lvl, lvl, lvl, 0.5)
+                           0, 1, 0, tray, tray, "N", 1, "1", lvl, If(tray < 3, 1, 2), zip, zip, n, 1, "FCM LTR " & lvl & " " & zip, 201, "AUTOMATION", rate, rate, rate, 0.5)
                 db.Execute("INSERT INTO BUNDLE (ENTRYSORT, bundleSortNumber, containerSortNumber, Pallet_ID, ORDER_REPORT, TRAY_NUM, BundleNum, zip, PKG_DEST, PRESORT_PIECES, Automation_or_Presort, BunType, Rate_Level, Rate_Code, Rate_Code_Entry_Point, Price, FIRM) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                           0, 1, 1, 0, tray, tray, tray, zip, zip, n, "AUTOMATION", lvl, lvl, lvl, lvl, 0.5, "")
-                db.Execute("INSERT INTO Qual_Report_Body (ENTRYSORT, bundleSortNumber, containerSortNumber, PALLET_ID, ORDER_REPORT, BundleNum, BundlePartNum, TRAY_NUM, TRAY_SIZE, PIECE_COUNT, TRAY_LEVEL, Tray_DEST, Bundle_Dest, Piece_Dest, Piece_Zip, BunType, [" & lvl & "], PRICE_SUM) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                           0, 1, 1, 0, tray, tray, tray, zip, zip, n, "AUTOMATION", lvl, rate, rate, rate, 0.5, "")
+                db.Execute("INSERT INTO Qual_Report_Body (ENTRYSORT, bundleSortNumber, containerSortNumber, PALLET_ID, ORDER_REPORT, BundleNum, BundlePartNum, TRAY_NUM, TRAY_SIZE, PIECE_COUNT, TRAY_LEVEL, Tray_DEST, Bundle_Dest, Piece_Dest, Piece_Zip, BunType, [" & rate & "], PRICE_SUM) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                            0, 1, 1, 0, tray, tray, tray, tray, 1, n, lvl, zip, zip, zip, zip, lvl, n, n * 0.5)
             Next
             For i As Integer = 0 To Pieces.GetLength(0) - 1
                 Dim tray As Integer = CInt(Pieces(i, 2))
-                db.Execute("INSERT INTO addlist ([NAME], [ADD], CITY, STATE, ZIP, ZIP_4, DELIVERY_POINT, CARRIER_ROUTE, USPS_IMB_SERIAL, ListOrder, PALLET, TRAY_NUM, BundleNum, QUALID, BAGBUN, bundleSortNumber, containerSortNumber, RATE_CODE, Rate_Code_Entry_Point, Rate_Level, Price, JobDetailsID) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                           "PERSON " & i, (100 + i) & " MAIN ST", "NEW YORK", "NY", Pieces(i, 0), "1234", "01", "C001", CStr(i + 1), i + 1, 0, tray, tray, tray, tray & "/" & tray, 1, 1, Pieces(i, 1), Pieces(i, 1), Pieces(i, 1), 0.5, 1)
+                db.Execute("INSERT INTO addlist ([NAME], [ADD], CITY, STATE, ZIP, ZIP_4, DELIVERY_POINT, CARRIER_ROUTE, USPS_IMB_SERIAL, ListOrder, PALLET, TRAY_NUM, BundleNum, QUALID, BAGBUN, bundleSortNumber, containerSortNumber, RATE_CODE, Rate_Code_Entry_Point, Rate_Level, Price, Piece_Price, JobDetailsID) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                           "PERSON " & i, (100 + i) & " MAIN ST", "NEW YORK", "NY", Pieces(i, 0), "1234", "01", "C001", CStr(i + 1), i + 1, 0, tray, tray, tray, tray & "/" & tray, 1, 1, Pieces(i, 1), Pieces(i, 1), Pieces(i, 1), 0.5, 0.5, 1)
             Next
         End Using
     End Sub

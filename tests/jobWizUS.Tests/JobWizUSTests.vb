@@ -28,7 +28,7 @@ Public Class JobWizUSTests
             "CREATE TABLE wlcustomerlistmailinginfo (id INTEGER, wlcustomerid INTEGER, type TEXT, value TEXT, pubtitle TEXT, issuefrequency TEXT, updatedate TEXT)",
             "INSERT INTO wlcustomerlistmailinginfo VALUES (1, 1, 'M', '123456789-87654321', '', '', '')",
             "INSERT INTO wlcustomerlistmailinginfo VALUES (2, 1, 'N', '4321-12207', '', '', '')",
-            "CREATE TABLE GenericTemplate (Formname TEXT, Templatename TEXT, Fieldname TEXT, theValue TEXT, TYPE INTEGER)")
+            "CREATE TABLE GenericTemplate (TemplateID INTEGER, Templatename TEXT, CustomerOwnerID INTEGER, Formname TEXT, Fieldname TEXT, theValue TEXT, type INTEGER)")
         Sql(Path.Combine(dataPath, "pave.mdb"),
             "CREATE TABLE dateVerify (BeginDate TEXT, EndDate TEXT)",
             "INSERT INTO dateVerify VALUES ('2000-01-01', '2999-12-31')")
@@ -61,11 +61,13 @@ Public Class JobWizUSTests
 
     Private Sub Drive(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
+        If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" AndAlso top Is Nothing Then Console.WriteLine("TICK none " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name)))
         If top Is Nothing Then Return
         If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("TICK " & top.GetType.FullName & " | " & top.Text & " | " & String.Join(" / ", AllControls(top).OfType(Of Label).Where(Function(l) l.Visible).Select(Function(l) l.Text).Take(3)))
         If top.GetType.FullName.Contains("MessageBox") Then
             ' A message box is a failed check of the wizard: note its text and close it.
-            Log.Add(String.Join(" ", AllControls(top).OfType(Of Label).Select(Function(l) l.Text)))
+            Log.Add(CStr(top.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(top)))
+            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("MSGBOX " & Log.Last)
             top.Close()
             Return
         End If
