@@ -11,6 +11,7 @@ PROJECTS=(
   012_AxLCPUS2017QSLib/src/AxLCPUS2017QSLib.csproj
   013_AxLCPUS2017QVLib/src/AxLCPUS2017QVLib.csproj
   014_QRC/src/QRC.vbproj
+  010_lormeza/src/lormeza.vbproj
   001_AddressMiner/src/AddressMiner.vbproj
   002_PRILALIX/src/PRILALIX.vbproj
   008_jobWiz/src/jobWiz.vbproj
@@ -22,6 +23,7 @@ PROJECTS=(
   tests/AddressMiner.Tests/AddressMiner.Tests.vbproj
   tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
   tests/Update.Tests/Update.Tests.vbproj
+  tests/lormeza.Tests/lormeza.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

@@ -1,4 +1,4 @@
-Friend Class OBJPrinterParam
+Public Class OBJPrinterParam
     Public fileName As String = String.Empty
     Public printerName As String = String.Empty
     Public printerTray As Short = 0

@@ -175,7 +175,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage0.Name = "_SSTab1_TabPage0"
         Me._SSTab1_TabPage0.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage0.Text = ""
+        Me._SSTab1_TabPage0.Text = "Company IDs"
         Me._SSTab1_TabPage0.Controls.Add(Me.txtCountry)
         Me._SSTab1_TabPage0.Controls.Add(Me.cmdCompanyIDs)
         Me._SSTab1_TabPage0.Controls.Add(Me.txtMainContactName)
@@ -219,7 +219,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage1.Name = "_SSTab1_TabPage1"
         Me._SSTab1_TabPage1.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage1.Text = ""
+        Me._SSTab1_TabPage1.Text = "Customers"
         Me._SSTab1_TabPage1.Controls.Add(Me.cmdEditCustomer)
         Me._SSTab1_TabPage1.Controls.Add(Me.cmdDeleteCustomer)
         Me._SSTab1_TabPage1.Controls.Add(Me.cmdAddCustomer)
@@ -336,7 +336,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage2.Name = "_SSTab1_TabPage2"
         Me._SSTab1_TabPage2.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage2.Text = ""
+        Me._SSTab1_TabPage2.Text = "Publications"
         Me._SSTab1_TabPage2.Controls.Add(Me.Frame2)
         '
         'SeedRecordGrid
@@ -386,7 +386,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage3.Name = "_SSTab1_TabPage3"
         Me._SSTab1_TabPage3.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage3.Text = ""
+        Me._SSTab1_TabPage3.Text = "Seed Records"
         Me._SSTab1_TabPage3.Controls.Add(Me.Frame4)
         '
         'SeedRecordGrid2
@@ -482,7 +482,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage4.Name = "_SSTab1_TabPage4"
         Me._SSTab1_TabPage4.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage4.Text = ""
+        Me._SSTab1_TabPage4.Text = "Seed Groups"
         Me._SSTab1_TabPage4.Controls.Add(Me.Frame1)
         '
         'txtOriginZip
@@ -880,7 +880,7 @@ Partial Class FormCustomerData2
         '
         Me._SSTab1_TabPage5.Name = "_SSTab1_TabPage5"
         Me._SSTab1_TabPage5.Size = New System.Drawing.Size(802, 414)
-        Me._SSTab1_TabPage5.Text = ""
+        Me._SSTab1_TabPage5.Text = "Company Information"
         Me._SSTab1_TabPage5.Controls.Add(Me.FrameUS)
         Me._SSTab1_TabPage5.Controls.Add(Me.FramCanadian)
         '

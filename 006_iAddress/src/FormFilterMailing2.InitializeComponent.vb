@@ -381,7 +381,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage0.Name = "_SSTab1_TabPage0"
         Me._SSTab1_TabPage0.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage0.Text = ""
+        Me._SSTab1_TabPage0.Text = "Intelligent Exclusion"
         Me._SSTab1_TabPage0.Controls.Add(Me.frameCAPCFilter)
         Me._SSTab1_TabPage0.Controls.Add(Me.frameUSZipFilter)
         Me._SSTab1_TabPage0.Controls.Add(Me.Frame1)
@@ -451,7 +451,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage1.Name = "_SSTab1_TabPage1"
         Me._SSTab1_TabPage1.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage1.Text = ""
+        Me._SSTab1_TabPage1.Text = "Random Selection"
         Me._SSTab1_TabPage1.Controls.Add(Me.Frame3)
         '
         'txtSQLLabel
@@ -528,7 +528,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage2.Name = "_SSTab1_TabPage2"
         Me._SSTab1_TabPage2.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage2.Text = ""
+        Me._SSTab1_TabPage2.Text = "Expert"
         Me._SSTab1_TabPage2.Controls.Add(Me.Frame2)
         '
         'cmdMergeExclude
@@ -759,7 +759,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage3.Name = "_SSTab1_TabPage3"
         Me._SSTab1_TabPage3.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage3.Text = ""
+        Me._SSTab1_TabPage3.Text = "Record Type"
         Me._SSTab1_TabPage3.Controls.Add(Me.Frame8)
         Me._SSTab1_TabPage3.Controls.Add(Me.Frame9)
         Me._SSTab1_TabPage3.Controls.Add(Me.Frame10)
@@ -864,7 +864,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage4.Name = "_SSTab1_TabPage4"
         Me._SSTab1_TabPage4.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage4.Text = ""
+        Me._SSTab1_TabPage4.Text = "Extra Characters"
         Me._SSTab1_TabPage4.Controls.Add(Me.Frame6)
         '
         'Label12
@@ -981,7 +981,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage5.Name = "_SSTab1_TabPage5"
         Me._SSTab1_TabPage5.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage5.Text = ""
+        Me._SSTab1_TabPage5.Text = "Custom"
         Me._SSTab1_TabPage5.Controls.Add(Me.Label12)
         Me._SSTab1_TabPage5.Controls.Add(Me.Label13)
         Me._SSTab1_TabPage5.Controls.Add(Me.Label14)
@@ -1071,7 +1071,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage6.Name = "_SSTab1_TabPage6"
         Me._SSTab1_TabPage6.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage6.Text = ""
+        Me._SSTab1_TabPage6.Text = "Basic"
         Me._SSTab1_TabPage6.Controls.Add(Me.Frame4)
         '
         'cmdGeocodeExclude
@@ -1216,7 +1216,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage7.Name = "_SSTab1_TabPage7"
         Me._SSTab1_TabPage7.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage7.Text = ""
+        Me._SSTab1_TabPage7.Text = "Geocode"
         Me._SSTab1_TabPage7.Controls.Add(Me.Frame11)
         '
         'SSTab1
@@ -1256,7 +1256,7 @@ Partial Class FormFilterMailing2
         '
         Me._SSTab1_TabPage8.Name = "_SSTab1_TabPage8"
         Me._SSTab1_TabPage8.Size = New System.Drawing.Size(799, 429)
-        Me._SSTab1_TabPage8.Text = ""
+        Me._SSTab1_TabPage8.Text = "Post Sort"
         Me._SSTab1_TabPage8.Controls.Add(Me.Frame7)
         '
         'chkPostSortUncoded

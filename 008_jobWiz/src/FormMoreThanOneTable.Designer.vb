@@ -79,7 +79,7 @@ Public WithEvents cmdSelectTable As System.Windows.Forms.Button
                 Me.Controls.Add(Me.cmdSelectTable)
                 Me.Cursor = System.Windows.Forms.Cursors.Default
                 Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-                Me.Icon = Global.jobWiz.My.Resources.Resources.IAFormIcon
+                Me.Icon = My.Resources.Resources.IAFormIcon
                 Me.Location = New System.Drawing.Point(3, 22)
                 Me.MaximizeBox = False
                 Me.MinimizeBox = False

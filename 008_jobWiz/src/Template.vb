@@ -142,7 +142,7 @@ Public Class Template
         Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
             ' Generic templates store one row per field, so GROUP BY reduces the rows to one entry
             ' per template name.
-            Using cmd As New OleDb.OleDbCommand("SELECT templateName FROM GenericTemplate WHERE TYPE = " & jobWiz.Template.TEMPLATE_TYPE_INTERNAL & " GROUP BY templateName", db.connection)
+            Using cmd As New OleDb.OleDbCommand("SELECT templateName FROM GenericTemplate WHERE TYPE = " & Template.TEMPLATE_TYPE_INTERNAL & " GROUP BY templateName", db.connection)
                 Using rs As OleDb.OleDbDataReader = cmd.ExecuteReader
                     Do While rs.Read
                         templateNames.Add(FVS(rs, "templateName"))

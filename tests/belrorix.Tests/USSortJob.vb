@@ -55,14 +55,14 @@ Public Class USSortJob
             db.Execute("INSERT INTO SubSortDetails (sortNumber, mailClass, sortType, pieceType, BundleMin, BundleMax) VALUES (?, ?, ?, ?, ?, ?)", 1, "100", 2, "LETTER", 2, 50)
             db.Execute("INSERT INTO Job_Sort_Details (MailClass, PieceType, PieceWeight, PieceThick, PieceLength, PieceHeight, OriginZip, OriginCity, OriginState, ID, Presort_Automation, MailingDate, PieceCount, TraySize1Max, TraySize1Min, TraySize2Max, TraySize2Min, BundleMax, BundleMin, ProfitNonProfit) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                        100, "LETTER", 1.0, 0.1, 9.0, 4.0, "10001", "NEW YORK", "NY", 1, "AUTOMATION", "2026/06/01", Pieces.GetLength(0), 300, 150, 600, 300, 50, 2, "PROFIT")
-            ' Trays that stand on no pallet sit on pallet 0, whose level code (9 or more) marks the residue.
-            db.Execute("INSERT INTO Pallet (ENTRYSORT, sortNumber, Pallet_ID, Pallet_Level, Pallet_Level_Code, PRESORT_PIECES) VALUES (?, ?, ?, ?, ?, ?)", 0, 1, 0, "", 9, Pieces.GetLength(0))
+            ' The trays stand on one courtesy pallet (level code 9 or more: not a postage pallet), as 006 USPaveVB writes it.
+            db.Execute("INSERT INTO Pallet (ENTRYSORT, sortNumber, Pallet_ID, Pallet_line1, Pallet_Level, Pallet_Level_Code, Pallet_Dest, PRESORT_PIECES, ORIGIN, Courtesy, DEntryCode) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", 0, 1, 0, "MNDC", "MNDC", 11, "10001", Pieces.GetLength(0), "N", "Y", "N")
             For tray As Integer = 1 To 3
-                Dim lvl As String = If(tray < 3, "5D", "AADC"), rate As String = If(tray < 3, "5B", "AB")
+                Dim lvl As String = If(tray < 3, "5DG", "AADC"), rate As String = If(tray < 3, "5B", "AB")
                 Dim zip As String = If(tray = 1, "10001", If(tray = 2, "10002", "101"))
                 Dim n As Integer = If(tray = 1, 3, 2)
                 db.Execute("INSERT INTO TRAY (ENTRYSORT, sortNumber, Pallet_ID, TRAY_NUM, ORDER_REPORT, TRAY_ORIGIN, TRAY_SIZE, CONTAINER_TYPE, TRAY_LEVEL, TRAY_LEVEL_CODE, TRAY_ZIP, PKG_DEST, PRESORT_PIECES, BUNDLES_PER_TRAY, TRAY_LINE1, Cin_Code, Automation_or_Presort, Rate_Level, Rate_Code, Rate_Code_Entry_Point, Price) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                           0, 1, 0, tray, tray, "N", 1, "1", lvl, If(tray < 3, 1, 2), zip, zip, n, 1, "FCM LTR " & lvl & " " & zip, 201, "AUTOMATION", rate, rate, rate, 0.5)
+                           0, 1, 0, tray, tray, "N", 1, "1", lvl, If(tray < 3, 1, 3), zip, zip, n, 1, "FCM LTR " & lvl & " " & zip, 201, "AUTOMATION", rate, rate, rate, 0.5)
                 db.Execute("INSERT INTO BUNDLE (ENTRYSORT, bundleSortNumber, containerSortNumber, Pallet_ID, ORDER_REPORT, TRAY_NUM, BundleNum, zip, PKG_DEST, PRESORT_PIECES, Automation_or_Presort, BunType, Rate_Level, Rate_Code, Rate_Code_Entry_Point, Price, FIRM) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                            0, 1, 1, 0, tray, tray, tray, zip, zip, n, "AUTOMATION", lvl, rate, rate, rate, 0.5, "")
                 db.Execute("INSERT INTO Qual_Report_Body (ENTRYSORT, bundleSortNumber, containerSortNumber, PALLET_ID, ORDER_REPORT, BundleNum, BundlePartNum, TRAY_NUM, TRAY_SIZE, PIECE_COUNT, TRAY_LEVEL, Tray_DEST, Bundle_Dest, Piece_Dest, Piece_Zip, BunType, [" & rate & "], PRICE_SUM) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
@@ -85,7 +85,7 @@ Public Class USSortJob
         s.MailClass = 100 : s.PieceType = pieceType
         s.PieceWeight = 1 : s.PieceThickness = 0.1 : s.PieceLength = 9 : s.PieceHeight = 4
         s.OrigZip = "10001" : s.OrigCity = "NEW YORK" : s.OrigState = "NY"
-        s.PostageType = "PERMIT IMPRINT" : s.Profit_nonProfit = "PROFIT"
+        s.PostageType = "PERMIT IMPRINT" : s.Profit_nonProfit = "PROFIT" : s.SimpleAutomation = True
         s.USContainerTypeCode = "1"
         s.PermitHolder.USPermit = New Customer.USPermitInfo("123", "10001")
         s.DoMailDat = True

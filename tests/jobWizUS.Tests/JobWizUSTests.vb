@@ -35,7 +35,7 @@ Public Class JobWizUSTests
         Sql(Path.Combine(dataPath, "CityState.mdb"),
             "CREATE TABLE Detail_Records (Zipcode TEXT, Prefered_City_Name TEXT, State_Abbrev TEXT)",
             "INSERT INTO Detail_Records VALUES ('12207', 'ALBANY', 'NY')")
-        Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)"}
+        Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", "CREATE TABLE USSORTSUMMARY (summary TEXT)"}
         For i As Integer = 1 To 12
             rows.Add("INSERT INTO addresses VALUES ('Resident " & i & "', '" & i & " State St', 'Albany', 'NY', '1220" & (i Mod 3 + 5) & "')")
         Next
@@ -59,19 +59,37 @@ Public Class JobWizUSTests
     ''' </summary>
     Private Script As Action(Of Form)
 
+    Private Busy As Boolean
+
+    ''' <summary>
+    ''' Each tick acts on the dialog on top, after the tick returns, so that a message box opened by
+    ''' the action is answered by a later tick. Message boxes are answered Yes (or OK) and noted.
+    ''' </summary>
     Private Sub Drive(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
-        If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" AndAlso top Is Nothing Then Console.WriteLine("TICK none " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name)))
         If top Is Nothing Then Return
         If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("TICK " & top.GetType.FullName & " | " & top.Text & " | " & String.Join(" / ", AllControls(top).OfType(Of Label).Where(Function(l) l.Visible).Select(Function(l) l.Text).Take(3)))
         If top.GetType.FullName.Contains("MessageBox") Then
-            ' A message box is a failed check of the wizard: note its text and close it.
             Log.Add(CStr(top.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(top)))
-            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("MSGBOX " & Log.Last)
-            top.Close()
+            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("MSGBOX " & Log.Last & " [" & String.Join("|", AllControls(top).Select(Function(c) c.GetType.Name & ":" & c.Text)) & "]")
+            Dim buttons = AllControls(top).OfType(Of Button)
+            Dim answer As Button = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes"), buttons.FirstOrDefault())
+            If answer IsNot Nothing Then answer.PerformClick() Else top.Close()
+            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("ANSWER " & answer?.Text & " -> " & top.DialogResult.ToString & " visible=" & top.Visible)
             Return
         End If
-        Script(top)
+        If Busy Then Return
+        Busy = True
+        top.BeginInvoke(Sub()
+                            Try
+                                Script(top)
+                            Catch ex As Exception
+                                Log.Add(ex.ToString)
+                                If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("EXC " & ex.ToString)
+                            Finally
+                                Busy = False
+                            End Try
+                        End Sub)
     End Sub
 
     Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
@@ -130,8 +148,25 @@ Public Class JobWizUSTests
                                 "<RECORDCOUNT>600</RECORDCOUNT><JOBDATE>" & Now.AddDays(7).ToString("yyyy-MM-dd") & "</JOBDATE></MAIN>"
         Dim config As String = Run(Function() New member().ExecutePart(3, options, New Drawing.Point(400, 300)), AddressOf SortScreens)
 
-        Assert.True(config.Contains("MAIL_CLASS"), String.Join(Environment.NewLine, Log) & Environment.NewLine & config)
-        Assert.Contains("JOB_NAME=Spring", config)
+        Assert.True(config.Contains("US_MAIL_CLASS = 100"), String.Join(Environment.NewLine, Log) & Environment.NewLine & config)
+        Assert.Contains("US_SORT=Y", config)
+        Assert.Contains("US_PIECE_TYPE = LETTER", config)
+        Assert.Contains("US_CONTAINER_TYPE_CODE = 12", config)
+        Assert.Contains("US_PERMIT_HOLDER_MAILERID=123456789", config)
+        ' As a part, the summary and the configuration are also left in the job's USSORTSUMMARY table.
+        Using c As New SqliteConnection("Data Source=" & JobDb)
+            c.Open()
+            Using cmd As New SqliteCommand("SELECT summary FROM USSORTSUMMARY", c)
+                Dim rows As New List(Of String)
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        rows.Add(r.GetString(0))
+                    End While
+                End Using
+                Assert.Equal(2, rows.Count)
+                Assert.Contains("US_MAIL_CLASS = 100", rows(1))
+            End Using
+        End Using
     End Sub
 
     <Fact>
