@@ -32,6 +32,13 @@ Module modPDX
 
     Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
 
+    ' The PDX service; IADDRESS_SERVER (for example http://127.0.0.1:8080) points it at a server of
+    ' this machine for a run or a test, as Constants does for the program's own servers.
+    Private Function PdxUrl(ByVal path As String) As String
+        Dim localServer As String = Environment.GetEnvironmentVariable("IADDRESS_SERVER")
+        Return If(String.IsNullOrWhiteSpace(localServer), "https://pdx.usps.com", localServer.TrimEnd("/"c)) & path
+    End Function
+
     Private Function UploadManifest(ByVal manifestPath As String, ByVal pdxEnvironment As String, ByVal username As String, Password As String) As WebClientEx.WebExResult
         Using wc As New WebClientEx
             ' NameValueCollection corresponds to Content-Type: application/x-www-form-urlencoded
@@ -43,7 +50,7 @@ Module modPDX
             }
             ' Only 200 OK counts as success. Any other status, including other 2xx codes, sends
             ' the reply body back as the error text.
-            Dim sts As HttpStatusCode = wc.RestUploadFile("https://pdx.usps.com/api/manifests", nvc, reqparm, SecurityProtocolType.Tls12)
+            Dim sts As HttpStatusCode = wc.RestUploadFile(PdxUrl("/api/manifests"), nvc, reqparm, SecurityProtocolType.Tls12)
             If sts = HttpStatusCode.OK Then
                 ' wc.Response is read here, inside the Using block, before wc is disposed on
                 ' leaving it.
@@ -64,7 +71,7 @@ Module modPDX
         Try
             Using wc As New WebClientEx
 
-                Return wc.SendJSONRequest("https://pdx.usps.com/api/manifests", Nothing, "GET", reqparm, SecurityProtocolType.Tls12)
+                Return wc.SendJSONRequest(PdxUrl("/api/manifests"), Nothing, "GET", reqparm, SecurityProtocolType.Tls12)
             End Using
         Catch ex As Exception
             ' Local failures such as DNS, TLS or timeouts are reported as BadRequest with the
@@ -90,7 +97,7 @@ Module modPDX
         Try
             Using wc As New WebClientEx
 
-                Return wc.SendJSONRequest("https://pdx.usps.com/api/extracts", nvc, "GET", reqparm, SecurityProtocolType.Tls12)
+                Return wc.SendJSONRequest(PdxUrl("/api/extracts"), nvc, "GET", reqparm, SecurityProtocolType.Tls12)
             End Using
         Catch ex As Exception
             Return New WebClientEx.WebExResult(String.Empty, ex.Message, HttpStatusCode.BadRequest)
@@ -107,7 +114,7 @@ Module modPDX
         Try
             Using wc As New WebClientEx
 
-                Return wc.SendJSONRequest("https://pdx.usps.com/api/outbound-files/" + id, Nothing, "GET", reqparm)
+                Return wc.SendJSONRequest(PdxUrl("/api/outbound-files/" + id), Nothing, "GET", reqparm)
             End Using
         Catch ex As Exception
             Return New WebClientEx.WebExResult(String.Empty, ex.Message, HttpStatusCode.BadRequest)
@@ -124,7 +131,7 @@ Module modPDX
         Try
             Using wc As New WebClientEx
 
-                Return wc.SendJSONRequest("https://pdx.usps.com/api/manifests/" + id, Nothing, "GET", reqparm)
+                Return wc.SendJSONRequest(PdxUrl("/api/manifests/" + id), Nothing, "GET", reqparm)
             End Using
         Catch ex As Exception
             Return New WebClientEx.WebExResult(String.Empty, ex.Message, HttpStatusCode.BadRequest)

@@ -11,8 +11,9 @@ Module modUSSortTypes
         NPF_LTR_AUTO = USSORTTYPE_AUTOMATION
     End Enum
 
+    ' The non-automation part of the Marketing statement (its "NON_AUTO_MACHINABLE_LETTERS" lines): machinable, not automation.
     Public Enum sortType As Short
-        Letters = USSORTTYPE_AUTOMATION
+        Letters = USSORTTYPE_MACHINABLE
         AutoFlats = USSORTTYPE_MACHINABLE
         NonMachinableLetters = USSORTTYPE_NONMACHINABLE
         FlatNotCheckedMailable = USSORTTYPE_NONMACHINABLE
@@ -25,8 +26,10 @@ Module modUSSortTypes
         Single_Line_Sack = USSORTTYPE_COSACKED
     End Enum
 
+    ' The non-automation part B of the First-Class statement: the sort types 3, 4 and 5 that part A
+    ' leaves out (part A takes USSORTTYPE_AUTOMATION).
     Public Enum USSortContainerType As Short
-        Tray = USSORTTYPE_AUTOMATION
+        Tray = USSORTTYPE_NONMACHINABLE
         Crate = USSORTTYPE_MACHINABLE
         sack = USSORTTYPE_COSACKED
     End Enum

@@ -36,8 +36,8 @@ Public Class JobWizUSTests
             "CREATE TABLE Detail_Records (Zipcode TEXT, Prefered_City_Name TEXT, State_Abbrev TEXT)",
             "INSERT INTO Detail_Records VALUES ('12207', 'ALBANY', 'NY')")
         Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", "CREATE TABLE USSORTSUMMARY (summary TEXT)"}
-        For i As Integer = 1 To 12
-            rows.Add("INSERT INTO addresses VALUES ('Resident " & i & "', '" & i & " State St', 'Albany', 'NY', '1220" & (i Mod 3 + 5) & "')")
+        For i As Integer = 1 To 60
+            rows.Add("INSERT INTO addresses VALUES ('Resident " & i & "', '" & i & " State St', 'Albany', 'NY', '12207')")
         Next
         Sql(JobDb, rows.ToArray)
     End Sub
@@ -141,6 +141,64 @@ Public Class JobWizUSTests
         End If
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Answers the wizard's pages from the start: the job file, its name, date and customer, the
+    ''' guessed fields, no correction, a sort (SortScreens), no extras, then Finish.
+    ''' </summary>
+    Private Sub WizardPages(f As Form)
+        If TypeOf f Is FormStart Then
+            DirectCast(f, FormStart).cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormOpenFile Then
+            DirectCast(f, FormOpenFile).txtFileName.Text = JobDb
+            DirectCast(f, FormOpenFile).cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormJobNameDate Then
+            With DirectCast(f, FormJobNameDate)
+                .txtJobName.Text = "Spring"
+                .DTPicker.Value = Now.AddDays(7)
+                Pick(.cmbCustomer, "Acme Mailing")
+                .cmdNext.PerformClick()
+            End With
+        ElseIf TypeOf f Is FormMoreThanOneTable Then
+            With DirectCast(f, FormMoreThanOneTable)
+                .lstTables.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "addresses").Selected = True
+                .cmdSelectTable.PerformClick()
+            End With
+        ElseIf TypeOf f Is FormSelectFields Then
+            DirectCast(f, FormSelectFields).cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormPrompt Then
+            With DirectCast(f, FormPrompt)
+                ' No correction (question 0), then yes to the sort (question 1).
+                If .PromptFor = 0 Then .optNo.Checked = True Else .optYes.Checked = True
+                .cmdNext.PerformClick()
+            End With
+        ElseIf TypeOf f Is FormExtras Then
+            DirectCast(f, FormExtras).cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormSaveJob Then
+            DirectCast(f, FormSaveJob).cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormComplete Then
+            DirectCast(f, FormComplete).cmdNext.PerformClick()
+        Else
+            SortScreens(f)
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub WizardSavesTheJobConfigurationForTheProgram()
+        Dim cfg As String = Path.Combine(Root, "Spring.cfg")
+        Dim wizard As New member()
+        Run(Function() wizard.Execute(cfg, "<MAIN><NCOA_US_SUBSCRIPTION>N</NCOA_US_SUBSCRIPTION></MAIN>", New Drawing.Point(400, 300)), AddressOf WizardPages)
+
+        Assert.True(wizard.GetRunAutomation, String.Join(Environment.NewLine, Log))
+        Assert.Equal(cfg, wizard.GetFilename)
+        Dim config As String = File.ReadAllText(cfg)
+        Assert.Contains("JOB_NAME=Spring", config)
+        Assert.Contains("INPUT_FILE=" & JobDb, config)
+        Assert.Contains("CORRECT=N", config)
+        Assert.Contains("US_SORT=Y", config)
+        Assert.Contains("US_MAIL_CLASS = 100", config)
+        Assert.Contains("US_SIMPLE_AUTOMATION = True", config)
+    End Sub
 
     <Fact>
     Public Sub SortPartReturnsTheSortConfiguration()
