@@ -16,6 +16,7 @@ PROJECTS=(
   002_PRILALIX/src/PRILALIX.vbproj
   008_jobWiz/src/jobWiz.vbproj
   011_belrorix/src/belrorix.vbproj
+  009_jobWizUS/src/jobWizUS.vbproj
   003_Update/src/App.vbproj
   tests/Stubs.Tests/Stubs.Tests.vbproj
   tests/Engines.Tests/Engines.Tests.vbproj
@@ -24,6 +25,7 @@ PROJECTS=(
   tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
   tests/Update.Tests/Update.Tests.vbproj
   tests/lormeza.Tests/lormeza.Tests.vbproj
+  tests/jobWizUS.Tests/jobWizUS.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

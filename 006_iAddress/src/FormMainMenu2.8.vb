@@ -103,4 +103,15 @@ Partial Class FormMainMenu2
         DoUSCorrect(Me, False, correctionCustomer, mainCustomer)
     End Sub
 
+    ''' <summary>
+    ''' The Help menu's "Email Support" item (whose handler calls this): the e-mail support form with
+    ''' the version details only, as DisplaySupportSuggestion gives outside support mode. (The
+    ''' "Remote Support" item opens the same form in support mode, with attachments.)
+    ''' </summary>
+    Private Sub DoRemoteSupport()
+        Using ff As New FormEmailSupport2
+            ff.DisplaySupportSuggestion(Me, False)
+        End Using
+    End Sub
+
 End Class

@@ -89,7 +89,9 @@ Friend Class FormSummary2
 
         Dim strStatementFilename As String
         Dim result As vb.MsgBoxResult
-        SetRecordCount(GetFormMainMenu, ImpFile.CASOMTextFile)
+        Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
+            SetRecordCount(GetFormMainMenu, db, False)
+        End Using
         Dim CommonDialog1Save As System.Windows.Forms.SaveFileDialog = New System.Windows.Forms.SaveFileDialog
         Do
             CommonDialog1Save.Title = Lt("Save Mailing Summary Report")

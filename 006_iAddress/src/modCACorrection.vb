@@ -6,9 +6,10 @@
 Partial Module modCACorrection
 
     ''' <summary>
-    ''' The share of the job's corrected Canadian records that are valid or were corrected
-    ''' (VALID 'V' or 'C' out of 'V', 'C' and 'U'), in percent with two decimals. Foreign ('G') and
-    ''' not yet corrected records do not count. -1 when no record has been corrected.
+    ''' The share of the job's Canadian records that are valid or were corrected (VALID 'V' or 'C'
+    ''' out of 'V', 'C' and 'U'), in percent with two decimals. Foreign ('G') records do not count;
+    ''' a record not yet corrected carries the import's 'U' and counts as not valid. -1 when the job
+    ''' holds no such record.
     ''' </summary>
     Public Function GetPercentValid() As Double
         Return PercentValid(ImpFile.DbTemp.GetDataTable(COUNT_GOOD_SQL), ImpFile.DbTemp.GetDataTable(COUNT_CORRECTED_SQL))
@@ -30,7 +31,7 @@ Partial Module modCACorrection
     ''' <summary>
     ''' Undoes the correction of the open job: the address columns get their input back from the ORIG
     ''' columns (ADD, ADD2, CITY, PROV or STATE, PC or ZIP, COUNTRY) and the correction's results
-    ''' (VALID, iAddStatus, Correct, Correct_Text) are cleared. confirm asks the user first; report
+    ''' (iAddStatus, Correct, Correct_Text) are cleared, VALID set back to the import's 'U'. confirm asks the user first; report
     ''' tells the user when it is done; resetState puts the job back in the state before correction.
     ''' </summary>
     Public Sub DoUncorrect(ByVal confirm As Boolean, ByVal report As Boolean, ByVal resetState As Boolean)
@@ -57,7 +58,9 @@ Partial Module modCACorrection
             End If
         Next
         If db.DoesFieldExist("addlist", "COUNTRY") AndAlso db.DoesFieldExist("addlist", "ORIGCNTRY") Then assignments.Add("[COUNTRY] = [ORIGCNTRY]")
-        For Each col As String In {"VALID", "iAddStatus", "Correct", "Correct_Text"}
+        ' VALID goes back to the import's default 'U' (modImportFile); the other results are cleared.
+        If db.DoesFieldExist("addlist", "VALID") Then assignments.Add("[VALID] = 'U'")
+        For Each col As String In {"iAddStatus", "Correct", "Correct_Text"}
             If db.DoesFieldExist("addlist", col) Then assignments.Add("[" & col & "] = Null")
         Next
         If assignments.Count = 0 Then Return

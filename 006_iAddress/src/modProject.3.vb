@@ -212,7 +212,7 @@ Partial Module modProject
             Dim backupThread As System.Threading.Thread = New System.Threading.Thread(Sub()
                                                                                           D.FileLog(D.LOG_FILE_STOPWATCH, "Enter backgroundFileHandling")
 
-                                                                                          File.Delete(DBOLE.CreateConnectionString(saveJobName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE))
+                                                                                          If File.Exists(DBOLE.CreateConnectionString(saveJobName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)) Then File.Delete(DBOLE.CreateConnectionString(saveJobName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE))
 
                                                                                           ' No backup is made when running from CD-ROM. Backup
                                                                                           ' errors are ignored, so the auto-save itself still

@@ -161,8 +161,8 @@ Partial Friend Class FormSortation2011
     ''' </summary>
     Private Sub EnableBrickPile()
         Dim allowed As Boolean = optShort.Checked And (optPallet.Checked Or optMonotainer.Checked)
-        FrameBrickPILE.Enabled = allowed
-        If Not allowed Then chkBrickPile.Checked = False
+        chkBrickPile.Enabled = allowed
+        If Not allowed Then chkBrickPile.CheckState = CheckState.Unchecked
     End Sub
 
     ''' <summary>The smallest bundle the mail type allows.</summary>
@@ -433,7 +433,8 @@ Partial Friend Class FormSortation2011
                 optNoMonoPallet.Checked = (.monoPalType = "")
                 Dim brickPile As Boolean = .doBrickPile, level3 As Boolean = .level3, level4 As Boolean = .level4, residue As Boolean = .residue
                 EnableBrickPile()
-                chkBrickPile.Checked = brickPile And FrameBrickPILE.Enabled
+                ' CheckState, not Checked: Mono raises CheckStateChanged (which sets the levels) only for it.
+                chkBrickPile.CheckState = If(brickPile And chkBrickPile.Enabled, CheckState.Checked, CheckState.Unchecked)
                 chkLevel3.Checked = level3
                 chkLevel4.Checked = level4
                 chkResidue.Checked = residue

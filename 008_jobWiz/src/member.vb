@@ -80,7 +80,6 @@ Option Explicit On
             End If
             Return True
         Catch e As Exception
-            IO.File.WriteAllText("/tmp/jw/exc.txt", e.ToString) 'JWDEBUG
         Finally
             FinishJobWizard()
             CloseInternationalization()

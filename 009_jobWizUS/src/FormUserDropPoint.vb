@@ -19,12 +19,7 @@ Friend Class FormUserDropPoint
            htmlCode &= Lt("Please provide the full 9-digit Zipcode for this facility.") & Le("<br />") & Lt("You can use the USPS FAST lookup tool to find the Zipcode for your facility and enter it below.") & Le("<br />")
            htmlCode &= Le("<a href='https://fast.usps.com/fast/fastApp/facility/facilityProfile.action' target='_blank'>") & Lt("USPS FAST Lookup Tool") & Le("</a>")
 
-           ' The blank page and DoEvents give the browser a document to write into before Write
-           ' is called.
-           wwwHtml.Navigate(New Uri(Le("about:blank")))
-           Application.DoEvents()
-
-           wwwHtml.Document.DomDocument.Write(htmlCode)
+           wwwHtml.DocumentText = htmlCode
 
            ShowDialog()
            If Not cancel Then

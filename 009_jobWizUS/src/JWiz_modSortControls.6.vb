@@ -216,12 +216,12 @@ Partial Module JWiz_modSortControls
                 ' letters and parcels pass only the last flag. Everything else passes the
                 ' automation and presort flags.
                 If CBool(sortChoices.SimpleAutomation And (sortChoices.SimplePresort Or sortChoices.SimpleNonAutomation)) Or sortChoices.SimpleCotrayed Then
-                    temp = GetHandlingDisplay(sortChoices.PieceType, sortChoices.MailClass, sortChoices.USContainerTypeCode, sortChoices.Merged, Not sortChoices.Merged, False, False)
+                    temp = GetHandlingDisplay(SelectedComboItem(frm.cmbPieceType), sortChoices.MailClass, sortChoices.USContainerTypeCode, sortChoices.Merged, Not sortChoices.Merged, False, False)
                 Else
                     If CBool(sortChoices.SimpleNonMachinable Or sortChoices.SimpleNonAutomation) And (sortChoices.PieceType = "LETTER" Or sortChoices.PieceType = "PARCEL") Then
-                        temp = GetHandlingDisplay(sortChoices.PieceType, sortChoices.MailClass, sortChoices.USContainerTypeCode, False, False, False, True)
+                        temp = GetHandlingDisplay(SelectedComboItem(frm.cmbPieceType), sortChoices.MailClass, sortChoices.USContainerTypeCode, False, False, False, True)
                     Else
-                        temp = GetHandlingDisplay(sortChoices.PieceType, sortChoices.MailClass, sortChoices.USContainerTypeCode, False, False, sortChoices.SimpleAutomation, sortChoices.SimplePresort)
+                        temp = GetHandlingDisplay(SelectedComboItem(frm.cmbPieceType), sortChoices.MailClass, sortChoices.USContainerTypeCode, False, False, sortChoices.SimpleAutomation, sortChoices.SimplePresort)
                     End If
                 End If
                 ' The handling text is applied only when GetHandlingDisplay returns an item the

@@ -527,7 +527,7 @@ Public Class WebClientEx
             Dim environmentName As String = fieldValues("environment")
             Dim fullFilename As String = fieldValues("filename")
 
-            Dim FIXED_HTTP_2_ENDPOINT As String = "https://pdx.usps.com/api/manifests"
+            Dim FIXED_HTTP_2_ENDPOINT As String = If(String.IsNullOrWhiteSpace(Environment.GetEnvironmentVariable("IADDRESS_SERVER")), "https://pdx.usps.com", Environment.GetEnvironmentVariable("IADDRESS_SERVER").TrimEnd("/"c)) & "/api/manifests"
 
             Dim url1 As String = FIXED_HTTP_2_ENDPOINT
 

@@ -3,7 +3,8 @@
 ' [brackets] stay, "strings" become 'strings', #dates# become 'yyyy-MM-dd HH:mm:ss', & becomes ||,
 ' ? and @name placeholders bind by position, TOP n becomes LIMIT n, DELETE * FROM, SELECT ... INTO,
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
-' ALTER COLUMN, ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names indexes per table),
+' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
+' indexes per table), UPDATE a INNER JOIN b ... SET, ORDER BY before UNION, `back-ticks`, True as -1,
 ' [MS Access;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
 Imports System.Globalization
 Imports System.Text

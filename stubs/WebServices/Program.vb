@@ -9,6 +9,7 @@ Module Program
         Dim setting As String = If(args.Length > 0, args(0), Environment.GetEnvironmentVariable("IADDRESS_SERVER_PORT"))
         If Not String.IsNullOrWhiteSpace(setting) Then port = CInt(setting)
         Using server As New StandInServer()
+            AddHandler server.Received, Sub(request) Console.WriteLine(Now.ToString("HH:mm:ss ") & request)
             server.Start(port)
             Console.WriteLine("Stand-in web services on " & server.Url & " (IADDRESS_SERVER=" & server.Url & ")")
             ' Without a console (started in the background) it serves until the process is ended.

@@ -37,6 +37,9 @@ Public Class StandInServer
 
     Public Property Port As Integer
 
+    ' Each request as "path?form or JSON body", in the order received (printed by Program).
+    Public Event Received(ByVal request As String)
+
     Public ReadOnly Property Url As String
         Get
             Return "http://127.0.0.1:" & Port
@@ -80,6 +83,7 @@ Public Class StandInServer
             Using sr As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
                 body = sr.ReadToEnd()
             End Using
+            RaiseEvent Received(ctx.Request.Url.AbsolutePath & "?" & If(body.Length > 0, body, ctx.Request.Url.Query.TrimStart("?"c)))
             answer = Handle(ctx.Request.Url.AbsolutePath, ctx.Request.Url.Query, body)
             If answer Is Nothing Then
                 status = 404
@@ -122,7 +126,8 @@ Public Class StandInServer
             Case "AccountWL"
                 Return INVALID_CUSTOMER
             Case "ClaimSubscription", "SerialManagement", "SelfOrder", "AccountStatus", "ChargeAccount",
-                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify"
+                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting"
+                ' (OpenJob, ReserveAccounting: the PCT and demographics jobs open against a subscription.)
                 Return NOT_LICENSED
             Case "remoteVerificationLogin"
                 Return "User not found"
@@ -176,12 +181,11 @@ Public Class StandInServer
                         Return json.Serialize(New Dictionary(Of String, Object) From {
                             {"manifests", manifests.Select(Function(m) m.Item1).ToArray()}, {"totalResults", manifests.Count}, {"pageNumber", 1}, {"pageSize", manifests.Count}})
                     End If
-                    ' A multipart upload: the "filename" part names the file.
-                    Dim name As Match = Regex.Match(body, "name=""?filename""?\r\n(?:[^\r\n]*\r\n)*?\r\n([^\r\n]*)")
+                    ' A multipart upload: its "filename" and "environment" parts describe the file.
                     Dim manifest As New Dictionary(Of String, Object) From {
-                        {"id", manifests.Count + 1}, {"environment", "PROD"},
+                        {"id", manifests.Count + 1}, {"environment", FormPart(body, "environment")},
                         {"createdTime", Now.ToString("MMMM dd, yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture)},
-                        {"filename", name.Groups(1).Value}, {"sentTime", Nothing}, {"fileSize", body.Length.ToString}}
+                        {"filename", FormPart(body, "filename")}, {"sentTime", Nothing}, {"fileSize", body.Length.ToString}}
                     manifests.Add(Tuple.Create(manifest, body))
                     Return json.Serialize(manifest)
                 Case "extracts"
@@ -190,6 +194,10 @@ Public Class StandInServer
             End Select
         End SyncLock
         Return Nothing
+    End Function
+
+    Private Shared Function FormPart(ByVal body As String, ByVal name As String) As String
+        Return Regex.Match(body, "name=""?" & name & """?\r\n(?:[^\r\n]*\r\n)*?\r\n([^\r\n]*)").Groups(1).Value
     End Function
 
     Private Function Security(ByVal form As NameValueCollection) As String

@@ -36,8 +36,11 @@ Public Class AccountServerTests
             Using cmd As New SqliteCommand("SELECT wlcustomerid FROM wlcustomer WHERE customername = 'NORTHWIND MAILING'", cn)
                 Assert.True(CInt(cmd.ExecuteScalar()) > 0)
             End Using
+            Assert.Equal("OTTAWA", New jobWiz.Customer("NORTHWIND MAILING").City)
+            Using cmd As New SqliteCommand("DELETE FROM wlcustomer WHERE customername = 'NORTHWIND MAILING'", cn)
+                cmd.ExecuteNonQuery()
+            End Using
         End Using
-        Assert.Equal("OTTAWA", New jobWiz.Customer("NORTHWIND MAILING").City)
     End Sub
 
 End Class

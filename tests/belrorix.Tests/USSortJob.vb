@@ -100,6 +100,26 @@ Public Class USSortJob
             "</jobfile>" & Environment.NewLine & e.ToXml & Environment.NewLine & s.ToXml(True) & Environment.NewLine & "</root>"
     End Function
 
+    ''' <summary>
+    ''' Runs a job on a thread of its own: a job that stops on a message box (no one answers it
+    ''' here) fails the test after two minutes instead of holding the run.
+    ''' </summary>
+    Public Shared Function Within(Of T)(job As Func(Of T)) As T
+        Dim result As T, failure As Exception = Nothing
+        Dim worker As New Threading.Thread(Sub()
+                                               Try
+                                                   result = job()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                           End Sub) With {.IsBackground = True}
+        worker.SetApartmentState(Threading.ApartmentState.STA)
+        worker.Start()
+        If Not worker.Join(120000) Then Throw New TimeoutException("The job waits on a message box.")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Return result
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             Directory.Delete(Root, True)

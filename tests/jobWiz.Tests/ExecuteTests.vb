@@ -1,28 +1,24 @@
 Imports Xunit
 Imports W = jobWiz.Tests.WizardDriver
 
+''' <summary>The Canadian job wizard as the program's main menu runs it (member.Execute).</summary>
 Public Class ExecuteTests
     <Fact>
-    Public Sub Probe()
+    Public Sub WizardWalksItsPagesAndSavesTheJobConfiguration()
         JobFixture.PrepareSettings()
         Dim db As String = JobFixture.CreateJobDatabase(IO.Path.GetTempPath())
         Dim cfg As String = IO.Path.Combine(IO.Path.GetTempPath(), "wizard.cfg")
+        If IO.File.Exists(cfg) Then IO.File.Delete(cfg)
+
         Dim driver As New WizardDriver With {.FileToPick = db}
         driver.OnForm("FormStart", Sub(f) W.Click(f, "cmdNext"))
-        driver.OnForm("FormOpenFile", Sub(f)
-                                          If W.Find(Of TextBox)(f, "txtFileName").Text = "" Then
-                                              W.Click(f, "cmdBrowse")
-                                          Else
-                                              W.Click(f, "cmdNext")
-                                          End If
-                                      End Sub)
+        driver.OnForm("FormOpenFile", Sub(f) W.Click(f, If(W.Find(Of TextBox)(f, "txtFileName").Text = "", "cmdBrowse", "cmdNext")))
         driver.OnForm("FormJobNameDate", Sub(f)
                                              W.Find(Of TextBox)(f, "txtJobName").Text = "Spring"
                                              W.Click(f, "cmdNext")
                                          End Sub)
         driver.OnForm("FormSelectFields", Sub(f)
-                                              Dim screen As Integer = CInt(f.GetType.GetField("ScreenNum", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                              Select Case screen
+                                              Select Case CInt(f.GetType.GetField("ScreenNum", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
                                                   Case 1
                                                       W.Find(Of ComboBox)(f, "cmbField1").Text = "ADD"
                                                   Case 3
@@ -48,11 +44,29 @@ Public Class ExecuteTests
                                           driver.FileToPick = cfg
                                           W.Click(f, "cmdSave")
                                       End Sub)
-        Dim ok As Boolean
+
+        Dim wizard As jobWiz.member = Nothing
+        Dim finished As Boolean
         driver.Run(Sub()
-                       Dim m As New jobWiz.member
-                       ok = m.Execute("", "<MAIN><CA_SORT_SUB>True</CA_SORT_SUB><CA_CORRECTION_SUB>True</CA_CORRECTION_SUB></MAIN>")
-                   End Sub, 40)
-        IO.File.WriteAllText("/tmp/jw/out2.txt", ok & vbLf & If(IO.File.Exists(cfg), IO.File.ReadAllText(cfg), "") & vbLf & String.Join(",", driver.Seen) & vbLf & String.Join(vbLf, driver.Messages))
+                       wizard = New jobWiz.member
+                       finished = wizard.Execute("", "<MAIN><CA_SORT_SUB>True</CA_SORT_SUB><CA_CORRECTION_SUB>True</CA_CORRECTION_SUB></MAIN>")
+                   End Sub, 120)
+
+        Assert.True(finished)
+        Assert.Equal({"FormStart", "FormOpenFile", "FormJobNameDate", "FormSelectFields", "FormSelectWizardOptions", "FormSortation2011", "FormSaveJob", "FormComplete"}, driver.Seen.ToArray)
+        ' Saved, and the answer to "run your job now?" hands the file to the program's automation.
+        Assert.True(wizard.GetRunAutomation)
+        Assert.Equal(cfg, wizard.GetFilename)
+        Dim lines As List(Of String) = IO.File.ReadAllLines(cfg).Select(Function(l) l.Trim).ToList
+        For Each expected As String In {"JOB_NAME=Spring", "INPUT_FILE=" & db, "ADD_COLUMN=ADD", "CITY_COLUMN=CITY", "PC_COLUMN=PC",
+                                        "SORT=Y", "MAIL_TYPE=PERSONALIZED_SPECIAL_HANDLING", "MAIL_SIZE=STANDARD", "CONTAINER_TYPE=LETTERFLATAINER",
+                                        "MONOPAL_TYPE=Pallet", "PIECE_WEIGHT=20", "PIECE_THICKNESS=2", "BUNDLE_MAX=50", "CONTAINER_MAX=197",
+                                        "OFFICE_OF_DEPOSIT_PC=K1A0B1", "CORRECT=N", "START=0", "END=0"}
+            Assert.Contains(expected, lines)
+        Next
+        ' The "SAVE ALL" label and report templates chosen on the last screen: files, no printer.
+        Assert.Contains(lines, Function(l) l.StartsWith("CONTAINER_BAG_PDF=") AndAlso l.EndsWith(".pdf"))
+        Assert.Contains(lines, Function(l) l.StartsWith("SAVE_STATEMENT_OF_MAILING_TO_PDF_FILE=") AndAlso l.EndsWith(".pdf"))
+        Assert.Contains("PRINT_ALL_REPORTS_TO=", lines)
     End Sub
 End Class

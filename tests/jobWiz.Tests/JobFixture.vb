@@ -6,6 +6,8 @@ Imports Mono.Data.Sqlite
 ''' </summary>
 Public Module JobFixture
     Public Function PrepareSettings() As String
+        ' Every server the code names is pointed at a local address where nothing answers.
+        Environment.SetEnvironmentVariable("IADDRESS_SERVER", "http://127.0.0.1:9/")
         Dim settings As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "iAddress", "data", "settings.prop")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(settings))
         Using env As New jobWiz.Envset(settings)

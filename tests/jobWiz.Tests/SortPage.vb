@@ -11,7 +11,6 @@ Public Module SortPage
 
     ''' <summary>Personalized mail (SH), short/long in letterflatainers on pallets, labels and reports saved.</summary>
     Public Sub Answer(f As Form)
-        IO.File.AppendAllText("/tmp/jw/screens.txt", VisibleScreen(f) & vbLf) 'JWDEBUG
         Select Case VisibleScreen(f)
             Case "FrameMailType"
                 W.Find(Of RadioButton)(f, "optAdMailSpecialHandling").Checked = True

@@ -37,6 +37,7 @@ Public Class WizardDriver
         Dim failure As Exception = Nothing
         Dim t As New Thread(Sub()
                                 Try
+                                    AddHandler Application.ThreadException, Sub(o, ex) Messages.Add("Exception: " & ex.Exception.ToString)
                                     timer = New System.Windows.Forms.Timer With {.Interval = 150}
                                     timer.Start()
                                     work()

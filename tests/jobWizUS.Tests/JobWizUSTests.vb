@@ -19,7 +19,6 @@ Public Class JobWizUSTests
         Dim dataPath As String = Path.Combine(Root, "us")
         Directory.CreateDirectory(dataPath)
         modSettings.forceUSDataPath = dataPath
-        gReg.WriteRegistryKey("HKEY_LOCAL_MACHINE\SOFTWARE\Flagship\iAddress\Options", "IMB_ENCODE", "YES")
 
         Directory.CreateDirectory(Path.GetDirectoryName(GetSettingsFile()))
         Sql(GetSettingsFile(),
@@ -31,11 +30,31 @@ Public Class JobWizUSTests
             "CREATE TABLE GenericTemplate (TemplateID INTEGER, Templatename TEXT, CustomerOwnerID INTEGER, Formname TEXT, Fieldname TEXT, theValue TEXT, type INTEGER)")
         Sql(Path.Combine(dataPath, "pave.mdb"),
             "CREATE TABLE dateVerify (BeginDate TEXT, EndDate TEXT)",
-            "INSERT INTO dateVerify VALUES ('2000-01-01', '2999-12-31')")
+            "INSERT INTO dateVerify VALUES ('2000-01-01', '2999-12-31')",
+            "CREATE TABLE DROP_SHIP_ADDRESS (code TEXT, zip TEXT)",
+            "INSERT INTO DROP_SHIP_ADDRESS VALUES ('S', '12288')",
+            "CREATE TABLE L002A (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L002A VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L002C (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L002C VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L004A (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L004A VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L005 (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L005 VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L010 (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L010 VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L012 (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L012 VALUES ('122', 'ALBANY', 'NY', '12288')",
+            "CREATE TABLE L201B (zip TEXT, label_ID TEXT, label_state TEXT, label_zip TEXT)",
+            "INSERT INTO L201B VALUES ('122', 'ALBANY', 'NY', '12288')")
         Sql(Path.Combine(dataPath, "CityState.mdb"),
             "CREATE TABLE Detail_Records (Zipcode TEXT, Prefered_City_Name TEXT, State_Abbrev TEXT)",
-            "INSERT INTO Detail_Records VALUES ('12207', 'ALBANY', 'NY')")
-        Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", "CREATE TABLE USSORTSUMMARY (summary TEXT)"}
+            "INSERT INTO Detail_Records VALUES ('12207', 'ALBANY', 'NY')",
+            "CREATE TABLE Distinct_Prefered_City_Name (Prefered_City TEXT)",
+            "INSERT INTO Distinct_Prefered_City_Name VALUES ('ALBANY')",
+            "CREATE TABLE Distinct_Zipcodes (zip TEXT)",
+            "INSERT INTO Distinct_Zipcodes VALUES ('12207')")
+        Dim rows As New List(Of String) From {"CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", "CREATE TABLE USSORTSUMMARY (summary MEMO)"}
         For i As Integer = 1 To 60
             rows.Add("INSERT INTO addresses VALUES ('Resident " & i & "', '" & i & " State St', 'Albany', 'NY', '12207')")
         Next
@@ -59,7 +78,8 @@ Public Class JobWizUSTests
     ''' </summary>
     Private Script As Action(Of Form)
 
-    Private Busy As Boolean
+    Private ReadOnly Busy As New HashSet(Of Form)
+    Private Ticks As Integer
 
     ''' <summary>
     ''' Each tick acts on the dialog on top, after the tick returns, so that a message box opened by
@@ -68,26 +88,29 @@ Public Class JobWizUSTests
     Private Sub Drive(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
         If top Is Nothing Then Return
-        If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("TICK " & top.GetType.FullName & " | " & top.Text & " | " & String.Join(" / ", AllControls(top).OfType(Of Label).Where(Function(l) l.Visible).Select(Function(l) l.Text).Take(3)))
+        Ticks += 1
+        If Ticks > 400 Then
+            ' A minute without getting through: the wizard is cancelled so that the test fails.
+            globalJwizCancel = True
+            top.Close()
+            Return
+        End If
         If top.GetType.FullName.Contains("MessageBox") Then
             Log.Add(CStr(top.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(top)))
-            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("MSGBOX " & Log.Last & " [" & String.Join("|", AllControls(top).Select(Function(c) c.GetType.Name & ":" & c.Text)) & "]")
             Dim buttons = AllControls(top).OfType(Of Button)
             Dim answer As Button = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes"), buttons.FirstOrDefault())
             If answer IsNot Nothing Then answer.PerformClick() Else top.Close()
-            If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("ANSWER " & answer?.Text & " -> " & top.DialogResult.ToString & " visible=" & top.Visible)
             Return
         End If
-        If Busy Then Return
-        Busy = True
+        ' A form whose action has opened a dialog waits; the dialog on top is answered meanwhile.
+        If Not Busy.Add(top) Then Return
         top.BeginInvoke(Sub()
                             Try
                                 Script(top)
                             Catch ex As Exception
                                 Log.Add(ex.ToString)
-                                If Environment.GetEnvironmentVariable("JWUS_DEBUG") <> "" Then Console.WriteLine("EXC " & ex.ToString)
                             Finally
-                                Busy = False
+                                Busy.Remove(top)
                             End Try
                         End Sub)
     End Sub
@@ -117,6 +140,8 @@ Public Class JobWizUSTests
     ''' in MM trays, a 1 oz 9 x 4 x 0.01 inch letter mailed from Albany, permit imprint, then the
     ''' summary.
     ''' </summary>
+    Private DropPoints As Boolean
+
     Private Sub SortScreens(f As Form)
         Dim s = TryCast(f, FormSortation)
         If s IsNot Nothing Then
@@ -132,10 +157,27 @@ Public Class JobWizUSTests
             ElseIf s.frmPieceInfo.Visible Then
                 s.txtPieceWeight.Text = "1" : s.txtPieceLength.Text = "9" : s.txtPieceHeight.Text = "4" : s.txtPieceThickness.Text = "0.01"
                 s.txtOrigZip.Text = "12207" : s.txtOriginCity.Text = "Albany" : s.txtOrigState.Text = "NY"
+                If DropPoints AndAlso s.DropPointList.Count = 0 Then
+                    s.cmdViewDropPoints.PerformClick()
+                    Return
+                End If
             ElseIf s.frmFacilityType.Visible Then
                 Pick(s.cmbPostageType, DISPLAY_POSTAGETYPE_PERMITIMPRINT)
             End If
             s.cmdNext.PerformClick()
+        ElseIf TypeOf f Is FormDropPoints Then
+            ' The drop point analysis lists the Albany SCF (60 pieces); it is added with its 9-digit ZIP.
+            With DirectCast(f, FormDropPoints)
+                If .lstDropPoints.Items.Count = 0 Then
+                    .grdDropPoints.Rows(0).Selected = True
+                    .cmdAdd.PerformClick()
+                Else
+                    .cmdOK.PerformClick()
+                End If
+            End With
+        ElseIf TypeOf f Is FormUserDropPoint Then
+            DirectCast(f, FormUserDropPoint).txtZipcode.Text = "122880001"
+            DirectCast(f, FormUserDropPoint).cmdOk.PerformClick()
         ElseIf TypeOf f Is FormSortSummaryScreen Then
             DirectCast(f, FormSortSummaryScreen).cmdNext.PerformClick()
         End If
@@ -161,11 +203,18 @@ Public Class JobWizUSTests
             End With
         ElseIf TypeOf f Is FormMoreThanOneTable Then
             With DirectCast(f, FormMoreThanOneTable)
-                .lstTables.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "addresses").Selected = True
+                .lstTables.Items.Cast(Of ListViewItem).First(Function(i) i.Text.ToLower = "addresses").Selected = True
                 .cmdSelectTable.PerformClick()
             End With
         ElseIf TypeOf f Is FormSelectFields Then
-            DirectCast(f, FormSelectFields).cmdNext.PerformClick()
+            ' The job's columns by the label of each field list.
+            Dim columns As New Dictionary(Of String, String) From {{"Address 1", "ADDRESS"}, {"City", "CITY"}, {"State", "STATE"}, {"Zipcode", "ZIP"}, {"Name (optional)", "NAME"}}
+            With DirectCast(f, FormSelectFields)
+                For Each field In {Tuple.Create(.lblField1, .cmbField1), Tuple.Create(.lblField2, .cmbField2), Tuple.Create(.lblField3, .cmbField3)}
+                    If field.Item1.Visible AndAlso columns.ContainsKey(field.Item1.Text) Then Pick(field.Item2, columns(field.Item1.Text))
+                Next
+                .cmdNext.PerformClick()
+            End With
         ElseIf TypeOf f Is FormPrompt Then
             With DirectCast(f, FormPrompt)
                 ' No correction (question 0), then yes to the sort (question 1).
@@ -187,6 +236,7 @@ Public Class JobWizUSTests
     Public Sub WizardSavesTheJobConfigurationForTheProgram()
         Dim cfg As String = Path.Combine(Root, "Spring.cfg")
         Dim wizard As New member()
+        DropPoints = True
         Run(Function() wizard.Execute(cfg, "<MAIN><NCOA_US_SUBSCRIPTION>N</NCOA_US_SUBSCRIPTION></MAIN>", New Drawing.Point(400, 300)), AddressOf WizardPages)
 
         Assert.True(wizard.GetRunAutomation, String.Join(Environment.NewLine, Log))
@@ -198,6 +248,7 @@ Public Class JobWizUSTests
         Assert.Contains("US_SORT=Y", config)
         Assert.Contains("US_MAIL_CLASS = 100", config)
         Assert.Contains("US_SIMPLE_AUTOMATION = True", config)
+        Assert.Contains("US_DSCF=122880001", config)
     End Sub
 
     <Fact>
