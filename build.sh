@@ -17,6 +17,7 @@ PROJECTS=(
   008_jobWiz/src/jobWiz.vbproj
   011_belrorix/src/belrorix.vbproj
   009_jobWizUS/src/jobWizUS.vbproj
+  006_iAddress/src/iAddress.vbproj
   003_Update/src/App.vbproj
   tests/Stubs.Tests/Stubs.Tests.vbproj
   tests/Engines.Tests/Engines.Tests.vbproj

@@ -3,6 +3,11 @@ Option Strict On
 Option Infer Off
 
 Public Class Subscription
+    ''' <summary>Product ids of the subscriptions that menu items check, as Product numbers them.</summary>
+    Public Enum ProductCodes As Short
+        iFuse = Product.IADDRESS_IFUSE
+    End Enum
+
     Public ReadOnly Property Productid As Short
     Public ReadOnly Property Type As String
 
