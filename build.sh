@@ -18,6 +18,7 @@ PROJECTS=(
   011_belrorix/src/belrorix.vbproj
   009_jobWizUS/src/jobWizUS.vbproj
   006_iAddress/src/iAddress.vbproj
+  stubs/WebServices/WebServices.vbproj
   003_Update/src/App.vbproj
   tests/Stubs.Tests/Stubs.Tests.vbproj
   tests/Engines.Tests/Engines.Tests.vbproj
@@ -27,6 +28,7 @@ PROJECTS=(
   tests/Update.Tests/Update.Tests.vbproj
   tests/lormeza.Tests/lormeza.Tests.vbproj
   tests/jobWizUS.Tests/jobWizUS.Tests.vbproj
+  tests/WebServices.Tests/WebServices.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

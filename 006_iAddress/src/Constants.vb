@@ -125,6 +125,9 @@ Public Class Constants
     Public ReadOnly PROMPT_UPDATE_SERVLET As String = "PromptUpdate"
 
     Private sNEWSFEED_URL As String = "https://www.example/fsweb/feed/"
+    Public ReadOnly DEMOGRAPHICS_URL As String = "https://pct.garrovio.com/Demographics/"
+    Public ReadOnly PEACHTREE_URL As String = "https://fastapi.peachtreedata.com/api/jobs/"
+    Public ReadOnly PDX_URL As String = "https://pdx.usps.com/api/"
 
     Public ReadOnly SERPProductName As String = "iAddress"
     Public Const IADDRESS_DMD_SERIAL_NUMBER As String = "P3102025561101"
@@ -429,6 +432,9 @@ Public Class Constants
             sSERVER_PCT_URL = OnLocalServer(localServer, sSERVER_PCT_URL)
             sSERVER_DSF2 = OnLocalServer(localServer, sSERVER_DSF2)
             sNEWSFEED_URL = OnLocalServer(localServer, sNEWSFEED_URL)
+            DEMOGRAPHICS_URL = OnLocalServer(localServer, DEMOGRAPHICS_URL)
+            PEACHTREE_URL = OnLocalServer(localServer, PEACHTREE_URL)
+            PDX_URL = OnLocalServer(localServer, PDX_URL)
             _SERVER_HWS_URL = OnLocalServer(localServer, _SERVER_HWS_URL)
             _QR_URL = OnLocalServer(localServer, _QR_URL)
             _SERVER_DOMAIN_NAME_CA_NCOA_NEW = OnLocalServer(localServer, _SERVER_DOMAIN_NAME_CA_NCOA_NEW)

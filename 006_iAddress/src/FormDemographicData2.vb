@@ -866,7 +866,7 @@ ErrHand:
 			connection = PullResults
 			If connection >= 0 Then
 				postString(connection) = postData
-                Call executeURL(connection, "https://pct.garrovio.com/Demographics/" & site_Renamed, postString(connection))
+                Call executeURL(connection, C.DEMOGRAPHICS_URL & site_Renamed, postString(connection))
 				System.Windows.Forms.Application.DoEvents()
 				Exit Do
 			End If

@@ -482,7 +482,7 @@ Public Class WebClientEx
             Dim realnme As String = IO.Path.GetFileName(fieldValues("filename"))
             Dim env As String = fieldValues("environment")
             Dim fullfilename As String = fieldValues("filename")
-            Dim uploadUrl As String = "https://pdx.usps.com/api/manifests"
+            Dim uploadUrl As String = C.PDX_URL & "manifests"
             Using client As HttpClient = New HttpClient()
                 ' Substring(6) drops the six characters of "Basic ", so the Authorization value
                 ' must carry that prefix. A shorter value throws and is reported as BadRequest.

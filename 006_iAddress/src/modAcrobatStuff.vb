@@ -29,8 +29,13 @@ Module modAcrobatStuff
         Dim thread As Threading.Thread
         Dim threadStart As Threading.ThreadStart
 
+        ' Where no viewer opens PDF files (Mono opens no document by its type), the launch fails;
+        ' the file stays written, and the failure must not end the program from this thread.
         threadStart = New Threading.ThreadStart(Sub()
-                                                    Diagnostics.Process.Start(filename)
+                                                    Try
+                                                        Diagnostics.Process.Start(filename)
+                                                    Catch ex As System.ComponentModel.Win32Exception
+                                                    End Try
                                                 End Sub)
 
         ' An empty name, as GetResourcePDF returns for a missing resource, is ignored without a

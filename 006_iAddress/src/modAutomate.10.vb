@@ -290,14 +290,20 @@ Partial Module modAutomate
         mystr = mystr & NewXMLVar("reject_file", JobFlow(0).addressMinerOption.admRejectFile)
         mystr = mystr & NewXMLVar("fields_pre", CStr(JobFlow(0).addressMinerOption.admFieldsPre))
         mystr = mystr & NewXMLVar("fields_post", CStr(JobFlow(0).addressMinerOption.admFieldsPost))
-        mystr = mystr & NewXMLVar("has_header", CStr(JobFlow(0).addressMinerOption.admHasHeader))
-        mystr = mystr & NewXMLVar("label_file", CStr(JobFlow(0).addressMinerOption.admLabelFile))
+        mystr = mystr & NewXMLVar("has_header", IIf(JobFlow(0).addressMinerOption.admHasHeader, "Y", "N"))
+        mystr = mystr & NewXMLVar("label_file", IIf(JobFlow(0).addressMinerOption.admLabelFile, "Y", "N"))
         mystr = mystr & NewXMLVar("label_fixed_lines", CStr(JobFlow(0).addressMinerOption.admLabelFixedLines))
         mystr = mystr & NewXMLVar("label_type", JobFlow(0).addressMinerOption.admLabelType)
         ' The wrap happens after all fields are added, so adm encloses them. The leading newline
         ' puts the first child on its own line.
         mystr = NewXMLVar("adm", System.Environment.NewLine & mystr)
-        mystr = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & "encoding='UTF-8'?>" & System.Environment.NewLine & mystr
+        mystr = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding='UTF-8'?>" & System.Environment.NewLine & mystr
+        GetFormMainMenu().AddressMiner = New ADM
+        If GetFormMainMenu().AddressMiner.RunXML(mystr) Then
+            Run_automation(GetFormMainMenu().AddressMiner.configFile, False, True)
+        Else
+            LogIt(GetFormMainMenu().AddressMiner.errorStr, 2, False)
+        End If
     End Sub
     ''' <summary>
     ''' An upper bound of 29 gives 30 slots. Slots 0-28 are assigned below and slot 29 stays

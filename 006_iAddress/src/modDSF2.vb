@@ -764,7 +764,7 @@ errEX:
     Private Function DownloadFilePT(zipFileName As String, poNumber As String) As String
         ' The bearer token from PT_GETTOKEN authorises this request. A non-2xx reply raises a
         ' WebException, whose body is returned as the error text.
-        Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format("https://fastapi.peachtreedata.com/api/jobs/download/{0}", poNumber)), HttpWebRequest)
+        Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format(C.PEACHTREE_URL & "download/{0}", poNumber)), HttpWebRequest)
         request.Method = "GET"
         request.Headers("Authorization") = "Bearer " & ImpFile.dsf2Token
         Dim statusResult As String
@@ -805,7 +805,7 @@ errEX:
 
     Private Function CheckPTStatus(PONumber As String) As Boolean
         Dim json As String
-        Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format("https://fastapi.peachtreedata.com/api/jobs/status/{0}", PONumber)), HttpWebRequest)
+        Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format(C.PEACHTREE_URL & "status/{0}", PONumber)), HttpWebRequest)
         request.Method = "GET"
         request.ContentType = "application/json"
         request.Headers("Authorization") = "Bearer " & ImpFile.dsf2Token
@@ -1351,7 +1351,7 @@ errHandler:
 
     Private Sub UploadFilePT(fullFileName As String, dsfID As String, PONumber As String)
         Try
-            Dim url As String = "https://fastapi.peachtreedata.com/api/jobs/upload"
+            Dim url As String = C.PEACHTREE_URL & "upload"
             Dim fileName As String = PONumber & ".fast.zip"
             Dim fileBytes As Byte() = File.ReadAllBytes(fullFileName)
             Dim md5Checksum As String

@@ -1,7 +1,7 @@
 ' Start command of the stand-in for the program's web services (see StandInServer.vb):
 '   mono WebServices.exe [port]
 ' The port is the first argument, else IADDRESS_SERVER_PORT, else 8123. Point the program at it with
-' IADDRESS_SERVER=http://127.0.0.1:<port>. It serves until Enter is pressed or the process is ended.
+' IADDRESS_SERVER=http://127.0.0.1:<port>. It serves until the process is ended (Ctrl+C, kill).
 Module Program
 
     Sub Main(ByVal args As String())
@@ -12,8 +12,7 @@ Module Program
             AddHandler server.Received, Sub(request) Console.WriteLine(Now.ToString("HH:mm:ss ") & request)
             server.Start(port)
             Console.WriteLine("Stand-in web services on " & server.Url & " (IADDRESS_SERVER=" & server.Url & ")")
-            ' Without a console (started in the background) it serves until the process is ended.
-            If Console.ReadLine() Is Nothing Then Threading.Thread.Sleep(Threading.Timeout.Infinite)
+            Threading.Thread.Sleep(Threading.Timeout.Infinite)
         End Using
     End Sub
 

@@ -127,7 +127,7 @@ Public Class StandInServer
                 Return INVALID_CUSTOMER
             Case "ClaimSubscription", "SerialManagement", "SelfOrder", "AccountStatus", "ChargeAccount",
                  "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting"
-                ' (OpenJob, ReserveAccounting: the PCT and demographics jobs open against a subscription.)
+                ' (OpenJob, ReserveAccounting: the PCT, DSF2 and demographics jobs open against a subscription.)
                 Return NOT_LICENSED
             Case "remoteVerificationLogin"
                 Return "User not found"

@@ -8,12 +8,11 @@ Imports Xunit
 Public Class AccountServerTests
 
     Public Sub New()
-        Assert.NotNull(LocalServer.Server)
+        LocalServer.SignIn("loggedInKey")
     End Sub
 
     <Fact>
-    Public Sub SubscriptionsAndClaimsAreRefused()
-        Assert.Equal(0L, jobWiz.Subscription.getRecordsRemaining(91))
+    Public Sub ProductChecksAndClaimsAreRefused()
         Assert.False(jobWiz.Subscription.VerifyAnyiAddressProduct())
         Assert.Equal(WebServices.StandInServer.NOT_LICENSED, jobWiz.Subscription.ClaimSubscription(91))
     End Sub

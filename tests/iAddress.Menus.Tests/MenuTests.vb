@@ -1,0 +1,128 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports iAddress
+Imports Xunit
+
+''' <summary>
+''' One job of each menu group, started by a click on its item of the main window, with the job's
+''' result read back: the exported list, the undone correction, the stored NCOAlink report, the
+''' exported labels database, the pallet labels and the manifest PDFs, the help menu's items.
+''' </summary>
+Public Class MenuTests
+    Inherits MenuJob
+
+    Private Const AddList As String = "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), " &
+                                      "[ORIGADD] varchar(60), [ORIGADD2] varchar(60), [ORIGCITY] varchar(60), [ORIGPROV] varchar(2), [ORIGPC] varchar(7), [COUNTRY] varchar(2), [Valid] varchar(1), [iAddStatus] varchar(10), [Correct] varchar(40), [Correct_Text] varchar(255))"
+
+    Private Shared Function Person(name As String, street As String, pc As String, origPc As String, valid As String) As String
+        Return "INSERT INTO addlist ([NAME1], [ADD], [ADD2], [CITY], [PROV], [PC], [ORIGADD], [ORIGADD2], [ORIGCITY], [ORIGPROV], [ORIGPC], [Valid]) VALUES ('" &
+               name & "', '" & street & "', '', 'OTTAWA', 'ON', '" & pc & "', '" & street & "', '', 'OTTAWA', 'ON', '" & origPc & "', '" & valid & "')"
+    End Function
+
+    <Fact>
+    Public Sub FileExportDatabaseWritesTheListAsCsv()
+        Dim main = OpenJob("CA_DB", AddList, Person("ANN LEE", "150 MAIN ST", "K1A 0B1", "K1A 0B1", "V"), Person("BOB RAY", "12 KING ST", "K1P 1J9", "K1P 1J9", "V"))
+        Dim csv As String = Path.Combine(Root, "list.csv")
+        Paths.Enqueue(csv)
+        Dim started As Boolean = False
+        Script = Function(f)
+                     Dim export = TryCast(f, FormExportDatabase2)
+                     If export Is Nothing Then Return False
+                     If Not started Then
+                         started = True
+                         export.DBType.Text = "Comma Delimited"
+                         export.cmdExport.PerformClick()
+                     ElseIf File.Exists(csv) Then
+                         export.Close()
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuExportDatabase)
+
+        Dim text As String = File.ReadAllText(csv)
+        Assert.Contains("150 MAIN ST", text)
+        Assert.Contains("12 KING ST", text)
+    End Sub
+
+    <Fact>
+    Public Sub AddressManagementUndoCorrectionPutsTheInputBack()
+        Dim main = OpenJob("CA_DB", AddList, Person("ANN LEE", "150 MAIN ST", "K1A 0B1", "", "C"), Person("BOB RAY", "12 KING ST", "K1P 1J9", "K1P 1J9", "V"))
+        Click(main.mnuAddMgtUnCorrect)
+
+        Dim r As DataTable = Rows("SELECT [PC], [Valid] FROM addlist ORDER BY [iAddressID]")
+        Assert.Equal("", r.Rows(0)("PC").ToString())
+        Assert.All(r.Rows.Cast(Of DataRow), Sub(row) Assert.Equal("U", row("Valid").ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub MoveUpdateReportShowsTheStoredNcoaLinkReport()
+        Dim main = OpenJob("US_DB", AddList, "CREATE TABLE NCOAReports ([ReportName] varchar(40), [ReportData] text)",
+                           "INSERT INTO NCOAReports VALUES ('Footnote', '<html><body>FOOTNOTE 01 MOVE</body></html>')",
+                           "INSERT INTO NCOAReports VALUES ('Summary by Key', '<html><body>SUMMARY</body></html>')")
+        Click(main.mnuMoveUpdateReportsFootnote)
+
+        Assert.Contains("FOOTNOTE 01 MOVE", File.ReadAllText(GetWorkPath("Footnote.html")))
+    End Sub
+
+    <Fact>
+    Public Sub PresortExportLabelsWritesTheSortsContainersToADatabase()
+        Dim main = OpenJob("CA_DB", AddList,
+                           "CREATE TABLE BAG ([BagNum] integer, [Dest] varchar(40), [CONTAINTMP] varchar(10))",
+                           "INSERT INTO BAG VALUES (1, 'OTTAWA ON K1A', 'x')",
+                           "CREATE TABLE BUNDLE ([BundleNum] integer, [BagNum] integer, [UNIQUE_BUNDLE] integer)",
+                           "INSERT INTO BUNDLE VALUES (1, 1, 1)",
+                           "CREATE TABLE PALLET ([PalletNum] integer, [MONOPALTMP] varchar(10))")
+        Dim labels As String = Path.Combine(Root, "labels.mdb")
+        Paths.Enqueue(labels)
+        Click(main.mnuExportLabelsToDatabase)
+
+        Dim bag As DataTable = Rows("SELECT * FROM BAG", labels)
+        Assert.Equal("OTTAWA ON K1A", bag.Rows(0)("Dest").ToString())
+        Assert.False(bag.Columns.Contains("CONTAINTMP"))
+        Assert.Equal(1, Rows("SELECT * FROM BUNDLE", labels).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub LabelsPalletLabelsArePrintedToTheChosenPdf()
+        Dim main = OpenJob("US_DB", AddList,
+                           "CREATE TABLE Job_Sort_Details (MailClass TEXT, Presort_Automation TEXT, OriginCity TEXT, OriginState TEXT)",
+                           "INSERT INTO Job_Sort_Details VALUES ('100', 'AUTOMATION', 'DENVER', 'CO')",
+                           "CREATE TABLE Pallet (Pallet_ID INTEGER, Pallet_line1 TEXT, Pallet_line2 TEXT, Pallet_Level TEXT, Pallet_Dest TEXT, PRESORT_PIECES INTEGER, Barcode TEXT, sortNumber INTEGER)",
+                           "INSERT INTO Pallet VALUES (1, 'NDC DENVER CO 80266 X', 'FCM LTR MACH', 'NDC', 'NDC', 240, '', 1)",
+                           "CREATE TABLE TRAY (Pallet_ID INTEGER, TRAY_NUM INTEGER, Order_Report INTEGER, CONTAINER_TYPE TEXT, TRAY_LINE1 TEXT, CIN_Verbiage TEXT, PRESORT_PIECES INTEGER, BUNDLES_PER_TRAY INTEGER, PKG_DEST TEXT, Automation_or_Presort TEXT, Barcode TEXT)",
+                           "CREATE TABLE BUNDLE (Pallet_ID INTEGER, TRAY_NUM INTEGER, BundleNum INTEGER)",
+                           "CREATE TABLE SubSortDetails (sortNumber INTEGER, EntryLevel TEXT, EntryZip TEXT, EntryFacility TEXT)",
+                           "INSERT INTO SubSortDetails VALUES (1, 'NONE', '', '')")
+        Dim pdf As String = Path.Combine(Root, "pallets.pdf")
+        Paths.Enqueue(pdf)
+        Click(main.mnuPalletStandard)
+
+        Assert.True(File.Exists(pdf), String.Join(" | ", Messages))
+        Assert.StartsWith("%PDF", File.ReadAllText(pdf))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsManifestAndQualificationArePdfsOfTheirTables()
+        Dim main = OpenJob("US_DB", AddList,
+                           "CREATE TABLE Manifest_Report_Table ([data] text, [PortraitOrLandscape] integer)",
+                           "INSERT INTO Manifest_Report_Table VALUES ('MANIFEST PAGE 1', 1)",
+                           "CREATE TABLE Qualification_Report_Table ([data] text, [PortraitOrLandscape] integer)",
+                           "INSERT INTO Qualification_Report_Table VALUES ('QUALIFICATION PAGE 1', 2)")
+        For Each item As ToolStripMenuItem In {main.mnuPresortUSManifestReport, main.mnuPresortReportsQualification}
+            Dim before As Integer = FilesToBeDeleted.Count
+            Click(item)
+            Assert.Equal(before + 1, FilesToBeDeleted.Count)
+            Assert.StartsWith("%PDF", File.ReadAllText(FilesToBeDeleted(FilesToBeDeleted.Count - 1)))
+        Next
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub HelpMenuOffersTheHelpContentsInEnglish()
+        Dim main = OpenJob("CA_DB", AddList)
+        main.mnuHelpContent.Enabled = False
+        Click(main.mnuHelp)
+        Assert.True(main.mnuHelpContent.Enabled)
+    End Sub
+
+End Class
