@@ -29,6 +29,8 @@ PROJECTS=(
   tests/lormeza.Tests/lormeza.Tests.vbproj
   tests/jobWizUS.Tests/jobWizUS.Tests.vbproj
   tests/WebServices.Tests/WebServices.Tests.vbproj
+  tests/iAddress.Tests/iAddress.Tests.vbproj
+  tests/iAddress.Menus.Tests/iAddress.Menus.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

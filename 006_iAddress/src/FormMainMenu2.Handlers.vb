@@ -183,7 +183,7 @@ Partial Friend Class FormMainMenu2
 
     Private Sub MnuFilterMailing_Click(sender As Object, e As EventArgs) Handles mnuFilterMailing.Click
         Using f As New FormFilterMailing2
-            f.StartFilterWithOptions(Me, "_SSTab1_TabPage1")
+            f.StartFilterWithOptions(Me, "_SSTab1_TabPage0")
         End Using
     End Sub
 
@@ -274,13 +274,18 @@ Partial Friend Class FormMainMenu2
 
     Private Sub MnuMoveUpdateAccountStatus_Click(sender As Object, e As EventArgs) Handles mnuMoveUpdateAccountStatus.Click
         Using account As New FormNCOAaccount2
-            account.ShowAccount(GetAccountInfo(), GetAccountInfoUS(GetSerial()))
+            ' The US account is asked with the job's SAS accounting ID, as the US move update does.
+            account.ShowAccount(GetAccountInfo(), GetAccountInfoUS(JobFlow(0).doSASAccounting))
         End Using
     End Sub
 
     Private Sub MnuMoveUpdateReportsTransaction_Click(sender As Object, e As EventArgs) Handles mnuMoveUpdateReportsTransaction.Click
+        ' As the job's own report print does (Auto_part_ncoaReportPrint): DNM and CDL counts when the
+        ' last run asked for them.
         Dim country As String = If(ImpFile.currentCountryMode = "US_DB", "US", "CA")
-        LoadNcoaReports(2, 1, 0, String.Empty, country, False, ImpFile.Rstemp IsNot Nothing AndAlso ImpFile.Rstemp.DoesColumnExistInRecordset("DNM_CODES"), False)
+        With JobFlow(0).moveUpdateOption
+            LoadNcoaReports(2, 1, 0, String.Empty, country, False, .NcoaRunCMA Or .NcoaOnlyCMA, .NcoaRunCDL Or .NcoaOnlyCDL)
+        End With
     End Sub
 
     ' Activity reports: 1 summary, 2 one month, 3 three months, 4 one year (GetActivityReport).

@@ -1694,7 +1694,6 @@ Partial Class FormSelectAddress2
         Me.dgvFields.MultiSelect = False
         Me.dgvFields.Name = "dgvFields"
         Me.dgvFields.RowHeadersVisible = False
-        Me.dgvFields.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         Me.dgvFields.Size = New System.Drawing.Size(976, 214)
         Me.dgvFields.TabIndex = 111
         '
@@ -1777,6 +1776,8 @@ Partial Class FormSelectAddress2
         Me.Column10.Name = "Column10"
         Me.Column10.ReadOnly = True
         Me.Column10.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        ' Set once every column is NotSortable: Mono checks the columns at once, not at EndInit.
+        Me.dgvFields.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         '
         'hscGrid
         '

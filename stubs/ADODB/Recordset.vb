@@ -341,11 +341,11 @@ Namespace ADODB
             End Using
         End Sub
 
-        Private Sub OpenSql(sql As String, paramSource As OleDbCommand)
+        Private Sub OpenSql(sql As String, paramSource As OleDbCommand, Optional readOnlyRetry As Boolean = False)
             _conn.EnsureOpen()
             _sourceTable = Nothing
             Dim runSql = sql
-            If LockType <> LockTypeEnum.adLockReadOnly Then
+            If LockType <> LockTypeEnum.adLockReadOnly AndAlso Not readOnlyRetry Then
                 _sourceTable = SingleTable(sql)
                 If _sourceTable IsNot Nothing Then
                     Dim m = Regex.Match(sql, "^\s*SELECT\s+", RegexOptions.IgnoreCase)
@@ -368,8 +368,7 @@ Namespace ADODB
                 Catch ex As OleDbException
                     If _sourceTable IsNot Nothing AndAlso runSql IsNot sql Then
                         ' Not a plain table after all (a query or a view): read it read-only.
-                        _sourceTable = Nothing
-                        OpenSql(sql, paramSource)
+                        OpenSql(sql, paramSource, True)
                         Return
                     End If
                     _conn.Errors.Items.Add(New [Error] With {.Description = ex.Message, .Number = -2147467259})

@@ -678,7 +678,8 @@ Namespace Global.System.Data.OleDb
         Friend Overrides Function ListTables() As List(Of String)
             If _sheets Is Nothing Then
                 _sheets = New List(Of String)
-                If Not File.Exists(_file) Then Return _sheets
+                ' A missing or empty workbook (the program's empty template) has no sheets yet.
+                If Not File.Exists(_file) OrElse New FileInfo(_file).Length = 0 Then Return _sheets
                 Using rd = OpenReader()
                     Do
                         _sheets.Add(rd.Name & "$")

@@ -5,7 +5,7 @@
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
 ' indexes per table), UPDATE a INNER JOIN b ... SET, ORDER BY before UNION, `back-ticks`, True as -1,
-' [MS Access;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
+' [MS Access;DATABASE=file].[table] and [;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
 Imports System.Globalization
 Imports System.Text
 Imports Mono.Data.Sqlite
@@ -266,13 +266,15 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Private Shared Sub ExpressionPass(toks As List(Of Tok), conn As OleDbConnection)
+            Dim first = NextTok(toks, 0)
+            Dim head = If(first >= 0, toks(first).Upper(), "")
             For i As Integer = 0 To toks.Count - 1
                 Dim t = toks(i)
                 If t.Kind = K.Op AndAlso t.Text = "&" Then
                     t.Text = "||"
-                ElseIf t.Kind = K.Brk AndAlso t.Text.StartsWith("[MS Access;", StringComparison.OrdinalIgnoreCase) Then
-                    ' [MS Access;DATABASE=path;Pwd=...;].[table] reads another Access file.
-                    Dim props = OleDbConnection.ParseConnectionString(t.Text.Substring(11, t.Text.Length - 12))
+                ElseIf t.Kind = K.Brk AndAlso (t.Text.StartsWith("[MS Access;", StringComparison.OrdinalIgnoreCase) OrElse t.Text.StartsWith("[;")) Then
+                    ' [MS Access;DATABASE=path;Pwd=...;].[table] or [;DATABASE=path].[table] names a table of another Access file.
+                    Dim props = OleDbConnection.ParseConnectionString(t.Text.Substring(t.Text.IndexOf(";"c) + 1).TrimEnd("]"c))
                     t.Kind = K.Word
                     t.Text = conn.Attach(OleDbConnection.GetProp(props, "database"))
                 ElseIf t.Kind = K.Word Then
@@ -293,7 +295,9 @@ Namespace Global.System.Data.OleDb
                         t.Text = "DISTINCT"
                     ElseIf u = "NOW" OrElse u = "DATE" Then
                         Dim pv = PrevTok(toks, i - 1)
-                        If pv < 0 OrElse toks(pv).Text <> "." Then
+                        ' In CREATE/ALTER TABLE, DATE after a column's name is the column's type.
+                        Dim isType = pv >= 0 AndAlso (head = "CREATE" OrElse head = "ALTER") AndAlso (toks(pv).Kind = K.Word OrElse toks(pv).Kind = K.Brk)
+                        If Not isType AndAlso (pv < 0 OrElse toks(pv).Text <> ".") Then
                             If nx < 0 OrElse toks(nx).Kind <> K.Word Then t.Text = If(u = "NOW", "JETNOW()", "JETDATE()")
                         End If
                     End If
@@ -502,10 +506,17 @@ Namespace Global.System.Data.OleDb
             Next
             If joinAt < 0 OrElse onAt < 0 OrElse setAt < onAt Then Return Join(toks)
             Dim target = toks(w(1)).Text
+            Dim targetName = toks(w(1)).Name()
+            Dim k2 = 2
+            If joinAt > 3 AndAlso toks(w(2)).Text = "." Then
+                ' UPDATE db.[a] INNER JOIN (a table of another database)
+                target &= "." & toks(w(3)).Text
+                targetName = toks(w(3)).Name()
+                k2 = 4
+            End If
             Dim alias1 As String = Nothing
-            If joinAt > 2 Then
+            If joinAt > k2 Then
                 ' UPDATE a [alias] INNER JOIN
-                Dim k2 = 2
                 While k2 < joinAt AndAlso {"INNER", "LEFT", "RIGHT", "OUTER"}.Contains(toks(w(k2)).Upper()) = False
                     alias1 = toks(w(k2)).Text
                     k2 += 1
@@ -517,7 +528,7 @@ Namespace Global.System.Data.OleDb
             ' SQLite's SET names the target's columns bare.
             Dim setToks = toks.GetRange(w(setAt) + 1, setEnd - w(setAt) - 1)
             For s As Integer = 0 To setToks.Count - 3
-                If (setToks(s).Text.Equals(target, StringComparison.OrdinalIgnoreCase) OrElse (alias1 IsNot Nothing AndAlso setToks(s).Text.Equals(alias1, StringComparison.OrdinalIgnoreCase))) AndAlso setToks(s + 1).Text = "." Then
+                If (setToks(s).Name().Equals(targetName, StringComparison.OrdinalIgnoreCase) OrElse (alias1 IsNot Nothing AndAlso setToks(s).Text.Equals(alias1, StringComparison.OrdinalIgnoreCase))) AndAlso setToks(s + 1).Text = "." Then
                     Dim before = PrevTok(setToks, s - 1)
                     If before < 0 OrElse setToks(before).Text = "," Then
                         setToks(s).Text = "" : setToks(s + 1).Text = ""
@@ -759,7 +770,11 @@ Namespace Global.System.Data.OleDb
             ElseIf verb = "ADD" Then
                 Dim start = If(obj = "COLUMN", w(4) + 1, w(3) + 1)
                 Dim isC As Boolean
-                list.Add("ALTER TABLE " & Quote(table) & " ADD COLUMN " & ColumnDef(toks.GetRange(start, toks.Count - start), False, isC))
+                Dim def = ColumnDef(toks.GetRange(start, toks.Count - start), False, isC)
+                ' Jet adds a NOT NULL column to a table with rows (they get 0 or ""); SQLite wants a DEFAULT for that.
+                Dim du = def.ToUpperInvariant()
+                If du.Contains(" NOT NULL") AndAlso Not du.Contains(" DEFAULT ") Then def &= If(du.Contains(" COLLATE NOCASE"), " DEFAULT ''", " DEFAULT 0")
+                list.Add("ALTER TABLE " & Quote(table) & " ADD COLUMN " & def)
             ElseIf verb = "DROP" AndAlso obj = "CONSTRAINT" Then
                 Dim name = toks(w(5)).Name()
                 Dim stored = table & "|" & name

@@ -5,6 +5,8 @@
 ' - an Access source (.mdb/.accdb/.pjf/... as Data Source) is an SQLite file at that path;
 ' - a text (csv/tab/fixed), dBase or Excel source (Extended Properties) is read into an
 '   in-memory SQLite database, table by table as the statements name them (ExternalSources.vb).
+' A Windows path of an Access file that is not found as given is read with "\" as "/" and each
+' part matched without case, as Windows finds it.
 Imports System.Data.Common
 Imports System.IO
 Imports Mono.Data.Sqlite
@@ -133,6 +135,7 @@ Namespace Global.System.Data.OleDb
                 Source = ExternalSource.Create(ext, path)
                 If Source Is Nothing Then
                     If String.IsNullOrWhiteSpace(path) Then Throw New OleDbException("No Data Source in the connection string.", Nothing)
+                    If Not File.Exists(path) Then path = WindowsPath(path)
                     If Not File.Exists(path) Then
                         Throw New OleDbException("Could not find file '" & path & "'.", Nothing)
                     End If
@@ -194,14 +197,31 @@ Namespace Global.System.Data.OleDb
         Friend Function Attach(path As String) As String
             Dim name As String = Nothing
             If _attached.TryGetValue(path, name) Then Return name
+            Dim given = path
+            If Not File.Exists(path) Then path = WindowsPath(path)
             If Not File.Exists(path) Then Throw New OleDbException("Could not find file '" & path & "'.", Nothing)
             name = "ext" & (_attached.Count + 1).ToString()
             Using cmd As New SqliteCommand("ATTACH DATABASE @f AS " & name, Inner)
                 cmd.Parameters.Add(New SqliteParameter("@f", path))
                 cmd.ExecuteNonQuery()
             End Using
-            _attached(path) = name
+            _attached(given) = name
             Return name
+        End Function
+
+        ''' <summary>A Windows path ("\" separators, any case) as the file system holds it; unchanged when not found.</summary>
+        Friend Shared Function WindowsPath(path As String) As String
+            Dim current As String = If(path.StartsWith("/") OrElse path.StartsWith("\"), "/", ".")
+            For Each part As String In path.Replace("\"c, "/"c).Split("/"c)
+                If part = "" Then Continue For
+                Dim candidate As String = IO.Path.Combine(current, part)
+                If Not File.Exists(candidate) AndAlso Not Directory.Exists(candidate) AndAlso Directory.Exists(current) Then
+                    Dim found As String = Directory.GetFileSystemEntries(current).FirstOrDefault(Function(e) IO.Path.GetFileName(e).Equals(part, StringComparison.OrdinalIgnoreCase))
+                    If found IsNot Nothing Then candidate = found
+                End If
+                current = candidate
+            Next
+            Return If(File.Exists(current), current, path)
         End Function
 
         Private ReadOnly _targets As New Dictionary(Of String, ExternalSource)(StringComparer.OrdinalIgnoreCase)

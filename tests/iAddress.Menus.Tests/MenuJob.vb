@@ -18,6 +18,11 @@ Public MustInherit Class MenuJob
 
     Protected Sub New()
         Directory.CreateDirectory(Root)
+        ' What Sub Main sets up before the sign-in: the theme and the captions' language.
+        If CurrentTheme Is Nothing Then
+            CurrentTheme = New Theme(GetAnyInteger(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Templates", "LastTheme", String.Empty, False)))
+            InitInternationalization()
+        End If
     End Sub
 
     ''' <summary>Makes the job's work file from the statements and opens it as the program does.</summary>

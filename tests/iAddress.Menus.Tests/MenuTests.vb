@@ -6,12 +6,13 @@ Imports Xunit
 ''' <summary>
 ''' One job of each menu group, started by a click on its item of the main window, with the job's
 ''' result read back: the exported list, the undone correction, the stored NCOAlink report, the
-''' exported labels database, the pallet labels and the manifest PDFs, the help menu's items.
+''' exported labels database, the pallet labels and the manifest PDFs, the help menu's items; and
+''' the address-mapping screen's sample grid.
 ''' </summary>
 Public Class MenuTests
     Inherits MenuJob
 
-    Private Const AddList As String = "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), " &
+    Private Const AddList As String = "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [LISTORDER] integer, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), " &
                                       "[ORIGADD] varchar(60), [ORIGADD2] varchar(60), [ORIGCITY] varchar(60), [ORIGPROV] varchar(2), [ORIGPC] varchar(7), [COUNTRY] varchar(2), [Valid] varchar(1), [iAddStatus] varchar(10), [Correct] varchar(40), [Correct_Text] varchar(255))"
 
     Private Shared Function Person(name As String, street As String, pc As String, origPc As String, valid As String) As String
@@ -31,7 +32,8 @@ Public Class MenuTests
                      If Not started Then
                          started = True
                          export.DBType.Text = "Comma Delimited"
-                         export.cmdExport.PerformClick()
+                         ' Posted, so that the timer goes on answering the dialogs that the export opens.
+                         export.BeginInvoke(New Action(AddressOf export.cmdExport.PerformClick))
                      ElseIf File.Exists(csv) Then
                          export.Close()
                      End If
@@ -99,6 +101,7 @@ Public Class MenuTests
 
         Assert.True(File.Exists(pdf), String.Join(" | ", Messages))
         Assert.StartsWith("%PDF", File.ReadAllText(pdf))
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
@@ -123,6 +126,23 @@ Public Class MenuTests
         main.mnuHelpContent.Enabled = False
         Click(main.mnuHelp)
         Assert.True(main.mnuHelpContent.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub MappingScreenGridScrollsThroughTheSampleRecords()
+        Dim rowsSql As New List(Of String) From {AddList}
+        For i As Integer = 1 To 12
+            rowsSql.Add(Person("PERSON " & i, i & " MAIN ST", "K1A 0B1", "K1A 0B1", "U"))
+        Next
+        OpenJob("CA_DB", rowsSql.ToArray)
+        ImpFile.recordcount = 12
+        Using mapping As New FormSelectAddress2
+            Assert.True(mapping.SetRecordSet(ImpFile.rsADO, ImpFile.inputFileOptions(0)))
+            Dim nameRow As Integer = Enumerable.Range(0, mapping.dgvFields.RowCount).First(Function(r) CStr(mapping.dgvFields.Rows(r).Cells(0).Value) = "NAME1")
+            Assert.Equal("PERSON 1", mapping.dgvFields.Rows(nameRow).Cells(1).Value)
+            mapping.hscGrid.Value = 3
+            Assert.Equal("PERSON 4", mapping.dgvFields.Rows(nameRow).Cells(1).Value)
+        End Using
     End Sub
 
 End Class

@@ -61,7 +61,6 @@ Public Class WizardDriver
             If f.Visible Then top = f
         Next
         If top Is Nothing Then Exit Sub
-        IO.File.AppendAllText("/tmp/jw/ticks.txt", top.GetType.Name & " " & Application.OpenForms.Count & vbLf) 'JWDEBUG
         If top.GetType.Name = "MessageBoxForm" Then
             Dim text As FieldInfo = top.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Messages.Add(top.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(top))))
@@ -72,7 +71,6 @@ Public Class WizardDriver
             ' The open/save dialog: the editable box takes the file name.
             For Each c As Control In top.Controls
                 If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = FileToPick
-                If TypeOf c Is ComboBox Then IO.File.AppendAllText("/tmp/jw/ticks.txt", "combo " & CType(c, ComboBox).DropDownStyle.ToString & " [" & c.Text & "]" & vbLf) 'JWDEBUG
             Next
             PressButton(top, "Open", "Save")
             Exit Sub
