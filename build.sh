@@ -25,6 +25,7 @@ PROJECTS=(
   tests/QRC.Tests/QRC.Tests.vbproj
   tests/AddressMiner.Tests/AddressMiner.Tests.vbproj
   tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
+  tests/belrorix.Tests/belrorix.Tests.vbproj
   tests/Update.Tests/Update.Tests.vbproj
   tests/lormeza.Tests/lormeza.Tests.vbproj
   tests/jobWizUS.Tests/jobWizUS.Tests.vbproj

@@ -22,8 +22,7 @@ Public Class USSortRepTests
         Return String.Join(Environment.NewLine, Table("SELECT Data FROM " & name & " ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
     End Function
 
-    ' Mail.dat opens GetUSDataCurrentPath() & "\Pave.mdb": it needs the OleDb stand-in to find a Windows path (requests/belrorix.md).
-    <Fact(Skip:="until stubs/OleDb opens Windows paths (\ and any case)")>
+    <Fact>
     Public Sub DoitWritesTheSortReportsThePostageStatementAndMailDat()
         Dim e As New EFileOptions With {.Path = Path.Combine(job.MailDatFolder, "job.zip"), .HDR_JobId = "JOB1"}
         Dim statuses As New List(Of String)

@@ -50,6 +50,8 @@ Public Class WizardDriver
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         If Not t.Join(seconds * 1000) Then
+            ' The stuck wizard's thread goes, so its dialogs do not stand in the next test's way.
+            t.Abort()
             Throw New TimeoutException("The wizard did not finish. Forms: " & String.Join(" > ", Seen) & " Messages: " & String.Join(" | ", Messages))
         End If
         If failure IsNot Nothing Then Throw New Exception("Forms: " & String.Join(" > ", Seen) & " Messages: " & String.Join(" | ", Messages), failure)
