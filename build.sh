@@ -26,6 +26,7 @@ PROJECTS=(
   tests/AddressMiner.Tests/AddressMiner.Tests.vbproj
   tests/PRILALIX.Tests/PRILALIX.Tests.vbproj
   tests/belrorix.Tests/belrorix.Tests.vbproj
+  tests/jobWiz.Tests/jobWiz.Tests.vbproj
   tests/Update.Tests/Update.Tests.vbproj
   tests/lormeza.Tests/lormeza.Tests.vbproj
   tests/jobWizUS.Tests/jobWizUS.Tests.vbproj

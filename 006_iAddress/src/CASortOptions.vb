@@ -574,7 +574,7 @@ Imports System.IO
         End Set
     End Property
     ''' <summary>
-    ''' Typed Short but assigned EStarsPosition members in the constructor; Option Strict Off lets
+    ''' Typed Short but assigned OELStars members in the constructor; Option Strict Off lets
     ''' that conversion pass implicitly.
     ''' </summary>
     Public Property OELStarsPosition() As Short

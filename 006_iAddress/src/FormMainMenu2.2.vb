@@ -31,7 +31,7 @@ Partial Friend Class FormMainMenu2
 
 #Region " Main Menu Form Control Events "
     Private Sub CmdADMCancel_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdADMCancel.Click
-        If AddressMiner IsNot Nothing Then AddressMiner.Cancel()
+        AddressMiner.Cancel()
     End Sub
     Private Sub CmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 

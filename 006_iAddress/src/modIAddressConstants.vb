@@ -67,9 +67,9 @@ Public Module modIAddressConstants
 
     ''' <summary>Where the OEL stars go (CASortOptions.OELStarsPosition, checked as a contiguous range by modConfigFile.5).</summary>
     Public Enum OELStars As Short
-        first = 1
-        last = 2
-        first_and_last = 3
+        first = 4001
+        last = 4002
+        first_and_last = 4003
     End Enum
 
     ''' <summary>

@@ -120,11 +120,11 @@ Module modIAddressHelpers
 
     ''' <summary>
     ''' The "ncoasub" start switch: like CreateCADatesFile, writes NCOASUB.tab beside the program,
-    ''' one line "CA" / "US" and TRUE or FALSE for each move-update subscription (products 14 and
+    ''' one line "CA" / "US" and TRUE or FALSE for each move-update subscription (products CA NCOA and
     ''' the US NCOA product), for the programs that start iAddress headless and read it.
     ''' </summary>
     Public Sub CreateNCOASubscriptionFile()
-        Dim text As String = "CA" & vbTab & CStr(VerifyProductSub(14)).ToUpper() & Environment.NewLine &
+        Dim text As String = "CA" & vbTab & CStr(VerifyProductSub(Product.IADDRESS_CA_NCOA)).ToUpper() & Environment.NewLine &
                              "US" & vbTab & CStr(VerifyProductSub(ProductEnums.Products.USNCOA)).ToUpper() & Environment.NewLine
         File.WriteAllText(AddDirSep(My.Application.Info.DirectoryPath) & Le("NCOASUB.tab"), text)
     End Sub

@@ -421,7 +421,7 @@ Module modLCPOCX
         ' The server needs a serial and a password. Both are read again after the user agrees to
         ' register.
         If serial.Length = 0 OrElse password.Length = 0 Then
-            If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered.") & Space(1) & Lt("You are required to register your software so you can get a unique SOM ID from our server.") & Space(1) & Lt("Would you like to register now?"), Lt("iAddress not registered")) = MessageType.mtQuestionYesNo) Then
+            If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered.") & Space(1) & Lt("You are required to register your software so you can get a unique SOM ID from our server.") & Space(1) & Lt("Would you like to register now?"), Lt("iAddress not registered")) = MsgBoxResult.Yes) Then
 
                 serial = GetSerial()
                 password = GetPassword()
@@ -477,7 +477,7 @@ Module modLCPOCX
             ' Same registration rule as the SOM request: both values are read again after the user
             ' agrees to register.
             If (Len(serial) = 0) Or (Len(sPassword) = 0) Then
-                If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered. You are required to register your software so you can get a unique SOM ID from our server. Would you like to register now?"), Lt("iAddress not registered"))) = MessageType.mtQuestionYesNo Then
+                If (IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Your software is not registered. You are required to register your software so you can get a unique SOM ID from our server. Would you like to register now?"), Lt("iAddress not registered"))) = MsgBoxResult.Yes Then
                     Cursor.Current = Cursors.Default
                     Cursor.Current = Cursors.WaitCursor
                     serial = GetSerial()

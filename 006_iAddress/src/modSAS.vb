@@ -490,8 +490,8 @@ L0:
     End Function
 
     ''' <summary>
-    ''' GeoReady maps to "NCOA" or "Correction" depending on hasNCOA, and ImportFlat maps to "Sort".
-    ''' Every other state, including none, gives "Start". hasNCOA only matters in the GeoReady case.
+    ''' StateAfterValidation maps to "NCOA" or "Correction" depending on hasNCOA, and StateAfterSort maps to "Sort".
+    ''' Every other state, including none, gives "Start". hasNCOA only matters in the StateAfterValidation case.
     ''' </summary>
     Function FindWLState(ByRef hasNCOA As Boolean) As String
         If IMPFile.LastState = modSetProgramState.StateAfterValidation Then

@@ -414,12 +414,6 @@ Public Class DBADO
     End Function
 
     ''' <summary>
-    ''' Open an existing database
-    ''' </summary>
-    ''' <param name="databaseName">Existing file name</param>
-    ''' <returns>Open database object.</returns>
-    ''' <remarks>If the file does not exist, NOTHING will be returned.  To create new file, use CREATE</remarks>
-    ''' <summary>
     ''' OpenDatabase with three attempts one second apart (a work file that another step still
     ''' holds); the third failure is rethrown. JobInformationDB.OpenADO opens the job file with it.
     ''' </summary>
@@ -436,6 +430,12 @@ Public Class DBADO
         Loop While retryCount < 3
         Return Nothing
     End Function
+    ''' <summary>
+    ''' Open an existing database
+    ''' </summary>
+    ''' <param name="databaseName">Existing file name</param>
+    ''' <returns>Open database object.</returns>
+    ''' <remarks>If the file does not exist, NOTHING will be returned.  To create new file, use CREATE</remarks>
     Public Shared Function OpenDatabase(databaseName As String) As DBADO
         Dim result As New DBADO
         ' US_DB mode sends every file name here, including .pjf64. OpenADODB then keeps Access2000
@@ -473,7 +473,7 @@ Public Class DBADO
     End Function
 
     ''' <summary>
-    ''' Open the command line specified ENVSET database
+    ''' Open the settings database (GetSettingsFile), which holds the generic templates
     ''' </summary>
     ''' <returns>Open database object</returns>
     Public Shared Function OpenDatabaseEnvset() As DBADO

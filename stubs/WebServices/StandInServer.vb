@@ -205,8 +205,9 @@ Public Class StandInServer
             Case "verifyRemoteWL"
                 Dim user As String = form("username"), password As String = form("password")
                 If String.IsNullOrEmpty(user) OrElse String.IsNullOrEmpty(password) Then Return "Invalid Login/Password"
-                ' "skip" (no second factor) NUL and the ciphered "serial|account key" that FormLogin saves.
-                Return "skip" & ChrW(0) & FLGSecurityCipher.EncryptCipher(LoginID(user).ToString("000000") & "|" & Convert.ToBase64String(Encoding.UTF8.GetBytes(user)))
+                ' "skip" (no second factor) NUL and the ciphered "serial|account key": no serial and no key are
+                ' handed out, so the sign-in registers nothing.
+                Return "skip" & ChrW(0) & FLGSecurityCipher.EncryptCipher("|")
             Case "resendQR"
                 Return "QR reset and code sent to the e-mail address associated with this account."
             Case "reset"

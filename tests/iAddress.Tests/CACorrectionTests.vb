@@ -34,6 +34,8 @@ Public Class CACorrectionTests
         End Using
         iAddress.modSettings.forceRootData = data
         iAddress.modStartUp.iAddSettings.quietMode = True
+        ' The job of an earlier test may still be open in the program's shared job (ImpFile).
+        iAddress.modStartUp.ImpFile.CloseADO()
         iAddress.modStartUp.ImpFile.WorkName = workFile
     End Sub
 

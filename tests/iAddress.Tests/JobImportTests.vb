@@ -20,6 +20,11 @@ Public Class JobImportTests
         Dim options As New InputFileOptions With {.InputFile = input, .csvDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
                                                   .characterSet = "1252", .name1Column = "[Name]", .add1Column = "[Address]",
                                                   .cityColumn = "[City]", .provinceColumn = "[Prov]", .postalCodeColumn = "[Postal]"}
+        ' The settings database, as Sub Main makes it on a first start (modStartUp: Envset.CheckForUpdates);
+        ' without it the import stops at a message box.
+        Using env As New Envset(modSettings.GetSettingsFile())
+            env.CheckForUpdates()
+        End Using
         Automation_ON = True
         Try
             CreateSpecifySchema(Path.GetFileName(input), folder, True, ",", True, "1252", Chr(34))

@@ -32,12 +32,19 @@ Public Class ExecuteTests
                                               W.Click(f, "cmdNext")
                                           End Sub)
         driver.OnForm("FormSelectWizardOptions", Sub(f)
-                                                     For Each c As String In {"chkFieldFormatting", "chkCorrection", "chkDuplicates", "chkMoveUpdate", "chkGeocoding", "chkFilterMailing", "chkGenderize", "chkExport", "chkEmail", "chkPhone"}
+                                                     For Each c As String In {"chkFieldFormatting", "chkCorrection", "chkDuplicates", "chkMoveUpdate", "chkGeocoding", "chkGenderize", "chkExport", "chkEmail", "chkPhone"}
                                                          W.Find(Of CheckBox)(f, c).Checked = False
                                                      Next
                                                      W.Find(Of CheckBox)(f, "chkSort").Checked = True
+                                                     W.Find(Of CheckBox)(f, "chkFilterMailing").Checked = True
                                                      W.Click(f, "cmdNext")
                                                  End Sub)
+        driver.OnForm("FormFilterMailing", Sub(f)
+                                               Dim provinces As CheckedListBox = W.Find(Of CheckedListBox)(f, "lstProvinces")
+                                               provinces.SetItemChecked(provinces.Items.IndexOf("QC"), True)
+                                               W.Find(Of TextBox)(f, "txtFSA").Text = "K1A, J8Y"
+                                               W.Click(f, "cmdNext")
+                                           End Sub)
         driver.OnForm("FormSortation2011", AddressOf SortPage.Answer)
         driver.OnForm("FormSaveJob", Sub(f) W.Click(f, "cmdNext"))
         driver.OnForm("FormComplete", Sub(f)
@@ -53,7 +60,7 @@ Public Class ExecuteTests
                    End Sub, 120)
 
         Assert.True(finished)
-        Assert.Equal({"FormStart", "FormOpenFile", "FormJobNameDate", "FormSelectFields", "FormSelectWizardOptions", "FormSortation2011", "FormSaveJob", "FormComplete"}, driver.Seen.ToArray)
+        Assert.Equal({"FormStart", "FormOpenFile", "FormJobNameDate", "FormSelectFields", "FormSelectWizardOptions", "FormFilterMailing", "FormSortation2011", "FormSaveJob", "FormComplete"}, driver.Seen.ToArray)
         ' Saved, and the answer to "run your job now?" hands the file to the program's automation.
         Assert.True(wizard.GetRunAutomation)
         Assert.Equal(cfg, wizard.GetFilename)
@@ -61,7 +68,7 @@ Public Class ExecuteTests
         For Each expected As String In {"JOB_NAME=Spring", "INPUT_FILE=" & db, "ADD_COLUMN=ADD", "CITY_COLUMN=CITY", "PC_COLUMN=PC",
                                         "SORT=Y", "MAIL_TYPE=PERSONALIZED_SPECIAL_HANDLING", "MAIL_SIZE=STANDARD", "CONTAINER_TYPE=LETTERFLATAINER",
                                         "MONOPAL_TYPE=Pallet", "PIECE_WEIGHT=20", "PIECE_THICKNESS=2", "BUNDLE_MAX=50", "CONTAINER_MAX=197",
-                                        "OFFICE_OF_DEPOSIT_PC=K1A0B1", "CORRECT=N", "START=0", "END=0"}
+                                        "OFFICE_OF_DEPOSIT_PC=K1A0B1", "CORRECT=N", "DOFILTERIZATION=0", "PROVINCEFIELDS='QC'", "FSA FIELDS='K1A','J8Y'", "START=0", "END=0"}
             Assert.Contains(expected, lines)
         Next
         ' The "SAVE ALL" label and report templates chosen on the last screen: files, no printer.
