@@ -6,12 +6,17 @@
 '   bundle minimum of pieces is a "5D" destination, then a 3-digit ZIP prefix with at least that many
 '   of the pieces left is a "3D" destination, the rest is mixed ("MD"); each destination is cut into
 '   bundles of at most the bundle maximum and trays of at most the one-foot tray maximum (group 0 and
-'   group 1 of the command; no limit when 0). It writes list order, tray, bundle, rate level and IMb
-'   serial back into the pieces (rate code PRESORT) and fills the TRAY, BUNDLE and Qual_Report_Body
-'   tables (each bundle's piece count also in its level's 5D/3D/MD column).
+'   group 1 of the command; no limit when 0). The whole job is one sort (sort number 1): automation
+'   (Automation or simpleAutomation, not Presorted) gets the rate codes 5B/3B/MB, else 5D/3D/MD; the
+'   containers are named 5DG/3DG/MAAD as the reports and Mail.dat know them. It writes list order,
+'   tray, bundle, rate code and level, piece price and IMb serial back into the pieces and fills the
+'   TRAY, BUNDLE and Qual_Report_Body tables (each bundle's piece count also in its rate code's
+'   column), one SubSortDetails row for the sort and one courtesy Pallet row (Pallet_ID 0, MNDC,
+'   level code 11) that the trays stand on. The piece price is the First-Class rate of the level
+'   from FirstClass_K in the command's USPostagePath (First-Class only), else 0.
 ' - the verification checks what the sort wrote: list orders 1..n without gaps, every sorted piece in
 '   a tray and a bundle, and each tray's piece count; "V" when it holds, else the first fault.
-' Pallets, prices, entry discounts and carrier-route sequencing are not computed.
+' Real pallets, other classes' prices, entry discounts and carrier-route sequencing are not computed.
 Imports System.Data
 Imports System.Net
 Imports System.Text.RegularExpressions
@@ -38,6 +43,7 @@ Namespace Global.USPaveCLI
             Public Tray As Integer
             Public Bundle As Integer
             Public Level As String
+            Public Price As Double
         End Class
 
         Private Class Destination
@@ -58,6 +64,12 @@ Namespace Global.USPaveCLI
             Dim trayMax As Integer = If(groups.Count > 1, groups(1)(1), 0)
             Dim serialStart As Long = 0
             Long.TryParse(XmlValue(command, "serialStart"), serialStart)
+            Dim automation As Boolean = (YesValue(command, "Automation") OrElse YesValue(command, "simpleAutomation")) AndAlso Not YesValue(command, "Presorted")
+            Dim mailClass As String = XmlValue(command, "mailClass")
+            Dim pieceType As String = XmlValue(command, "pieceType")
+            Dim containerType As String = XmlValue(command, "USContainerTypeCode")
+            If containerType = "" Then containerType = "1"
+            Const sortNumber As Integer = 1
             Progress(0)
 
             Using conn As New SqliteConnection("Data Source=" & database & ";Version=3;")
@@ -104,7 +116,13 @@ Namespace Global.USPaveCLI
                 Dim trayRows As New List(Of Dictionary(Of String, Object))
                 Dim bundleRows As New List(Of Dictionary(Of String, Object))
                 Dim qualRows As New List(Of Dictionary(Of String, Object))
+                Dim prices As New Dictionary(Of String, Double)
                 For Each d As Destination In destinations
+                    Dim level As String = ContainerLevel(d.Level)
+                    Dim rate As String = RateCode(d.Level, automation)
+                    If Not prices.ContainsKey(rate) Then prices(rate) = PiecePrice(command, mailClass, pieceType, rate, automation)
+                    Dim price As Double = prices(rate)
+                    Dim presortKind As String = If(automation, "AUTOMATION", "PRESORT")
                     Dim trayRow As Dictionary(Of String, Object) = Nothing
                     Dim remaining As New Queue(Of Piece)(d.Pieces)
                     While remaining.Count > 0
@@ -113,11 +131,11 @@ Namespace Global.USPaveCLI
                         If trayRow Is Nothing OrElse (trayMax > 0 AndAlso CInt(trayRow("PRESORT_PIECES")) + size > trayMax) Then
                             tray += 1
                             trayRow = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                                {"ENTRYSORT", 0}, {"sortNumber", tray}, {"Pallet_ID", 0}, {"TRAY_NUM", tray}, {"ORDER_REPORT", tray},
-                                {"TRAY_ORIGIN", "N"}, {"TRAY_SIZE", 1}, {"TRAY_LEVEL", d.Level}, {"TRAY_LEVEL_CODE", LevelCode(d.Level)},
-                                {"TRAY_ZIP", d.Code}, {"PKG_DEST", d.Code}, {"PRESORT_PIECES", 0}, {"BUNDLES_PER_TRAY", 0},
-                                {"TRAY_LINE1", Trim(d.Level & " " & d.Code)}, {"Automation_or_Presort", "PRESORT"}, {"Rate_Level", d.Level},
-                                {"Rate_Code", "PRESORT"}, {"Rate_Code_Entry_Point", "PRESORT"}, {"Price", 0.0}}
+                                {"ENTRYSORT", 0}, {"sortNumber", sortNumber}, {"Pallet_ID", 0}, {"TRAY_NUM", tray}, {"ORDER_REPORT", tray},
+                                {"TRAY_ORIGIN", "N"}, {"TRAY_SIZE", 1}, {"CONTAINER_TYPE", containerType}, {"TRAY_LEVEL", level},
+                                {"TRAY_LEVEL_CODE", LevelCode(d.Level)}, {"TRAY_ZIP", d.Code}, {"PKG_DEST", d.Code}, {"PRESORT_PIECES", 0},
+                                {"BUNDLES_PER_TRAY", 0}, {"TRAY_LINE1", Trim(level & " " & d.Code)}, {"Automation_or_Presort", presortKind},
+                                {"Rate_Level", rate}, {"Rate_Code", rate}, {"Rate_Code_Entry_Point", rate}, {"Price", price}}
                             trayRows.Add(trayRow)
                         End If
                         bundle += 1
@@ -128,26 +146,37 @@ Namespace Global.USPaveCLI
                             p.ListOrder = listOrder
                             p.Tray = tray
                             p.Bundle = bundle
-                            p.Level = d.Level
+                            p.Level = rate
+                            p.Price = price
                         Next
                         trayRow("PRESORT_PIECES") = CInt(trayRow("PRESORT_PIECES")) + size
                         trayRow("BUNDLES_PER_TRAY") = CInt(trayRow("BUNDLES_PER_TRAY")) + 1
                         bundleRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                            {"ENTRYSORT", 0}, {"bundleSortNumber", bundle}, {"containerSortNumber", tray}, {"Pallet_ID", 0},
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", sortNumber}, {"containerSortNumber", sortNumber}, {"Pallet_ID", 0},
                             {"ORDER_REPORT", bundle}, {"TRAY_NUM", tray}, {"BundleNum", bundle}, {"zip", d.Code}, {"PKG_DEST", d.Code},
-                            {"PRESORT_PIECES", size}, {"Automation_or_Presort", "PRESORT"}, {"BunType", d.Level}, {"Rate_Level", d.Level},
-                            {"Rate_Code", "PRESORT"}, {"Rate_Code_Entry_Point", "PRESORT"}, {"Price", 0.0}})
+                            {"PRESORT_PIECES", size}, {"Automation_or_Presort", presortKind}, {"BunType", level}, {"Rate_Level", rate},
+                            {"Rate_Code", rate}, {"Rate_Code_Entry_Point", rate}, {"Price", price}})
                         qualRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                            {"ENTRYSORT", 0}, {"bundleSortNumber", bundle}, {"containerSortNumber", tray}, {"PALLET_ID", 0},
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", sortNumber}, {"containerSortNumber", sortNumber}, {"PALLET_ID", 0},
                             {"ORDER_REPORT", bundle}, {"BundleNum", bundle}, {"BundlePartNum", bundle}, {"TRAY_NUM", tray}, {"TRAY_SIZE", 1},
-                            {"PIECE_COUNT", size}, {"PIECE_FIRST_ID", first}, {"PIECE_LAST_ID", listOrder}, {"TRAY_LEVEL", d.Level},
-                            {"Tray_DEST", d.Code}, {"Bundle_Dest", d.Code}, {"Piece_Dest", d.Code}, {"Piece_Zip", d.Code}, {"BunType", d.Level}, {d.Level, size}})
+                            {"PIECE_COUNT", size}, {"PIECE_FIRST_ID", first}, {"PIECE_LAST_ID", listOrder}, {"TRAY_LEVEL", level},
+                            {"Tray_DEST", d.Code}, {"Bundle_Dest", d.Code}, {"Piece_Dest", d.Code}, {"Piece_Zip", d.Code}, {"BunType", level},
+                            {rate, size}, {"PRICE_SUM", size * price}})
                     End While
                 Next
+                Dim subSortRows As New List(Of Dictionary(Of String, Object)) From {
+                    New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                        {"sortNumber", sortNumber}, {"mailClass", mailClass}, {"sortType", SortType(automation, pieceType)}, {"pieceType", pieceType},
+                        {"BundleMin", bundleMin}, {"BundleMax", bundleMax}, {"EntryLevel", "NONE"}, {"EntryZip", XmlValue(command, "OrigZip")}}}
+                Dim palletRows As New List(Of Dictionary(Of String, Object)) From {
+                    New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                        {"ENTRYSORT", 0}, {"sortNumber", sortNumber}, {"Pallet_ID", 0}, {"Pallet_line1", "MNDC"}, {"Pallet_Level", "MNDC"},
+                        {"Pallet_Level_Code", 11}, {"Pallet_Dest", XmlValue(command, "OrigZip")}, {"PRESORT_PIECES", pieces.Count},
+                        {"ORIGIN", "N"}, {"Courtesy", "Y"}, {"DEntryCode", "N"}}}
                 Progress(0.6F)
 
                 Using tx As SqliteTransaction = conn.BeginTransaction()
-                    For Each name As String In {"TRAY", "BUNDLE", "Qual_Report_Body"}
+                    For Each name As String In {"TRAY", "BUNDLE", "Qual_Report_Body", "SubSortDetails", "Pallet"}
                         If TableColumns(conn, name).Count > 0 Then
                             Using del As New SqliteCommand("DELETE FROM [" & name & "]", conn, tx)
                                 del.ExecuteNonQuery()
@@ -157,13 +186,16 @@ Namespace Global.USPaveCLI
                     InsertRows(conn, tx, "TRAY", trayRows)
                     InsertRows(conn, tx, "BUNDLE", bundleRows)
                     InsertRows(conn, tx, "Qual_Report_Body", qualRows)
+                    InsertRows(conn, tx, "SubSortDetails", subSortRows)
+                    InsertRows(conn, tx, "Pallet", palletRows)
 
                     Dim sets As New List(Of String)
                     Dim setValues As New Dictionary(Of String, Func(Of Piece, Object))(StringComparer.OrdinalIgnoreCase) From {
                         {"ListOrder", Function(p) p.ListOrder}, {"PALLET", Function(p) 0}, {"TRAY_NUM", Function(p) p.Tray},
-                        {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) p.Tray},
-                        {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) "PRESORT"},
-                        {"Rate_Code_Entry_Point", Function(p) "PRESORT"}, {"Rate_Level", Function(p) p.Level},
+                        {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) sortNumber},
+                        {"bundleSortNumber", Function(p) sortNumber}, {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) p.Level},
+                        {"Rate_Code_Entry_Point", Function(p) p.Level}, {"Rate_Level", Function(p) p.Level},
+                        {"Price", Function(p) p.Price}, {"Piece_Price", Function(p) p.Price},
                         {"USPS_IMB_SERIAL", Function(p) (p.ListOrder + serialStart - 1).ToString()}}
                     Dim used = setValues.Where(Function(kv) columns.Contains(kv.Key.ToUpperInvariant())).ToList()
                     Using upd As New SqliteCommand("UPDATE [" & table & "] SET " & String.Join(", ", used.Select(Function(kv, i) "[" & kv.Key & "]=@p" & i)) & " WHERE iAddressID=@id", conn, tx)
@@ -230,8 +262,62 @@ Namespace Global.USPaveCLI
             Select Case level
                 Case "5D" : Return 1
                 Case "3D" : Return 2
-                Case Else : Return 3
+                Case Else : Return 4
             End Select
+        End Function
+
+        ''' <summary>The container level as the reports and Mail.dat name it: 5DG, 3DG, MAAD (mixed AADC).</summary>
+        Private Shared Function ContainerLevel(level As String) As String
+            Select Case level
+                Case "5D" : Return "5DG"
+                Case "3D" : Return "3DG"
+                Case Else : Return "MAAD"
+            End Select
+        End Function
+
+        ''' <summary>The rate code of a level: 5B/3B/MB for automation, 5D/3D/MD for presort.</summary>
+        Private Shared Function RateCode(level As String, automation As Boolean) As String
+            Return If(automation, level.Substring(0, 1) & "B", level)
+        End Function
+
+        ''' <summary>The sort type (011 ussort_modConstants USSORTTYPE_*): 2 automation, 3 machinable letters, 4 nonmachinable.</summary>
+        Private Shared Function SortType(automation As Boolean, pieceType As String) As Integer
+            If automation Then Return 2
+            Return If(pieceType = "LETTER" OrElse pieceType = "CARD", 3, 4)
+        End Function
+
+        ''' <summary>
+        ''' The First-Class piece price of a rate code from FirstClass_K of the command's USPostagePath
+        ''' (as the reports look it up: kind, level, piece type, the lightest weight tier at or above the
+        ''' piece weight, valid on the mailing date); 0 for another class or where there is no such rate.
+        ''' </summary>
+        Private Shared Function PiecePrice(command As String, mailClass As String, pieceType As String, rate As String, automation As Boolean) As Double
+            If mailClass <> "100" Then Return 0
+            Dim path As String = XmlValue(command, "USPostagePath")
+            If path <> "" AndAlso Not IO.File.Exists(path) Then path = path.Replace("\", "/")
+            If path = "" OrElse Not IO.File.Exists(path) Then Return 0
+            Dim weight As Double = 0
+            Double.TryParse(XmlValue(command, "pieceWeight"), weight)
+            Dim mailing As String = XmlValue(command, "mailingdate")
+            Using conn As New SqliteConnection("Data Source=" & path & ";Version=3;Read Only=True;")
+                conn.Open()
+                If TableColumns(conn, "FirstClass_K").Count = 0 Then Return 0
+                Using cmd As New SqliteCommand("SELECT Price FROM FirstClass_K WHERE Auto_PreSort=@a AND Sort_Level=@l AND PieceType=@t AND Weight>=@w " &
+                                               "AND ValidFrom<=@d AND ValidTo>=@d ORDER BY Weight LIMIT 1", conn)
+                    cmd.Parameters.AddWithValue("@a", If(automation, "AUTOMATION", "Nonautomation"))
+                    cmd.Parameters.AddWithValue("@l", rate)
+                    cmd.Parameters.AddWithValue("@t", pieceType)
+                    cmd.Parameters.AddWithValue("@w", weight)
+                    cmd.Parameters.AddWithValue("@d", mailing)
+                    Dim value As Object = cmd.ExecuteScalar()
+                    Return If(value Is Nothing OrElse IsDBNull(value), 0, Convert.ToDouble(value))
+                End Using
+            End Using
+        End Function
+
+        ''' <summary>True when the command's &lt;tag&gt; says YES (or Y).</summary>
+        Private Shared Function YesValue(command As String, tag As String) As Boolean
+            Return XmlValue(command, tag).StartsWith("Y", StringComparison.OrdinalIgnoreCase)
         End Function
 
         Private Shared Sub InsertRows(conn As SqliteConnection, tx As SqliteTransaction, table As String, rows As List(Of Dictionary(Of String, Object)))
