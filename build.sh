@@ -33,6 +33,7 @@ PROJECTS=(
   tests/WebServices.Tests/WebServices.Tests.vbproj
   tests/iAddress.Tests/iAddress.Tests.vbproj
   tests/iAddress.Menus.Tests/iAddress.Menus.Tests.vbproj
+  tests/iAddress.Automation.Tests/iAddress.Automation.Tests.vbproj
 )
 for p in "${PROJECTS[@]}"; do
   echo "== build $p"

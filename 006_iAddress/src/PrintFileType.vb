@@ -18,8 +18,14 @@ Public Class PrintFileType
 
         _printerName = pd.PrinterSettings.PrinterName
         ' The measurement Graphics does not depend on pd, so it stays usable after pd is disposed.
-        _graphics = pd.PrinterSettings.CreateMeasurementGraphics()
-        _tray = pd.PrinterSettings.DefaultPageSettings.PaperSource.SourceName
+        Try
+            _graphics = pd.PrinterSettings.CreateMeasurementGraphics()
+            _tray = pd.PrinterSettings.DefaultPageSettings.PaperSource.SourceName
+        Catch ex As Exception When TypeOf ex Is NotImplementedException OrElse TypeOf ex Is InvalidPrinterException
+            ' Mono gives no printer's measurement Graphics, and a machine may have no printer: the screen's measures, no tray.
+            _graphics = Graphics.FromImage(New Bitmap(1, 1))
+            _tray = ""
+        End Try
         _numCopies = 1
         _hdc = 0
         pd.Dispose()

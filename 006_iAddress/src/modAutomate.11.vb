@@ -350,6 +350,11 @@ ProcessExit:
     Next
 
     If ModConfigFile.ReadInConfigFile(iAddSettings, result, KeepIAddressOpen) Then
+      ' NUMFILES counts a job's input files (the wizard writes 1 for one file); the runners read
+      ' numFiles as the last file's index (-1 or 0: one file).
+      For Each job As JobFlowClass In JobFlow
+        If job IsNot Nothing AndAlso job.Active AndAlso job.numFiles > 0 Then job.numFiles -= 1
+      Next
       ' The local subscription is only updated when the loaded settings set forceRootData.
       If "" <> modSettings.forceRootData Then
         Subscription.UpdateLocalSubscription()

@@ -173,29 +173,29 @@ Public Module modIAddressConstants
 #Region "Automation steps of the older address-process list"
     ''' <summary>
     ''' The step names of the default order that modAutomate.2 queues when a job's ProcessOrder is
-    ''' empty. The runner (modAutomate.3) acts on the AutomateSettings.PROCESS_ steps, which these
-    ''' numbers (from 100 on) do not overlap, so a default-order job runs none of them.
+    ''' empty, numbered as the AutomateSettings.PROCESS_ steps that the runner (modAutomate.3) acts on:
+    ''' the order without the legacy filter's extra entry is the runner's order.
     ''' </summary>
     Public Enum AddressProcess As Short
-        processFirstName = 100
-        imLabelFormat
-        runSort
-        canProvincialTax
-        ControlZip4
-        postalPunctuation
-        controlRemoveExtra
-        processCrossW_CAN
-        runprocessRDI
-        canRetailInit
-        runPostalCanada
-        runExecuteGroups
-        geoGeocode
-        runBcoa2001tb
-        runADDBFormat
-        runADDBCleanup
-        canControlMovers
-        processCWKeepDom_CAN
-        runCASS
+        processFirstName = AutomateSettings.PROCESS_LOADFILE
+        imLabelFormat = AutomateSettings.PROCESS_UNDOJOB
+        canProvincialTax = AutomateSettings.PROCESS_DUPLICATES
+        ControlZip4 = AutomateSettings.PROCESS_FIELDFORMATTING
+        runSort = AutomateSettings.PROCESS_CORRECTION
+        postalPunctuation = AutomateSettings.PROCESS_MOVEUPDATE
+        canControlMovers = AutomateSettings.PROCESS_GEOCODING
+        controlRemoveExtra = AutomateSettings.PROCESS_FILTER
+        processCrossW_CAN = AutomateSettings.PROCESS_PCT
+        processCWKeepDom_CAN = AutomateSettings.PROCESS_SORT
+        runCASS = AutomateSettings.PROCESS_GENDERIZE
+        runprocessRDI = AutomateSettings.PROCESS_DEMOGRAPHICSREPORT
+        canRetailInit = AutomateSettings.PROCESS_QRCAMPAIGN
+        runPostalCanada = AutomateSettings.PROCESS_EMAIL_VALIDATION
+        runExecuteGroups = AutomateSettings.PROCESS_PHONE_VALIDATION
+        geoGeocode = AutomateSettings.PROCESS_EXTENDEDEXPORT
+        runBcoa2001tb = AutomateSettings.PROCESS_SQLEXPORT
+        runADDBFormat = AutomateSettings.PROCESS_REGULAREXPORT
+        runADDBCleanup = AutomateSettings.PROCESS_SAVEJOB
     End Enum
 #End Region
 

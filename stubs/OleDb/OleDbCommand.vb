@@ -212,7 +212,7 @@ Namespace Global.System.Data.OleDb
                 Next
                 Dim last = cmds(cmds.Count - 1)
                 Dim rd = last.ExecuteReader(behavior And Not CommandBehavior.CloseConnection And Not CommandBehavior.SchemaOnly)
-                Return New OleDbDataReader(rd, last, If((behavior And CommandBehavior.CloseConnection) <> 0, _connection, Nothing), (behavior And CommandBehavior.SchemaOnly) <> 0)
+                Return New OleDbDataReader(rd, last, If((behavior And CommandBehavior.CloseConnection) <> 0, _connection, Nothing), (behavior And CommandBehavior.SchemaOnly) <> 0) With {.KeyInfo = (behavior And CommandBehavior.KeyInfo) <> 0}
             Catch ex As SqliteException
                 Throw New OleDbException(ex.Message & " (SQL: " & _text & ")", ex)
             End Try

@@ -19,6 +19,8 @@ Namespace Global.System.Data.OleDb
         Private ReadOnly _schemaOnly As Boolean
         Private _types As Type()
         Private _closed As Boolean
+        ''' <summary>CommandBehavior.KeyInfo was asked for.</summary>
+        Friend KeyInfo As Boolean
 
         Friend Sub New(inner As SqliteDataReader, command As SqliteCommand, closeConnection As OleDbConnection, schemaOnly As Boolean)
             _inner = inner
@@ -219,6 +221,21 @@ Namespace Global.System.Data.OleDb
             Return New DbEnumerator(Me, False)
         End Function
 
+        Private Function DeclaredNotNull(table As String, column As String) As Boolean
+            If table = "" OrElse _command.Connection Is Nothing Then Return False
+            Try
+                Using cmd As New SqliteCommand("PRAGMA table_info(" & JetSql.Quote(table) & ")", _command.Connection)
+                    Using rd = cmd.ExecuteReader()
+                        While rd.Read()
+                            If Convert.ToString(rd("name")).Equals(column, StringComparison.OrdinalIgnoreCase) Then Return Convert.ToString(rd("notnull")) = "1"
+                        End While
+                    End Using
+                End Using
+            Catch ex As SqliteException
+            End Try
+            Return False
+        End Function
+
         Public Overrides Function GetSchemaTable() As DataTable
             Dim st As DataTable = _inner.GetSchemaTable()
             If st Is Nothing Then Return Nothing
@@ -244,6 +261,18 @@ Namespace Global.System.Data.OleDb
                     ElseIf t(i) Is GetType(String) Then
                         st.Rows(i)("ColumnSize") = 536870910
                     End If
+                Next
+            End If
+            If Not KeyInfo AndAlso st.Columns.Contains("IsKey") Then
+                ' Without KeyInfo Jet reports no key: a key column is not unique, and it takes Null unless declared NOT NULL.
+                For Each c As String In {"IsKey", "IsUnique", "AllowDBNull"}
+                    st.Columns(c).ReadOnly = False
+                Next
+                For Each r As DataRow In st.Rows
+                    If Not (TypeOf r("IsKey") Is Boolean AndAlso CBool(r("IsKey"))) Then Continue For
+                    r("IsKey") = False
+                    r("IsUnique") = False
+                    r("AllowDBNull") = Not DeclaredNotNull(Convert.ToString(r("BaseTableName")), Convert.ToString(r("BaseColumnName")))
                 Next
             End If
             Return st

@@ -27,22 +27,30 @@ Public Class USPresortTests
         ImpFile.recordcount = zips.Length
         Dim soptions As New USSortOptions With {.MailClass = 100, .PieceType = "LETTER", .SerialStart = 100, .Presorted = True,
             .PieceWeight = 1, .OrigZip = "12345", .OrigCity = "TOWN", .OrigState = "NY", .MailingDate = Today, .PostageType = "PERMIT IMPRINT"}
+        soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "12345")
         soptions.Groups(0).Min = 3
         soptions.Groups(0).Max = 2
         ImpFile.soptions = soptions
-        Dim mdo As New EFileOptions
+        soptions.DoMailDat = True
+        Dim mdo As New EFileOptions With {.Path = Path.Combine(root, "job.zip"), .HDR_JobId = "JOB1"}
         Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
             Assert.Equal("", CreateUSSortTables(db, soptions))
         End Using
         Dim xml As String = CreateXMLforSort(soptions, mdo, False, USSort.AppVersion)
 
         Dim result As String
-        Using sorter As New USSort With {.MailClass = soptions.MailClass, .PieceType = soptions.PieceType, .WorkName = work}
-            result = sorter.DoUSSort(mdo, soptions, xml)
-        End Using
+        ' Quiet mode, as a batch run of the program: no main menu to restore after the reports.
+        iAddSettings.quietMode = True
+        Try
+            Using sorter As New USSort With {.MailClass = soptions.MailClass, .PieceType = soptions.PieceType, .WorkName = work}
+                result = sorter.DoUSSort(mdo, soptions, xml)
+            End Using
+        Finally
+            iAddSettings.quietMode = False
+        End Try
 
         ' "V": sorted, verified and reported.
-        Assert.Equal("V", result)
+        Assert.True(result = "V", result)
         Assert.Equal({"1|12345|1|1|1/1|5D|100", "3|12345|2|1|1/1|5D|101", "4|12345|3|1|1/2|5D|102",
                       "2|54321|4|2|2/3|5D|103", "5|54321|5|2|2/3|5D|104", "7|54321|6|2|2/4|5D|105",
                       "6|12399|7|3|3/5|MD|106"},
