@@ -52,4 +52,26 @@ Public Class JobDatabaseTests
         Assert.Equal("U", back.Rows(0)("Valid"))
     End Sub
 
+    ' 001's label path and its compaction (modConvert, modCompact) through DBOLE: rows added to the loaded addlist without
+    ' their key (Jet reports no key without KeyInfo), then the work file copied with SELECT ... INTO [;database=file].[t].
+    <Fact>
+    Public Sub WorkFileTakesKeylessRowsAndCopiesIntoAnotherFile()
+        Dim folder As String = NewFolder()
+        Dim work As String = Path.Combine(folder, "work.adm")
+        Dim copy As String = Path.Combine(folder, "copy.adm")
+        DBOLE.CreateDatabase(work, New Byte() {})
+        DBOLE.CreateDatabase(copy, New Byte() {})
+        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            db.Execute("CREATE TABLE addlist ([ADM_ID] long PRIMARY KEY, [ADM_CITY] TEXT(255))")
+            db.Execute("INSERT INTO addlist VALUES (1, 'Halifax')")
+        End Using
+        Dim dt As DataTable = DBOLE.GetDataTable(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "", "select * from addlist")
+        dt.Rows.Add(dt.NewRow())
+        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+            db.Execute("SELECT * INTO [;database=" & copy & "].[ADDLIST] FROM [ADDLIST]")
+        End Using
+        Dim back As DataTable = DBOLE.GetDataTable(copy, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "", "SELECT ADM_ID, ADM_CITY FROM addlist")
+        Assert.Equal({1, "Halifax"}, back.Rows(0).ItemArray)
+    End Sub
+
 End Class
