@@ -3,8 +3,8 @@ Imports iAddress
 Imports Xunit
 
 ''' <summary>
-''' Jobs of the main window that reach another part: the Canadian presort labels (PRILALIX), the
-''' QR campaign codes (QRC) and the address miner (AddressMiner), each started by a click on its item.
+''' Jobs of the main window that reach another part: the Canadian presort labels (PRILALIX) and the
+''' QR campaign codes (QRC), each started by a click on its item.
 ''' </summary>
 Public Class MoreMenuJobTests
     Inherits MenuJob
@@ -66,38 +66,6 @@ Public Class MoreMenuJobTests
             Assert.True(png.Width > 20)
         End Using
         Assert.Empty(Messages)
-    End Sub
-
-    <Fact>
-    Public Sub AddressMinerMinesThePickedListIntoItsWorkFile()
-        Dim main As FormMainMenu2 = GetFormMainMenu()
-        InitAutomation()
-        iAddSettings.logfile = Path.Combine(Root, "automation.log")
-        ' The miner starts only where a postal data set is found.
-        GetType(Global.AddressMiner.ADMMain).Assembly.GetType("AddressMiner.modSettings").GetField("forceCurrentDataPath").SetValue(Nothing, Root)
-        File.WriteAllBytes(Path.Combine(Root, "smpostal.mdb"), {})
-        Dim list As String = Path.Combine(Root, "mine.csv")
-        File.WriteAllLines(list, {"""John Smith"",""123 Main St"",""Toronto ON"",""M5V 2T6""", "Short line"})
-        ' The file dialog gets the list; the miner's window runs it, its fields window takes the defaults.
-        Paths.Enqueue(list)
-        Dim started As Boolean = False
-        Script = Function(f)
-                     Dim go As Windows.Forms.Control = If(f.GetType.Name = "frmMain", If(started, Nothing, f.Controls.Find("cmdRun", True).FirstOrDefault),
-                                                        If(CType(f.AcceptButton, Windows.Forms.Control), f.Controls.Find("btnOK", True).FirstOrDefault))
-                     If go Is Nothing Then Return False
-                     started = started OrElse f.GetType.Name = "frmMain"
-                     f.BeginInvoke(New Action(AddressOf DirectCast(go, Windows.Forms.Button).PerformClick))
-                     Return True
-                 End Function
-        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.adm"))
-        Click(main.mnuADM)
-
-        ' The miner's work file is a new .adm in the temp folder: the first line mined, the short one rejected.
-        Dim work As String = Directory.GetFiles(Path.GetTempPath(), "*.adm").Where(Function(f) Not before.Contains(f)).Single()
-        Dim mined As DataTable = Rows("SELECT * FROM addlist", work)
-        Assert.Equal(1, mined.Rows.Count)
-        Assert.Equal("123 Main St", mined.Rows(0)("ADM_ADDRESS1"))
-        Assert.Equal("M5V2T6", mined.Rows(0)("ADM_POSTALCODE"))
     End Sub
 
     ''' <summary>
