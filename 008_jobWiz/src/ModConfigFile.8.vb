@@ -88,7 +88,9 @@ Partial Module ModConfigFile
                     Case "LANGUAGE_FIELD" : JobFlow(index).jfi(JobFlow(index).jfi.Count - 1).LanguageField = value
                     Case "ENGLISH_SYMBOL" : JobFlow(index).jfi(JobFlow(index).jfi.Count - 1).englishSymbol = value
                     Case "FRENCH_SYMBOL" : JobFlow(index).jfi(JobFlow(index).jfi.Count - 1).frenchSymbol = value
-                    Case "CORRECT" : JobFlow(index).caCorrectionOption.DoCorrection = GetAnyBoolean(value)
+                    Case "CORRECT"
+                        JobFlow(index).caCorrectionOption.DoCorrection = GetAnyBoolean(value)
+                        JobFlow(index).usCorrectionOption.DoCorrection = GetAnyBoolean(value)
                     Case "GEO_DO_GEOCODE" : JobFlow(index).geocodingOption.geoDoGeocode = GetAnyBoolean(value)
                     Case "SORT" : JobFlow(index).caSortOptions.doSortation = GetAnyBoolean(value)
                     Case "OEL_STARS_POSITION"
@@ -151,6 +153,28 @@ Partial Module ModConfigFile
                     Case "CITY_COLUMN" : JobFlow(index).jfi(fileIndex).cityColumn = value
                     Case "PROV_COLUMN" : JobFlow(index).jfi(fileIndex).provinceColumn = value
                     Case "PC_COLUMN" : JobFlow(index).jfi(fileIndex).postalCodeColumn = value
+                    ' The US wizard's field keys; the import reads state and ZIP as the province and postal code.
+                    Case "STATE_COLUMN"
+                        JobFlow(index).jfi(fileIndex).stateColumn = value
+                        JobFlow(index).jfi(fileIndex).provinceColumn = value
+                    Case "ZIP_COLUMN"
+                        JobFlow(index).jfi(fileIndex).zipCodeColumn = value
+                        JobFlow(index).jfi(fileIndex).postalCodeColumn = value
+                    Case "CITY_STATE_COLUMN"
+                        JobFlow(index).jfi(fileIndex).cityStateColumn = value
+                        JobFlow(index).jfi(fileIndex).cityProvinceColumn = value
+                    Case "CITY_STATE_ZIP_COLUMN"
+                        JobFlow(index).jfi(fileIndex).cityStateZipColumn = value
+                        JobFlow(index).jfi(fileIndex).cityProvincePcColumn = value
+                    Case "US_ADDRESS_URBANIZATION"
+                        JobFlow(index).jfi(fileIndex).US_AddressUrbanizationColumn = "ONE_FIELD"
+                        JobFlow(index).jfi(fileIndex).add1Column = value
+                    Case "US_URBANIZATION" : JobFlow(index).jfi(fileIndex).US_Urbanization = value
+                    Case "US_FIRM_NAME" : JobFlow(index).jfi(fileIndex).US_FirmName = value
+                    Case "US_FIRMCOUNT" : JobFlow(index).jfi(fileIndex).US_FirmCount = value
+                    Case "US_ZIP_PLUS_4" : JobFlow(index).jfi(fileIndex).US_ZipPlus4 = value
+                    Case "US_DELIVERY_POINT" : JobFlow(index).jfi(fileIndex).US_DeliveryPoint = value
+                    Case "US_CARRIER_ROUTE" : JobFlow(index).jfi(fileIndex).US_CarrierRoute = value
                     Case "CITY_PROV_COLUMN" : JobFlow(index).jfi(fileIndex).cityProvinceColumn = value
                     Case "CITY_PROV_PC_COLUMN" : JobFlow(index).jfi(fileIndex).cityProvincePcColumn = value
                     Case "FNAME_COLUMN" : JobFlow(index).jfi(fileIndex).fNameColumn = value
@@ -163,12 +187,12 @@ Partial Module ModConfigFile
                     Case "LANG_COLUMN" : JobFlow(index).jfi(fileIndex).LanguageField = value
                     Case "CHARACTER_SET" : JobFlow(index).jfi(fileIndex).characterSet = value
                     Case "CORRECTION_CLUSTER" : JobFlow(index).caCorrectionOption.UseClusterCorrection = GetAnyBoolean(value)
-                    Case "UPPER_LOWER_CASE" : JobFlow(index).caCorrectionOption.UpperLowerCase = GetAnyBoolean(value)
-                    Case "TWO_LINE_OUTPUT" : JobFlow(index).caCorrectionOption.TwoLine = GetAnyBoolean(value)
-                    Case "FORCE_ONE_LINE" : JobFlow(index).caCorrectionOption.ForceOneLine = GetAnyBoolean(value)
+                    Case "UPPER_LOWER_CASE" : JobFlow(index).caCorrectionOption.UpperLowerCase = GetAnyBoolean(value) : JobFlow(index).usCorrectionOption.Upper_lower_case = GetAnyBoolean(value)
+                    Case "TWO_LINE_OUTPUT" : JobFlow(index).caCorrectionOption.TwoLine = GetAnyBoolean(value) : JobFlow(index).usCorrectionOption.Two_line_output = GetAnyBoolean(value)
+                    Case "FORCE_ONE_LINE" : JobFlow(index).caCorrectionOption.ForceOneLine = GetAnyBoolean(value) : JobFlow(index).usCorrectionOption.Force_one_line = GetAnyBoolean(value)
                     Case "USE_ACCENTS" : JobFlow(index).caCorrectionOption.UseAccents = GetAnyBoolean(value)
                     Case "WESTERN_STYLE" : JobFlow(index).caCorrectionOption.WesternStyle = GetAnyBoolean(value)
-                    Case "LENGTHEN_ADDRESS" : JobFlow(index).caCorrectionOption.ShortenStreet = Not GetAnyBoolean(value)
+                    Case "LENGTHEN_ADDRESS" : JobFlow(index).caCorrectionOption.ShortenStreet = Not GetAnyBoolean(value) : JobFlow(index).usCorrectionOption.Lengthen_address = GetAnyBoolean(value)
                     Case "SHORTEN_ADDRESS" : JobFlow(index).caCorrectionOption.ShortenStreet = GetAnyBoolean(value)
                     Case "UPDATE_LVR" : JobFlow(index).caCorrectionOption.UpdateLVR = GetAnyBoolean(value)
                     Case "SPACE_PC" : JobFlow(index).caCorrectionOption.SpacePostalCode = GetAnyBoolean(value)
@@ -358,7 +382,7 @@ Partial Module ModConfigFile
                     Case "DUPE_SEQUENTIAL_ASCDESC" : JobFlow(index).dupeOption.priorities.SequentialAsceDesc = value
                     Case "CONTAINER_BAG_PRINTER" : JobFlow(index).caSortOptions.printLabelsOptionCA.containerBagPrinter = value
                     Case "CONTAINER_BAG_TRAY" : JobFlow(index).caSortOptions.printLabelsOptionCA.containerBagTray = value
-                    Case "CONTAINER_BAG_PDF" : JobFlow(index).caSortOptions.printLabelsOptionCA.containerBagPDF = value
+                    Case "CONTAINER_BAG_PDF" : JobFlow(index).caSortOptions.printLabelsOptionCA.containerBagPDF = value : JobFlow(index).printLabelsOptionUS.ContainerBagPDF = value
                     Case "BUNDLE_PRINTER" : JobFlow(index).caSortOptions.printLabelsOptionCA.bundleLabelsPrinter = value
                     Case "BUNDLE_TRAY" : JobFlow(index).caSortOptions.printLabelsOptionCA.bundleLablesTray = value
                     Case "BUNDLE_PDF" : JobFlow(index).caSortOptions.printLabelsOptionCA.bundleLablesPDF = value
@@ -374,23 +398,211 @@ Partial Module ModConfigFile
                     Case "SAVE_FILE_CORRECTED" : JobFlow(index).saveFileCorrect = value
                     Case "SAVE_FILE_SORTED" : JobFlow(index).saveFileSort = value
                     Case "SAVE_FILE_COMPLETE" : JobFlow(index).saveCompleteJob = value
-                    Case "PRINT_ALL_REPORTS_TO" : JobFlow(index).caSortOptions.PrintReportsOptionCA.printReportsPrinter = value
-                    Case "NUM_VALIDATION_REPORT_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportValidationCopies = GetAnyShort(value)
+                    Case "PRINT_ALL_REPORTS_TO" : JobFlow(index).caSortOptions.PrintReportsOptionCA.printReportsPrinter = value : JobFlow(index).printReportsOptionUS.printAllReportsTo = value
+                    Case "NUM_VALIDATION_REPORT_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportValidationCopies = GetAnyShort(value) : JobFlow(index).printReportsOptionUS.ValidationReportCopies = GetAnyInteger(value)
                     Case "NUM_UNCORRECTABLE_REPORT_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportUncorrectableCopies = GetAnyShort(value)
                     Case "NUM_CORRECTED_REPORT_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportCorrectedCopies = GetAnyShort(value)
-                    Case "NUM_STATEMENT_OF_MAILING_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportStatmentMailingCopies = GetAnyShort(value)
-                    Case "NUM_STATEMENT_OF_MAILING_PDF_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportStatementMailingCopiesPDF = GetAnyShort(value)
+                    Case "NUM_STATEMENT_OF_MAILING_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportStatmentMailingCopies = GetAnyShort(value) : JobFlow(index).printReportsOptionUS.StatementOfMailingReportCopies = GetAnyInteger(value)
+                    Case "NUM_STATEMENT_OF_MAILING_PDF_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportStatementMailingCopiesPDF = GetAnyShort(value) : JobFlow(index).printReportsOptionUS.StatementOfMailingReportCopiesPDF = GetAnyInteger(value)
                     Case "NUM_DELIVERY_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportDeliveryCopies = GetAnyShort(value)
                     Case "NUM_REPORT_CONTAINER_COPIES" : JobFlow(index).caSortOptions.PrintReportsOptionCA.reportContainerCopies = GetAnyShort(value)
-                    Case "SAVE_VALIDATION_REPORT_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportValidation = value
-                    Case "SAVE_STATEMENT_OF_MAILING_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportStatmentMailing = value
-                    Case "SAVE_STATEMENT_OF_MAILING_TO_PDF_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportStatementMailingPDF = value
+                    Case "SAVE_VALIDATION_REPORT_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportValidation = value : JobFlow(index).printReportsOptionUS.ValidationReportSave = value
+                    Case "SAVE_STATEMENT_OF_MAILING_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportStatmentMailing = value : JobFlow(index).printReportsOptionUS.StatementOfMailingReportSave = value
+                    Case "SAVE_STATEMENT_OF_MAILING_TO_PDF_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportStatementMailingPDF = value : JobFlow(index).printReportsOptionUS.StatementOfMailingReportSavePDF = value
                     Case "SAVE_DELIVERY_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportDelivery = value
                     Case "SAVE_REPORT_CONTAINER_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportContainer = value
                     Case "SAVE_REPORT_UNCORRECTABLE_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveUncorrectableReport = value
                     Case "SAVE_REPORT_CORRECTED_TO_FILE" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveCorrectedReport = value
                     Case "SAVE_REPORTS_TO" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportsPath = value
                     Case "SAVE_REPORTS_PREFIX" : JobFlow(index).caSortOptions.PrintReportsOptionCA.saveReportsPrefix = value
+                    ' The US wizard's own keys (009 JWiz_modRunParts.GetAutomationInformation).
+                    Case "USE_PREFERRED_CITY_NAME" : JobFlow(index).usCorrectionOption.Use_preferred_city_name = GetAnyBoolean(value)
+                    Case "DO_WALK_SEQUENCE" : JobFlow(index).usCorrectionOption.Do_walk_sequence = GetAnyBoolean(value)
+                    Case "NCOA_EXPORT_CMA_VALUES" : JobFlow(index).moveUpdateOption.NcoaExportCMAvalues = GetAnyBoolean(value)
+                    Case "NCOA_COMPANY_NAME" : JobFlow(index).moveUpdateOption.NcoaCompanyName = value
+                    Case "NCOA_US_CUSTOMERNAME" : JobFlow(index).moveUpdateOption.NcoaUSCustomerName = value
+                    Case "NCOA_US_PAFID" : JobFlow(index).moveUpdateOption.NcoaUSPAFID = value
+                    Case "NCOA_REPORT_DATETIME" : JobFlow(index).moveUpdateOption.NcoaReportDateTime = GetAnyBoolean(value)
+                    Case "NCOA_RUN_CASS" : JobFlow(index).moveUpdateOption.NcoaRunCassFirst = GetAnyBoolean(value)
+                    Case "NCOA_MATCH_I" : JobFlow(index).moveUpdateOption.NcoaMatchIndividual = GetAnyBoolean(value)
+                    Case "NCOA_MATCH_F" : JobFlow(index).moveUpdateOption.NcoaMatchFamily = GetAnyBoolean(value)
+                    Case "NCOA_MATCH_B" : JobFlow(index).moveUpdateOption.NcoaMatchBusiness = GetAnyBoolean(value)
+                    Case "US_SORT" : JobFlow(index).USSortOptions.DoSort = GetAnyBoolean(value)
+                    Case "USE_SORT_CERTIFICATION_CYCLE" : JobFlow(index).USSortOptions.UseCertificationCycle = value
+                    Case "MAILING_DATE"
+                        JobFlow(index).MailingDate = GetAnyDate(value)
+                        JobFlow(index).USSortOptions.MailingDate = JobFlow(index).MailingDate
+                    Case "SORTATION_DATE" : JobFlow(index).USSortOptions.SortationDate = GetAnyDate(value)
+                    Case "US_POSTAGE_TYPE" : JobFlow(index).USSortOptions.PostageType = value
+                    Case "US_STAMP_PRICE" : JobFlow(index).USSortOptions.StampPrice = GetAnyDouble(value)
+                    Case "US_METER_SERIAL_NUMBER" : JobFlow(index).USSortOptions.MeterSerialNumber = value
+                    Case "US_CHARGEBACK_CODE" : JobFlow(index).USSortOptions.ChargebackCode = value
+                    Case "US_SIMPLE_COTRAYED", "US_COBUNDLED" : JobFlow(index).USSortOptions.SimpleCotrayed = GetAnyBoolean(value)
+                    Case "US_SIMPLE_CARRIERROUTE_AUTOMATION" : JobFlow(index).USSortOptions.SimpleCarrierRouteAutomation = GetAnyBoolean(value)
+                    Case "US_SIMPLE_CARRIERROUTE_MACHINABLE" : JobFlow(index).USSortOptions.SimpleCarrierRouteMachinable = GetAnyBoolean(value)
+                    Case "US_SIMPLE_CARRIERROUTE_NONMACHINABLE" : JobFlow(index).USSortOptions.SimpleCarrierRouteNonMachinable = GetAnyBoolean(value)
+                    Case "US_CARRIERROUTE_SEQUENCE" : JobFlow(index).USSortOptions.CarrierRouteSequence = value
+                    Case "US_SIMPLE_AUTOMATION" : JobFlow(index).USSortOptions.SimpleAutomation = GetAnyBoolean(value)
+                    Case "US_SIMPLE_PRESORT" : JobFlow(index).USSortOptions.SimplePresort = GetAnyBoolean(value)
+                    Case "US_SIMPLE_MACHINABLE" : JobFlow(index).USSortOptions.SimpleMachinable = GetAnyBoolean(value)
+                    Case "US_SIMPLE_NONMACHINABLE" : JobFlow(index).USSortOptions.SimpleNonMachinable = GetAnyBoolean(value)
+                    Case "US_IN_COUNTY" : JobFlow(index).USSortOptions.UsInCounty = GetAnyBoolean(value)
+                    Case "US_ES_INSURANCE" : JobFlow(index).USSortOptions.EsInsurance = GetAnyDouble(value)
+                    Case "US_ES_SIGNATURECONFIRMATION" : JobFlow(index).USSortOptions.EsSignatureConfirmation = GetAnyBoolean(value)
+                    Case "US_ES_USPSTRACKING" : JobFlow(index).USSortOptions.EsUSPSTracking = GetAnyBoolean(value)
+                    Case "US_PIECE_WEIGHT" : JobFlow(index).USSortOptions.PieceWeight = GetAnyDouble(value)
+                    Case "US_PIECE_LENGTH" : JobFlow(index).USSortOptions.PieceLength = GetAnyDouble(value)
+                    Case "US_PIECE_HEIGHT" : JobFlow(index).USSortOptions.PieceHeight = GetAnyDouble(value)
+                    Case "US_PIECE_THICKNESS" : JobFlow(index).USSortOptions.PieceThickness = GetAnyDouble(value)
+                    Case "US_USEIMB" : JobFlow(index).USSortOptions.UseIMB = GetAnyBoolean(value)
+                    Case "US_USEWHICHIMB" : JobFlow(index).USSortOptions.UseWhichIMB = value
+                    Case "US_RA_TYPE" : JobFlow(index).USSortOptions.PubRideAlong = GetAnyShort(value)
+                    Case "US_RA_PIECE_WEIGHT" : JobFlow(index).USSortOptions.PubRAWeight = GetAnyDouble(value)
+                    Case "US_RA_PIECE_LENGTH" : JobFlow(index).USSortOptions.PubRALength = GetAnyDouble(value)
+                    Case "US_RA_PIECE_HEIGHT" : JobFlow(index).USSortOptions.PubRAHeight = GetAnyDouble(value)
+                    Case "US_RA_PIECE_THICKNESS" : JobFlow(index).USSortOptions.PubRAThickness = GetAnyDouble(value)
+                    Case "US_ENTRY_STATE" : JobFlow(index).USSortOptions.OrigState = value
+                    Case "US_ENTRY_COUNTY" : JobFlow(index).USSortOptions.OrigCity = value
+                    Case "US_DFT_ENTY_POINT_ZIP" : JobFlow(index).USSortOptions.OrigZip = value
+                    Case "US_ENTRY_LOCALE" : JobFlow(index).USSortOptions.OrigLocale = value
+                    Case "US_DADC" : JobFlow(index).USSortOptions.USDADC = value
+                    Case "US_DSCF" : JobFlow(index).USSortOptions.USDSCF = value
+                    Case "US_DDU" : JobFlow(index).USSortOptions.USDDU = value
+                    Case "US_PUB_TITLE" : JobFlow(index).USSortOptions.PubTitle = value
+                    Case "US_PUB_NUMBER" : JobFlow(index).USSortOptions.PubNumber = value
+                    Case "US_PUB_OWNER" : JobFlow(index).USSortOptions.PubOwner = value
+                    Case "US_ED_CODE" : JobFlow(index).USSortOptions.PubEditionCode = value
+                    Case "US_ISSUE_DATE" : JobFlow(index).USSortOptions.PubIssueDate = value
+                    Case "US_SCIENCE_AND_AGRICULTURE" : JobFlow(index).USSortOptions.ScienceOfAgriculture = Left(value, 1)
+                    Case "US_LIMITED_CIRCULATION" : JobFlow(index).USSortOptions.LimitedCirculation = Left(value, 1)
+                    Case "US_PERIODICAL_NEWS" : JobFlow(index).USSortOptions.News = GetAnyBoolean(value)
+                    Case "US_CLASSROOM" : JobFlow(index).USSortOptions.Classroom = value
+                    Case "US_PIECE_TYPE" : JobFlow(index).USSortOptions.PieceType = value
+                    Case "US_PARCEL_TYPE" : JobFlow(index).USSortOptions.ParcelType = value
+                    Case "US_PROFIT" : JobFlow(index).USSortOptions.Profit_nonProfit = BooleanToProfit(GetAnyBoolean(value))
+                    Case "US_NON_PROFIT_NUMBER" : JobFlow(index).USSortOptions.NonProfitNumber = value
+                    Case "US_MACHINE" : JobFlow(index).USSortOptions.Machinable = GetAnyBoolean(value)
+                    Case "US_PRESORT" : JobFlow(index).USSortOptions.Presorted = GetAnyBoolean(value)
+                    Case "US_COTRAYED" : JobFlow(index).USSortOptions.CoTraying = GetAnyBoolean(value)
+                    Case "US_MERGED" : JobFlow(index).USSortOptions.Merged = GetAnyBoolean(value)
+                    Case "US_CITYSTATE" : JobFlow(index).USSortOptions.CityState = GetAnyBoolean(value)
+                    Case "US_FIVEPERCENT" : JobFlow(index).USSortOptions.FivePercent = GetAnyBoolean(value)
+                    Case "US_BUNDLESONPALLETS" : JobFlow(index).USSortOptions.BundlesOnPallets = GetAnyBoolean(value)
+                    Case "US_PALLETREALLOCATIONTOSCF" : JobFlow(index).USSortOptions.PalletReallocationToSCF = GetAnyBoolean(value)
+                    Case "US_PALLETREALLOCATIONTOADC" : JobFlow(index).USSortOptions.PalletReallocationToADC = GetAnyBoolean(value)
+                    Case "US_PALLETREALLOCATIONTOASFNDC" : JobFlow(index).USSortOptions.PalletReallocationToASFBMC = GetAnyBoolean(value)
+                    Case "US_FORCE_SORT_TYPE" : JobFlow(index).USSortOptions.ForceSortType = value
+                    Case "US_SURPRESS_OPTIONAL_3DG_PALLET" : JobFlow(index).USSortOptions.SuppressOptional3DGPallet = GetAnyBoolean(value)
+                    Case "US_MAKE_PALLETS" : JobFlow(index).USSortOptions.USMakePallets = GetAnyBoolean(value)
+                    Case "US_MAKE_FSF_PALLETS" : JobFlow(index).USSortOptions.MakeFSFPallets = GetAnyBoolean(value)
+                    Case "US_ADVERTISEMENT" : JobFlow(index).USSortOptions.PercentAdvertising = GetAnyDouble(value)
+                    Case "US_SUBSCRIBERFIELD" : JobFlow(index).USSortOptions.SubscriberField = value
+                    Case "US_SUBSCRIBERYES" : JobFlow(index).USSortOptions.SubscriberYes = value
+                    Case "US_SUBSCRIBERNO" : JobFlow(index).USSortOptions.SubscriberNo = value
+                    Case "US_CONTAINER_TYPE_CODE" : JobFlow(index).USSortOptions.USContainerTypeCode = value
+                    Case "US_NOMINPALLETMIN" : JobFlow(index).USSortOptions.NoMinPalletMin = GetAnyInteger(value)
+                    Case "US_CONVERTSMALLPALLETSTOSACKS" : JobFlow(index).USSortOptions.ConvertSmallPalletsToSacks = GetAnyBoolean(value)
+                    Case "US_PALLETMAXWEIGHT" : JobFlow(index).USSortOptions.Groups(3).Max = GetAnyInteger(value)
+                    Case "US_PALLETMAXLINEARFEET" : JobFlow(index).USSortOptions.Groups(3).LinearFeet = GetAnyInteger(value)
+                    Case "US_BUNDLEFSSMAXTHICKNESS" : JobFlow(index).USSortOptions.BundleFSSMaxThickness = GetAnyDouble(value)
+                    Case "US_BUNDLECRMAXTHICKNESS" : JobFlow(index).USSortOptions.BundleCRMaxThickness = GetAnyDouble(value)
+                    Case "US_BUNDLEOTHERMAXTHICKNESS" : JobFlow(index).USSortOptions.BundleOtherMaxThickness = GetAnyDouble(value)
+                    Case "US_TWO_FOOT_TRAY_MAX" : JobFlow(index).USSortOptions.Groups(2).Max = GetAnyInteger(value)
+                    Case "US_TWO_FOOT_TRAY_MIN" : JobFlow(index).USSortOptions.Groups(2).Min = GetAnyInteger(value)
+                    Case "US_ONE_FOOT_TRAY_MAX" : JobFlow(index).USSortOptions.Groups(1).Max = GetAnyInteger(value)
+                    Case "US_ONE_FOOT_TRAY_MIN" : JobFlow(index).USSortOptions.Groups(1).Min = GetAnyInteger(value)
+                    Case "US_MAX_BUNDLE_SIZE" : JobFlow(index).USSortOptions.Groups(0).Max = GetAnyInteger(value)
+                    Case "US_MIN_BUNDLE_SIZE" : JobFlow(index).USSortOptions.Groups(0).Min = GetAnyInteger(value)
+                    Case "US_FIRM_BUNDLE_MIN" : JobFlow(index).USSortOptions.FirmBundleMin = GetAnyShort(value)
+                    Case "US_ALLOW_OVERFLOW" : JobFlow(index).USSortOptions.AllowOverFlow = GetAnyBoolean(value)
+                    Case "US_EMM_TRAY1" : JobFlow(index).USSortOptions.EmmTray1 = GetAnyBoolean(value)
+                    Case "US_EMM_TRAY2" : JobFlow(index).USSortOptions.EmmTray2 = GetAnyBoolean(value)
+                    Case "US_MAIL_CLASS" : JobFlow(index).USSortOptions.MailClass = GetAnyShort(value)
+                    Case "US_UNCODED_AS_SINGLE_PIECE" : JobFlow(index).USSortOptions.UncodedAsSinglePiece = GetAnyBoolean(value)
+                    Case "US_CONTENT_MARKETING" : JobFlow(index).USSortOptions.ContentMarketing = GetAnyBoolean(value)
+                    Case "US_MAILSPLITS" : JobFlow(index).USSortOptions.MailSplits = value
+                    Case "US_FLATDOESNTQUALIFYMACHINABLE" : JobFlow(index).USSortOptions.FlatDoesntQualifyMachinable = GetAnyBoolean(value)
+                    Case "US_ELECTRONIC_SAVEPATH" : JobFlow(index).mdo.Path = value
+                    Case "CUSTOMER_REFERENCE" : JobFlow(index).USSortOptions.CustomerReferenceNumber = value
+                    Case "US_SERVICE_TYPE_CODEF" : JobFlow(index).USSortOptions.ServiceTypeCodeF = value
+                    Case "US_SERVICE_TYPE_CODEB" : JobFlow(index).USSortOptions.ServiceTypeCodeB = value
+                    Case "US_ELECTRONIC_DOSSF" : JobFlow(index).USSortOptions.DoShippingServicesFile = GetAnyBoolean(value)
+                    Case "US_ELECTRONIC_INCLUDEPREPAREDFOR" : JobFlow(index).mdo.IncludePreparedForMailerInformation = GetAnyBoolean(value)
+                    Case "US_ELECTRONIC_FOURTH_CUSTOMERNAME" : JobFlow(index).mdo.FourthPartyCustomerName = value
+                    Case "US_ELECTRONIC_FOURTH_MAILERID" : JobFlow(index).mdo.FourthPartyMailerID = value
+                    Case "US_ELECTRONIC_DO_CUSTOMS" : JobFlow(index).mdo.DoInternationalCustoms = GetAnyBoolean(value)
+                    Case "US_ELECTRONIC_IMPORTERSREFERENCETYPE" : JobFlow(index).mdo.ImportersReferenceType = value
+                    Case "US_ELECTRONIC_IMPORTERSREFERENCE" : JobFlow(index).mdo.ImportersReference = value
+                    Case "US_ELECTRONIC_IMPORTERSTELEPHONENUMBER" : JobFlow(index).mdo.ImportersTelephoneNumber = value
+                    Case "US_ELECTRONIC_IMPORTERSFAXNUMBER" : JobFlow(index).mdo.ImportersFaxNumber = value
+                    Case "US_ELECTRONIC_IMPORTERSEMAILADDRESS" : JobFlow(index).mdo.ImportersEmailAddress = value
+                    Case "US_ELECTRONIC_TOTALPACKAGEVALUE" : JobFlow(index).mdo.TotalPackageValue = value
+                    Case "US_ELECTRONIC_DESCRIPTIONOFPACKAGE" : JobFlow(index).mdo.DescriptionOfPackage = value
+                    Case "US_ELECTRONIC_CONTENTCOMMENTS" : JobFlow(index).mdo.ContentComments = value
+                    Case "US_ELECTRONIC_PACKAGERESTRICTIONS" : JobFlow(index).mdo.PackageRestrictions = value
+                    Case "US_ELECTRONIC_PACKAGERESTRICTIONCOMMENTS" : JobFlow(index).mdo.PackageRestrictionComments = value
+                    Case "US_ELECTRONIC_CERTIFICATENUMBER" : JobFlow(index).mdo.CertificateNumber = value
+                    Case "US_ELECTRONIC_INVOICENUMBER" : JobFlow(index).mdo.InvoiceNumber = value
+                    Case "US_ELECTRONIC_PFC" : JobFlow(index).mdo.PFC = value
+                    Case "US_ELECTRONIC_SENDERCUSTOMSREFERENCENUMBER" : JobFlow(index).mdo.SenderCustomsReferenceNumber = value
+                    Case "US_MAILDAT_DOMAILDAT" : JobFlow(index).USSortOptions.DoMailDat = GetAnyBoolean(value)
+                    Case "US_MAILDAT_HDR_LICENSEDUSEREMAIL" : JobFlow(index).mdo.HDR_LicensedUserEmail = value
+                    Case "US_MAILDAT_HDR_LICENSEDUSERJOBNUMBER" : JobFlow(index).mdo.HDR_LicensedUsersJobNumber = value
+                    Case "US_MAILDAT_HDR_SEGMENTINGCRITERIA" : JobFlow(index).mdo.HDR_SegmentingCriteria = value
+                    Case "US_MAILDAT_HDR_ZAPAGENTCODE" : JobFlow(index).mdo.HDR_ZapAgentCode = value
+                    Case "US_MAILDAT_CPT_DESCRIPTION" : JobFlow(index).mdo.CPT_Description = value
+                    Case "US_MAILDAT_CSM_TRANSPORTATIONCARRIERID" : JobFlow(index).mdo.CSM_TransportationCarrierID = value
+                    Case "US_MAILDAT_MPA_PAYMENTMETHOD" : JobFlow(index).mdo.MPA_PaymentMethod = value
+                    Case "US_CAPS_ACCOUNT_NUMBER" : JobFlow(index).USSortOptions.CAPSAccountNumber = value
+                    Case "US_MAILDAT_MPU_DESCRIPTOR" : JobFlow(index).mdo.MPU_Descriptor = value
+                    Case "US_MAILDAT_PDR_MACHINEID" : JobFlow(index).mdo.PDR_MachineID = value
+                    Case "US_MAILDAT_TRANSACTIONID" : JobFlow(index).mdo.TransactionID = value
+                    Case "US_MAILDAT_SEG_DESCRIPTION" : JobFlow(index).mdo.SEG_Description = value
+                    Case "US_MAILDAT_SEG_FULLSERVICE" : JobFlow(index).mdo.SEG_FullService = value
+                    Case "US_MAILDAT_SEG_MOVEUPDATEMETHOD" : JobFlow(index).mdo.SEG_MoveUpdateMethod = value
+                    Case "US_MAILDAT_CSAAGREEMENTID" : JobFlow(index).mdo.CSAAgreementID = value
+                    Case "US_MAILDAT_DATSUBMISSIONDESCRIPTION" : JobFlow(index).mdo.Dat_Submision_Description = value
+                    Case "US_MAILDAT_DELSTATDATE" : JobFlow(index).mdo.DelStatDate = value
+                    Case "US_MAILDAT_FASTCONTENTID" : JobFlow(index).mdo.FAST_ContentID = value
+                    Case "US_MAILDAT_FASTSCHEDULERID" : JobFlow(index).mdo.FAST_SchedulerID = value
+                    Case "US_MAILDAT_MAILOWNERIDENTIFIER" : JobFlow(index).mdo.Mail_Owner_Identifier = value
+                    Case "US_MAILDAT_POSTAGEPAYMENTMETHOD" : JobFlow(index).mdo.PostagePaymentMethod = value
+                    Case "US_MAILDAT_TRUCKDISPATCHNUMBER" : JobFlow(index).mdo.Truck_DispatchNumber = value
+                    Case "US_MAILDAT_UNIQUECODE" : JobFlow(index).mdo.UniqueCode = value
+                    Case "US_RPT" : JobFlow(index).USExportRPTFile = value
+                    Case "PRINT_ALL_LABELS" : JobFlow(index).printLabelsOptionUS.PrintAllLabels = GetAnyBoolean(value)
+                    Case "PALLET_PLACARD_PDF" : JobFlow(index).printLabelsOptionUS.PalletPlacardPDF = value
+                    Case "US_TRAY_LABEL_HEIGHT" : JobFlow(index).printLabelsOptionUS.US_Tray_Label_Height = GetAnyDouble(value)
+                    Case "US_TRAY_LABEL_WIDTH" : JobFlow(index).printLabelsOptionUS.US_Tray_Label_Width = GetAnyDouble(value)
+                    Case "US_TRAY_MARGIN_LEFT" : JobFlow(index).printLabelsOptionUS.US_Tray_Margin_Left = GetAnyDouble(value)
+                    Case "US_TRAY_MARGIN_TOP" : JobFlow(index).printLabelsOptionUS.US_Tray_Margin_Top = GetAnyDouble(value)
+                    Case "DO_QUALIFICATION_REPORT" : JobFlow(index).printReportsOptionUS.DoQualificationReport = GetAnyBoolean(value)
+                    Case "NUM_QUALIFICATION_REPORT_COPIES" : JobFlow(index).printReportsOptionUS.QualificationReportCopies = GetAnyInteger(value)
+                    Case "SAVE_QUALIFICATION_REPORT_TO_FILE" : JobFlow(index).printReportsOptionUS.QualificationReportSave = value
+                    Case "DO_PRODUCTION_REPORT" : JobFlow(index).printReportsOptionUS.doProductionReport = GetAnyBoolean(value)
+                    Case "NUM_PRODUCTION_REPORT_COPIES" : JobFlow(index).printReportsOptionUS.ProductionReportCopies = GetAnyInteger(value)
+                    Case "SAVE_PRODUCTION_REPORT_TO_FILE" : JobFlow(index).printReportsOptionUS.ProductionReportSave = value
+                    Case "DO_MANIFEST_REPORT" : JobFlow(index).printReportsOptionUS.doManifestReport = GetAnyBoolean(value)
+                    Case "NUM_MANIFEST_REPORT_COPIES" : JobFlow(index).printReportsOptionUS.ManifestReportCopies = GetAnyInteger(value)
+                    Case "SAVE_MANIFEST_REPORT_TO_FILE" : JobFlow(index).printReportsOptionUS.ManifestReportSave = value
+                    Case "DO_STATEMENT_OF_MAILING" : JobFlow(index).printReportsOptionUS.doStatementMailingReport = GetAnyBoolean(value)
+                    Case "DO_POSTAGE_STATEMENTS" : JobFlow(index).printReportsOptionUS.doPostageStatements = GetAnyBoolean(value)
+                    Case "NUM_POSTAGE_STATEMENTS_COPIES" : JobFlow(index).printReportsOptionUS.PostageStatementCopies = GetAnyInteger(value)
+                    Case "SAVE_POSTAGE_FAX" : JobFlow(index).printReportsOptionUS.PostageStatementSave = value
+                    Case "DO_PERIODICAL_REPORT" : JobFlow(index).printReportsOptionUS.doPeriodicalReport = GetAnyBoolean(value)
+                    Case "NUM_PERIODICAL_REPORT_COPIES" : JobFlow(index).printReportsOptionUS.PeriodicalReportCopies = GetAnyShort(value)
+                    Case "SAVE_PERIODICAL_REPORTS" : JobFlow(index).printReportsOptionUS.PeriodicalReportSave = value
+                    Case "NUM_DROP_SHIP"
+                        JobFlow(index).printReportsOptionUS.doDropShipReport = True
+                        JobFlow(index).printReportsOptionUS.DropShipReportCopies = GetAnyShort(value)
+                    Case "SAVE_DROP_SHIP" : JobFlow(index).printReportsOptionUS.DropShipReportSave = value
+                    Case "NUM_DROP_SHIP_EVALUATION" : JobFlow(index).printReportsOptionUS.DropShipEvaluationCopies = GetAnyShort(value)
+                    Case "SAVE_DROP_SHIP_EVALUATION" : JobFlow(index).printReportsOptionUS.DropShipEvaluationSave = value
+                    Case "DO_VALIDATION_REPORT" : JobFlow(index).printReportsOptionUS.doValidationReport = GetAnyBoolean(value)
+                    Case "SAVE_VALIDATION_REPORT_TO_PDF_FILE" : JobFlow(index).printReportsOptionUS.ValidationReportPDFSave = value
+                    Case "DO_CASS_3553" : JobFlow(index).printReportsOptionUS.doCass3553Report = GetAnyBoolean(value)
+                    Case "NUM_CASS_3553_COPIES" : JobFlow(index).printReportsOptionUS.Cass3553ReportCopies = GetAnyInteger(value)
+                    Case "SAVE_CASS" : JobFlow(index).printReportsOptionUS.Cass3553ReportSave = value
                     Case "EXPORT_FILE_NAME" : currentExport.exportFile = value
                     Case "EXPORT_FILE_TYPE" : currentExport.exportFileType = value
                     Case "EXPORT_UNCODED_ADDRESS_ONLY" : currentExport.exportUncodedAddress = value
@@ -414,6 +626,7 @@ Partial Module ModConfigFile
                     Case "EXPORT_SPECIFY_DELIMITER" : currentExport.exportSpecifyDelimiter = value
                     Case "EXPORT_SURROUND_WITH_QUOTES" : currentExport.exportSurroundWithQuotes = value
                     Case "EXPORT_CHARACTER_SET" : currentExport.exportCharacterSet = value
+                    Case "EXPORT_UNCODED_AMERICAN_ADDRESS" : currentExport.exportAmerican = value
                     Case Else
                         If key.StartsWith("UPPERLOWER_FIELD_NUMBER") Then
                             JobFlow(index).fieldFormattingOption.fieldsSelected.Add(value)
@@ -423,6 +636,12 @@ Partial Module ModConfigFile
                             ReadExtendedExportOptions(JobFlow(index).automationExportOption.ExtendedExport, key, value)
                         ElseIf key.StartsWith("SQL_EXPORT_") Then
                             ReadSQLExportOptions(JobFlow(index).automationExportOption.SqlExport, key, value)
+                        ElseIf key.StartsWith("US_PERMIT_HOLDER_") Then
+                            ReadUSCustomer(JobFlow(index).USSortOptions.PermitHolder, key.Substring(17), value)
+                        ElseIf key.StartsWith("US_MAILING_AGENT_") Then
+                            ReadUSCustomer(JobFlow(index).USSortOptions.MailingAgent, key.Substring(17), value)
+                        ElseIf key.StartsWith("US_PREPARED_FOR_") Then
+                            ReadUSCustomer(JobFlow(index).USSortOptions.PreparedFor, key.Substring(16), value)
                         End If
                 End Select
             Next
@@ -433,5 +652,25 @@ Partial Module ModConfigFile
 
         Return jobsRead > 0
     End Function
+
+    ''' <summary>
+    ''' One key of a US sort party as Customer.WriteConfigFileUSString writes it, without its prefix.
+    ''' </summary>
+    Private Sub ReadUSCustomer(ByVal c As Customer, ByVal key As String, ByVal value As String)
+        Select Case key
+            Case "COMPANY_NAME" : c.CustomerName = value
+            Case "ADDRESS1" : c.Address = value
+            Case "CITY" : c.City = value
+            Case "STATE_PROVINCE" : c.ProvState = value
+            Case "ZIP_POSTAL" : c.PCZip = value
+            Case "EMAIL" : c.Email = value
+            Case "TELEPHONE" : c.Telephone = value
+            Case "US_PERMIT_NUMBER" : c.USPermit = New Customer.USPermitInfo(value, "")
+            Case "US_PERMIT_ZIP" : c.USPermit.PermitZip = value
+            Case "MAILERID" : c.USMailerID = New Customer.USMailerIDInfo("", value)
+            Case "CRID" : c.USMailerID.CRID = value
+            Case "PAFID" : c.USPAFID = value
+        End Select
+    End Sub
 
 End Module

@@ -789,7 +789,7 @@ Module JWiz_modRunParts
       sb.AppendLine("ADD_ORIGINAL=" & TrueOrFalse(.exportAddOriginal))
       sb.AppendLine("EXPORT_ADD_ADDRESS_COMPONENTS=" & TrueOrFalse(.exportAddAddressComponents))
       sb.AppendLine("EXPORT_ADD_STATUS=" & TrueOrFalse(.exportAddStatus))
-      sb.AppendLine("INCLUDE_ALL_FILEDS=" & TrueOrFalse(.exportIncludeAllFields))
+      sb.AppendLine("INCLUDE_ALL_FIELDS=" & TrueOrFalse(.exportIncludeAllFields))
       sb.AppendLine("LEADING_ZEROS=" & TrueOrFalse(.exportLeadingZeros))
       sb.AppendLine("ONLY_SORTED_RECORDS=" & TrueOrFalse(.exportOnlySortedRecords))
       sb.AppendLine("UNSORTED_RECORDS_AT_END=" & TrueOrFalse(.exportUnsortedAtEnd))

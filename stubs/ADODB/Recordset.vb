@@ -325,7 +325,7 @@ Namespace ADODB
             If _conn Is Nothing Then Throw New InvalidOperationException("The connection cannot be used to perform this operation. It is either closed or invalid in this context.")
             Dim sql = src
             Dim isTable = Options <> -1 AndAlso ((Options And CommandTypeEnum.adCmdTableDirect) = CommandTypeEnum.adCmdTableDirect OrElse (Options And CommandTypeEnum.adCmdTable) = CommandTypeEnum.adCmdTable)
-            If isTable OrElse Not Regex.IsMatch(src, "^\s*(SELECT|TRANSFORM|\()", RegexOptions.IgnoreCase) Then
+            If (isTable AndAlso Not Regex.IsMatch(src, "^\s*SELECT\s", RegexOptions.IgnoreCase)) OrElse Not Regex.IsMatch(src, "^\s*(SELECT|TRANSFORM|\()", RegexOptions.IgnoreCase) Then
                 sql = "SELECT * FROM [" & src.Trim().Trim("["c, "]"c) & "]"
             End If
             OpenSql(sql, Nothing)

@@ -1,12 +1,13 @@
 Imports System.IO
 Imports iAddress
+Imports Mono.Data.Sqlite
 Imports Xunit
 
 ''' <summary>
-''' A Canadian job saved as the Job Wizard writes it (a .cfg, one job between START=0 and END=0),
-''' run as the main menu runs it for a signed-in user, from behind Run_automation's subscription
-''' check: the program's reader (OpenConfigFile) and its Canadian runner (Run_automation_ca) with
-''' the default step order import a small csv list into a job and export it again.
+''' Jobs saved as the Job Wizards write them (a .cfg, one job between START=0 and END=0), run as
+''' the main menu runs them for a signed-in user, from behind Run_automation's subscription check:
+''' the program's reader (OpenConfigFile) and its Canadian runner (Run_automation_ca) with the
+''' default step order import a small csv list into a job and export it again.
 ''' </summary>
 Public Class AutomationTests
     Implements IDisposable
@@ -57,6 +58,41 @@ Public Class AutomationTests
         Dim text As String = File.ReadAllText(export)
         Assert.Contains("150 Main St", text)
         Assert.Contains("12 King St", text)
+    End Sub
+
+    ''' <summary>
+    ''' A US job as the US Job Wizard saves it (USJob.cfg: the file of a run of the wizard as jobWizUS.Tests
+    ''' drives it, with a comma delimited export; its folder and mailing date as $ROOT and $DATE): the US runner
+    ''' (Run_automation_US) imports the job database's table and exports it.
+    ''' </summary>
+    <Fact>
+    Public Sub WizardsUSJobImportsAndExportsTheTable()
+        Using c As New SqliteConnection("Data Source=" & Path.Combine(root, "job.mdb"))
+            c.Open()
+            Using cmd As New SqliteCommand("CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", c)
+                cmd.ExecuteNonQuery()
+                cmd.CommandText = "INSERT INTO addresses VALUES ('Ann Lee', '1 State St', 'Albany', 'NY', '12207'), ('Bob Ray', '9 Main St', 'Troy', 'NY', '12180')"
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        ' The sort stops at its own registration check (the Mail.dat job ID comes from the server to a registered
+        ' copy only), so the wizard's sort is turned off here.
+        Dim cfg As String = Path.Combine(root, "job.cfg")
+        File.WriteAllText(cfg, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "USJob.cfg")).Replace("$ROOT", root) _
+                          .Replace("$DATE", CStr(Now.AddDays(7))).Replace("US_SORT=Y", "US_SORT=N"))
+        Automation_ON = True
+        Try
+            Assert.True(OpenConfigFile(cfg))
+            Assert.True(Run_automation_US(0), File.ReadAllText(iAddSettings.logfile))
+        Finally
+            Automation_ON = False
+        End Try
+
+        Dim rows As String() = File.ReadAllLines(Path.Combine(root, "sorted.csv"))
+        Assert.Equal(3, rows.Length)
+        Dim head As List(Of String) = rows(0).TrimStart(ChrW(&HFEFF)).Split(","c).ToList
+        Dim bob As String() = rows(2).Split(","c)
+        Assert.Equal({"Bob Ray", "9 Main St", "Troy", "NY", "12180"}, {"NAME1", "ADD", "CITY", "STATE", "ZIP"}.Select(Function(c) bob(head.IndexOf(c))))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

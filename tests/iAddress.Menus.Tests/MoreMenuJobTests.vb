@@ -68,6 +68,50 @@ Public Class MoreMenuJobTests
         Assert.Empty(Messages)
     End Sub
 
+    <Fact>
+    Public Sub AddressMinerMinesThePickedListIntoItsWorkFile()
+        Dim main As FormMainMenu2 = GetFormMainMenu()
+        InitAutomation()
+        iAddSettings.logfile = Path.Combine(Root, "automation.log")
+        ' The miner starts only where a postal data set is found: the data folder that the
+        ' program and the miner read from the registry is set to one here.
+        Dim dataPath As String = GetDataCurrentPath()
+        GetAppDataLocaliAddress()
+        SaveDataCurrentPath(Root)
+        File.WriteAllBytes(Path.Combine(Root, "smpostal.mdb"), {})
+        Dim name As String = "mine" & Guid.NewGuid.ToString("N")
+        Dim list As String = Path.Combine(Root, name & ".csv")
+        File.WriteAllLines(list, {"""John Smith"",""123 Main St"",""Toronto ON"",""M5V 2T6""", "Short line"})
+        ' The file dialog gets the list; the miner's window runs it, its text layout and fields
+        ' windows take the defaults. Each is answered once, when on top, as the miner's window stays
+        ' open while its run opens the others.
+        Paths.Enqueue(list)
+        Dim answered As New HashSet(Of Windows.Forms.Form)
+        Script = Function(f)
+                     Dim go As Windows.Forms.Control() = f.Controls.Find(If(f.GetType.Name = "frmMain", "cmdRun", "btnOK"), True)
+                     If f.GetType.Name = "FormSelectTextFormat2" Then go = {f.AcceptButton}
+                     If go.Length = 0 OrElse Not {"frmMain", "frmFixCSV", "FormSelectTextFormat2"}.Contains(f.GetType.Name) Then Return False
+                     If Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last(Function(o) o.Visible) IsNot f OrElse Not answered.Add(f) Then Return True
+                     f.BeginInvoke(New Action(AddressOf DirectCast(go(0), Windows.Forms.Button).PerformClick))
+                     Return True
+                 End Function
+        Try
+            Click(main.mnuADM)
+        Finally
+            SaveDataCurrentPath(dataPath)
+        End Try
+
+        ' The miner's configuration hands its work file to the program's automation, which
+        ' takes the job up to its own subscription check (no subscription here).
+        Dim work As String = File.ReadAllLines(main.AddressMiner.configFile).First(Function(l) l.StartsWith("INPUT_FILE=")).Substring(11)
+        Assert.Contains("CA automation job with no CA subscription", File.ReadAllText(iAddSettings.logfile))
+        Dim mined As DataTable = Rows("SELECT * FROM addlist", work)
+        Assert.Equal(1, mined.Rows.Count)
+        Assert.Equal("123 Main St", mined.Rows(0)("ADM_ADDRESS1"))
+        Assert.Equal("M5V2T6", mined.Rows(0)("ADM_POSTALCODE"))
+        Assert.Contains("Short line", File.ReadAllText(Path.Combine(Root, name & ".rej.csv")))
+    End Sub
+
     ''' <summary>
     ''' Click for a job whose dialog is not a file dialog: the test's Script answers the modal
     ''' windows first (a folder dialog is Mono's DialogForm too, without a file name box).
