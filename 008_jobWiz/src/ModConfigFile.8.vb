@@ -121,6 +121,16 @@ Partial Module ModConfigFile
                     Case "MONOTAINER_PALLET_PAPER_SIZE" : JobFlow(index).caSortOptions.printLabelsOptionCA.monotainerPalletPaperSize = [Enum].Parse(GetType(System.Drawing.Printing.PaperKind), value, True)
                     Case "PRINT_REPORTS_PRINTER" : JobFlow(index).caSortOptions.PrintReportsOptionCA.printReportsPrinter = value
                     Case "JOB_COUNTRY_IS" : JobFlow(index).jobCountryIs = value
+                    ' The AddressMiner run that the automation hands to the miner (RunADMAutomation), one key per setting of its XML.
+                    Case "ADM_RUN" : JobFlow(index).addressMinerOption.admRun = GetAnyBoolean(value)
+                    Case "ADM_INPUT_FILE" : JobFlow(index).addressMinerOption.admInputFile = value
+                    Case "ADM_REJECT_FILE" : JobFlow(index).addressMinerOption.admRejectFile = value
+                    Case "ADM_FIELDS_PRE" : JobFlow(index).addressMinerOption.admFieldsPre = GetAnyShort(value)
+                    Case "ADM_FIELDS_POST" : JobFlow(index).addressMinerOption.admFieldsPost = GetAnyShort(value)
+                    Case "ADM_HAS_HEADER" : JobFlow(index).addressMinerOption.admHasHeader = GetAnyBoolean(value)
+                    Case "ADM_LABEL_FILE" : JobFlow(index).addressMinerOption.admLabelFile = GetAnyBoolean(value)
+                    Case "ADM_LABEL_FIXED_LINES" : JobFlow(index).addressMinerOption.admLabelFixedLines = GetAnyShort(value)
+                    Case "ADM_LABEL_TYPE" : JobFlow(index).addressMinerOption.admLabelType = value
                     Case "DO_WL_ACCOUNTING" : JobFlow(index).doWLAccounting2 = value
                     Case "CUSTOMERNAME" : JobFlow(index).company.CustomerName = value
                     Case "CUSTOMERNUMBER" : JobFlow(index).company.CPCNumber = value

@@ -53,10 +53,15 @@ Public MustInherit Class MenuJob
 
     ''' <summary>Clicks the item while the timer answers the dialogs that its job opens.</summary>
     Protected Sub Click(item As ToolStripMenuItem)
+        Answering(AddressOf item.PerformClick)
+    End Sub
+
+    ''' <summary>Runs the job while the timer answers the dialogs that it opens.</summary>
+    Protected Sub Answering(job As Action)
         Using ticks As New Timer With {.Interval = 250}
             AddHandler ticks.Tick, AddressOf Answer
             ticks.Start()
-            item.PerformClick()
+            job()
             ticks.Stop()
         End Using
     End Sub

@@ -70,22 +70,39 @@ Public Class MoreMenuJobTests
 
     <Fact>
     Public Sub AddressMinerMinesThePickedListIntoItsWorkFile()
-        Dim main As FormMainMenu2 = GetFormMainMenu()
-        InitAutomation()
-        iAddSettings.logfile = Path.Combine(Root, "automation.log")
-        ' The miner starts only where a postal data set is found: the data folder that the
-        ' program and the miner read from the registry is set to one here.
-        Dim dataPath As String = GetDataCurrentPath()
-        GetAppDataLocaliAddress()
-        SaveDataCurrentPath(Root)
-        File.WriteAllBytes(Path.Combine(Root, "smpostal.mdb"), {})
-        Dim name As String = "mine" & Guid.NewGuid.ToString("N")
-        Dim list As String = Path.Combine(Root, name & ".csv")
+        Dim list As String = Path.Combine(Root, "mine.csv")
         File.WriteAllLines(list, {"""John Smith"",""123 Main St"",""Toronto ON"",""M5V 2T6""", "Short line"})
-        ' The file dialog gets the list; the miner's window runs it, its text layout and fields
+        Paths.Enqueue(list)
+        Dim mined As DataTable = Mine(AddressOf GetFormMainMenu().mnuADM.PerformClick)
+        Assert.Equal(1, mined.Rows.Count)
+        Assert.Equal("123 Main St", mined.Rows(0)("ADM_ADDRESS1"))
+        Assert.Equal("M5V2T6", mined.Rows(0)("ADM_POSTALCODE"))
+        Assert.Contains("Short line", File.ReadAllText(Path.Combine(Root, "mine.rej.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub AutomationHandsItsAddressMinerSettingsToTheMiner()
+        Dim list As String = Path.Combine(Root, "mine.csv")
+        File.WriteAllLines(list, {"Customer,Street,Town,Postal", """John Smith"",""123 Main St"",""Toronto ON"",""M5V 2T6"""})
+        Dim cfg As String = Path.Combine(Root, "mine.cfg")
+        File.WriteAllLines(cfg, {"START=0", "JOB_NAME=mine", "JOB_COUNTRY_IS=", "ADM_RUN=Y", "ADM_INPUT_FILE=" & list,
+                                 "ADM_REJECT_FILE=" & Path.Combine(Root, "rejected.csv"), "ADM_HAS_HEADER=Y", "END=0", "KEEP_IADDRESS_OPEN=Y"})
+        ' The header line is not an address.
+        Dim mined As DataTable = Mine(Sub() Run_automation(cfg, False, False))
+        Assert.Equal("123 Main St", mined.Rows.Cast(Of DataRow).Single()("ADM_ADDRESS1"))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the miner's job where its postal data set is found (the data folder that the program
+    ''' and the miner read from the registry is set to one here, the same for the whole run, as the
+    ''' miner reads the registry once), and returns the addresses of the
+    ''' work file that the miner's configuration hands to the program's automation, which takes the
+    ''' job up to its own subscription check (no subscription here).
+    ''' </summary>
+    Private Function Mine(job As Action) As DataTable
+        ' The miner's window runs the list that the file dialog gets, its text layout and fields
         ' windows take the defaults. Each is answered once, when on top, as the miner's window stays
         ' open while its run opens the others.
-        Paths.Enqueue(list)
         Dim answered As New HashSet(Of Windows.Forms.Form)
         Script = Function(f)
                      Dim go As Windows.Forms.Control() = f.Controls.Find(If(f.GetType.Name = "frmMain", "cmdRun", "btnOK"), True)
@@ -95,22 +112,21 @@ Public Class MoreMenuJobTests
                      f.BeginInvoke(New Action(AddressOf DirectCast(go(0), Windows.Forms.Button).PerformClick))
                      Return True
                  End Function
+        InitAutomation()
+        iAddSettings.logfile = Path.Combine(Root, "automation.log")
+        Dim dataPath As String = GetDataCurrentPath()
+        Dim minerData As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "minerdata")).FullName
+        File.WriteAllBytes(Path.Combine(minerData, "smpostal.mdb"), {})
+        GetAppDataLocaliAddress()
+        SaveDataCurrentPath(minerData)
         Try
-            Click(main.mnuADM)
+            Answering(job)
         Finally
             SaveDataCurrentPath(dataPath)
         End Try
-
-        ' The miner's configuration hands its work file to the program's automation, which
-        ' takes the job up to its own subscription check (no subscription here).
-        Dim work As String = File.ReadAllLines(main.AddressMiner.configFile).First(Function(l) l.StartsWith("INPUT_FILE=")).Substring(11)
         Assert.Contains("CA automation job with no CA subscription", File.ReadAllText(iAddSettings.logfile))
-        Dim mined As DataTable = Rows("SELECT * FROM addlist", work)
-        Assert.Equal(1, mined.Rows.Count)
-        Assert.Equal("123 Main St", mined.Rows(0)("ADM_ADDRESS1"))
-        Assert.Equal("M5V2T6", mined.Rows(0)("ADM_POSTALCODE"))
-        Assert.Contains("Short line", File.ReadAllText(Path.Combine(Root, name & ".rej.csv")))
-    End Sub
+        Return Rows("SELECT * FROM addlist", File.ReadAllLines(GetFormMainMenu().AddressMiner.configFile).First(Function(l) l.StartsWith("INPUT_FILE=")).Substring(11))
+    End Function
 
     ''' <summary>
     ''' Click for a job whose dialog is not a file dialog: the test's Script answers the modal
