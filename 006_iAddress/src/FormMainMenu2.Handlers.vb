@@ -82,7 +82,9 @@ Partial Friend Class FormMainMenu2
     Public Sub MnuADM_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuADM.Click
         AddressMiner = New ADM
         If AddressMiner.Run() Then
+            AddressMinerLoad = True
             Run_automation(AddressMiner.configFile, False, True)
+            AddressMinerLoad = False
         ElseIf AddressMiner.errorStr <> "" Then
             MsgBox(AddressMiner.errorStr, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, Lt("Address Miner"))
         End If

@@ -300,6 +300,7 @@ Partial Module modAutomate
         mystr = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding='UTF-8'?>" & System.Environment.NewLine & mystr
         GetFormMainMenu().AddressMiner = New ADM
         If GetFormMainMenu().AddressMiner.RunXML(mystr) Then
+            AddressMinerLoad = True
             Run_automation(GetFormMainMenu().AddressMiner.configFile, False, True)
         Else
             LogIt(GetFormMainMenu().AddressMiner.errorStr, 2, False)

@@ -125,6 +125,8 @@ Public Class MoreMenuJobTests
             SaveDataCurrentPath(dataPath)
         End Try
         Assert.Contains("CA automation job with no CA subscription", File.ReadAllText(iAddSettings.logfile))
+        ' The Job Wizard's closing message is not shown for a mined job.
+        Assert.DoesNotContain(Messages, Function(m) m.Contains("Job Wizard"))
         Return Rows("SELECT * FROM addlist", File.ReadAllLines(GetFormMainMenu().AddressMiner.configFile).First(Function(l) l.StartsWith("INPUT_FILE=")).Substring(11))
     End Function
 
