@@ -454,13 +454,13 @@ end_routin:
 
 #End Region
 
-    Private Sub RemoteSupportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoteSupportToolStripMenuItem.Click
+    Private Sub RemoteSupportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoteSupportToolStripMenuItem.Click, mnuEmailSupport.Click
         Using ff As New FormEmailSupport2
             ff.DisplaySupportSuggestion(Me, True)
         End Using
     End Sub
 
-    Private Sub EmailSupportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmailSupportToolStripMenuItem.Click
+    Private Sub EmailSupportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmailSupportToolStripMenuItem.Click, mnuHelpRemoteSupport.Click
         DoRemoteSupport()
     End Sub
 

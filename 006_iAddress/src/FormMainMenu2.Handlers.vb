@@ -525,16 +525,6 @@ Partial Friend Class FormMainMenu2
         End If
     End Sub
 
-    Private Sub MnuEmailSupport_Click(sender As Object, e As EventArgs) Handles mnuEmailSupport.Click
-        Using ff As New FormEmailSupport2
-            ff.DisplaySupportSuggestion(Me, True)
-        End Using
-    End Sub
-
-    Private Sub MnuHelpRemoteSupport_Click(sender As Object, e As EventArgs) Handles mnuHelpRemoteSupport.Click
-        DoRemoteSupport()
-    End Sub
-
     Private Sub EmailSuggestionsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmailSuggestionsToolStripMenuItem.Click
         Using ff As New FormEmailSupport2
             ff.DisplaySupportSuggestion(Me, False)
