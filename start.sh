@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Starts the program under Mono and Xvfb beside the stand-in for its web services on 127.0.0.1.
-# Build first (./build.sh). Arguments are handed to iAddress.exe.
+# Build first (./build.sh). Arguments are handed to iAddress64.exe.
 set -u
 cd "$(dirname "$0")"
 PORT="${IADDRESS_SERVER_PORT:-8123}"
@@ -9,4 +9,4 @@ server=$!
 trap 'kill $server 2>/dev/null' EXIT
 export IADDRESS_SERVER="http://127.0.0.1:$PORT" IADDRESS_SAS_SERVER="http://127.0.0.1:$PORT/iAddressSAS/" \
        IADDRESS_WL_SERVER="http://127.0.0.1:$PORT/SASWL/" MONO_IOMAP=all
-xvfb-run -a -s "-screen 0 1280x1024x24" mono 006_iAddress/src/bin/Release/iAddress.exe "$@"
+xvfb-run -a -s "-screen 0 1280x1024x24" mono 006_iAddress/src/bin/Release/iAddress64.exe "$@"

@@ -9,7 +9,7 @@ Public Class StartUpTests
 
     Private Shared Function Parse(ParamArray args As String()) As iAddress.Settings
         Dim settings As New iAddress.Settings
-        Dim commandLine As New List(Of String) From {"iAddress.exe"}
+        Dim commandLine As New List(Of String) From {"iAddress64.exe"}
         commandLine.AddRange(args)
         Assert.True(settings.ParseCommandLine(commandLine))
         Return settings
@@ -37,7 +37,7 @@ Public Class StartUpTests
     <Fact>
     Public Sub AnUnknownExistingOutputModeIsAnErrorAndABadOwnerHandleFailsTheParse()
         Assert.Equal(iAddress.Settings.OutputOption.ooFatalError, Parse("-existingoutput=keep").existOutputMode)
-        Dim commandLine As New List(Of String) From {"iAddress.exe", "-ownerhandle=abc"}
+        Dim commandLine As New List(Of String) From {"iAddress64.exe", "-ownerhandle=abc"}
         Assert.False(New iAddress.Settings().ParseCommandLine(commandLine))
     End Sub
 
