@@ -3,6 +3,7 @@
 # Build first (./build.sh). Arguments are handed to iAddress64.exe.
 set -u
 cd "$(dirname "$0")"
+bash .ci/pdf-printer   # the printer's stand-in: the PDF queue, pages in ~/PDF
 PORT="${IADDRESS_SERVER_PORT:-8123}"
 mono stubs/WebServices/bin/Release/WebServices.exe "$PORT" &
 server=$!
