@@ -45,10 +45,13 @@ Partial Friend Class FormStart
             Try
                 dbJob = DBADO.OpenDatabaseSettings
 
-                ' Fills slots 0 to 32, which is 33 jobs, each seeded with the same office values
-                ' read above. This only happens when the settings file exists.
+                ' Fills slots 0 to 32, which is 33 jobs, each seeded with the default company (its
+                ' customer number goes into the saved job) and the office values read above. This only
+                ' happens when the settings file exists.
                 For Ctr = 0 To 32
                     JobFlow(Ctr) = New JobFlowClass(tempState, tempPc, tempSiteNumber, tempTaxRate)
+                    JobFlow(Ctr).company = CType(ImpFile.company.Clone, Customer)
+                    JobFlow(Ctr).mailOnBeHalf = CType(ImpFile.mailOnBeHalf.Clone, Customer)
                     SetReportAndLabelDefaultOptions(JobFlow(Ctr))
                 Next Ctr
                 GetFormUpperLower.SetDefaults()

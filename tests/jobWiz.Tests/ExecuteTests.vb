@@ -5,7 +5,7 @@ Imports W = jobWiz.Tests.WizardDriver
 Public Class ExecuteTests
     <Fact>
     Public Sub WizardWalksItsPagesAndSavesTheJobConfiguration()
-        JobFixture.PrepareSettings()
+        JobFixture.AddCompany(JobFixture.PrepareSettings(), "Maple Mailers", "1234567")
         Dim db As String = JobFixture.CreateJobDatabase(IO.Path.GetTempPath())
         Dim cfg As String = IO.Path.Combine(IO.Path.GetTempPath(), "wizard.cfg")
         If IO.File.Exists(cfg) Then IO.File.Delete(cfg)
@@ -68,7 +68,7 @@ Public Class ExecuteTests
         For Each expected As String In {"JOB_NAME=Spring", "INPUT_FILE=" & db, "ADD_COLUMN=ADD", "CITY_COLUMN=CITY", "PC_COLUMN=PC",
                                         "SORT=Y", "MAIL_TYPE=PERSONALIZED_SPECIAL_HANDLING", "MAIL_SIZE=STANDARD", "CONTAINER_TYPE=LETTERFLATAINER",
                                         "MONOPAL_TYPE=Pallet", "PIECE_WEIGHT=20", "PIECE_THICKNESS=2", "BUNDLE_MAX=50", "CONTAINER_MAX=197",
-                                        "OFFICE_OF_DEPOSIT_PC=K1A0B1", "CORRECT=N", "DOFILTERIZATION=0", "PROVINCEFIELDS='QC'", "FSA FIELDS='K1A','J8Y'", "START=0", "END=0"}
+                                        "OFFICE_OF_DEPOSIT_PC=K1A0B1", "CUSTOMERNAME=Maple Mailers", "CUSTOMERNUMBER=1234567", "MAILONBEHALFNUMBER=1234567", "CORRECT=N", "DOFILTERIZATION=0", "PROVINCEFIELDS='QC'", "FSA FIELDS='K1A','J8Y'", "START=0", "END=0"}
             Assert.Contains(expected, lines)
         Next
         ' The "SAVE ALL" label and report templates chosen on the last screen: files, no printer.

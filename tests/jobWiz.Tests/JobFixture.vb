@@ -16,6 +16,20 @@ Public Module JobFixture
         Return settings
     End Function
 
+    ''' <summary>The user's company as the settings keep it: the default customer (type I) and its Canada Post customer number (type A).</summary>
+    Public Sub AddCompany(settings As String, name As String, number As String)
+        Using cn As New SqliteConnection("Data Source=" & settings)
+            cn.Open()
+            Using cmd As New SqliteCommand("DELETE FROM wlcustomer WHERE wlcustomerid = 5; DELETE FROM wlcustomerlistmailinginfo WHERE wlcustomerid = 5;" &
+                                           "INSERT INTO wlcustomer (wlcustomerid, xcustomerid, type, customername, city, prov, pc, country) VALUES (5, 5, 'I', @n, 'OTTAWA', 'ON', 'K1P 5G4', 'CA');" &
+                                           "INSERT INTO wlcustomerlistmailinginfo (id, wlcustomerid, type, [value]) VALUES (51, 5, 'A', @v)", cn)
+                cmd.Parameters.AddWithValue("@n", name)
+                cmd.Parameters.AddWithValue("@v", number)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     Public Function CreateJobDatabase(folder As String) As String
         Dim file As String = IO.Path.Combine(folder, "job.mdb")
         If IO.File.Exists(file) Then IO.File.Delete(file)
