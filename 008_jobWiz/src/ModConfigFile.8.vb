@@ -155,7 +155,9 @@ Partial Module ModConfigFile
                     Case "JOB_NAME" : JobFlow(index).JOBNAME = value
                     Case "NUMFILES" : JobFlow(index).numFiles = GetAnyShort(value)
                     Case "DONT_EXPAND_FIELDS" : JobFlow(index).jfi(fileIndex).dontExpandFields = GetAnyBoolean(value)
-                    Case "CURRENTABLENAME" : JobFlow(index).jfi(fileIndex).currentTableName = value
+                    Case "CURRENTABLENAME"
+                        JobFlow(index).jfi(fileIndex).currentTableName = value
+                        JobFlow(index).jfi(fileIndex).tableName = value
                     Case "ALL_FIELDS_AS_TEXT" : JobFlow(index).jfi(fileIndex).allFieldsAsText = GetAnyBoolean(value)
                     Case "IS_HEADER_ROW" : JobFlow(index).jfi(fileIndex).isHeaderRow = GetAnyBoolean(value)
                     Case "ADD_COLUMN" : JobFlow(index).jfi(fileIndex).add1Column = value

@@ -63,13 +63,14 @@ Public Class AutomationTests
     ''' <summary>
     ''' A US job as the US Job Wizard saves it (USJob.cfg: the file of a run of the wizard as jobWizUS.Tests
     ''' drives it, with a comma delimited export; its folder and mailing date as $ROOT and $DATE): the US runner
-    ''' (Run_automation_US) imports the job database's table and exports it.
+    ''' (Run_automation_US) imports the job database's table that the .cfg names (the database also holds the wizard's
+    ''' USSORTSUMMARY, listed first) and exports it.
     ''' </summary>
     <Fact>
     Public Sub WizardsUSJobImportsAndExportsTheTable()
         Using c As New SqliteConnection("Data Source=" & Path.Combine(root, "job.mdb"))
             c.Open()
-            Using cmd As New SqliteCommand("CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", c)
+            Using cmd As New SqliteCommand("CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT); CREATE TABLE USSORTSUMMARY (summary MEMO)", c)
                 cmd.ExecuteNonQuery()
                 cmd.CommandText = "INSERT INTO addresses VALUES ('Ann Lee', '1 State St', 'Albany', 'NY', '12207'), ('Bob Ray', '9 Main St', 'Troy', 'NY', '12180')"
                 cmd.ExecuteNonQuery()
