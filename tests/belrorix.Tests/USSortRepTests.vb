@@ -55,6 +55,24 @@ Public Class USSortRepTests
     End Sub
 
     <Fact>
+    Public Sub DoOnlyMailDatOfAPalletSortListsEachTrayInTheContainerQuantityFile()
+        Dim s As USSortOptions = job.Options("LETTER")
+        ' On pallets, the containers' query adds by UNION ALL the pallets that hold no tray.
+        s.Pallets = True
+        Dim e As New EFileOptions With {.Path = Path.Combine(job.MailDatFolder, "pallets.zip"), .HDR_JobId = "JOB2"}
+
+        Assert.True(USSortJob.Within(Function() New USSortRep().DoOnlyMailDat(job.Xml(s, e))))
+
+        Using z = ZipFile.OpenRead(e.Path)
+            Using r As New StreamReader(z.Entries.Single(Function(x) x.Name.EndsWith(".CQT")).Open)
+                Dim records As String() = r.ReadToEnd.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                Assert.Equal(3, records.Length)
+                Assert.All(records, Sub(l) Assert.StartsWith("JOB2", l))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DoShippingServicesOnlyWritesTheManifestOfAParcelJob()
         Dim s As USSortOptions = job.Options("PARCEL")
         s.MailClass = 111 : s.DoShippingServicesFile = True
