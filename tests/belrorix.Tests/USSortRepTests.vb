@@ -43,6 +43,9 @@ Public Class USSortRepTests
         Dim statement = Table("SELECT Description, Data FROM Postage_Statement_Table").Rows.Cast(Of DataRow).ToDictionary(Function(r) r(0).ToString, Function(r) r(1).ToString)
         Assert.Equal("7.00", statement("TOTAL_PIECES"))
         Assert.Equal("3.50", statement("TOTAL_POSTAGE"))
+        ' It is drawn on the background that its layout names, on that background's one page, in centimetres.
+        Assert.Equal("FirstClass2025r2.pdf", Table("SELECT PDF FROM ReportInfo WHERE REPORT = 'Postage_Statement_Table'").Rows(0)(0))
+        Assert.Equal(0L, Table("SELECT count(*) FROM Postage_Statement_Table WHERE pageNumber <> 1 OR xCor > 21.59 OR yCor > 27.94").Rows(0)(0))
         ' Mail.dat: the zip holds the header record of job JOB1 beside the other files.
         Using z = ZipFile.OpenRead(e.Path)
             Dim hdr = z.Entries.Single(Function(x) x.Name.EndsWith(".HDR"))
