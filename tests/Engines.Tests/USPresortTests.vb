@@ -6,7 +6,7 @@ Imports iAddress
 ''' <summary>
 ''' The program's US presort (006 USSort.DoUSSort) on a small job database, through the USPaveCLI stand-in and on to
 ''' 011's reports (USSortRep.Doit); it checks the sort results that the program writes back into the job and the
-''' qualification report and the Mail.dat container summary.
+''' qualification report, the Mail.dat container summary and the postage statement.
 ''' </summary>
 Public Class USPresortTests
 
@@ -14,7 +14,7 @@ Public Class USPresortTests
     Public Sub USSortGroupsPiecesByZipIntoBundlesAndTraysWritesTheResultsBackAndReports()
         Dim zips = {"12345", "54321", "12345", "12345", "54321", "12399", "54321"}
         Dim work = NewJob("create table addlist(iAddressID integer, NAME text, [ADD] text, CITY text, STATE text, ZIP text, ZIP_4 text, DELIVERY_POINT text, CARRIER_ROUTE text, ELOT text, WALK text, BARCODE text, USPS_IMB_SERIAL text, ListOrder integer, PALLET integer, TRAY_NUM integer, BundleNum integer, QUALID integer, BAGBUN text, bundleSortNumber integer, containerSortNumber integer, RATE_CODE text, Rate_Code_Entry_Point text, Rate_Level text, Price double, Piece_Price double, Pound_Price double, Zone text, OEL text, Keyline text, JobDetailsID integer, US_WEIGHT_OZ double, US_THICKNESS_IN double)",
-                          zips.Select(Function(z, i) "insert into addlist(iAddressID, NAME, [ADD], CITY, STATE, ZIP) values (" & (i + 1) & ",'P" & i & "','1 MAIN ST','TOWN','NY','" & z & "')"))
+                          zips.Select(Function(z, i) "insert into addlist(iAddressID, NAME, [ADD], CITY, STATE, ZIP) values (" & (i + 1) & ",'P" & i & "','1 MAIN ST','TOWN','NY','" & z & "')").Append("create table ReportInfo(REPORT text, TITLE text, PDF text)"))
         ' The data folders, as the program's data download leaves them (the US rate tables without rows); the path uses
         ' the program's separator, as CreateXMLforSort expects it.
         Dim root As String = Path.GetDirectoryName(work)
@@ -62,6 +62,14 @@ Public Class USPresortTests
         Assert.Matches("Cumulative Total\s+6\s+1\s+7", qual)
         Using z = ZipFile.OpenRead(mdo.Path)
             Assert.Contains(z.Entries, Function(x) x.Name.EndsWith(".CSM"))
+        End Using
+        ' The postage statement (mnuPostageStatementFax), drawn on the background that its layout names: its text shows the 7 pieces.
+        Dim statement As String = Path.Combine(root, "statement.pdf")
+        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+            Assert.True(CreatePostageFaxReport(db, statement))
+        End Using
+        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & statement & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.Matches("(?m)^\s*7\.00\s*$", pdftotext.StandardOutput.ReadToEnd)
         End Using
     End Sub
 
