@@ -34,12 +34,12 @@ Namespace Global.System.Data.OleDb
             If kind = "" OrElse kind.StartsWith("ms access") Then
                 Return Nothing
             ElseIf kind.StartsWith("text") Then
-                Dim folder = path
+                Dim folder = OleDbConnection.WindowsPath(path)
                 If File.Exists(folder) Then folder = IO.Path.GetDirectoryName(folder)
                 If Not Directory.Exists(folder) Then Throw New OleDbException("'" & path & "' is not a valid path.", Nothing)
                 src = New TextSource(folder)
             ElseIf kind.StartsWith("dbase") Then
-                Dim folder = path
+                Dim folder = OleDbConnection.WindowsPath(path)
                 If File.Exists(folder) Then folder = IO.Path.GetDirectoryName(folder)
                 If Not Directory.Exists(folder) Then Throw New OleDbException("'" & path & "' is not a valid path.", Nothing)
                 src = New DbfSource(folder)
@@ -661,10 +661,11 @@ Namespace Global.System.Data.OleDb
         Private _sheets As List(Of String)
 
         Friend Sub New(file As String)
-            ' The code may pass the workbook without its extension (ACE adds it).
+            ' The code may pass the workbook without its extension (ACE adds it), and in other case.
+            file = OleDbConnection.WindowsPath(file)
             If Not IO.File.Exists(file) Then
                 For Each ext As String In {".xlsx", ".xls", ".xlsb", ".xlsm"}
-                    If IO.File.Exists(file & ext) Then file &= ext : Exit For
+                    If IO.File.Exists(OleDbConnection.WindowsPath(file & ext)) Then file = OleDbConnection.WindowsPath(file & ext) : Exit For
                 Next
             End If
             _file = file

@@ -5,8 +5,9 @@
 ' - an Access source (.mdb/.accdb/.pjf/... as Data Source) is an SQLite file at that path;
 ' - a text (csv/tab/fixed), dBase or Excel source (Extended Properties) is read into an
 '   in-memory SQLite database, table by table as the statements name them (ExternalSources.vb).
-' A Windows path of an Access file that is not found as given is read with "\" as "/" and each
-' part matched without case, as Windows finds it.
+' Every file name handed to SQLite is read as Windows reads it (WindowsPath): "\" as "/", as
+' Mono's MONO_IOMAP maps the program's own file calls, and each part matched without case; so
+' SQLite opens the file that the program made, never a new one with a literal "\" in its name.
 Imports System.Data.Common
 Imports System.IO
 Imports Mono.Data.Sqlite
@@ -135,7 +136,7 @@ Namespace Global.System.Data.OleDb
                 Source = ExternalSource.Create(ext, path)
                 If Source Is Nothing Then
                     If String.IsNullOrWhiteSpace(path) Then Throw New OleDbException("No Data Source in the connection string.", Nothing)
-                    If Not File.Exists(path) Then path = WindowsPath(path)
+                    path = WindowsPath(path)
                     If Not File.Exists(path) Then
                         Throw New OleDbException("Could not find file '" & path & "'.", Nothing)
                     End If
@@ -198,7 +199,7 @@ Namespace Global.System.Data.OleDb
             Dim name As String = Nothing
             If _attached.TryGetValue(path, name) Then Return name
             Dim given = path
-            If Not File.Exists(path) Then path = WindowsPath(path)
+            path = WindowsPath(path)
             If Not File.Exists(path) Then Throw New OleDbException("Could not find file '" & path & "'.", Nothing)
             name = "ext" & (_attached.Count + 1).ToString()
             Using cmd As New SqliteCommand("ATTACH DATABASE @f AS " & name, Inner)
@@ -209,19 +210,24 @@ Namespace Global.System.Data.OleDb
             Return name
         End Function
 
-        ''' <summary>A Windows path ("\" separators, any case) as the file system holds it; unchanged when not found.</summary>
+        ''' <summary>
+        ''' A Windows path as the file system holds it: "\" as "/", and each part that is not found as
+        ''' given matched without case. Parts that do not exist yet keep their names.
+        ''' </summary>
         Friend Shared Function WindowsPath(path As String) As String
-            Dim current As String = If(path.StartsWith("/") OrElse path.StartsWith("\"), "/", ".")
+            If String.IsNullOrEmpty(path) Then Return path
+            Dim current As String = If(path.StartsWith("/") OrElse path.StartsWith("\"), "/", "")
             For Each part As String In path.Replace("\"c, "/"c).Split("/"c)
                 If part = "" Then Continue For
                 Dim candidate As String = IO.Path.Combine(current, part)
-                If Not File.Exists(candidate) AndAlso Not Directory.Exists(candidate) AndAlso Directory.Exists(current) Then
-                    Dim found As String = Directory.GetFileSystemEntries(current).FirstOrDefault(Function(e) IO.Path.GetFileName(e).Equals(part, StringComparison.OrdinalIgnoreCase))
-                    If found IsNot Nothing Then candidate = found
+                Dim folder As String = If(current = "", ".", current)
+                If Not File.Exists(candidate) AndAlso Not Directory.Exists(candidate) AndAlso Directory.Exists(folder) Then
+                    Dim found As String = Directory.GetFileSystemEntries(folder).FirstOrDefault(Function(e) IO.Path.GetFileName(e).Equals(part, StringComparison.OrdinalIgnoreCase))
+                    If found IsNot Nothing Then candidate = IO.Path.Combine(current, IO.Path.GetFileName(found))
                 End If
                 current = candidate
             Next
-            Return If(File.Exists(current), current, path)
+            Return current
         End Function
 
         Private ReadOnly _targets As New Dictionary(Of String, ExternalSource)(StringComparer.OrdinalIgnoreCase)

@@ -54,7 +54,7 @@ Namespace Global.USPaveCLI
 
         ''' <summary>Sorts the job's pieces; "" when the sort is written, else the reason it is not.</summary>
         Friend Function Execute(command As String) As String
-            Dim database As String = XmlValue(command, "database")
+            Dim database As String = XmlValue(command, "database").Replace("\", "/") ' SQLite takes "\" literally; Mono's file calls read it as "/"
             If database = "" OrElse Not IO.File.Exists(database) Then Return "F Job database not found: " & database
             Dim table As String = XmlValue(command, "tablename")
             If table = "" Then table = "addlist"
@@ -217,7 +217,7 @@ Namespace Global.USPaveCLI
 
         ''' <summary>"V" when the sort written into the job database holds together, else the first fault.</summary>
         Friend Function Verify(command As String) As String
-            Dim database As String = XmlValue(command, "database")
+            Dim database As String = XmlValue(command, "database").Replace("\", "/") ' SQLite takes "\" literally; Mono's file calls read it as "/"
             If database = "" OrElse Not IO.File.Exists(database) Then Return "Job database not found: " & database
             Dim table As String = XmlValue(command, "tablename")
             If table = "" Then table = "addlist"
@@ -294,7 +294,7 @@ Namespace Global.USPaveCLI
         Private Shared Function PiecePrice(command As String, mailClass As String, pieceType As String, rate As String, automation As Boolean) As Double
             If mailClass <> "100" Then Return 0
             Dim path As String = XmlValue(command, "USPostagePath")
-            If path <> "" AndAlso Not IO.File.Exists(path) Then path = path.Replace("\", "/")
+            path = path.Replace("\", "/")
             If path = "" OrElse Not IO.File.Exists(path) Then Return 0
             Dim weight As Double = 0
             Double.TryParse(XmlValue(command, "pieceWeight"), weight)
