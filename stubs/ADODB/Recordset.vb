@@ -266,8 +266,9 @@ Namespace ADODB
             Dim s = sql.TrimStart(" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf, "("c).ToUpperInvariant()
             If s.StartsWith("TRANSFORM") OrElse s.StartsWith("PRAGMA") Then Return True
             If Not s.StartsWith("SELECT") Then Return False
-            ' SELECT ... INTO makes a table and returns no rows.
-            Return Not Regex.IsMatch(s, "^SELECT\b[^']*?\bINTO\b\s*[\[\w]", RegexOptions.Singleline) OrElse s.Contains(" INTO @")
+            ' SELECT ... INTO makes a table and returns no rows (an INTO inside a quoted text does not count).
+            s = Regex.Replace(s, "'[^']*'|""[^""]*""", "''")
+            Return Not Regex.IsMatch(s, "^SELECT\b.*?\bINTO\b\s*[\[\w]", RegexOptions.Singleline) OrElse s.Contains(" INTO @")
         End Function
 
         Friend Shared Function FromTable(dt As DataTable, conn As Connection) As Recordset

@@ -4,7 +4,8 @@
 ' ? and @name placeholders bind by position, TOP n becomes LIMIT n, DELETE * FROM, SELECT ... INTO,
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
-' indexes per table), UPDATE a INNER JOIN b ... SET, ORDER BY before UNION, `back-ticks`, True as -1,
+' indexes per table), UPDATE a INNER JOIN b ... SET and UPDATE a, b SET (comma join), + on text,
+' ORDER BY before UNION, `back-ticks`, True as -1,
 ' [MS Access;DATABASE=file].[table] and [;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
 Imports System.Globalization
 Imports System.Text
@@ -266,11 +267,15 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Private Shared Sub ExpressionPass(toks As List(Of Tok), conn As OleDbConnection)
+            InClause(toks)
             Dim first = NextTok(toks, 0)
             Dim head = If(first >= 0, toks(first).Upper(), "")
             For i As Integer = 0 To toks.Count - 1
                 Dim t = toks(i)
                 If t.Kind = K.Op AndAlso t.Text = "&" Then
+                    t.Text = "||"
+                ElseIf t.Kind = K.Op AndAlso t.Text = "+" AndAlso (IsTextLiteral(toks, PrevTok(toks, i - 1)) OrElse IsTextLiteral(toks, NextTok(toks, i + 1))) Then
+                    ' Jet's + joins text ('A' + Mid(x, 2)); SQLite's adds numbers.
                     t.Text = "||"
                 ElseIf t.Kind = K.Brk AndAlso (t.Text.StartsWith("[MS Access;", StringComparison.OrdinalIgnoreCase) OrElse t.Text.StartsWith("[;")) Then
                     ' [MS Access;DATABASE=path;Pwd=...;].[table] or [;DATABASE=path].[table] names a table of another Access file.
@@ -305,6 +310,34 @@ Namespace Global.System.Data.OleDb
             Next
             ResolveTables(toks, conn)
         End Sub
+
+        ''' <summary>
+        ''' Jet's IN clause for a table of another file, [t] IN 'file' ['Excel 12.0 Xml;'], becomes the
+        ''' prefixed name [Excel 12.0 Xml;DATABASE=file].[t] ([;DATABASE=file].[t] for an Access file).
+        ''' </summary>
+        Private Shared Sub InClause(toks As List(Of Tok))
+            For i As Integer = toks.Count - 1 To 0 Step -1
+                If toks(i).Upper() <> "IN" Then Continue For
+                Dim pathAt = NextTok(toks, i + 1)
+                Dim tableAt = PrevTok(toks, i - 1)
+                If pathAt < 0 OrElse toks(pathAt).Kind <> K.Str OrElse tableAt < 0 OrElse (toks(tableAt).Kind <> K.Word AndAlso toks(tableAt).Kind <> K.Brk) Then Continue For
+                Dim kindAt = NextTok(toks, pathAt + 1)
+                Dim unquote = Function(t As Tok) t.Text.Substring(1, t.Text.Length - 2).Replace("''", "'")
+                Dim hasKind = kindAt >= 0 AndAlso toks(kindAt).Kind = K.Str
+                Dim kind = If(hasKind, unquote(toks(kindAt)).TrimEnd(";"c), "")
+                Dim lastAt = If(hasKind, kindAt, pathAt)
+                Dim spec = New Tok(K.Brk, "[" & kind & ";DATABASE=" & unquote(toks(pathAt)) & "]")
+                Dim table = New Tok(K.Brk, Quote(toks(tableAt).Name()))
+                toks.RemoveRange(tableAt, lastAt - tableAt + 1)
+                toks.InsertRange(tableAt, {spec, New Tok(K.Op, "."), table})
+            Next
+        End Sub
+
+        Private Shared Function IsTextLiteral(toks As List(Of Tok), i As Integer) As Boolean
+            If i < 0 OrElse toks(i).Kind <> K.Str Then Return False
+            Dim d As Double
+            Return Not Double.TryParse(toks(i).Name().Trim("'"c), NumberStyles.Float, CultureInfo.InvariantCulture, d)
+        End Function
 
         ''' <summary>
         ''' Table names of a text/dBase/Excel source (the connection's own, or one named with an ISAM
@@ -420,7 +453,11 @@ Namespace Global.System.Data.OleDb
                         result.Add(Join(toks))
                     End If
                 Case "UPDATE"
-                    result.Add(UpdateJoin(toks, w))
+                    If w.Any(Function(x) toks(x).Upper() = "JOIN") Then
+                        result.Add(UpdateJoin(toks, w))
+                    Else
+                        result.Add(CommaUpdate(toks, w))
+                    End If
                 Case Else
                     result.Add(Join(toks))
             End Select
@@ -538,6 +575,41 @@ Namespace Global.System.Data.OleDb
             Dim sb As New StringBuilder("UPDATE " & target & If(alias1 IsNot Nothing, " AS " & alias1, "") & " SET " & Join(setToks) & " FROM " & other & " WHERE (" & cond & ")")
             If whereAt >= 0 Then sb.Append(" AND (" & Join(toks.GetRange(w(whereAt) + 1, toks.Count - w(whereAt) - 1)) & ")")
             Return sb.ToString()
+        End Function
+
+        ''' <summary>
+        ''' Jet's comma join, UPDATE a AS x, b AS y SET x.c = y.d [WHERE w], becomes
+        ''' UPDATE a AS x SET c = y.d FROM b AS y [WHERE w]: the table that the SET names is updated.
+        ''' </summary>
+        Private Shared Function CommaUpdate(toks As List(Of Tok), w As List(Of Integer)) As String
+            Dim setAt = w.FindIndex(Function(x) toks(x).Upper() = "SET")
+            If setAt < 2 Then Return Join(toks)
+            Dim refs As New List(Of List(Of Tok)) From {New List(Of Tok)}
+            For i As Integer = w(1) To w(setAt) - 1
+                If toks(i).Kind = K.Op AndAlso toks(i).Text = "," Then refs.Add(New List(Of Tok)) Else refs(refs.Count - 1).Add(toks(i))
+            Next
+            If refs.Count < 2 Then Return Join(toks)
+            Dim whereAt = w.FindIndex(setAt, Function(x) toks(x).Upper() = "WHERE")
+            Dim setEnd = If(whereAt >= 0, w(whereAt), toks.Count)
+            Dim setToks = toks.GetRange(w(setAt) + 1, setEnd - w(setAt) - 1)
+            ' Each table's name in the statement: its alias, else the table's own name.
+            Dim aliasOf = Function(r As List(Of Tok)) r(Words(r).Last()).Name()
+            Dim first = NextTok(setToks, 0)
+            Dim target = refs(0)
+            If first >= 0 AndAlso first + 1 < setToks.Count AndAlso setToks(first + 1).Text = "." Then
+                target = If(refs.FirstOrDefault(Function(r) aliasOf(r).Equals(setToks(first).Name(), StringComparison.OrdinalIgnoreCase)), target)
+            End If
+            Dim name = aliasOf(target)
+            ' SQLite's SET names the target's columns bare.
+            For s As Integer = 0 To setToks.Count - 3
+                If setToks(s).Name().Equals(name, StringComparison.OrdinalIgnoreCase) AndAlso setToks(s + 1).Text = "." Then
+                    Dim before = PrevTok(setToks, s - 1)
+                    If before < 0 OrElse setToks(before).Text = "," Then setToks(s).Text = "" : setToks(s + 1).Text = ""
+                End If
+            Next
+            refs.Remove(target)
+            Return "UPDATE " & Join(target) & " SET " & Join(setToks) & " FROM " & String.Join(", ", refs.Select(Function(r) Join(r))) &
+                If(whereAt >= 0, " " & Join(toks.GetRange(w(whereAt), toks.Count - w(whereAt))), "")
         End Function
 
         Private Shared Function SelectInto(toks As List(Of Tok), w As List(Of Integer), intoAt As Integer, conn As OleDbConnection) As List(Of String)
