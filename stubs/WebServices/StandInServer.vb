@@ -1,8 +1,8 @@
 ' Stand-in for the program's web services, which can't be reached from here: the account server
 ' (SASWL: sign-in, session, account, subscriptions, settings sync, support e-mail, orders, uploads,
 ' the US correction servlet), the PAF server, the validation web service (HWS: e-mail, phone and
-' international validation), the postal data exchange (PDX, /api/...) and the other services of
-' Constants.vb. One HttpListener on 127.0.0.1;
+' international validation), the postal data exchange (PDX, /api/...), the move-update (NCOA) server
+' and the other services of Constants.vb. One HttpListener on 127.0.0.1;
 ' the program reaches it through IADDRESS_SERVER=http://127.0.0.1:<port> (Constants.vb), each address
 ' keeping its own path. Requests are dispatched on the last segment of the path (the servlet).
 ' Sign-in is a plain stand-in that lets any non-blank user name and password in. Every licence,
@@ -128,6 +128,19 @@ Public Class StandInServer
             Case "ClaimSubscription", "SerialManagement", "SelfOrder", "AccountStatus", "ChargeAccount",
                  "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting"
                 ' (OpenJob, ReserveAccounting: the PCT, DSF2 and demographics jobs open against a subscription.)
+                Return NOT_LICENSED
+            ' The move-update (NCOA) server: no account holds a move-update subscription here.
+            Case "Accounting"
+                ' GetAccountInfo (CA) and GetAccountInfoUS read a first line "ERROR" as no account.
+                Return "ERROR" & vbLf & NOT_LICENSED
+            Case "Report2"
+                ' The activity report reads a reply starting with ERROR as "not registered".
+                Return "ERROR " & NOT_LICENSED
+            Case "CheckUSNCOA"
+                ' Not "PASS": ProcessNCOAUS shows the text after its first character.
+                Return "F" & NOT_LICENSED
+            Case "CloseUSJob"
+                ' Not "PASS": the job's counts are not recorded on the server.
                 Return NOT_LICENSED
             Case "remoteVerificationLogin"
                 Return "User not found"

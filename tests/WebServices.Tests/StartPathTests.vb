@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' The program's start (modStartUp.Main in iAddress.exe, quiet mode) against the stand-in server:
+''' The program's start (modStartUp.Main in iAddress64.exe, quiet mode) against the stand-in server:
 ''' it signs in with the last active user's key and stops on its own "not licensed" path when the
 ''' subscription check is refused.
 ''' </summary>
@@ -12,7 +12,7 @@ Public Class StartPathTests
         LocalServer.SignIn("lastactiveuser")
         Dim received = LocalServer.RequestsDuring(
             Sub()
-                Dim start As New ProcessStartInfo("mono", "iAddress.exe -quiet") With {
+                Dim start As New ProcessStartInfo("mono", "iAddress64.exe -quiet") With {
                     .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False}
                 start.EnvironmentVariables("IADDRESS_SERVER") = LocalServer.Server.Url
                 Using p As Process = Process.Start(start)
