@@ -1,8 +1,8 @@
 ' Stand-in for the program's web services, which can't be reached from here: the account server
 ' (SASWL: sign-in, session, account, subscriptions, settings sync, support e-mail, orders, uploads,
 ' the US correction servlet), the PAF server, the validation web service (HWS: e-mail, phone and
-' international validation), the postal data exchange (PDX, /api/...), the move-update (NCOA) server
-' and the other services of Constants.vb. One HttpListener on 127.0.0.1;
+' international validation), the postal data exchange (PDX, /api/...), the move-update (NCOA) server,
+' the QR campaign service (/Q/...) and the other services of Constants.vb. One HttpListener on 127.0.0.1;
 ' the program reaches it through IADDRESS_SERVER=http://127.0.0.1:<port> (Constants.vb), each address
 ' keeping its own path. Requests are dispatched on the last segment of the path (the servlet).
 ' Sign-in is a plain stand-in that lets any non-blank user name and password in. Every licence,
@@ -84,7 +84,7 @@ Public Class StandInServer
                 body = sr.ReadToEnd()
             End Using
             RaiseEvent Received(ctx.Request.Url.AbsolutePath & "?" & If(body.Length > 0, body, ctx.Request.Url.Query.TrimStart("?"c)))
-            answer = Handle(ctx.Request.Url.AbsolutePath, ctx.Request.Url.Query, body)
+            answer = Handle(ctx.Request.Url.AbsolutePath, ctx.Request.Url.Query, body, ctx.Request.UserAgent)
             If answer Is Nothing Then
                 status = 404
                 answer = ""
@@ -101,7 +101,7 @@ Public Class StandInServer
     End Sub
 
     ' The answer to one request, or Nothing for an unknown servlet.
-    Public Function Handle(ByVal path As String, ByVal query As String, ByVal body As String) As String
+    Public Function Handle(ByVal path As String, ByVal query As String, ByVal body As String, Optional ByVal userAgent As String = "") As String
         Dim servlet As String = path.TrimEnd("/"c)
         servlet = servlet.Substring(servlet.LastIndexOf("/"c) + 1)
         Dim form As NameValueCollection = HttpUtility.ParseQueryString(query.TrimStart("?"c))
@@ -110,6 +110,7 @@ Public Class StandInServer
         End If
 
         If path.StartsWith("/api/") Then Return Pdx(path, body)
+        If path.StartsWith("/Q/") Then Return QR(servlet, form, userAgent)
 
         Select Case servlet
             ' ---- sign-in (account server) ----
@@ -207,6 +208,88 @@ Public Class StandInServer
             End Select
         End SyncLock
         Return Nothing
+    End Function
+
+    ' The QR campaign service (QR_URL, 014_QRC): the campaigns that users create here, and the visits
+    ' that the links of their codes receive (C.QR_URL/Q?c=campaign&a=parameters&u=address id, both ids
+    ' in base 62), counted per address: hits, first visit, device.
+    Private Class QRCampaign
+        Public ID As Integer
+        Public User As String
+        Public Name As String
+        Public Link As String
+        Public Created As DateTime
+        Public ReadOnly Visits As New SortedDictionary(Of Long, Tuple(Of Integer, DateTime, String))
+    End Class
+    Private ReadOnly campaigns As New List(Of QRCampaign)
+
+    Private Function QR(ByVal servlet As String, ByVal form As NameValueCollection, ByVal userAgent As String) As String
+        SyncLock campaigns
+            Dim id As Integer
+            Integer.TryParse(form("campaignID"), id)
+            Dim campaign As QRCampaign = campaigns.FirstOrDefault(Function(c) c.ID = id)
+            Select Case servlet
+                Case "QRCreateCampaign"
+                    ' The new campaign's number (modQR.CreateCampaign reads any other reply as the failure).
+                    If String.IsNullOrWhiteSpace(form("urlLink")) Then Return "The campaign needs a URL."
+                    campaign = New QRCampaign With {.ID = campaigns.Count + 1, .User = form("user"), .Name = form("userDefinedID"), .Link = form("urlLink"), .Created = Now}
+                    campaigns.Add(campaign)
+                    Return CStr(campaign.ID)
+                Case "QRUpdateCampaign"
+                    ' "" is success (FormQRCCreate shows any other reply).
+                    If campaign Is Nothing Then Return "No campaign " & form("campaignID") & "."
+                    campaign.Link = form("urlLink")
+                    Return ""
+                Case "QRCampaignInfo"
+                    ' "name|link", the link URL-encoded.
+                    If campaign Is Nothing Then Return ""
+                    Return campaign.Name & "|" & HttpUtility.UrlEncode(campaign.Link)
+                Case "QRCReport"
+                    ' One "address id,hits,'first visit','device'|" for each address whose code was visited.
+                    If campaign Is Nothing Then Return ""
+                    Return String.Concat(campaign.Visits.Select(Function(v) v.Key & "," & v.Value.Item1 & ",'" & v.Value.Item2.ToString("yyyy-MM-dd HH:mm:ss") & "','" & v.Value.Item3 & "'|"))
+                Case "QRCReportDump"
+                    ' The user's campaigns, "id,name,link,created|" (name and link URL-encoded), by name and age.
+                    Dim since As DateTime = DateTime.MinValue
+                    DateTime.TryParse(form("datetime"), since)
+                    Return String.Concat(campaigns.Where(Function(c) c.User = form("user") AndAlso (String.IsNullOrEmpty(form("userID")) OrElse c.Name = form("userID")) AndAlso c.Created >= since).
+                        Select(Function(c) c.ID & "," & HttpUtility.UrlEncode(c.Name) & "," & HttpUtility.UrlEncode(c.Link) & "," & c.Created.ToString("yyyy-MM-dd") & "|"))
+                Case "Q"
+                    ' A visit of a code's link: counted, then sent on to the campaign's page with its parameters.
+                    campaign = campaigns.FirstOrDefault(Function(c) c.ID = Base62(form("c")))
+                    If campaign Is Nothing Then Return Nothing
+                    Dim address As Long = Base62(form("u"))
+                    Dim seen As Tuple(Of Integer, DateTime, String) = Nothing
+                    If campaign.Visits.TryGetValue(address, seen) Then
+                        campaign.Visits(address) = Tuple.Create(seen.Item1 + 1, seen.Item2, seen.Item3)
+                    Else
+                        campaign.Visits(address) = Tuple.Create(1, Now, Device(userAgent))
+                    End If
+                    Dim target As String = HttpUtility.HtmlAttributeEncode(campaign.Link & form("a"))
+                    Return "<html><head><meta http-equiv=""refresh"" content=""0;url=" & target & """></head><body><a href=""" & target & """>" & target & "</a></body></html>"
+            End Select
+        End SyncLock
+        Return Nothing
+    End Function
+
+    ' A base-62 number as modStandardUtils.Base62Encode writes it (0-9, A-Z, a-z); -1 when it is not one.
+    Private Shared Function Base62(ByVal text As String) As Long
+        Const digits As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz"
+        If String.IsNullOrEmpty(text) Then Return -1
+        Dim n As Long = 0
+        For Each ch As Char In text
+            If digits.IndexOf(ch) < 0 Then Return -1
+            n = n * 62 + digits.IndexOf(ch)
+        Next
+        Return n
+    End Function
+
+    ' The kind of device that a browser's User-Agent names.
+    Private Shared Function Device(ByVal userAgent As String) As String
+        For Each name As String In {"iPhone", "iPad", "Android", "Windows", "Macintosh", "Linux"}
+            If If(userAgent, "").IndexOf(name, StringComparison.OrdinalIgnoreCase) >= 0 Then Return name
+        Next
+        Return "Other"
     End Function
 
     Private Shared Function FormPart(ByVal body As String, ByVal name As String) As String
