@@ -177,6 +177,9 @@ Module modNCOAConstants
         End If
     End Function
     Public Function HTTPPATH() As String
+        ' IADDRESS_SERVER, which points the move-update servers at one server of this machine (Constants.vb), gives the scheme too.
+        Dim localServer As String = Environment.GetEnvironmentVariable("IADDRESS_SERVER")
+        If Not String.IsNullOrWhiteSpace(localServer) Then Return New Uri(localServer).Scheme & "://"
         ' Outside production the prefix is always plain http, whatever the SSL setting says.
         If C.isProduction() = False Then
             HTTPPATH = "http://"
