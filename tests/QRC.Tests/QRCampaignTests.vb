@@ -5,15 +5,16 @@ Imports Xunit
 
 ''' <summary>
 ''' The QR campaign jobs as the program runs them through QRC.Controller, on a small job database
-''' (an SQLite file at the .accdb path, as the OleDb stand-in reads it) and against a stand-in of
-''' the QR service on 127.0.0.1, reached through the IADDRESS_SERVER setting.
+''' (an SQLite file at the .accdb path, as the OleDb stand-in reads it) and against the program's
+''' web-services stand-in (stubs/WebServices) on 127.0.0.1, reached through the IADDRESS_SERVER setting.
 ''' </summary>
 Public Class QRCampaignTests
     Implements IDisposable
 
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "qrc_" & Guid.NewGuid.ToString("N"))
     Private ReadOnly dbPath As String
-    Private ReadOnly service As New QRServiceStandIn()
+    Private ReadOnly server As New WebServices.StandInServer()
+    Private ReadOnly requests As New List(Of String)
 
     Public Sub New()
         Directory.CreateDirectory(dir)
@@ -28,14 +29,20 @@ Public Class QRCampaignTests
                 cmd.ExecuteNonQuery()
             End Using
         End Using
-        Environment.SetEnvironmentVariable("IADDRESS_SERVER", service.Server)
+        AddHandler server.Received, Sub(r)
+                                        SyncLock requests
+                                            requests.Add(r)
+                                        End SyncLock
+                                    End Sub
+        server.Start(0)
+        Environment.SetEnvironmentVariable("IADDRESS_SERVER", server.Url)
         ' The campaign calls post the signed-in user's credentials, kept in the registry at sign-in.
         Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Flagship\iAddress\Registration").
             SetValue("loggedInKey", ("tester" & ChrW(0) & "secret").EncryptCipher())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        service.Dispose()
+        server.Dispose()
     End Sub
 
     Private Function Scalar(sql As String) As Object
@@ -56,11 +63,11 @@ Public Class QRCampaignTests
 
         Dim id = ctl.RunAutomation(dbPath, 0, "SPRING", "example.org/offer", "src=[CITY]", True, "mail", folder)
 
-        Assert.Equal(4242, id)
-        Assert.Contains("userDefinedID=SPRING", service.Requests("QRCreateCampaign"))
+        Assert.Equal(1, id)
+        Assert.Contains(requests, Function(r) r.StartsWith("/Q/QRCreateCampaign?") AndAlso r.Contains("userDefinedID=SPRING") AndAlso r.Contains("user=tester"))
         Assert.Equal(3, Directory.GetFiles(folder, "mail*.png").Length)
         Dim stored = CStr(Scalar("SELECT QR_Code FROM ADDLIST WHERE iAddressID = 2"))
-        Assert.StartsWith(service.Url & "/Q?c=", stored)
+        Assert.StartsWith(server.Url & "/Q/Q?c=1&", stored)
         Assert.Contains("src%3dBOISE", stored)
         Using bmp As New Drawing.Bitmap(Path.Combine(folder, "mail00000002.png"))
             Dim reader As New ZXing.BarcodeReader()
@@ -71,8 +78,14 @@ Public Class QRCampaignTests
     <Fact>
     Public Sub CampaignReportPdfHoldsTheCampaignRows()
         Dim ctl As New Controller()
-        ctl.LoadQRCTable(dbPath, 4242)
+        Dim id = ctl.RunAutomation(dbPath, 0, "FALL", "example.org/fall", "", False, "", "")
+        ' Two of the three codes scanned, one of them twice.
+        For Each u In {1, 3, 3}
+            Visit(CStr(Scalar("SELECT QR_Code FROM ADDLIST WHERE iAddressID = " & u)))
+        Next
+        ctl.LoadQRCTable(dbPath, id)
         Assert.Equal(2L, Scalar("SELECT count(*) FROM QRResponse"))
+        Assert.Equal(2L, Scalar("SELECT hitRate FROM QRResponse WHERE id = 3"))
 
         Dim reports As New List(Of QRReport) From {
             New QRReport With {.ReportName = "Full Response Rate", .ReportSQL = "select count(*) as cnt from QRResponse"}}
@@ -92,43 +105,12 @@ Public Class QRCampaignTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Stand-in of the QR campaign service: a new campaign gets id 4242, a report gives two
-    ''' responses in the "id,hits,'date','device'|" form that the code parses.
-    ''' </summary>
-    Private Class QRServiceStandIn
-        Implements IDisposable
-        Private ReadOnly listener As New HttpListener()
-        Public ReadOnly Requests As New Dictionary(Of String, String)
-        Public ReadOnly Server As String
-        Public ReadOnly Url As String
-
-        Public Sub New()
-            Dim port = New Random().Next(20000, 40000)
-            Server = "http://127.0.0.1:" & port
-            Url = Server & "/Q"
-            listener.Prefixes.Add(Url & "/")
-            listener.Start()
-            listener.BeginGetContext(AddressOf Answer, Nothing)
-        End Sub
-
-        Private Sub Answer(ar As IAsyncResult)
-            If Not listener.IsListening Then Return
-            Dim ctx = listener.EndGetContext(ar)
-            listener.BeginGetContext(AddressOf Answer, Nothing)
-            Dim servlet = ctx.Request.Url.Segments.Last()
-            Using sr As New StreamReader(ctx.Request.InputStream)
-                Requests(servlet) = WebUtility.UrlDecode(sr.ReadToEnd())
-            End Using
-            Dim reply = If(servlet = "QRCreateCampaign", "4242", If(servlet = "QRCReport", "1,3,'2026-01-05','iPhone'|2,1,'2026-01-06','Android'|", ""))
-            Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
-            ctx.Response.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            listener.Close()
-        End Sub
-    End Class
+    ' A page fetched as a phone's browser fetches the code's link.
+    Private Shared Function Visit(url As String) As String
+        Using wc As New WebClient()
+            wc.Headers.Add("User-Agent", "Mozilla/5.0 (iPhone)")
+            Return wc.DownloadString(url)
+        End Using
+    End Function
 
 End Class
