@@ -171,7 +171,7 @@ Public Class WinRegistry
         ' subfolder. If the file already exists it is the only source and the registry is not read
         ' at all. The registry is copied in only when the file is missing, and the result is
         ' written out straight away.
-        regFilePath = AddDirSep(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)) & "iAddress" & Path.DirectorySeparatorChar & REGCACHED
+        regFilePath = GetAppDataLocaliAddress() & REGCACHED
         CacheRegistry.Clear()
         If File.Exists(regFilePath) Then
             ReadFileIntoCache(regFilePath)
