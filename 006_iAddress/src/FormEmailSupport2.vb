@@ -574,9 +574,11 @@ Friend Class FormEmailSupport2
         Dim zipFileInTemp As String
 
         SendMail_Status(Lt("Zipping Files"))
-        emailFileInTemp = GenerateUniqueFileInTempFolder(Le("email"), Le(".txt"))
+        ' The message as MoveEmailToTemp wrote it, and the zip where UploadFile reads it: both in
+        ' the work folder.
+        emailFileInTemp = GetWorkPath(Le("email.txt"))
         versionFileInTemp = GenerateUniqueFileInTempFolder(Le("version"), Le(".csv"))
-        zipFileInTemp = GenerateUniqueFileInTempFolder(mail.FromDisplayName, Le(".zip"))
+        zipFileInTemp = GetWorkPath(mail.FromDisplayName & Le(".zip"))
 
         SendMail_Status(Lt("Zipping Email Contents"))
         ' ZipArchiveMode.Create throws if the target file already exists, so any leftover is

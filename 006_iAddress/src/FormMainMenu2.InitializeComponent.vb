@@ -298,6 +298,14 @@ Partial Class FormMainMenu2
         Me.lblCopyright.AutoSize = False
         Me.lblCopyright.Height = 40
         '
+        'tmrTimeout: the session keep-alive, once a minute
+        '
+        Me.tmrTimeout.Interval = 60000
+        '
+        'NewsTimer: the news feed is read again every hour
+        '
+        Me.NewsTimer.Interval = 3600000
+        '
         'LeftVMenu
         '
         Me.LeftVMenu.Name = "LeftVMenu"

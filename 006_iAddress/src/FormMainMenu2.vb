@@ -76,12 +76,11 @@ Partial Class FormMainMenu2
 
     Private USPostal As USAZip4
     ''' <summary>
-    ''' DateTime is a value type, so until these two are set they hold DateTime.MinValue rather than
-    ''' Nothing. Taking Now minus an unset value gives a very large span, which makes any
-    ''' elapsed-time test pass at once.
+    ''' The sign-in and last-activity times of the keep-alive (DoTickCheck). The window is made right
+    ''' after the sign-in, so both start then; lastLogin is set again after each sign-in of the tick.
     ''' </summary>
-    Private lastLogin As DateTime
-    Private lastActive As DateTime
+    Private lastLogin As DateTime = Date.Now()
+    Private lastActive As DateTime = Date.Now()
 
     ''' <summary>
     ''' These path fields start as Nothing, not as empty strings. Use String.IsNullOrEmpty to test

@@ -91,7 +91,7 @@ Public MustInherit Class MenuJob
         Return Nothing
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         ImpFile.CloseADO()
         ImpFile.jobLoaded = False
         ImpFile.currentCountryMode = String.Empty

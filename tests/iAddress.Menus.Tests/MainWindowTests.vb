@@ -1,0 +1,103 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports iAddress
+Imports Xunit
+
+''' <summary>
+''' The main window as the program opens it behind the licence gate for a signed-in new user (a
+''' fresh registry: no check for updates recorded yet), its keep-alive and its e-mail support, with
+''' the program's web services pointed at the stand-in server of stubs/WebServices.
+''' </summary>
+Public Class MainWindowTests
+    Inherits MenuJob
+
+    Private ReadOnly server As New WebServices.StandInServer()
+    Private ReadOnly received As New List(Of String)
+    Private ReadOnly services As Constants = C
+    Private ReadOnly serverSetting As String = Environment.GetEnvironmentVariable("IADDRESS_SERVER")
+
+    Public Sub New()
+        server.Start(0)
+        AddHandler server.Received, Sub(r)
+                                        SyncLock received
+                                            received.Add(r)
+                                        End SyncLock
+                                    End Sub
+        Environment.SetEnvironmentVariable("IADDRESS_SERVER", server.Url)
+        C = New Constants()
+        ' Signed in as FormLogin leaves it: the user's key and the session's id.
+        SaveLoggedInUserKey(EncryptCipher("tester@example.org" & ChrW(0) & "secret"))
+        iAddSettings.GeneratedSessionID = "session1"
+    End Sub
+
+    <Fact>
+    Public Sub TheMainWindowOpensForANewUserAndKeepsTheSessionAlive()
+        Dim main As FormMainMenu2 = GetFormMainMenu()
+        Dim startScreen As Boolean = False
+        Script = Function(f)
+                     If TypeOf f IsNot FormStartupScreen2 Then Return False
+                     startScreen = True
+                     f.Close()
+                     Return True
+                 End Function
+        ' Load runs the start-up checks (FormCheckUpdates), Shown the start screen.
+        Answering(Sub()
+                      main.Show()
+                      Dim until As Date = Now.AddSeconds(60)
+                      While Not startScreen AndAlso Now < until
+                          Application.DoEvents()
+                      End While
+                  End Sub)
+        Try
+            Assert.True(startScreen)
+            Assert.True(main.Visible AndAlso Not main.IsDisposed)
+            Assert.True(main.NewsTimer.Enabled AndAlso main.tmrTimeout.Enabled)
+
+            ' The keep-alive's tick checks the session with the server.
+            received.Clear()
+            Answering(Sub() GetType(FormMainMenu2).GetMethod("TmrTimeout_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {main.tmrTimeout, EventArgs.Empty}))
+            Assert.Equal("/SASWL/SessionManagerDesktop?action=COMPARE&user=tester%40example.org&sessionid=session1", received.Single())
+            Assert.True(main.tmrTimeout.Enabled)
+            Assert.Empty(Messages)
+        Finally
+            main.NewsTimer.Enabled = False
+            main.tmrTimeout.Enabled = False
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpEmailSupportSendsTheMessageAndTheSettingsToTheServer()
+        ' The settings database, as Sub Main makes it on a first start.
+        Using env As New Envset(GetSettingsFile())
+            env.CheckForUpdates()
+        End Using
+        Dim sent As Boolean = False
+        Script = Function(f)
+                     Dim support = TryCast(f, FormEmailSupport2)
+                     If support Is Nothing OrElse sent Then Return False
+                     sent = True
+                     support.txtFrom.Text = "tester@example.org"
+                     support.txtSubject.Text = "Labels"
+                     support.txtBody.Text = "The labels print twice."
+                     support.BeginInvoke(New Action(AddressOf support.cmdEE.PerformClick))
+                     Return True
+                 End Function
+        Click(GetFormMainMenu().mnuEmailSupport)
+
+        ' The message in the form's fields and in the zip's email.txt, with the settings database.
+        Dim mail As String = received.Single(Function(r) r.StartsWith("/SASWL/EmailSupport?"))
+        Assert.Contains("The labels print twice.", mail)
+        Assert.Contains("email.txt", mail)
+        Assert.Contains(Path.GetFileName(GetSettingsFile()), mail)
+        Assert.Empty(Messages)
+    End Sub
+
+    Public Overrides Sub Dispose()
+        C = services
+        Environment.SetEnvironmentVariable("IADDRESS_SERVER", serverSetting)
+        server.Dispose()
+        MyBase.Dispose()
+    End Sub
+
+End Class
