@@ -68,7 +68,7 @@ Friend Class FormBagBunReport2
         Dim prnObject As New OBJPrinter
         Dim prnParam As New OBJPrinterParam
         Dim VariableY As Double, innerY As Double      ' VariableY is used for tracking Y axis
-        prnParam.objType = OBJPrinter.PICTURE_PRINTER
+        prnParam.objType = OBJPrinter.GRAPHICS_PRINTER
         prnObject.Constructor(prnParam)
         prnObject.SetScaleMode(0)
         prnObject.SetRealObject(args.Graphics)
@@ -80,7 +80,10 @@ Friend Class FormBagBunReport2
         ' Each page starts two line heights down and takes lines until the next would pass the
         ' visible height. For example, with a line height of 15 and a height of 1000, innerY runs
         ' 30, 45, ... 990, which is 65 lines.
-        Do While innerY < args.Graphics.VisibleClipBounds.Height And printCurrentLine < printList.Length
+        ' Mono's printer Graphics has an empty visible clip: the page's height stands for it there.
+        Dim pageHeight As Single = args.Graphics.VisibleClipBounds.Height
+        If pageHeight = 0 Then pageHeight = args.PageBounds.Height
+        Do While innerY < pageHeight And printCurrentLine < printList.Length
             prnObject.PrintText(printList(printCurrentLine), 25, -1)
             printCurrentLine += 1
             innerY += VariableY

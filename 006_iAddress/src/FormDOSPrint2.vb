@@ -221,7 +221,7 @@ Partial Friend Class FormDOSPrint2
         Dim strDel As String = ""
         Dim streamWriter As StreamWriter = Nothing
         Dim portText As String = ""
-        Dim winClass As New Management.ManagementClass("Win32_Printer")
+        Dim winClass As Management.ManagementClass
         Dim winObj As Management.ManagementObject
 
         SaveFormOptions()
@@ -230,14 +230,18 @@ Partial Friend Class FormDOSPrint2
 
         Try
 
-            ' portText stays empty if WMI has no printer with the selected name.
-            For Each winObj In winClass.GetInstances()
+            ' portText stays empty if WMI has no printer with the selected name, and off Windows,
+            ' which has no WMI: the labels then go to the printer's queue.
+            If Environment.OSVersion.Platform <> PlatformID.Unix Then
+                winClass = New Management.ManagementClass("Win32_Printer")
+                For Each winObj In winClass.GetInstances()
 
-                If CStr(winObj.Item("name")).Equals(lstPrinters.SelectedItem) Then
-                    portText = winObj.Item("PortName").ToString()
-                    Exit For
-                End If
-            Next
+                    If CStr(winObj.Item("name")).Equals(lstPrinters.SelectedItem) Then
+                        portText = winObj.Item("PortName").ToString()
+                        Exit For
+                    End If
+                Next
+            End If
 
             INDICATORS(True, False, True, Lt("DOS Printing"), 0)
 
@@ -604,7 +608,7 @@ Partial Friend Class FormDOSPrint2
 
         portText = ""
 
-        Dim winClass As New Management.ManagementClass("Win32_Printer")
+        Dim winClass As Management.ManagementClass
         Dim winObj As Management.ManagementObject
 
         Try

@@ -690,7 +690,9 @@ Partial Friend Class FormWindowsLabels2
 
         indexMax = 1
         namePos = 0
-        oppositeText = windowsPrintOptions.TextBox(textBoxIndex).labelTemplate
+        ' The rows are split on CR LF; a template written with Mono's line break (LF alone) gets
+        ' CR LF too.
+        oppositeText = Replace(Replace(windowsPrintOptions.TextBox(textBoxIndex).labelTemplate, vbCrLf, vbLf), vbLf, vbCrLf)
         WindowsClearLabel(labelArray, size_Renamed)
 
 

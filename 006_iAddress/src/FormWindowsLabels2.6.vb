@@ -184,6 +184,11 @@ Partial Friend Class FormWindowsLabels2
 
     Private Sub displayPageView(recordId As Integer)
 
+        ' A form that loaded no records (no printer) has no sheet to draw either.
+        If dt Is Nothing Then
+            Exit Sub
+        End If
+
         Dim XXX As Double, YYY As Double
         ' First record on the page that holds recordId. With 30 labels per page and recordId 47,
         ' Floor(47 / 30) = 1, so i = 30.
@@ -191,10 +196,6 @@ Partial Friend Class FormWindowsLabels2
         Dim r As Integer, c As Integer
         Dim labelLeft As Single, labelTop As Single
         Dim snapShotLeft As Single, snapShotTop As Single, oldLabelHeight As Single, oldLabelWidth As Single
-
-        If dt Is Nothing Then
-            Exit Sub
-        End If
 
         ' "150%" gives 1.5. Empty or unreadable zoom text gives 0, which is then treated as 100%.
         Dim labelZoomFactor As Single = GetAnySingle(Trim(Replace(cmbZoom.Text, "%", "", , , CompareMethod.Text))) / 100.0!

@@ -192,7 +192,7 @@ Friend Class FormWindowsPrint2
         End If
 
         ' The printer's DPI converts the label form's offsets and sizes to pixels before printing.
-        Using gr As Graphics = documentPrinter.PrinterSettings.CreateMeasurementGraphics()
+        Using gr As Graphics = MeasurementGraphics(documentPrinter.PrinterSettings)
             With windowsPrintOptions.LabelForm
                 numDown = .LabelsDown
                 numAcross = .LabelsAcross

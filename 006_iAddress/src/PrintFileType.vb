@@ -51,7 +51,7 @@ Public Class PrintFileType
         ' When the name is not a valid printer, the previous Graphics is kept. Hdc then still
         ' refers to the earlier printer.
         If pd.PrinterSettings.IsValid Then
-            _graphics = pd.PrinterSettings.CreateMeasurementGraphics
+            _graphics = MeasurementGraphics(pd.PrinterSettings)
         End If
     End Sub
 

@@ -107,6 +107,17 @@ Module modPrinting
     Function AnyPrinterExists() As Boolean
         Return (PrinterSettings.InstalledPrinters.Count > 0)
     End Function
+    ''' <summary>
+    ''' The printer's measurement Graphics. Mono makes none (NotImplementedException): the screen's
+    ''' then, as the printer's page is laid out in hundredths of an inch whatever its resolution.
+    ''' </summary>
+    Function MeasurementGraphics(ByVal settings As PrinterSettings) As Graphics
+        Try
+            Return settings.CreateMeasurementGraphics()
+        Catch ex As NotImplementedException
+            Return Graphics.FromImage(New Bitmap(1, 1))
+        End Try
+    End Function
     Function DoesPrinterExist(ByRef printerName As String) As Boolean
         ' An empty name throws as well, not only Nothing.
         If String.IsNullOrEmpty(printerName) Then

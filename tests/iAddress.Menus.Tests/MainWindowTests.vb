@@ -68,10 +68,6 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub HelpEmailSupportSendsTheMessageAndTheSettingsToTheServer()
-        ' The settings database, as Sub Main makes it on a first start.
-        Using env As New Envset(GetSettingsFile())
-            env.CheckForUpdates()
-        End Using
         Dim sent As Boolean = False
         Script = Function(f)
                      Dim support = TryCast(f, FormEmailSupport2)

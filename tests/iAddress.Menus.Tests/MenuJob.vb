@@ -18,7 +18,10 @@ Public MustInherit Class MenuJob
 
     Protected Sub New()
         Directory.CreateDirectory(Root)
-        ' What Sub Main sets up before the sign-in: the theme and the captions' language.
+        ' What Sub Main sets up before the sign-in: the settings database, the theme and the captions' language.
+        Using env As New Envset(GetSettingsFile())
+            env.CheckForUpdates()
+        End Using
         If CurrentTheme Is Nothing Then
             CurrentTheme = New Theme(GetAnyInteger(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Templates", "LastTheme", String.Empty, False)))
             InitInternationalization()
@@ -92,9 +95,12 @@ Public MustInherit Class MenuJob
     End Function
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        ' The next test makes its own main window: this one keeps the menu state that its jobs left.
+        GetFormMainMenu().Dispose()
         ImpFile.CloseADO()
         ImpFile.jobLoaded = False
         ImpFile.currentCountryMode = String.Empty
+        ImpFile.QRCampaignID = 0
         Try
             Directory.Delete(Root, True)
         Catch ex As IOException

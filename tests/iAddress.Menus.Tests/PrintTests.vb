@@ -1,0 +1,139 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports iAddress
+Imports Xunit
+
+''' <summary>
+''' Printing from the main window's menus on the printer's stand-in, the default PDF queue, whose
+''' pages come out as PDF files in the printing account's home folder (~/PDF): the list's Windows
+''' labels and DOS labels, and the Canadian sort's reports.
+''' </summary>
+Public Class PrintTests
+    Inherits MenuJob
+
+    Private Const AddList As String = "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [LISTORDER] integer, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), [BAGBUN] varchar(20), [DMC] varchar(20), [Valid] varchar(1))"
+    Private Const Ella As String = "INSERT INTO addlist ([LISTORDER],[NAME1],[ADD],[ADD2],[CITY],[PROV],[PC],[Valid]) VALUES (1,'ELLA FOX','500 BANK ST','','OTTAWA','ON','K2P 1Y6','V')"
+    Private Const Guy As String = "INSERT INTO addlist ([LISTORDER],[NAME1],[ADD],[ADD2],[CITY],[PROV],[PC],[Valid]) VALUES (2,'GUY ROY','31 RUE KING','APP 4','SHERBROOKE','QC','J1H 1N9','V')"
+
+    ''' <summary>The folder of the printed pages: PDF in the home folder of the account (not $HOME).</summary>
+    Private Shared ReadOnly Pages As String = Path.Combine(File.ReadLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5), "PDF")
+
+    Public Sub New()
+        ' The data files as the build ships them beside the program, in the data folder: the label
+        ' sheets and the Canadian prices.
+        For Each f As String In {LASER_FORMS_DATABASE, "dmdsm.mdb"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", f), Path.Combine(GetDataPath(), f), True)
+        Next
+    End Sub
+
+    ''' <summary>The text of each print job that the job makes (as many as expected), read back with pdftotext.</summary>
+    Private Function Printed(expected As Integer, job As Action) As List(Of String)
+        Dim before As New HashSet(Of String)(If(Directory.Exists(Pages), Directory.GetFiles(Pages, "*.pdf"), {}))
+        job()
+        Dim made As String() = {}
+        Dim until As Date = Now.AddSeconds(30)
+        While made.Length < expected AndAlso Now < until
+            Threading.Thread.Sleep(500)
+            made = If(Directory.Exists(Pages), Directory.GetFiles(Pages, "*.pdf").Where(Function(f) Not before.Contains(f)).ToArray(), {})
+        End While
+        ' The queue writes its file in one go once the job is done.
+        Threading.Thread.Sleep(1000)
+        Dim texts As New List(Of String)
+        For Each pdf As String In made
+            Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                texts.Add(pdftotext.StandardOutput.ReadToEnd())
+                pdftotext.WaitForExit()
+            End Using
+            File.Delete(pdf)
+        Next
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub WindowsLabelsPrintTheRecordsNamesAndAddresses()
+        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
+        ' The labels' form prints once its Load has drawn the first page, the printing form prints
+        ' all records; the labels' form is closed when that is done.
+        Dim started As Boolean = False
+        Dim clicked As New HashSet(Of Form)
+        Dim seen As New HashSet(Of Form)
+        Script = Function(f)
+                     Dim labels = TryCast(f, FormWindowsLabels2)
+                     If labels IsNot Nothing Then
+                         If seen.Add(labels) OrElse CBool(GetType(FormWindowsLabels2).GetField("formLoading", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(labels)) Then
+                         ElseIf Not started Then
+                             started = True
+                             labels.BeginInvoke(New Action(AddressOf labels.cmdPrint.PerformClick))
+                         ElseIf clicked.Count > 0 AndAlso Not clicked.First.Visible Then
+                             labels.Close()
+                         End If
+                         Return True
+                     End If
+                     Dim print = TryCast(f, FormWindowsPrint2)
+                     If print Is Nothing OrElse Not clicked.Add(print) Then Return print IsNot Nothing
+                     print.BeginInvoke(New Action(AddressOf print.cmdPrint.PerformClick))
+                     Return True
+                 End Function
+        Dim text As String = Printed(1, Sub() Click(main.mnuWindowsPrint)).Single()
+
+        ' Both records on the first sheet, each on its lines.
+        Assert.Matches("ELLA FOX +GUY ROY\s+500 BANK ST +31 RUE KING\s+OTTAWA ON K2P 1Y6 +APP 4\s+SHERBROOKE QC J1H 1N9", text)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub DosLabelsSavedToAFileHoldTheRecords()
+        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
+        ' The labels' form prints; the printer's form saves the labels to the file that its dialog gets.
+        Dim clicked As New List(Of Form)
+        Script = Function(f)
+                     If clicked.Contains(f) Then
+                         If TypeOf f Is FormDOSLabels2 AndAlso clicked.Count > 1 AndAlso Not clicked.Last.Visible Then f.Close()
+                         Return True
+                     End If
+                     clicked.Add(f)
+                     Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
+                     f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
+                     Return True
+                 End Function
+        Dim labels As String = Path.Combine(Root, "labels.txt")
+        Paths.Enqueue(labels)
+        Click(main.mnuDOSPrint)
+
+        Dim text As String = File.ReadAllText(labels)
+        Assert.Contains("ELLA FOX" & Environment.NewLine & "500 BANK ST" & Environment.NewLine & "OTTAWA ON  K2P 1Y6", text)
+        Assert.Contains("SHERBROOKE QC  J1H 1N9", text)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub PresortPrintAllReportsPrintsTheCanadianSortsReports()
+        ' One container of one bundle on one pallet, as the Canadian sort leaves them in the job file.
+        Dim main = OpenJob("CA_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [PC] varchar(7))",
+            "create table BUNDLE(MONOPAL int, CONTAIN int, bundle int, unique_bundle int PRIMARY KEY, [count] int, THICKNESS double, BUNTYPE varchar(10), WALK varchar(4), PC varchar(6), CITY varchar(60), PROV varchar(2), DFN varchar(28), RATE_CODE char(1), SERV_DESCRIPT varchar(5), SERVICE_OPTION varchar(60), LINE1 varchar(60), LINE2 varchar(60), BAGBUN varchar(60), restructure int)",
+            "insert into BUNDLE values ('1','1','1','1','12','60','LCD','','M5V2T6','TORONTO','ON','STN A','1','LCD','Letter Carrier Direct','','','','0')",
+            "create table BAG (CONTAIN int, MONOPAL int, FieldType varchar(10), PROV varchar(20), PC varchar(6), line1 varchar(60), line2 varchar(60), line3 varchar(60), TotalBundle int, TotalPieces int, TotalWeight double, percentFull double, Mailing int, DepositDate datetime, Sequence int, BARCODE varchar(29),ServiceOptionEN varchar(60), ServiceOptionFR varchar(60), DEPOTPC varchar(6), BARCODE2D varchar(64), FIRSTPC varchar(6), LASTPC varchar(6))",
+            "insert into BAG values ('1','1','LCD','ON','M5V1J0','TORONTO STN A','TORONTO ON','','1','12','0.6','40','1','2026-12-15','1','0000123456789012345678901','Letter Carrier Direct','Facteur direct','M5V1J0','0000123456789012345678901','M4C1A1','M5V2T6')",
+            "create table PALLET(MONOPAL int, FieldType varchar(10), Prov varchar(20), PC varchar(6), RoutingInfo varchar(60), Mailing int, DepositDate datetime, Sequence int, BARCODE varchar(29), TotalContainers int, TotalBundles int, TotalPieces int, ServiceOption varchar(60), ServiceName varchar(60), ServiceOptionFR varchar(60), ServiceNameFR varchar(60), BARCODE2D varchar(64), Line2 varchar(60), Line3 varchar(60), FirstPC varchar(6), LastPC varchar(6))",
+            "insert into PALLET values ('1','LCD','ON','M5V1J0','TORONTO','1','2026-12-15','1','0000123456789012345678902','1','1','12','LCD','Letter Carrier Direct','FD','Facteur direct','0000123456789012345678902','TORONTO STN A','TORONTO ON','M4C1A1','M5V2T6')")
+        ImpFile.CASortOptions = New CASortOptions With {.sortType = "Address Admail Machineable", .mailSize = "STANDARD", .officeOfDeposit = "TORONTO ON", .officeOfDepositPC = "M5V1J0"}
+        ImpFile.mailOnBeHalf = New Customer
+        ImpFile.mailingDate = #12/15/2026#
+        ' The printer's form prints on the printer that it offers first.
+        Dim chosen As Boolean = False
+        Script = Function(f)
+                     Dim printer = TryCast(f, FormPrinterSelect)
+                     If printer Is Nothing OrElse chosen Then Return printer IsNot Nothing
+                     chosen = True
+                     printer.BeginInvoke(New Action(AddressOf printer.cmdPrint.PerformClick))
+                     Return True
+                 End Function
+        Dim reports As String = String.Join(vbFormFeed, Printed(3, Sub() Click(main.mnuPrintAllReports)))
+
+        Assert.Matches("Delivery Office Volume Summary[\s\S]*STN A +ON +12 +1", reports.Replace(ChrW(&HFB03), "ffi"))
+        Assert.Matches("Statement of Mailing[\s\S]*TORONTO ON", reports)
+        Assert.Matches("Container and Bundle Report[\s\S]*Container\(1\) TORONTO ON Pieces: 12", reports)
+        Assert.Empty(Messages)
+    End Sub
+
+End Class
