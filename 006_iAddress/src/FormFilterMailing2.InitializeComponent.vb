@@ -220,6 +220,9 @@ Partial Class FormFilterMailing2
         Me.cmbSort.Location = New System.Drawing.Point(8, 76)
         Me.cmbSort.Size = New System.Drawing.Size(180, 22)
         Me.cmbSort.TabIndex = 5
+        ' By name, then by count (PopulateList), each ending in its SQL sort direction.
+        Me.cmbSort.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbSort.Items.AddRange(New Object() {"Name ASC", "Name DESC", "Count ASC", "Count DESC"})
         '
         'lstFSA
         '

@@ -162,6 +162,7 @@ Partial Friend Class FormMainMenu2
             Case "INT_DB"
                 Using international As New FormInternationalValidation
                     international.SetupForm()
+                    international.ShowDialog(Me)
                 End Using
             Case Else
                 CorrectionValidationCommon(ImpFile.caCorrectionOptions, True)
@@ -196,7 +197,19 @@ Partial Friend Class FormMainMenu2
     End Sub
 
     Private Sub MnuAddressLookUpUS_Click(sender As Object, e As EventArgs) Handles mnuAddressLookUpUS.Click
+        ' The US data is opened once for the window (its USPostal) and handed to the lookup, as the
+        ' database view does for its own lookup.
+        If USPostal Is Nothing Then
+            USPostal = New USAZip4
+            Dim returnString As String = USPostal.openData(ImpFile.USCorrectionOptions, GetUSDataCurrentPath)
+            If Not String.IsNullOrWhiteSpace(returnString) Then
+                MsgBox(Lt("Load Database failed:") & returnString, vbOKOnly Or vbCritical, "iAddress™")
+                USPostal = Nothing
+                Exit Sub
+            End If
+        End If
         Using lookup As New FormUSSearch
+            lookup.USPostal = USPostal
             lookup.UsLookupStart(Me)
         End Using
     End Sub

@@ -12,10 +12,13 @@ Friend Class FormUserAcronym2
 
     ''' <summary>
     ''' The grid's row add/delete handlers check this flag and skip database writes while it is
-    ''' True.
+    ''' True. It starts True: Mono raises UserAddedRow for the grid's new-row placeholder before
+    ''' Load has made the database, and that row is no user's.
     ''' </summary>
-    Private loading As Boolean = False
+    Private loading As Boolean = True
     Private editStartValue As String
+    ''' <summary>True while a blank record saved for an added row waits for that row's first edit.</summary>
+    Private blankSaved As Boolean
 
     Private Sub FormUserAcronym2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         UpdateCaptions(Me)
@@ -121,6 +124,12 @@ Friend Class FormUserAcronym2
     End Sub
 
     Private Sub DBGrid_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DBGrid.CellEndEdit
+        ' Mono ends the edit of the grid's new row before the typed value is in its cell: that edit
+        ' is handled once the value is there (the row is no longer the new row then).
+        If e.RowIndex = DBGrid.NewRowIndex AndAlso sender IsNot Nothing Then
+            BeginInvoke(New Action(Sub() DBGrid_CellEndEdit(Nothing, e)))
+            Exit Sub
+        End If
         ' On a blank entry or a failed update, updated stays False and the cell reverts below.
         Dim currentValue As String = DataCellString(DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex))
         Dim updated As Boolean = False
@@ -146,6 +155,8 @@ Friend Class FormUserAcronym2
             ' Reverting keeps the grid in line with the database when the update is refused or
             ' fails.
             DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = editStartValue
+        Else
+            blankSaved = False
         End If
     End Sub
 
@@ -257,7 +268,7 @@ Friend Class FormUserAcronym2
                     End If
                 End Using
 
-                SQLStr = "UPDATE userList SET [short]=@fshortNew, [long]=@flongNew WHERE [short]=fshortOld and [long]=@flongOld"
+                SQLStr = "UPDATE userList SET [short]=@fshortNew, [long]=@flongNew WHERE [short]=@fshortOld and [long]=@flongOld"
                 Using SQLCmd As New OleDb.OleDbCommand(SQLStr, DBO.Connection)
                     ' OleDb binds parameters by position, not by name, so these Adds must stay in
                     ' the order their placeholders appear in the SQL.
@@ -288,7 +299,10 @@ Friend Class FormUserAcronym2
     End Sub
 
     Private Sub DBGrid_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles DBGrid.UserAddedRow
-        If Not loading Then
+        ' One blank record for the row being added: Mono raises this both as the user enters the
+        ' new row and once its first edit ends.
+        If Not loading AndAlso Not blankSaved Then
+            blankSaved = True
             SaveBlankRow()
         End If
     End Sub

@@ -1,8 +1,14 @@
 Imports ADODB
 Friend Class FormUserGender2
     Inherits System.Windows.Forms.Form
-    Dim loading As Boolean
+    ''' <summary>
+    ''' The add and delete handlers skip database writes while this is set. It starts set: Mono
+    ''' raises UserAddedRow for the grid's new-row placeholder before Load has made the database.
+    ''' </summary>
+    Dim loading As Boolean = True
     Dim editStartValue As String
+    ''' <summary>True while a blank record saved for an added row waits for that row's first edit.</summary>
+    Dim blankSaved As Boolean
     Private Sub FormUserGender2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         loadData()
     End Sub
@@ -67,12 +73,19 @@ Friend Class FormUserGender2
     ''' passes its current value as both old and new.
     ''' </summary>
     Private Sub DBGrid_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DBGrid.CellEndEdit
+        ' Mono ends the edit of the grid's new row before the typed value is in its cell: that edit
+        ' is handled once the value is there (the row is no longer the new row then).
+        If e.RowIndex = DBGrid.NewRowIndex AndAlso sender IsNot Nothing Then
+            BeginInvoke(New Action(Sub() DBGrid_CellEndEdit(Nothing, e)))
+            Exit Sub
+        End If
         Dim v As String = DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
         If e.ColumnIndex = 0 Then
             updateRow(editStartValue, v, DBGrid.Rows(e.RowIndex).Cells(1).Value, DBGrid.Rows(e.RowIndex).Cells(1).Value)
         ElseIf 1 = e.ColumnIndex Then
             updateRow(DBGrid.Rows(e.RowIndex).Cells(0).Value, DBGrid.Rows(e.RowIndex).Cells(0).Value, editStartValue, v)
         End If
+        blankSaved = False
     End Sub
     Private Sub DBGrid_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DBGrid.CellBeginEdit
         ' Kept for CellEndEdit, which needs the value from before the edit to find the stored
@@ -157,7 +170,10 @@ Friend Class FormUserGender2
     End Sub
 
     Private Sub DBGrid_UserAddedRow(sender As Object, e As DataGridViewRowEventArgs) Handles DBGrid.UserAddedRow
-        If Not loading Then
+        ' One blank record for the row being added: Mono raises this both as the user enters the
+        ' new row and once its first edit ends.
+        If Not loading AndAlso Not blankSaved Then
+            blankSaved = True
             SaveRow()
         End If
     End Sub

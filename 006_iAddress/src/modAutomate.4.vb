@@ -130,6 +130,9 @@ Partial Module modAutomate
 				LogIt(Lt("Job") & " " & index + 1 & Lt(" - Loading File ") & typeAutomate.JobFlow(index).jfi(idx).InputFile & " " & Lt("failed") & ": " & Today & " " & TimeOfDay, 2, False)
 				Return False
 			End If
+			' The file joins the job's merged files once its rows are in, as the program's own import
+			' adds it: its MERGEFILE number is its merge id.
+			ImpFile.mergedFiles.Add(typeAutomate.JobFlow(index).jfi(idx).InputFile)
 
 			If typeAutomate.JobFlow(index).seedRecords IsNot Nothing AndAlso typeAutomate.JobFlow(index).seedRecords.Count > 0 Then
 				ParseAndSetSeedRecords(typeAutomate.JobFlow(index).seedRecords)

@@ -1570,15 +1570,16 @@ handler:
                 SyncLock processedQueue
                     maxDupeNumber = processedQueue.Count
                     If 0 = maxDupeNumber Then
+                        ' The waits give the lock up, so that the workers can hand in their sets.
                         If DupeCheckCountThreads() > 0 Then
-                            Threading.Thread.Sleep(250)
+                            Threading.Monitor.Wait(processedQueue, 250)
                             Continue Do
                         End If
                         SyncLock toBeProcessedQueue
                             If toBeProcessedQueue.Count = 0 Then Exit Do
                         End SyncLock
                         DupeCheckManageThreads()
-                        Threading.Thread.Sleep(250)
+                        Threading.Monitor.Wait(processedQueue, 250)
                         Continue Do
                     End If
                     dupeRecordSet = processedQueue(0)

@@ -6,7 +6,7 @@ Imports iAddress
 ''' The main window as the program creates it after sign-in (GetFormMainMenu), a job opened on a
 ''' small work file made here, and the clicks of its menu items, with the dialogs that the jobs
 ''' open answered from a timer: a file dialog gets the next path of Paths, a message box its
-''' default button, any other dialog the test's Script.
+''' default button unless the test's Script answers it, any other dialog the test's Script.
 ''' </summary>
 Public MustInherit Class MenuJob
     Implements IDisposable
@@ -22,6 +22,10 @@ Public MustInherit Class MenuJob
         Using env As New Envset(GetSettingsFile())
             env.CheckForUpdates()
         End Using
+        ' The data files as the build ships them beside the program, installed in the data folder.
+        For Each f As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"), "*.mdb")
+            File.Copy(f, Path.Combine(GetDataPath(), Path.GetFileName(f)), True)
+        Next
         If CurrentTheme Is Nothing Then
             CurrentTheme = New Theme(GetAnyInteger(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Templates", "LastTheme", String.Empty, False)))
             InitInternationalization()
@@ -46,6 +50,39 @@ Public MustInherit Class MenuJob
         ImpFile.inputFileOptions = {New InputFileOptions With {.InputFile = Path.Combine(Root, "list.csv")}}
         ImpFile.OpenADO()
         Return main
+    End Function
+
+    ''' <summary>
+    ''' Makes a job from a csv list (Name, Address, City, Prov, Postal) as the program's import does
+    ''' (the schema, the job file, the list opened through its text source, CreateDBV5, the file
+    ''' counted as the job's first merged file) and opens it.
+    ''' </summary>
+    Friend Function ImportJob(ParamArray lines As String()) As FormMainMenu2
+        Dim list As String = Path.Combine(Root, "list.csv")
+        File.WriteAllLines(list, {"Name,Address,City,Prov,Postal"}.Concat(lines))
+        Dim options As New InputFileOptions With {.InputFile = list, .csvDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
+                                                  .characterSet = "1252", .name1Column = "[Name]", .add1Column = "[Address]",
+                                                  .cityColumn = "[City]", .provinceColumn = "[Prov]", .postalCodeColumn = "[Postal]", .country = "CA_DB"}
+        ImpFile.currentCountryMode = "CA_DB"
+        Automation_ON = True
+        Try
+            CreateSpecifySchema(Path.GetFileName(list), Root, True, ",", True, "1252", Chr(34))
+            DoCreateJobFile(options)
+            SetImportDBRS(Nothing, options, Path.Combine(Root, "schema.ini"))
+            CreateDBV5(options)
+        Finally
+            Automation_ON = False
+        End Try
+        ImpFile.mergedFiles.add(list)
+        ImpFile.CloseADO()
+        ImpFile.JOBNAME = "menujob"
+        ImpFile.currentCountryMode = "CA_DB"
+        ImpFile.jobLoaded = True
+        ImpFile.inputFileOptions = {options}
+        ImpFile.OpenADO()
+        ' A main window of its own, as OpenJob's (the import turned the window's menus off).
+        GetFormMainMenu().Dispose()
+        Return GetFormMainMenu()
     End Function
 
     Protected Function Rows(sql As String, Optional file As String = Nothing) As DataTable
@@ -77,12 +114,18 @@ Public MustInherit Class MenuJob
                 f.AcceptButton.PerformClick()
             ElseIf f.GetType.Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                f.AcceptButton.PerformClick()
+                If Script Is Nothing OrElse Not Script(f) Then f.AcceptButton.PerformClick()
             ElseIf Script IsNot Nothing AndAlso f.Modal Then
                 Script(f)
             End If
         Next
     End Sub
+
+    ''' <summary>A Script's answer to a message box (the box's last message): the button of that caption.</summary>
+    Protected Function Reply(box As Form, caption As String) As Boolean
+        box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
+        Return True
+    End Function
 
     ''' <summary>The file name box of Mono's file dialog (its one editable plain combo box).</summary>
     Private Shared Function FileNameBox(c As Control) As ComboBox

@@ -18,14 +18,6 @@ Public Class PrintTests
     ''' <summary>The folder of the printed pages: PDF in the home folder of the account (not $HOME).</summary>
     Private Shared ReadOnly Pages As String = Path.Combine(File.ReadLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5), "PDF")
 
-    Public Sub New()
-        ' The data files as the build ships them beside the program, in the data folder: the label
-        ' sheets and the Canadian prices.
-        For Each f As String In {LASER_FORMS_DATABASE, "dmdsm.mdb"}
-            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", f), Path.Combine(GetDataPath(), f), True)
-        Next
-    End Sub
-
     ''' <summary>The text of each print job that the job makes (as many as expected), read back with pdftotext.</summary>
     Private Function Printed(expected As Integer, job As Action) As List(Of String)
         Dim before As New HashSet(Of String)(If(Directory.Exists(Pages), Directory.GetFiles(Pages, "*.pdf"), {}))

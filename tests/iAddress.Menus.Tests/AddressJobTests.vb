@@ -1,0 +1,108 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports iAddress
+Imports Xunit
+
+''' <summary>
+''' Address-management jobs of the main window on a small Canadian job, each started by a click on
+''' its item, with the job file read back: removing an exact duplicate, casing the names, and a
+''' user acronym typed in, saved and read back.
+''' </summary>
+Public Class AddressJobTests
+    Inherits MenuJob
+
+    <Fact>
+    Public Sub PriorityDupesRemoveTheExactDuplicate()
+        Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1", "Ann Lee,150 Main St,Ottawa,ON,K1A 0B1")
+        ' Process, then delete the duplicates (without exporting or printing them), then close.
+        Dim stage As Integer = 0
+        Script = Function(f)
+                     If f.GetType.Name = "MessageBoxForm" Then Return (Messages.Last.Contains("export") OrElse Messages.Last.Contains("print")) AndAlso Reply(f, "No")
+                     Dim dupes = TryCast(f, FormDupesPriorityMain2)
+                     If dupes Is Nothing Then Return False
+                     If stage = 0 Then
+                         stage = 1
+                         dupes.BeginInvoke(New Action(AddressOf dupes.cmdOK.PerformClick))
+                     ElseIf stage = 1 AndAlso dupes.lblDupecount.Text.Trim <> "" Then
+                         stage = 2
+                         dupes.BeginInvoke(New Action(AddressOf dupes.cmdDeleteDupes.PerformClick))
+                     ElseIf stage = 2 AndAlso dupes.lblDupecount.Text = "" Then
+                         stage = 3
+                         dupes.BeginInvoke(New Action(AddressOf dupes.Close))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuPriorityDupe)
+
+        Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Contains("You are about to delete 1 records, proceed?", Messages)
+        Assert.DoesNotContain(Messages, Function(m) m.Contains("Error") OrElse m.Contains("merge file"))
+    End Sub
+
+    <Fact>
+    Public Sub UpperLowerCaseGivesTheNamesFirstCapitals()
+        Dim main = ImportJob("ANN LEE,150 MAIN ST,OTTAWA,ON,K1A 0B1", "BOB RAY,12 KING ST,HALIFAX,NS,B3H 1A1")
+        Dim started As Boolean = False
+        Script = Function(f)
+                     Dim formatting = TryCast(f, FormFieldFormatting)
+                     If formatting Is Nothing OrElse started Then Return formatting IsNot Nothing
+                     started = True
+                     formatting.DBFields.SetSelected(formatting.DBFields.FindStringExact("NAME1"), True)
+                     formatting.chkCaseRecord.Checked = True
+                     formatting.optFirstCapital.Checked = True
+                     formatting.chkAcronyms.Checked = False
+                     formatting.BeginInvoke(New Action(AddressOf formatting.cmdOK.PerformClick))
+                     Return True
+                 End Function
+        Click(main.mnuUpperLower)
+
+        Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Equal("150 MAIN ST", Rows("SELECT [ADD] FROM addlist ORDER BY iAddressID").Rows(0)(0))
+        Assert.Empty(Messages)
+    End Sub
+
+    ''' <summary>A cell typed in by the user: entered, edited, left.</summary>
+    Private Shared Sub TypeCell(grid As DataGridView, row As Integer, column As Integer, text As String)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        grid.BeginEdit(False)
+        grid.EditingControl.Text = text
+        grid.NotifyCurrentCellDirty(True)
+        grid.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub ToolsUserAcronymTypedIsSavedAndReadBack()
+        Dim main As FormMainMenu2 = GetFormMainMenu()
+        ' A row typed in by the user, a cell at a time: the grid's new row, then its second cell.
+        Dim typed As Integer = 0
+        Script = Function(f)
+                     Dim user = TryCast(f, FormUserAcronym2)
+                     If user Is Nothing Then Return False
+                     Dim g As DataGridView = user.DBGrid
+                     typed += 1
+                     Select Case typed
+                         Case 1 : user.BeginInvoke(New Action(Sub() TypeCell(g, g.NewRowIndex, 0, "BLVD")))
+                         Case 2 : user.BeginInvoke(New Action(Sub() TypeCell(g, g.Rows.Count - 2, 1, "BOULEVARD")))
+                         Case 3 : user.BeginInvoke(New Action(AddressOf user.Close))
+                     End Select
+                     Return True
+                 End Function
+        Click(main.mnuToolsUserAcronyms)
+        Dim stored = Rows("SELECT [short], [long] FROM userList", GetUserAcronymDatabase())
+        Dim reopened As String = ""
+        Script = Function(f)
+                     Dim user = TryCast(f, FormUserAcronym2)
+                     If user Is Nothing Then Return False
+                     reopened = String.Join(";", user.DBGrid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value))
+                     user.BeginInvoke(New Action(AddressOf user.Close))
+                     Return True
+                 End Function
+        Click(main.mnuToolsUserAcronyms)
+
+        ' One record, the typed one, in the user's acronyms, and the grid of the form opened again.
+        Assert.Equal({"BLVD", "BOULEVARD"}, stored.Rows.Cast(Of DataRow).Single().ItemArray)
+        Assert.Equal("BLVD|BOULEVARD", reopened)
+        Assert.Empty(Messages)
+    End Sub
+
+End Class
