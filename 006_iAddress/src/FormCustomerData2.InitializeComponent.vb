@@ -131,44 +131,44 @@ Partial Class FormCustomerData2
         'txtCountry
         '
         Me.txtCountry.Name = "txtCountry"
-        Me.txtCountry.Location = New System.Drawing.Point(8, 8)
-        Me.txtCountry.Size = New System.Drawing.Size(180, 22)
+        Me.txtCountry.Location = New System.Drawing.Point(150, 8)
+        Me.txtCountry.Size = New System.Drawing.Size(40, 22)
         Me.txtCountry.TabIndex = 0
         '
         'cmdCompanyIDs
         '
         Me.cmdCompanyIDs.Name = "cmdCompanyIDs"
-        Me.cmdCompanyIDs.Location = New System.Drawing.Point(198, 8)
-        Me.cmdCompanyIDs.Size = New System.Drawing.Size(108, 26)
-        Me.cmdCompanyIDs.Text = "Company I Ds"
+        Me.cmdCompanyIDs.Location = New System.Drawing.Point(8, 72)
+        Me.cmdCompanyIDs.Size = New System.Drawing.Size(130, 26)
+        Me.cmdCompanyIDs.Text = "Company IDs"
         Me.cmdCompanyIDs.TabIndex = 1
         '
         'txtMainContactName
         '
         Me.txtMainContactName.Name = "txtMainContactName"
-        Me.txtMainContactName.Location = New System.Drawing.Point(316, 8)
-        Me.txtMainContactName.Size = New System.Drawing.Size(180, 22)
+        Me.txtMainContactName.Location = New System.Drawing.Point(150, 40)
+        Me.txtMainContactName.Size = New System.Drawing.Size(240, 22)
         Me.txtMainContactName.TabIndex = 2
         '
         'cmbMainPafIDs
         '
         Me.cmbMainPafIDs.Name = "cmbMainPafIDs"
-        Me.cmbMainPafIDs.Location = New System.Drawing.Point(506, 8)
-        Me.cmbMainPafIDs.Size = New System.Drawing.Size(180, 22)
+        Me.cmbMainPafIDs.Location = New System.Drawing.Point(150, 74)
+        Me.cmbMainPafIDs.Size = New System.Drawing.Size(240, 22)
         Me.cmbMainPafIDs.TabIndex = 3
         '
         'txtMainContractNumber
         '
         Me.txtMainContractNumber.Name = "txtMainContractNumber"
-        Me.txtMainContractNumber.Location = New System.Drawing.Point(8, 42)
-        Me.txtMainContractNumber.Size = New System.Drawing.Size(180, 22)
+        Me.txtMainContractNumber.Location = New System.Drawing.Point(150, 148)
+        Me.txtMainContractNumber.Size = New System.Drawing.Size(240, 22)
         Me.txtMainContractNumber.TabIndex = 4
         '
         'txtMainTOUID
         '
         Me.txtMainTOUID.Name = "txtMainTOUID"
-        Me.txtMainTOUID.Location = New System.Drawing.Point(198, 42)
-        Me.txtMainTOUID.Size = New System.Drawing.Size(180, 22)
+        Me.txtMainTOUID.Location = New System.Drawing.Point(150, 180)
+        Me.txtMainTOUID.Size = New System.Drawing.Size(240, 22)
         Me.txtMainTOUID.TabIndex = 5
         '
         '_SSTab1_TabPage0
@@ -182,6 +182,12 @@ Partial Class FormCustomerData2
         Me._SSTab1_TabPage0.Controls.Add(Me.cmbMainPafIDs)
         Me._SSTab1_TabPage0.Controls.Add(Me.txtMainContractNumber)
         Me._SSTab1_TabPage0.Controls.Add(Me.txtMainTOUID)
+        Me._SSTab1_TabPage0.Controls.Add(Me.label6)
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label7)
+        Me._SSTab1_TabPage0.Controls.Add(Me.lblIDsUpdated)
+        Me._SSTab1_TabPage0.Controls.Add(Me.lblSecureInformation)
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label13)
+        Me._SSTab1_TabPage0.Controls.Add(Me.Label17)
         '
         'cmdEditCustomer
         '
@@ -740,11 +746,12 @@ Partial Class FormCustomerData2
         'lblIDsUpdated
         '
         Me.lblIDsUpdated.Name = "lblIDsUpdated"
-        Me.lblIDsUpdated.Location = New System.Drawing.Point(218, 112)
+        Me.lblIDsUpdated.Location = New System.Drawing.Point(400, 77)
         Me.lblIDsUpdated.Size = New System.Drawing.Size(96, 20)
-        Me.lblIDsUpdated.Text = "I Ds Updated"
+        Me.lblIDsUpdated.Text = "IDs Updated"
         Me.lblIDsUpdated.AutoSize = True
         Me.lblIDsUpdated.TabIndex = 66
+        Me.lblIDsUpdated.Visible = False
         '
         'txttele
         '
@@ -819,18 +826,18 @@ Partial Class FormCustomerData2
         'label6
         '
         Me.label6.Name = "label6"
-        Me.label6.Location = New System.Drawing.Point(8, 202)
+        Me.label6.Location = New System.Drawing.Point(8, 11)
         Me.label6.Size = New System.Drawing.Size(60, 20)
-        Me.label6.Text = "label6"
+        Me.label6.Text = "Country"
         Me.label6.AutoSize = True
         Me.label6.TabIndex = 77
         '
         'Label7
         '
         Me.Label7.Name = "Label7"
-        Me.Label7.Location = New System.Drawing.Point(78, 202)
+        Me.Label7.Location = New System.Drawing.Point(8, 43)
         Me.Label7.Size = New System.Drawing.Size(60, 20)
-        Me.Label7.Text = ""
+        Me.Label7.Text = "Contact Name"
         Me.Label7.AutoSize = True
         Me.Label7.TabIndex = 78
         '
@@ -862,7 +869,6 @@ Partial Class FormCustomerData2
         Me.FramCanadian.Controls.Add(Me.lblEmail)
         Me.FramCanadian.Controls.Add(Me.Label28)
         Me.FramCanadian.Controls.Add(Me.Label3)
-        Me.FramCanadian.Controls.Add(Me.lblIDsUpdated)
         Me.FramCanadian.Controls.Add(Me.txttele)
         Me.FramCanadian.Controls.Add(Me.txtcustomeradd)
         Me.FramCanadian.Controls.Add(Me.txtname)
@@ -873,8 +879,6 @@ Partial Class FormCustomerData2
         Me.FramCanadian.Controls.Add(Me.txtEmail)
         Me.FramCanadian.Controls.Add(Me.txtUSPSPermit)
         Me.FramCanadian.Controls.Add(Me.cmbMailerID)
-        Me.FramCanadian.Controls.Add(Me.label6)
-        Me.FramCanadian.Controls.Add(Me.Label7)
         '
         '_SSTab1_TabPage5
         '
@@ -933,7 +937,7 @@ Partial Class FormCustomerData2
         'lblSecureInformation
         '
         Me.lblSecureInformation.Name = "lblSecureInformation"
-        Me.lblSecureInformation.Location = New System.Drawing.Point(208, 460)
+        Me.lblSecureInformation.Location = New System.Drawing.Point(8, 120)
         Me.lblSecureInformation.Size = New System.Drawing.Size(138, 20)
         Me.lblSecureInformation.Text = "Secure Information"
         Me.lblSecureInformation.AutoSize = True
@@ -942,18 +946,18 @@ Partial Class FormCustomerData2
         'Label13
         '
         Me.Label13.Name = "Label13"
-        Me.Label13.Location = New System.Drawing.Point(356, 460)
+        Me.Label13.Location = New System.Drawing.Point(8, 151)
         Me.Label13.Size = New System.Drawing.Size(60, 20)
-        Me.Label13.Text = ""
+        Me.Label13.Text = "Contract Number"
         Me.Label13.AutoSize = True
         Me.Label13.TabIndex = 83
         '
         'Label17
         '
         Me.Label17.Name = "Label17"
-        Me.Label17.Location = New System.Drawing.Point(426, 460)
+        Me.Label17.Location = New System.Drawing.Point(8, 183)
         Me.Label17.Size = New System.Drawing.Size(60, 20)
-        Me.Label17.Text = ""
+        Me.Label17.Text = "Terms of Use ID"
         Me.Label17.AutoSize = True
         Me.Label17.TabIndex = 84
         '
@@ -1013,9 +1017,6 @@ Partial Class FormCustomerData2
         Me.Controls.Add(Me.SSTab1)
         Me.Controls.Add(Me.cmdSave)
         Me.Controls.Add(Me.cmdExit)
-        Me.Controls.Add(Me.lblSecureInformation)
-        Me.Controls.Add(Me.Label13)
-        Me.Controls.Add(Me.Label17)
         Me.Name = "FormCustomerData2"
         Me.Text = "Company Information"
         Me._SSTab1_TabPage5.ResumeLayout(False)

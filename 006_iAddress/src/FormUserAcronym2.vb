@@ -19,6 +19,8 @@ Friend Class FormUserAcronym2
     Private editStartValue As String
     ''' <summary>True while a blank record saved for an added row waits for that row's first edit.</summary>
     Private blankSaved As Boolean
+    ''' <summary>The new row's edit that Mono ended before its value was in the cell (DBGrid_CellEndEdit).</summary>
+    Private pendingEdit As DataGridViewCellEventArgs
 
     Private Sub FormUserAcronym2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         UpdateCaptions(Me)
@@ -127,7 +129,8 @@ Friend Class FormUserAcronym2
         ' Mono ends the edit of the grid's new row before the typed value is in its cell: that edit
         ' is handled once the value is there (the row is no longer the new row then).
         If e.RowIndex = DBGrid.NewRowIndex AndAlso sender IsNot Nothing Then
-            BeginInvoke(New Action(Sub() DBGrid_CellEndEdit(Nothing, e)))
+            pendingEdit = e
+            BeginInvoke(New Action(AddressOf EndPendingEdit))
             Exit Sub
         End If
         ' On a blank entry or a failed update, updated stays False and the cell reverts below.
@@ -163,7 +166,16 @@ Friend Class FormUserAcronym2
     ''' <summary>
     ''' The value captured here is the old key that CellEndEdit passes to UpdateRow.
     ''' </summary>
+    Private Sub EndPendingEdit()
+        If pendingEdit Is Nothing Then Exit Sub
+        Dim e As DataGridViewCellEventArgs = pendingEdit
+        pendingEdit = Nothing
+        DBGrid_CellEndEdit(Nothing, e)
+    End Sub
+
     Private Sub DBGrid_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DBGrid.CellBeginEdit
+        ' A new row's first edit still waiting is handled before the next edit begins.
+        EndPendingEdit()
 
         ' Save the current value for the current cell
         editStartValue = DataCellString(DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex))

@@ -9,6 +9,8 @@ Friend Class FormUserGender2
     Dim editStartValue As String
     ''' <summary>True while a blank record saved for an added row waits for that row's first edit.</summary>
     Dim blankSaved As Boolean
+    ''' <summary>The new row's edit that Mono ended before its value was in the cell (DBGrid_CellEndEdit).</summary>
+    Dim pendingEdit As DataGridViewCellEventArgs
     Private Sub FormUserGender2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         loadData()
     End Sub
@@ -76,7 +78,8 @@ Friend Class FormUserGender2
         ' Mono ends the edit of the grid's new row before the typed value is in its cell: that edit
         ' is handled once the value is there (the row is no longer the new row then).
         If e.RowIndex = DBGrid.NewRowIndex AndAlso sender IsNot Nothing Then
-            BeginInvoke(New Action(Sub() DBGrid_CellEndEdit(Nothing, e)))
+            pendingEdit = e
+            BeginInvoke(New Action(AddressOf EndPendingEdit))
             Exit Sub
         End If
         Dim v As String = DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
@@ -87,7 +90,16 @@ Friend Class FormUserGender2
         End If
         blankSaved = False
     End Sub
+    Private Sub EndPendingEdit()
+        If pendingEdit Is Nothing Then Exit Sub
+        Dim e As DataGridViewCellEventArgs = pendingEdit
+        pendingEdit = Nothing
+        DBGrid_CellEndEdit(Nothing, e)
+    End Sub
+
     Private Sub DBGrid_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DBGrid.CellBeginEdit
+        ' A new row's first edit still waiting is handled before the next edit begins.
+        EndPendingEdit()
         ' Kept for CellEndEdit, which needs the value from before the edit to find the stored
         ' record.
         editStartValue = DBGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
