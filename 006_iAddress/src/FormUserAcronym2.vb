@@ -163,9 +163,6 @@ Friend Class FormUserAcronym2
         End If
     End Sub
 
-    ''' <summary>
-    ''' The value captured here is the old key that CellEndEdit passes to UpdateRow.
-    ''' </summary>
     Private Sub EndPendingEdit()
         If pendingEdit Is Nothing Then Exit Sub
         Dim e As DataGridViewCellEventArgs = pendingEdit
@@ -173,6 +170,9 @@ Friend Class FormUserAcronym2
         DBGrid_CellEndEdit(Nothing, e)
     End Sub
 
+    ''' <summary>
+    ''' The value captured here is the old key that CellEndEdit passes to UpdateRow.
+    ''' </summary>
     Private Sub DBGrid_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DBGrid.CellBeginEdit
         ' A new row's first edit still waiting is handled before the next edit begins.
         EndPendingEdit()

@@ -96,7 +96,6 @@ Friend Class FormUserGender2
         pendingEdit = Nothing
         DBGrid_CellEndEdit(Nothing, e)
     End Sub
-
     Private Sub DBGrid_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DBGrid.CellBeginEdit
         ' A new row's first edit still waiting is handled before the next edit begins.
         EndPendingEdit()
