@@ -261,6 +261,14 @@ Namespace Global.System.Data.OleDb
             End Function
         End Class
 
+        <SqliteFunction(Name:="JETDATESERIAL", Arguments:=3, FuncType:=FunctionType.Scalar)>
+        Friend Class JetDateSerial : Inherits SqliteFunction
+            Public Overrides Function Invoke(args() As Object) As Object
+                ' Jet carries a month or day outside its range over: DateSerial(2026, 13, 1) is 2027-01-01.
+                Return JetSql.DateText(New DateTime(CInt(ValOf(args(0))), 1, 1).AddMonths(CInt(ValOf(args(1))) - 1).AddDays(CInt(ValOf(args(2))) - 1))
+            End Function
+        End Class
+
         <SqliteFunction(Name:="JETSPACE", Arguments:=1, FuncType:=FunctionType.Scalar)>
         Friend Class JetSpace : Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object

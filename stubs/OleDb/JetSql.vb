@@ -215,7 +215,7 @@ Namespace Global.System.Data.OleDb
             {"CDBL", "JETCDBL"}, {"CSNG", "JETCDBL"}, {"CCUR", "JETCDBL"}, {"CDEC", "JETCDBL"},
             {"CBOOL", "JETCBOOL"}, {"CDATE", "JETCDATE"}, {"DATEVALUE", "JETCDATE"},
             {"FORMAT", "JETFORMAT"}, {"FORMAT$", "JETFORMAT"}, {"ISNULL", "JETISNULL"}, {"INSTR", "JETINSTR"},
-            {"NOW", "JETNOW"}, {"DATE", "JETDATE"}, {"YEAR", "JETYEAR"}, {"MONTH", "JETMONTH"}, {"DAY", "JETDAY"},
+            {"NOW", "JETNOW"}, {"DATE", "JETDATE"}, {"YEAR", "JETYEAR"}, {"MONTH", "JETMONTH"}, {"DAY", "JETDAY"}, {"DATESERIAL", "JETDATESERIAL"},
             {"SPACE", "JETSPACE"}, {"STRING", "JETSTRING"}, {"ASC", "unicode"}, {"CHR", "char"}, {"CHR$", "char"},
             {"FIRST", "JETFIRST"}, {"LAST", "JETLAST"}, {"ISNUMERIC", "JETISNUMERIC"}, {"STRCOMP", "JETSTRCOMP"},
             {"STDEV", "JETSTDEV"}}
