@@ -27,7 +27,8 @@ Friend Class FormNCOAexport2
                 End If
                 Try
                     EnableAll(False)
-                    ExportNCOA(Me, DBType.Text, .FileName, "")
+                    Dim Msg As String = ExportNCOA(Me, DBType.Text, .FileName, "")
+                    If Msg <> "" Then MsgBox(Msg, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, GetFormMainMenu.Text)
                 Finally
                     EnableAll(True)
                     Me.Close()

@@ -98,8 +98,9 @@ Partial Module modNCOA
     ''' Writes the move results (NCOAupdate joined to addlist) to fileName as the export form asks:
     ''' matches, nixies or all; the NCOA code, input (ORIG) and pre-move (CORR) columns as ticked; a
     ''' header row, quotes, and the delimiter of the type (comma, tab, the one given, or fixed-length
-    ''' columns padded to their longest value). "" when written, else the error. The database types
-    ''' (Access, DBase) are not written here and answer so.
+    ''' columns padded to their longest value); the database types (Access 2000, DBase) through the
+    ''' program's database export (DoActualExport: a table addlist in the .mdb, or the .dbf). "" when
+    ''' written, else the error.
     ''' </summary>
     Public Function ExportNCOA(ByRef dialog As FormNCOAexport2, ByVal exportType As String, ByVal fileName As String, ByVal fixedLengthTemplate As String) As String
         Dim delimiter As String
@@ -109,34 +110,48 @@ Partial Module modNCOA
             Case "Tab Delimited" : delimiter = vbTab
             Case "Specify Delimiter" : delimiter = dialog.txtDelimiter.Text
             Case "Fixed Length" : delimiter = "" : fixedLength = True
+            Case "Access 2000", "DBase III", "DBase IV", "DBase V" : delimiter = Nothing
             Case Else
                 Return Lt("This export type is not available for the move update results") & ": " & exportType
         End Select
         Try
             Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
                 If Not db.DoesTableExist("NCOAupdate") Then Return Lt("This job has no move update results.")
-                Dim cols As New List(Of String) From {"n.[iAddressID]"}
-                If dialog.chkNCOA.Checked Then cols.Add("n.[NCOA]")
+                Dim cols As New List(Of String) From {"[iAddressID]"}
+                If dialog.chkNCOA.Checked Then cols.Add("[NCOA]")
                 For Each c As String In db.GetTableColumnNames("NCOAupdate")
-                    If c.StartsWith("Ncoa_", StringComparison.OrdinalIgnoreCase) Then cols.Add("n.[" & c & "]")
+                    If c.StartsWith("Ncoa_", StringComparison.OrdinalIgnoreCase) Then cols.Add("[" & c & "]")
                 Next
                 If dialog.chkOriginal.Checked Then
                     For Each c As String In OrigColumns
-                        If db.DoesFieldExist("NCOAupdate", c) Then cols.Add("n.[" & c & "]")
+                        If db.DoesFieldExist("NCOAupdate", c) Then cols.Add("[" & c & "]")
                     Next
                 End If
                 If dialog.chkCorrect.Checked Then
                     For Each c As String In CorrColumns
-                        If db.DoesFieldExist("NCOAupdate", CorrName(c)) Then cols.Add("n.[" & CorrName(c) & "]")
+                        If db.DoesFieldExist("NCOAupdate", CorrName(c)) Then cols.Add("[" & CorrName(c) & "]")
                     Next
                 End If
                 Dim where As String = ""
                 If dialog.optMatches.Checked Then
-                    where = " WHERE mid(n.NCOA,2,1) <> 'N'"
+                    where = "mid(NCOA,2,1) <> 'N'"
                 ElseIf dialog.optNixies.Checked Then
-                    where = " WHERE mid(n.NCOA,2,1) = 'N'"
+                    where = "mid(NCOA,2,1) = 'N'"
                 End If
-                Dim dt As DataTable = db.GetDataTable("SELECT " & String.Join(", ", cols) & " FROM NCOAupdate AS n" & where)
+                If delimiter Is Nothing Then
+                    ' SELECT ... INTO makes the table, so a file chosen again is written anew.
+                    If File.Exists(fileName) Then File.Delete(fileName)
+                    Dim options As New ExportOptions With {.exportFileType = exportType, .exportFile = fileName, .exportTable = "NCOAupdate",
+                                                           .exportSpecifiedFields = String.Join(", ", cols), .exportOriginalOrder = True}
+                    Dim exportDB As DBADO = DBADO.OpenDatabase(ImpFile.WorkName, DBADO.DatabaseTypeEnum.Accdb, False, "", DBADO.OpenTypeEnum.STRICT)
+                    Try
+                        If DoActualExport(dialog, exportDB, Nothing, options, where, "") <> "SUCCESS" Then Return Lt("Failed to Export database.")
+                    Finally
+                        exportDB.Close()
+                    End Try
+                    Return ""
+                End If
+                Dim dt As DataTable = db.GetDataTable("SELECT " & String.Join(", ", cols) & " FROM NCOAupdate" & If(where = "", "", " WHERE " & where))
                 WriteTable(dt, fileName, delimiter, fixedLength, dialog.chkHeaderRow.Checked, dialog.chkQuotes.Checked)
             End Using
             Return ""
