@@ -54,12 +54,10 @@ Partial Module modNCOA
             Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE, False, "")
                 Dim codeColumns As New List(Of String)
                 For Each col In {If(doNcoa, "NCOA", ""), If(doCMA, "DNM_CODES", ""), If(doCDL, "MVUP_CODES", "")}
-                    If col <> "" Then
-                        db.AddDatabaseField("addlist", col, 4, Nothing)
-                        codeColumns.Add(col)
-                    End If
+                    If col <> "" Then codeColumns.Add(col)
                 Next
-                Dim records As DataTable = db.GetDataTable("SELECT * FROM addlist WHERE [" & codeColumn & "] IS NULL OR [" & codeColumn & "] = '' ORDER BY iAddressID")
+                ' The records that this kind of run has not coded yet.
+                Dim records As DataTable = db.GetDataTable("SELECT * FROM addlist" & If(db.DoesFieldExist("addlist", codeColumn), " WHERE [" & codeColumn & "] IS NULL OR [" & codeColumn & "] = ''", "") & " ORDER BY iAddressID")
                 If records.Rows.Count = 0 Then Return norecords
 
                 SetMainCaption(Lt("Connecting to Move Update Server"))
@@ -75,6 +73,10 @@ Partial Module modNCOA
                     Return errorReturn
                 End If
 
+                ' The job's code columns (a job that has them counts as moved-updated) once the job is open.
+                For Each col In codeColumns
+                    db.AddDatabaseField("addlist", col, 4, Nothing)
+                Next
                 If doNcoa Then CreateNcoaTable(db)
                 Using commandUpdate As New OleDb.OleDbCommand("UPDATE addlist SET " & String.Join(", ", codeColumns.Select(Function(col) "[" & col & "] = ?")) & " WHERE iAddressID = ?", db.connection)
                     For Each col In codeColumns
