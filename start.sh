@@ -4,6 +4,9 @@
 set -u
 cd "$(dirname "$0")"
 bash .ci/pdf-printer   # the printer's stand-in: the PDF queue, pages in ~/PDF
+# The data files that the build ships in bin/Release/data, installed in the program's data folder (GetDataPath:
+# ~/.config/iAddress/data) as the installer and the data download would; files already there are kept.
+mkdir -p "${XDG_CONFIG_HOME:-$HOME/.config}/iAddress/data" && cp -rn 006_iAddress/src/bin/Release/data/. "${XDG_CONFIG_HOME:-$HOME/.config}/iAddress/data/"
 PORT="${IADDRESS_SERVER_PORT:-8123}"
 mono stubs/WebServices/bin/Release/WebServices.exe "$PORT" &
 server=$!
