@@ -5,7 +5,7 @@
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
 ' indexes per table), UPDATE a INNER JOIN b ... SET and UPDATE a, b SET (comma join), + on text,
-' ORDER BY before UNION, `back-ticks`, True as -1,
+' ORDER BY before UNION, a select-list alias used in the same list, `back-ticks`, True as -1,
 ' [MS Access;DATABASE=file].[table] and [;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
 Imports System.Globalization
 Imports System.Text
@@ -419,6 +419,7 @@ Namespace Global.System.Data.OleDb
                         If tx = ")" Then depth -= 1
                         If depth = 0 AndAlso toks(w(k)).Upper() = "INTO" Then intoAt = k : Exit For
                     Next
+                    SelectListAliases(toks)
                     MoveOrderByAfterUnion(toks)
                     If intoAt > 0 AndAlso intoAt + 1 < w.Count Then
                         result.AddRange(SelectInto(toks, w, intoAt, conn))
@@ -463,6 +464,55 @@ Namespace Global.System.Data.OleDb
             End Select
             Return result
         End Function
+
+        ''' <summary>
+        ''' Jet lets a select-list item use an alias that another item of the same list defines
+        ''' (SELECT left(pc,3) AS tpc, count(tpc) ...); SQLite does not, so the alias's expression takes
+        ''' its place there. (WHERE, GROUP BY and ORDER BY read the alias in SQLite too.) An alias that
+        ''' its own expression names is left alone.
+        ''' </summary>
+        Private Shared Sub SelectListAliases(toks As List(Of Tok))
+            For s As Integer = 0 To toks.Count - 1
+                If toks(s).Upper() <> "SELECT" Then Continue For
+                ' The list's items: from SELECT to the FROM (or INTO) of its level, split at its commas.
+                Dim items As New List(Of List(Of Integer)) From {New List(Of Integer)}
+                Dim depth = 0
+                For i As Integer = s + 1 To toks.Count - 1
+                    If toks(i).Kind = K.Op AndAlso toks(i).Text = "(" Then depth += 1
+                    If toks(i).Kind = K.Op AndAlso toks(i).Text = ")" Then depth -= 1
+                    If depth < 0 OrElse (depth = 0 AndAlso (toks(i).Upper() = "FROM" OrElse toks(i).Upper() = "INTO")) Then Exit For
+                    If depth = 0 AndAlso toks(i).Kind = K.Op AndAlso toks(i).Text = "," Then
+                        items.Add(New List(Of Integer))
+                    ElseIf toks(i).Kind <> K.Ws Then
+                        items.Last().Add(i)
+                    End If
+                Next
+                ' alias -> (its item, its expression)
+                Dim aliases As New Dictionary(Of String, Tuple(Of Integer, String))(StringComparer.OrdinalIgnoreCase)
+                For n As Integer = 0 To items.Count - 1
+                    Dim it = items(n)
+                    If it.Count < 3 OrElse toks(it(it.Count - 2)).Upper() <> "AS" Then Continue For
+                    Dim name = toks(it.Last()).Name()
+                    Dim expr = toks.GetRange(it(0), it(it.Count - 2) - it(0))
+                    If expr.Any(Function(t) (t.Kind = K.Word OrElse t.Kind = K.Brk) AndAlso t.Name().Equals(name, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                    aliases(name) = Tuple.Create(n, "(" & Join(expr) & ")")
+                Next
+                If aliases.Count = 0 Then Continue For
+                For n As Integer = 0 To items.Count - 1
+                    Dim it = items(n)
+                    Dim last = If(it.Count >= 3 AndAlso toks(it(it.Count - 2)).Upper() = "AS", it.Count - 3, it.Count - 1)
+                    For j As Integer = 0 To last
+                        Dim t = toks(it(j))
+                        Dim found As Tuple(Of Integer, String) = Nothing
+                        If (t.Kind <> K.Word AndAlso t.Kind <> K.Brk) OrElse Not aliases.TryGetValue(t.Name(), found) OrElse found.Item1 = n Then Continue For
+                        If j > 0 AndAlso toks(it(j - 1)).Text = "." Then Continue For
+                        If j < it.Count - 1 AndAlso (toks(it(j + 1)).Text = "." OrElse toks(it(j + 1)).Text = "(") Then Continue For
+                        t.Kind = K.Word
+                        t.Text = found.Item2
+                    Next
+                Next
+            Next
+        End Sub
 
         ''' <summary>
         ''' SELECT ... ORDER BY a UNION SELECT ...: SQLite takes ORDER BY only at the end of the

@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Jet statements that the program sends, through jobWiz's own data class DBADO over the OleDb stand-in:
-''' the comma join of the move update's UPDATE, SELECT ... INTO a dBase folder and into a workbook named
+''' the comma join of the move update's UPDATE, a select-list alias counted in the same list (the filter's
+''' and demographics' lists), SELECT ... INTO a dBase folder and into a workbook named
 ''' with IN (the database export), the workbook read back with and without its header row (HDR), and
 ''' a job file named with Windows separators as the program builds its work paths.
 ''' </summary>
@@ -33,6 +34,11 @@ Public Class JetStatementTests
             db.Execute("UPDATE addlist AS a, NCOAupdate AS n SET a.[ADD] = n.CORRADD, a.NCOA = 'A'+mid(n.NCOA,2) WHERE n.iAddressID = a.iAddressID and n.iAddressID=1")
             Dim rs As ADODB.Recordset = db.OpenRecordSet("SELECT a.[ADD], a.NCOA, n.ORIGADD FROM addlist AS a, NCOAupdate AS n WHERE a.iAddressID = n.iAddressID")
             Assert.Equal({"77 BANK ST", "AF", "150 MAIN ST"}, {rs.Fields(0).Value, rs.Fields(1).Value, rs.Fields(2).Value})
+            rs.Close()
+
+            ' FormFilterMailing2 / FormGenerateGAReport2: a select-list alias counted in the same list.
+            rs = db.OpenRecordSet("select left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) as tadd, count(tadd) from addlist group by left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) order by 2 desc, 1")
+            Assert.Equal("12 K|1;77 B|1;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
             rs.Close()
 
             ' modExportDatabase: dBase III (the folder is the database, the table its .dbf) and Excel 2007 xml.
