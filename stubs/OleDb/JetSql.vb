@@ -251,7 +251,7 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>
         ''' Column names that Jet takes bare but SQLite reserves (ADD outside ALTER TABLE, UPDATE
-        ''' after the start of the statement) are bracketed.
+        ''' after the start of the statement, DEFAULT outside CREATE and ALTER) are bracketed.
         ''' </summary>
         Private Shared Sub QuoteKeywordNames(toks As List(Of Tok))
             Dim first = NextTok(toks, 0)
@@ -259,7 +259,7 @@ Namespace Global.System.Data.OleDb
             Dim head = toks(first).Upper()
             For i As Integer = first + 1 To toks.Count - 1
                 Dim u = toks(i).Upper()
-                If (u = "ADD" AndAlso head <> "ALTER") OrElse u = "UPDATE" Then
+                If (u = "ADD" AndAlso head <> "ALTER") OrElse u = "UPDATE" OrElse (u = "DEFAULT" AndAlso head <> "CREATE" AndAlso head <> "ALTER") Then
                     toks(i).Kind = K.Brk
                     toks(i).Text = "[" & toks(i).Text & "]"
                 End If

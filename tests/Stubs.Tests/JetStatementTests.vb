@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Jet statements that the program sends, through jobWiz's own data class DBADO over the OleDb stand-in:
 ''' the comma join of the move update's UPDATE, a select-list alias counted in the same list (the filter's
-''' and demographics' lists), SELECT ... INTO a dBase folder and into a workbook named
+''' and demographics' lists), a bare column named Default, SELECT ... INTO a dBase folder and into a workbook named
 ''' with IN (the database export), the workbook read back with and without its header row (HDR), and
 ''' a job file named with Windows separators as the program builds its work paths.
 ''' </summary>
@@ -40,6 +40,9 @@ Public Class JetStatementTests
             rs = db.OpenRecordSet("select left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) as tadd, count(tadd) from addlist group by left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) order by 2 desc, 1")
             Assert.Equal("12 K|1;77 B|1;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
             rs.Close()
+            ' modUSCorrection: a column named Default, bare, in an empty copy of addlist.
+            db.Execute("ALTER TABLE addlist ADD [Default] TEXT(1)")
+            db.Execute("select iaddressid, ADD, Default into AddListCor From addlist Where iaddressid = -1")
 
             ' modExportDatabase: dBase III (the folder is the database, the table its .dbf) and Excel 2007 xml.
             db.Execute("Select [NAME1], right('000' & iAddressID, 3) as ID_, [ADD] INTO [dBase III;database=" & folder & "].[out] FROM (Select * FROM addlist ORDER BY [iAddressID])")
