@@ -127,8 +127,10 @@ Public Class StandInServer
             Case "AccountWL"
                 Return INVALID_CUSTOMER
             Case "ClaimSubscription", "SerialManagement", "SelfOrder", "AccountStatus", "ChargeAccount",
-                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting"
-                ' (OpenJob, ReserveAccounting: the PCT, DSF2 and demographics jobs open against a subscription.)
+                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting", "USCor"
+                ' (OpenJob, ReserveAccounting: the PCT, DSF2 and demographics jobs open against a subscription.
+                ' USCor hands the US correction hosts, "transaction id|host|host...", to a subscriber only: a
+                ' reply without two hosts is no subscription to the program.)
                 Return NOT_LICENSED
             ' The move-update (NCOA) server: no account holds a move-update subscription here.
             Case "Accounting"
@@ -168,10 +170,6 @@ Public Class StandInServer
                 Dim request As Dictionary(Of String, Object) = json.DeserializeObject(body)
                 If {"GL", "SL"}.Contains(CStr(request("action"))) Then Return "[]"
                 Return json.Serialize(New Dictionary(Of String, String) From {{"errormessage", ""}, {"successmessage", "OK"}})
-            Case "USCor"
-                ' Opening post: "transaction id|correction host"; closing statistics: SUCCESS.
-                If Not String.IsNullOrEmpty(form("expected")) Then Return LoginID(form("user") & Now.Ticks) & "|127.0.0.1:" & Port
-                Return "SUCCESS"
 
             ' ---- validation web service: answers from the records it receives ----
             Case "do"
