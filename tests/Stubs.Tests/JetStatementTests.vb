@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Jet statements that the program sends, through jobWiz's own data class DBADO over the OleDb stand-in:
-''' the comma join of the move update's UPDATE, SELECT ... INTO a dBase folder and into a workbook named
+''' the comma join of the move update's UPDATE, a select-list alias counted in the same list (the filter's
+''' and demographics' lists), a bare column named Default, SELECT ... INTO a dBase folder and into a workbook named
 ''' with IN (the database export), the workbook read back with and without its header row (HDR), and
 ''' a job file named with Windows separators as the program builds its work paths.
 ''' </summary>
@@ -34,6 +35,14 @@ Public Class JetStatementTests
             Dim rs As ADODB.Recordset = db.OpenRecordSet("SELECT a.[ADD], a.NCOA, n.ORIGADD FROM addlist AS a, NCOAupdate AS n WHERE a.iAddressID = n.iAddressID")
             Assert.Equal({"77 BANK ST", "AF", "150 MAIN ST"}, {rs.Fields(0).Value, rs.Fields(1).Value, rs.Fields(2).Value})
             rs.Close()
+
+            ' FormFilterMailing2 / FormGenerateGAReport2: a select-list alias counted in the same list.
+            rs = db.OpenRecordSet("select left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) as tadd, count(tadd) from addlist group by left([ADD],3) & iif(mid([ADD],4,1) = ' ', mid([ADD],5, 1), mid([ADD],4,1)) order by 2 desc, 1")
+            Assert.Equal("12 K|1;77 B|1;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
+            rs.Close()
+            ' modUSCorrection: a column named Default, bare, in an empty copy of addlist.
+            db.Execute("ALTER TABLE addlist ADD [Default] TEXT(1)")
+            db.Execute("select iaddressid, ADD, Default into AddListCor From addlist Where iaddressid = -1")
 
             ' modExportDatabase: dBase III (the folder is the database, the table its .dbf) and Excel 2007 xml.
             db.Execute("Select [NAME1], right('000' & iAddressID, 3) as ID_, [ADD] INTO [dBase III;database=" & folder & "].[out] FROM (Select * FROM addlist ORDER BY [iAddressID])")
