@@ -127,8 +127,10 @@ Public Class StandInServer
             Case "AccountWL"
                 Return INVALID_CUSTOMER
             Case "ClaimSubscription", "SerialManagement", "SelfOrder", "AccountStatus", "ChargeAccount",
-                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting", "USCor"
-                ' (OpenJob, ReserveAccounting: the PCT, DSF2 and demographics jobs open against a subscription.
+                 "VendorCheck", "CloseSASJob", "DownloadRemoteZip", "Verify", "OpenJob", "ReserveAccounting", "USCor",
+                 "OpenTousJob", "OpenJobCMAOnly", "OpenJobMoveUpdateExtraOnly"
+                ' (OpenJob, ReserveAccounting: the PCT, DSF2, demographics and CA move-update jobs open against a
+                ' subscription; the CA move update opens its TOUS, CMA-only and CDL-only runs with the other three.
                 ' USCor hands the US correction hosts, "transaction id|host|host...", to a subscriber only: a
                 ' reply without two hosts is no subscription to the program.)
                 Return NOT_LICENSED
