@@ -5,8 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Address-management jobs of the main window on a small Canadian job, each started by a click on
-''' its item, with the job file read back: removing an exact duplicate, casing the names, and a
-''' user acronym typed in, saved and read back.
+''' its item, with the job file read back: removing an exact duplicate, casing the names, a
+''' province filtered out of the mailing, and a user acronym typed in, saved and read back.
 ''' </summary>
 Public Class AddressJobTests
     Inherits MenuJob
@@ -58,6 +58,31 @@ Public Class AddressJobTests
 
         Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
         Assert.Equal("150 MAIN ST", Rows("SELECT [ADD] FROM addlist ORDER BY iAddressID").Rows(0)(0))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub FilterMailingExcludesTheChosenProvince()
+        Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1", "Carl Orr,1 Bay St,Toronto,ON,M5J 2N8")
+        ' The province list as the form fills it; NS picked and excluded, then Done.
+        Dim provinces As String = Nothing
+        Script = Function(f)
+                     Dim filter = TryCast(f, FormFilterMailing2)
+                     If filter Is Nothing Then Return False
+                     If provinces Is Nothing Then
+                         provinces = String.Join(";", filter.lstProvince.Items.Cast(Of String))
+                         filter.lstProvince.SetSelected(filter.lstProvince.FindString("NS"), True)
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdExcludeIntelligent.PerformClick))
+                     Else
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdDone.PerformClick))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuFilterMailing)
+
+        Assert.Equal("NS   (Records 1);ON   (Records 2)", provinces)
+        Assert.Equal({"Ann Lee", "Carl Orr"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Equal("Bob Ray", Rows("SELECT NAME1 FROM excludelist").Rows.Cast(Of DataRow).Single()(0))
         Assert.Empty(Messages)
     End Sub
 

@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' One job of each menu group, started by a click on its item of the main window, with the job's
-''' result read back: the exported list, the undone correction, the stored NCOAlink report, the
+''' result read back: the job saved and opened again, the exported list, the undone correction, the stored NCOAlink report, the
 ''' exported labels database, the pallet labels and the manifest PDFs, the help menu's items; and
 ''' the address-mapping screen's sample grid.
 ''' </summary>
@@ -19,6 +19,29 @@ Public Class MenuTests
         Return "INSERT INTO addlist ([NAME1], [ADD], [ADD2], [CITY], [PROV], [PC], [ORIGADD], [ORIGADD2], [ORIGCITY], [ORIGPROV], [ORIGPC], [Valid]) VALUES ('" &
                name & "', '" & street & "', '', 'OTTAWA', 'ON', '" & pc & "', '" & street & "', '', 'OTTAWA', 'ON', '" & origPc & "', '" & valid & "')"
     End Function
+
+    <Fact>
+    Public Sub FileSaveJobThenOpenJobBringsBackItsRowsAndName()
+        ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1")
+        ' Load_Job checks the subscription of a CA, US or international job (refused here); a job of
+        ' no country, as a new job starts, is opened without it.
+        ImpFile.currentCountryMode = String.Empty
+        Dim main As FormMainMenu2 = GetFormMainMenu()
+        Dim saved As String = Path.Combine(Root, "saved.pjf64")
+        Dim work As String = ImpFile.WorkName
+        ' The save dialog, then the open dialog (after "abandon your open job?" is answered Yes).
+        Paths.Enqueue(saved)
+        Click(main.mnuSaveJob)
+        Paths.Enqueue(saved)
+        Click(main.mnuOpenJob)
+
+        Assert.True(ImpFile.jobLoaded)
+        Assert.Equal("menujob", ImpFile.JOBNAME)
+        Assert.NotEqual(work, ImpFile.WorkName)
+        Assert.Equal(2, ImpFile.recordcount)
+        Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Single(Messages, Function(m) m.StartsWith("Do you want to abandon your open job?"))
+    End Sub
 
     <Fact>
     Public Sub FileExportDatabaseWritesTheListAsCsv()
