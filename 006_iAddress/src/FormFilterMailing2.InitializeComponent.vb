@@ -260,7 +260,7 @@ Partial Class FormFilterMailing2
         Me.Opt3Char.Name = "Opt3Char"
         Me.Opt3Char.Location = New System.Drawing.Point(508, 8)
         Me.Opt3Char.Size = New System.Drawing.Size(93, 22)
-        Me.Opt3Char.Text = "Opt3 Char"
+        Me.Opt3Char.Text = "3 Char"
         Me.Opt3Char.TabIndex = 10
         '
         'frameCAPCFilter
@@ -424,7 +424,7 @@ Partial Class FormFilterMailing2
         Me.lblRandomExplain.Name = "lblRandomExplain"
         Me.lblRandomExplain.Location = New System.Drawing.Point(278, 42)
         Me.lblRandomExplain.Size = New System.Drawing.Size(110, 20)
-        Me.lblRandomExplain.Text = "Random Explain"
+        Me.lblRandomExplain.Text = "Number of records to keep"
         Me.lblRandomExplain.AutoSize = True
         Me.lblRandomExplain.TabIndex = 28
         '
