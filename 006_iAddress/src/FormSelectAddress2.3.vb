@@ -79,7 +79,7 @@ Partial Friend Class FormSelectAddress2
                     ' Unchecking raises this handler again, which reopens the file without a
                     ' header row and resets the cursor in its Finally, so this call only needs to
                     ' exit.
-                    chkFirstLineHeader.Checked = False
+                    chkFirstLineHeader.CheckState = CheckState.Unchecked
                     Exit Sub
                 End If
             End If
@@ -341,7 +341,7 @@ Partial Friend Class FormSelectAddress2
                     ' for the label text. Setting the header checkbox may reopen the file, and
                     ' must happen before PositionInList looks up columns.
                     If chkFirstLineHeader.Visible Then
-                        chkFirstLineHeader.Checked = GetAnyBoolean(.RemoveHeader)
+                        chkFirstLineHeader.CheckState = If(GetAnyBoolean(.RemoveHeader), CheckState.Checked, CheckState.Unchecked)
                     End If
                     chkCityProv.Checked = GetAnyBoolean(.OneFieldCityProv)
                     chkOneField.Checked = GetAnyBoolean(.OnefieldCityProvPC)
