@@ -221,8 +221,6 @@ Partial Friend Class FormDOSPrint2
         Dim strDel As String = ""
         Dim streamWriter As StreamWriter = Nothing
         Dim portText As String = ""
-        Dim winClass As Management.ManagementClass
-        Dim winObj As Management.ManagementObject
 
         SaveFormOptions()
 
@@ -230,18 +228,7 @@ Partial Friend Class FormDOSPrint2
 
         Try
 
-            ' portText stays empty if WMI has no printer with the selected name, and off Windows,
-            ' which has no WMI: the labels then go to the printer's queue.
-            If Environment.OSVersion.Platform <> PlatformID.Unix Then
-                winClass = New Management.ManagementClass("Win32_Printer")
-                For Each winObj In winClass.GetInstances()
-
-                    If CStr(winObj.Item("name")).Equals(lstPrinters.SelectedItem) Then
-                        portText = winObj.Item("PortName").ToString()
-                        Exit For
-                    End If
-                Next
-            End If
+            portText = SelectedPrinterPort()
 
             INDICATORS(True, False, True, Lt("DOS Printing"), 0)
 
@@ -606,11 +593,6 @@ Partial Friend Class FormDOSPrint2
 
         Dim portText As String
 
-        portText = ""
-
-        Dim winClass As Management.ManagementClass
-        Dim winObj As Management.ManagementObject
-
         Try
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             SaveFormOptions()
@@ -618,13 +600,7 @@ Partial Friend Class FormDOSPrint2
 
             INDICATORS(True, False, True, Lt("DOS Printing"), 0)
 
-            For Each winObj In winClass.GetInstances()
-
-                If CStr(winObj.Item("name")).Equals(lstPrinters.SelectedItem) Then
-                    portText = winObj.Item("PortName").ToString()
-                    Exit For
-                End If
-            Next
+            portText = SelectedPrinterPort()
 
             If portText.StartsWith("LPT") Then
                 MSpool.SpoolFile(inFName, lstPrinters.SelectedItem.ToString, "")
@@ -650,6 +626,18 @@ Partial Friend Class FormDOSPrint2
 
 
     End Sub
+
+    ''' <summary>
+    ''' The WMI port of the selected printer. Empty if WMI has no printer with that name, and off
+    ''' Windows, which has no WMI: the labels then go to the printer's queue.
+    ''' </summary>
+    Private Function SelectedPrinterPort() As String
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return ""
+        For Each winObj As Management.ManagementObject In New Management.ManagementClass("Win32_Printer").GetInstances()
+            If CStr(winObj.Item("name")).Equals(lstPrinters.SelectedItem) Then Return winObj.Item("PortName").ToString()
+        Next
+        Return ""
+    End Function
 
     Private Sub CheckCompressOptions()
         If optEpson.Checked Then
