@@ -337,7 +337,11 @@ Public Class StandInServer
                 Case "CM"
                     Return json.Serialize(mailingInfos(user))
                 Case "U", "D"
-                    Return Store(customers(user), json.DeserializeObject(CStr(request("customerrecord"))), "wlcustomerid", action = "D")
+                    ' A record without a type is a customer's customer; the CPC expiry is kept as a date column keeps it.
+                    Dim record As Dictionary(Of String, Object) = json.DeserializeObject(CStr(request("customerrecord")))
+                    If Field(record, "type") = "" Then record("type") = "C"
+                    If Not Date.TryParseExact(Field(record, "cpcexpiredate"), "yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, Nothing) Then record("cpcexpiredate") = ""
+                    Return Store(customers(user), record, "wlcustomerid", action = "D")
                 Case "AM", "UM", "DM"
                     Return Store(mailingInfos(user), json.DeserializeObject(CStr(request("customermailinginfo"))), "id", action = "DM")
             End Select

@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' The main window as the program opens it behind the licence gate for a signed-in new user (a
 ''' fresh registry: no check for updates recorded yet), its keep-alive and its e-mail support, with
-''' the program's web services pointed at the stand-in server of stubs/WebServices.
+''' the program's web services pointed at the stand-in server of stubs/WebServices; and a customer
+''' added from Company Information against that server.
 ''' </summary>
 Public Class MainWindowTests
     Inherits MenuJob
@@ -86,6 +87,25 @@ Public Class MainWindowTests
         Assert.Contains("The labels print twice.", mail)
         Assert.Contains("email.txt", mail)
         Assert.Contains(Path.GetFileName(GetSettingsFile()), mail)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomerAddedFromCompanyInformationIsKeptAndListed()
+        ' As FormCustomerAdd's Save does it: the customer, its CPC number, the customer again, then the sync.
+        Dim added As New Customer
+        added.jsonCustomer.customername = "Acme Mail House"
+        added.jsonCustomer.city = "Toronto"
+        Answering(Sub()
+                      Assert.Equal("", added.UpdateCustomer())
+                      added.SetCPCNumber("7654321")
+                      added.SetCPPublicationNumber("")
+                      Assert.Equal("", added.UpdateCustomer())
+                      added.SynchronizeEnvset()
+                  End Sub)
+
+        Assert.Equal("7654321", New Customer("Acme Mail House").CPCNumber)
+        Assert.Contains("Acme Mail House", Customer.GetAllCustomerOfCustomer().Select(Function(c) c.customername))
         Assert.Empty(Messages)
     End Sub
 
