@@ -403,6 +403,7 @@ Partial Class FormMainMenu2
         Me.cmdCancelNcoa.Size = New System.Drawing.Size(90, 26)
         Me.cmdCancelNcoa.Text = "Cancel"
         Me.cmdCancelNcoa.TabIndex = 2
+        Me.cmdCancelNcoa.Visible = False
         '
         'cmdADMCancel
         '
@@ -411,6 +412,7 @@ Partial Class FormMainMenu2
         Me.cmdADMCancel.Size = New System.Drawing.Size(90, 26)
         Me.cmdADMCancel.Text = "Cancel"
         Me.cmdADMCancel.TabIndex = 3
+        Me.cmdADMCancel.Visible = False
         '
         'cmdCancel
         '
@@ -419,6 +421,7 @@ Partial Class FormMainMenu2
         Me.cmdCancel.Size = New System.Drawing.Size(90, 26)
         Me.cmdCancel.Text = "Cancel"
         Me.cmdCancel.TabIndex = 4
+        Me.cmdCancel.Visible = False
         '
         'lblautoview
         '

@@ -156,6 +156,7 @@ Partial Module modCACorrection
             Dim openError As String = batchEngine.openPCADData(options, rootPath, dataPath)
             If openError <> "" Then Return openError
             SetPBar(Lt("Correcting addresses"))
+            GetFormMainMenu().cmdCancel.Visible = True
             Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
                 Dim has = Function(col As String) db.DoesFieldExist("addlist", col)
                 Dim country As String = If(has("COUNTRY"), ", [COUNTRY]", "")
@@ -187,6 +188,7 @@ Partial Module modCACorrection
         Finally
             CloseEngines()
             UnsetPBar()
+            GetFormMainMenu().cmdCancel.Visible = False
         End Try
     End Function
 

@@ -491,7 +491,7 @@ Module modUtility
     End Function
     ''' <summary>
     ''' Returns the string converted from the OEM character set into the ANSI
-    ''' character set with the OemToChar API.
+    ''' character set: the text as read in ANSI (1252) gives back the file's bytes, read as OEM (437).
     ''' </summary>
     ''' <param name="oemText"></param>
     ''' <returns></returns>
@@ -500,11 +500,7 @@ Module modUtility
         If String.IsNullOrWhiteSpace(oemText) Then
             Return ""
         Else
-            Dim rgbRetValue As String
-            Dim srcText As String = oemText
-            rgbRetValue = Space(Len(srcText))
-            OemToChar(srcText, rgbRetValue)
-            Return rgbRetValue
+            Return System.Text.Encoding.GetEncoding(437).GetString(System.Text.Encoding.GetEncoding(1252).GetBytes(oemText))
         End If
     End Function
     Public Function RemoveDoubleSpace(ByVal param As String) As String

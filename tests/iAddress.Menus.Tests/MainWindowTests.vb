@@ -30,26 +30,31 @@ Public Class MainWindowTests
         iAddSettings.GeneratedSessionID = "session1"
     End Sub
 
-    <Fact>
-    Public Sub TheMainWindowOpensForANewUserAndKeepsTheSessionAlive()
+    ''' <summary>Shows the main window as the sign-in does: Load runs the start-up checks (FormCheckUpdates), Shown the start screen.</summary>
+    Private Function ShowMainWindow() As FormMainMenu2
         Dim main As FormMainMenu2 = GetFormMainMenu()
-        Dim startScreen As Boolean = False
+        Dim seen As Boolean = False
         Script = Function(f)
                      If TypeOf f IsNot FormStartupScreen2 Then Return False
-                     startScreen = True
+                     seen = True
                      f.Close()
                      Return True
                  End Function
-        ' Load runs the start-up checks (FormCheckUpdates), Shown the start screen.
         Answering(Sub()
                       main.Show()
                       Dim until As Date = Now.AddSeconds(60)
-                      While Not startScreen AndAlso Now < until
+                      While Not seen AndAlso Now < until
                           Application.DoEvents()
                       End While
                   End Sub)
+        Assert.True(seen)
+        Return main
+    End Function
+
+    <Fact>
+    Public Sub TheMainWindowOpensForANewUserAndKeepsTheSessionAlive()
+        Dim main As FormMainMenu2 = ShowMainWindow()
         Try
-            Assert.True(startScreen)
             Assert.True(main.Visible AndAlso Not main.IsDisposed)
             Assert.True(main.NewsTimer.Enabled AndAlso main.tmrTimeout.Enabled)
 
@@ -59,6 +64,29 @@ Public Class MainWindowTests
             Assert.Equal("/SASWL/SessionManagerDesktop?action=COMPARE&user=tester%40example.org&sessionid=session1", received.Single())
             Assert.True(main.tmrTimeout.Enabled)
             Assert.Empty(Messages)
+        Finally
+            main.NewsTimer.Enabled = False
+            main.tmrTimeout.Enabled = False
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheCancelButtonIsShownOnlyWhileACanadianCorrectionRunsAndCancelsIt()
+        Dim main As FormMainMenu2 = ShowMainWindow()
+        Try
+            ' At rest nothing runs: none of the three Cancel buttons is shown.
+            Assert.False(main.cmdCancel.Visible OrElse main.cmdCancelNcoa.Visible OrElse main.cmdADMCancel.Visible)
+            OpenJob("CA_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), [Valid] varchar(1))",
+                    "INSERT INTO addlist ([ADD], [CITY], [PROV], [PC]) VALUES ('150 MAIN ST', 'OTTAWA', 'ON', 'K1A 0B1')",
+                    "INSERT INTO addlist ([ADD], [CITY], [PROV], [PC]) VALUES ('12 KING ST', 'TORONTO', 'ON', 'M5V 2T6')")
+            ImpFile.CloseADO()
+            ' The user clicks Cancel as soon as the correction shows it.
+            AddHandler main.cmdCancel.VisibleChanged, Sub()
+                                                          If main.cmdCancel.Visible Then main.BeginInvoke(New Action(AddressOf main.cmdCancel.PerformClick))
+                                                      End Sub
+            Assert.Equal("Cancelled", modCACorrection.DoPOCADCorrectionBatch(New CACorrectionOptions, False))
+            Assert.False(main.cmdCancel.Visible)
         Finally
             main.NewsTimer.Enabled = False
             main.tmrTimeout.Enabled = False

@@ -44,6 +44,49 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub FileCreateJobFromADosListKeepsItsAccentedNames()
+        ' A dBase III list as DOS programs wrote it, in code page 437 (é is &H82, ü &H81): one record.
+        Dim list As String = Path.Combine(Root, "dos.dbf")
+        Dim columns = {"NAME", "ADDRESS", "CITY", "PROV", "POSTAL"}
+        Dim widths = {20, 20, 15, 2, 7}
+        Using w As New BinaryWriter(File.Create(list))
+            w.Write(New Byte() {3, 126, 1, 1, 1, 0, 0, 0})
+            w.Write(CShort(33 + 32 * columns.Length))
+            w.Write(CShort(1 + widths.Sum()))
+            w.Write(New Byte(19) {})
+            For i As Integer = 0 To columns.Length - 1
+                Dim field(31) As Byte
+                Text.Encoding.ASCII.GetBytes(columns(i)).CopyTo(field, 0)
+                field(11) = AscW("C"c)
+                field(16) = CByte(widths(i))
+                w.Write(field)
+            Next
+            w.Write(New Byte() {&HD, 32})
+            Dim values = {"José Müller", "150 MAIN ST", "OTTAWA", "ON", "K1A 0B1"}
+            For i As Integer = 0 To columns.Length - 1
+                w.Write(Text.Encoding.GetEncoding(437).GetBytes(values(i).PadRight(widths(i))))
+            Next
+        End Using
+        ' The mapping screen: the character set "DOS" chosen (its sample grid read again), then OK.
+        Dim preview As String = Nothing
+        Script = Function(f)
+                     Dim mapping = TryCast(f, FormSelectAddress2)
+                     If mapping Is Nothing OrElse Not mapping.Enabled OrElse preview IsNot Nothing Then Return False
+                     mapping.optDos.Checked = True
+                     preview = String.Join("|", mapping.dgvFields.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value))
+                     mapping.optCA.Checked = True
+                     mapping.txtJobName.Text = "dosjob"
+                     mapping.BeginInvoke(New Action(AddressOf mapping.OK.PerformClick))
+                     Return True
+                 End Function
+        Paths.Enqueue(list)
+        Click(GetFormMainMenu().mnuCreateJob)
+
+        Assert.Contains("José Müller", preview)
+        Assert.Equal("José Müller", Rows("SELECT NAME1 FROM addlist").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub FileExportDatabaseWritesTheListAsCsv()
         Dim main = OpenJob("CA_DB", AddList, Person("ANN LEE", "150 MAIN ST", "K1A 0B1", "K1A 0B1", "V"), Person("BOB RAY", "12 KING ST", "K1P 1J9", "K1P 1J9", "V"))
         Dim csv As String = Path.Combine(Root, "list.csv")
