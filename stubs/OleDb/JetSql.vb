@@ -5,7 +5,8 @@
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
 ' indexes per table), UPDATE a INNER JOIN b ... SET and UPDATE a, b SET (comma join), + on text,
-' ORDER BY before UNION, a select-list alias used in the same list, `back-ticks`, True as -1,
+' ORDER BY before UNION, a select-list alias used in the same list, `back-ticks`, True as -1 (also a
+' comparison in parentheses used as a number),
 ' [MS Access;DATABASE=file].[table] and [;DATABASE=file].[table], and Jet's functions (JetFunctions.vb).
 Imports System.Globalization
 Imports System.Text
@@ -308,7 +309,32 @@ Namespace Global.System.Data.OleDb
                     End If
                 End If
             Next
+            NumericComparisons(toks)
             ResolveTables(toks, conn)
+        End Sub
+
+        ''' <summary>
+        ''' A comparison in parentheses next to + - * / (the manifest's "- (x>0)*1") is Jet's True, -1:
+        ''' it is negated, as SQLite's is 1. A function's arguments and a subquery are left alone.
+        ''' </summary>
+        Private Shared Sub NumericComparisons(toks As List(Of Tok))
+            Dim opens As New Stack(Of Integer), compares As New HashSet(Of Integer), negate As New List(Of Integer)
+            Dim arithmetic = Function(j As Integer) j >= 0 AndAlso toks(j).Kind = K.Op AndAlso {"+", "-", "*", "/"}.Contains(toks(j).Text)
+            For i As Integer = 0 To toks.Count - 1
+                If toks(i).Kind <> K.Op Then Continue For
+                If toks(i).Text = "(" Then
+                    opens.Push(i)
+                ElseIf {"=", "<", ">", "<>", "<=", ">="}.Contains(toks(i).Text) AndAlso opens.Count > 0 Then
+                    compares.Add(opens.Peek())
+                ElseIf toks(i).Text = ")" AndAlso opens.Count > 0 Then
+                    Dim at = opens.Pop(), before = PrevTok(toks, at - 1)
+                    If compares.Contains(at) AndAlso toks(NextTok(toks, at + 1)).Upper() <> "SELECT" AndAlso (before < 0 OrElse (toks(before).Kind <> K.Word AndAlso toks(before).Kind <> K.Brk)) AndAlso
+                       (arithmetic(before) OrElse arithmetic(NextTok(toks, i + 1))) Then negate.Add(at)
+                End If
+            Next
+            For Each at As Integer In negate.OrderByDescending(Function(x) x)
+                toks.InsertRange(at, {New Tok(K.Ws, " "), New Tok(K.Op, "-")})
+            Next
         End Sub
 
         ''' <summary>
