@@ -1,6 +1,7 @@
 ' Part of the stand-in for the Jet/ACE engine behind System.Data.OleDb: translates the Jet SQL
 ' that the program sends into SQLite's, as far as the program's own statements need:
-' [brackets] stay, "strings" become 'strings', #dates# become 'yyyy-MM-dd HH:mm:ss', & becomes ||,
+' [brackets] stay, "strings" become 'strings', #dates# become 'yyyy-MM-dd HH:mm:ss', & becomes || (its
+' operands read through ifnull(x, ''), as Jet's & takes Null as ""),
 ' ? and @name placeholders bind by position, TOP n becomes LIMIT n, DELETE * FROM, SELECT ... INTO,
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
@@ -271,6 +272,7 @@ Namespace Global.System.Data.OleDb
             InClause(toks)
             Dim first = NextTok(toks, 0)
             Dim head = If(first >= 0, toks(first).Upper(), "")
+            NullTolerantConcat(toks)
             For i As Integer = 0 To toks.Count - 1
                 Dim t = toks(i)
                 If t.Kind = K.Op AndAlso t.Text = "&" Then
@@ -311,6 +313,57 @@ Namespace Global.System.Data.OleDb
             Next
             NumericComparisons(toks)
             ResolveTables(toks, conn)
+        End Sub
+
+        ''' <summary>
+        ''' Jet's &amp; takes Null as "" (the drop-ship report joins the entry columns so); SQLite's || gives
+        ''' Null. Each operand of &amp; (a name, a literal, a function call, a group in parentheses) is read
+        ''' through ifnull(x, '').
+        ''' </summary>
+        Private Shared Sub NullTolerantConcat(toks As List(Of Tok))
+            Dim spans As New SortedDictionary(Of Integer, Integer)
+            Dim isOp = Function(j As Integer, text As String) j >= 0 AndAlso j < toks.Count AndAlso toks(j).Kind = K.Op AndAlso toks(j).Text = text
+            Dim isName = Function(j As Integer) j >= 0 AndAlso j < toks.Count AndAlso (toks(j).Kind = K.Word OrElse toks(j).Kind = K.Brk)
+            Dim match = Function(j As Integer, dir As Integer) As Integer
+                            Dim depth = 0
+                            Do
+                                If isOp(j, "(") Then depth += dir
+                                If isOp(j, ")") Then depth -= dir
+                                If depth = 0 Then Return j
+                                j += dir
+                            Loop While j >= 0 AndAlso j < toks.Count
+                            Return j - dir
+                        End Function
+            For i As Integer = 0 To toks.Count - 1
+                If Not isOp(i, "&") Then Continue For
+                Dim e = PrevTok(toks, i - 1), s = e
+                If isOp(e, ")") Then
+                    s = match(e, -1)
+                    If isName(s - 1) Then s -= 1
+                ElseIf e >= 0 AndAlso toks(e).Kind <> K.Op Then
+                    While isOp(s - 1, ".") AndAlso isName(s - 2)
+                        s -= 2
+                    End While
+                Else
+                    s = -1
+                End If
+                If s >= 0 Then spans(s) = e
+                s = NextTok(toks, i + 1) : e = s
+                If isOp(s, "(") OrElse (isName(s) AndAlso isOp(s + 1, "(")) Then
+                    e = match(If(isOp(s, "("), s, s + 1), 1)
+                ElseIf s >= 0 AndAlso toks(s).Kind <> K.Op Then
+                    While isOp(e + 1, ".") AndAlso isName(e + 2)
+                        e += 2
+                    End While
+                Else
+                    s = -1
+                End If
+                If s >= 0 Then spans(s) = e
+            Next
+            For Each span In spans.Reverse()
+                toks.InsertRange(span.Value + 1, {New Tok(K.Op, ","), New Tok(K.Str, "''"), New Tok(K.Op, ")")})
+                toks.InsertRange(span.Key, {New Tok(K.Word, "ifnull"), New Tok(K.Op, "(")})
+            Next
         End Sub
 
         ''' <summary>

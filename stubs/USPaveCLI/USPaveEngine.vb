@@ -6,14 +6,21 @@
 '   bundle minimum of pieces is a "5D" destination, then a 3-digit ZIP prefix with at least that many
 '   of the pieces left is a "3D" destination, the rest is mixed ("MD"); each destination is cut into
 '   bundles of at most the bundle maximum and trays of at most the one-foot tray maximum (group 0 and
-'   group 1 of the command; no limit when 0). The whole job is one sort (sort number 1): automation
+'   group 1 of the command; no limit when 0). Automation
 '   (Automation or simpleAutomation, not Presorted) gets the rate codes 5B/3B/MB, else 5D/3D/MD; the
 '   containers are named 5DG/3DG/MAAD as the reports and Mail.dat know them. It writes list order,
 '   tray, bundle, rate code and level, piece price and IMb serial back into the pieces and fills the
 '   TRAY, BUNDLE and Qual_Report_Body tables (each bundle's piece count also in its rate code's
-'   column), one SubSortDetails row for the sort and one courtesy Pallet row (Pallet_ID 0, MNDC,
-'   level code 11) that the trays stand on. The piece price is the First-Class rate of the level
+'   column), one SubSortDetails row for each sort and one courtesy Pallet row a sort (MNDC, level
+'   code 11) that its trays stand on. The piece price is the First-Class rate of the level
 '   from FirstClass_K in the command's USPostagePath (First-Class only), else 0.
+' - the sorts: each drop point of the command (US_DDU, US_DSCF, US_DADC, US_DNDC, the facilities'
+'   ZIPs as the wizard joins them with commas) takes, nearest entry first, the pieces of its area
+'   that are left (a DDU its 5-digit ZIP, the others their 3-digit area: the labeling lists that
+'   tie more areas to an ADC or NDC are not read) into a sort of its own, entered there (EntryLevel
+'   DDU/DSCF/DADC/DNDC, EntryZip and its DEntry column the drop point, its pallet's DEntryCode
+'   D/S/A/B); the rest is the last sort, entered at the origin (NONE, OrigZip, DEntryCode N). Sorts
+'   and their pallets are numbered from 1.
 ' - the verification checks what the sort wrote: list orders 1..n without gaps, every sorted piece in
 '   a tray and a bundle, and each tray's piece count; "V" when it holds, else the first fault.
 ' Real pallets, other classes' prices, entry discounts and carrier-route sequencing are not computed.
@@ -44,12 +51,23 @@ Namespace Global.USPaveCLI
             Public Bundle As Integer
             Public Level As String
             Public Price As Double
+            Public Sort As Integer
         End Class
 
         Private Class Destination
             Public Level As String
             Public Code As String
+            Public Sort As Integer
             Public Pieces As New List(Of Piece)
+        End Class
+
+        ''' <summary>Where a sort is entered: its level, ZIP, SubSortDetails column and pallet DEntryCode.</summary>
+        Private Class Entry
+            Public Level As String
+            Public Zip As String
+            Public Column As String
+            Public Code As String
+            Public Pieces As List(Of Piece)
         End Class
 
         ''' <summary>Sorts the job's pieces; "" when the sort is written, else the reason it is not.</summary>
@@ -69,7 +87,6 @@ Namespace Global.USPaveCLI
             Dim pieceType As String = XmlValue(command, "pieceType")
             Dim containerType As String = XmlValue(command, "USContainerTypeCode")
             If containerType = "" Then containerType = "1"
-            Const sortNumber As Integer = 1
             Progress(0)
 
             Using conn As New SqliteConnection("Data Source=" & database & ";Version=3;")
@@ -92,25 +109,41 @@ Namespace Global.USPaveCLI
                 If pieces.Count = 0 Then Return "F No pieces with a ZIP Code to sort."
                 Progress(0.2F)
 
-                ' Destinations: 5-digit, then 3-digit, then mixed.
+                ' Sorts: one for each drop point with pieces in its area, nearest entry first, then the origin's.
+                Dim entries As New List(Of Entry)
+                Dim open As List(Of Piece) = pieces
+                For Each kind As String() In {({"DDU", "US_DDU", "DEntryDDU", "D"}), ({"DSCF", "US_DSCF", "DEntrySCF", "S"}), ({"DADC", "US_DADC", "DEntryADC", "A"}), ({"DNDC", "US_DNDC", "DEntryNDC", "B"})}
+                    For Each zip As String In XmlValue(command, kind(1)).Split(","c, "|"c).Select(Function(z) z.Trim()).Where(Function(z) z <> "")
+                        Dim area As String = zip.Substring(0, Math.Min(zip.Length, If(kind(0) = "DDU", 5, 3)))
+                        Dim taken As List(Of Piece) = open.Where(Function(p) p.Zip.StartsWith(area)).ToList()
+                        If taken.Count = 0 Then Continue For
+                        entries.Add(New Entry With {.Level = kind(0), .Zip = zip, .Column = kind(2), .Code = kind(3), .Pieces = taken})
+                        open = open.Except(taken).ToList()
+                    Next
+                Next
+                If open.Count > 0 Then entries.Add(New Entry With {.Level = "NONE", .Zip = XmlValue(command, "OrigZip"), .Code = "N", .Pieces = open})
+
+                ' Destinations of each sort: 5-digit, then 3-digit, then mixed.
                 Dim destinations As New List(Of Destination)
-                Dim left As New List(Of Piece)
-                For Each g In pieces.GroupBy(Function(p) p.Zip)
-                    If g.Count() >= bundleMin Then
-                        destinations.Add(New Destination With {.Level = "5D", .Code = g.Key, .Pieces = g.ToList()})
-                    Else
-                        left.AddRange(g)
-                    End If
+                For sortNumber As Integer = 1 To entries.Count
+                    Dim left As New List(Of Piece)
+                    For Each g In entries(sortNumber - 1).Pieces.GroupBy(Function(p) p.Zip)
+                        If g.Count() >= bundleMin Then
+                            destinations.Add(New Destination With {.Level = "5D", .Code = g.Key, .Sort = sortNumber, .Pieces = g.ToList()})
+                        Else
+                            left.AddRange(g)
+                        End If
+                    Next
+                    Dim mixed As New Destination With {.Level = "MD", .Code = "", .Sort = sortNumber}
+                    For Each g In left.GroupBy(Function(p) p.Zip.Substring(0, 3))
+                        If g.Count() >= bundleMin Then
+                            destinations.Add(New Destination With {.Level = "3D", .Code = g.Key, .Sort = sortNumber, .Pieces = g.ToList()})
+                        Else
+                            mixed.Pieces.AddRange(g)
+                        End If
+                    Next
+                    If mixed.Pieces.Count > 0 Then destinations.Add(mixed)
                 Next
-                Dim mixed As New Destination With {.Level = "MD", .Code = ""}
-                For Each g In left.GroupBy(Function(p) p.Zip.Substring(0, 3))
-                    If g.Count() >= bundleMin Then
-                        destinations.Add(New Destination With {.Level = "3D", .Code = g.Key, .Pieces = g.ToList()})
-                    Else
-                        mixed.Pieces.AddRange(g)
-                    End If
-                Next
-                If mixed.Pieces.Count > 0 Then destinations.Add(mixed)
 
                 Dim listOrder As Integer = 0, tray As Integer = 0, bundle As Integer = 0
                 Dim trayRows As New List(Of Dictionary(Of String, Object))
@@ -131,7 +164,7 @@ Namespace Global.USPaveCLI
                         If trayRow Is Nothing OrElse (trayMax > 0 AndAlso CInt(trayRow("PRESORT_PIECES")) + size > trayMax) Then
                             tray += 1
                             trayRow = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                                {"ENTRYSORT", 0}, {"sortNumber", sortNumber}, {"Pallet_ID", 0}, {"TRAY_NUM", tray}, {"ORDER_REPORT", tray},
+                                {"ENTRYSORT", 0}, {"sortNumber", d.Sort}, {"Pallet_ID", d.Sort}, {"TRAY_NUM", tray}, {"ORDER_REPORT", tray},
                                 {"TRAY_ORIGIN", "N"}, {"TRAY_SIZE", 1}, {"CONTAINER_TYPE", containerType}, {"TRAY_LEVEL", level},
                                 {"TRAY_LEVEL_CODE", LevelCode(d.Level)}, {"TRAY_ZIP", d.Code}, {"PKG_DEST", d.Code}, {"PRESORT_PIECES", 0},
                                 {"BUNDLES_PER_TRAY", 0}, {"TRAY_LINE1", Trim(level & " " & d.Code)}, {"Automation_or_Presort", presortKind},
@@ -148,31 +181,36 @@ Namespace Global.USPaveCLI
                             p.Bundle = bundle
                             p.Level = rate
                             p.Price = price
+                            p.Sort = d.Sort
                         Next
                         trayRow("PRESORT_PIECES") = CInt(trayRow("PRESORT_PIECES")) + size
                         trayRow("BUNDLES_PER_TRAY") = CInt(trayRow("BUNDLES_PER_TRAY")) + 1
                         bundleRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                            {"ENTRYSORT", 0}, {"bundleSortNumber", sortNumber}, {"containerSortNumber", sortNumber}, {"Pallet_ID", 0},
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", d.Sort}, {"containerSortNumber", d.Sort}, {"Pallet_ID", d.Sort},
                             {"ORDER_REPORT", bundle}, {"TRAY_NUM", tray}, {"BundleNum", bundle}, {"zip", d.Code}, {"PKG_DEST", d.Code},
                             {"PRESORT_PIECES", size}, {"Automation_or_Presort", presortKind}, {"BunType", level}, {"Rate_Level", rate},
                             {"Rate_Code", rate}, {"Rate_Code_Entry_Point", rate}, {"Price", price}})
                         qualRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                            {"ENTRYSORT", 0}, {"bundleSortNumber", sortNumber}, {"containerSortNumber", sortNumber}, {"PALLET_ID", 0},
+                            {"ENTRYSORT", 0}, {"bundleSortNumber", d.Sort}, {"containerSortNumber", d.Sort}, {"PALLET_ID", d.Sort},
                             {"ORDER_REPORT", bundle}, {"BundleNum", bundle}, {"BundlePartNum", bundle}, {"TRAY_NUM", tray}, {"TRAY_SIZE", 1},
                             {"PIECE_COUNT", size}, {"PIECE_FIRST_ID", first}, {"PIECE_LAST_ID", listOrder}, {"TRAY_LEVEL", level},
                             {"Tray_DEST", d.Code}, {"Bundle_Dest", d.Code}, {"Piece_Dest", d.Code}, {"Piece_Zip", d.Code}, {"BunType", level},
                             {rate, size}, {"PRICE_SUM", size * price}})
                     End While
                 Next
-                Dim subSortRows As New List(Of Dictionary(Of String, Object)) From {
-                    New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                Dim subSortRows As New List(Of Dictionary(Of String, Object))
+                Dim palletRows As New List(Of Dictionary(Of String, Object))
+                For sortNumber As Integer = 1 To entries.Count
+                    Dim en As Entry = entries(sortNumber - 1)
+                    subSortRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
                         {"sortNumber", sortNumber}, {"mailClass", mailClass}, {"sortType", SortType(automation, pieceType)}, {"pieceType", pieceType},
-                        {"BundleMin", bundleMin}, {"BundleMax", bundleMax}, {"EntryLevel", "NONE"}, {"EntryZip", XmlValue(command, "OrigZip")}}}
-                Dim palletRows As New List(Of Dictionary(Of String, Object)) From {
-                    New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-                        {"ENTRYSORT", 0}, {"sortNumber", sortNumber}, {"Pallet_ID", 0}, {"Pallet_line1", "MNDC"}, {"Pallet_Level", "MNDC"},
-                        {"Pallet_Level_Code", 11}, {"Pallet_Dest", XmlValue(command, "OrigZip")}, {"PRESORT_PIECES", pieces.Count},
-                        {"ORIGIN", "N"}, {"Courtesy", "Y"}, {"DEntryCode", "N"}}}
+                        {"BundleMin", bundleMin}, {"BundleMax", bundleMax}, {"EntryLevel", en.Level}, {"EntryZip", en.Zip}})
+                    If en.Column IsNot Nothing Then subSortRows.Last()(en.Column) = en.Zip
+                    palletRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+                        {"ENTRYSORT", 0}, {"sortNumber", sortNumber}, {"Pallet_ID", sortNumber}, {"Pallet_line1", "MNDC"}, {"Pallet_Level", "MNDC"},
+                        {"Pallet_Level_Code", 11}, {"Pallet_Dest", en.Zip}, {"PRESORT_PIECES", en.Pieces.Count},
+                        {"ORIGIN", "N"}, {"Courtesy", "Y"}, {"DEntryCode", en.Code}})
+                Next
                 Progress(0.6F)
 
                 Using tx As SqliteTransaction = conn.BeginTransaction()
@@ -191,9 +229,9 @@ Namespace Global.USPaveCLI
 
                     Dim sets As New List(Of String)
                     Dim setValues As New Dictionary(Of String, Func(Of Piece, Object))(StringComparer.OrdinalIgnoreCase) From {
-                        {"ListOrder", Function(p) p.ListOrder}, {"PALLET", Function(p) 0}, {"TRAY_NUM", Function(p) p.Tray},
-                        {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) sortNumber},
-                        {"bundleSortNumber", Function(p) sortNumber}, {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) p.Level},
+                        {"ListOrder", Function(p) p.ListOrder}, {"PALLET", Function(p) p.Sort}, {"TRAY_NUM", Function(p) p.Tray},
+                        {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) p.Sort},
+                        {"bundleSortNumber", Function(p) p.Sort}, {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) p.Level},
                         {"Rate_Code_Entry_Point", Function(p) p.Level}, {"Rate_Level", Function(p) p.Level},
                         {"Price", Function(p) p.Price}, {"Piece_Price", Function(p) p.Price},
                         {"USPS_IMB_SERIAL", Function(p) (p.ListOrder + serialStart - 1).ToString()}}

@@ -4,7 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' Jet statements that the program sends, through jobWiz's own data class DBADO over the OleDb stand-in:
 ''' the comma join of the move update's UPDATE, a select-list alias counted in the same list (the filter's
-''' and demographics' lists), a comparison used as a number (Jet's True, -1: the manifest's weights rounded up), a bare
+''' and demographics' lists), a comparison used as a number (Jet's True, -1: the manifest's weights rounded up), Null
+''' joined with & as "" (the drop-ship report's entry columns), a bare
 ''' column named Default, SELECT ... INTO a dBase folder and into a workbook named
 ''' with IN (the database export), the workbook read back with and without its header row (HDR), and
 ''' a job file named with Windows separators as the program builds its work paths.
@@ -42,8 +43,9 @@ Public Class JetStatementTests
             Assert.Equal("12 K|1;77 B|1;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
             rs.Close()
             ' modReportManifest: weights rounded up to whole ounces by subtracting Jet's True; a subquery's count stays a count.
-            rs = db.OpenRecordSet("select (int(iAddressID*0.75) - (iAddressID*0.75-Int(iAddressID*0.75)>0)*1), (select count(*) from addlist where iAddressID>1)*2 from addlist order by iAddressID")
-            Assert.Equal("1|2;2|2;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
+            ' The drop-ship report: & joins a Null (an empty entry column) as "".
+            rs = db.OpenRecordSet("select (int(iAddressID*0.75) - (iAddressID*0.75-Int(iAddressID*0.75)>0)*1), (select count(*) from addlist where iAddressID>1)*2, left(a.NAME1, 3) & Null & a.[iAddressID] from addlist a order by iAddressID")
+            Assert.Equal("1|2|ANN1;2|2|BOB2;", rs.GetString(ADODB.StringFormatEnum.adClipString, -1, "|", ";"))
             rs.Close()
             ' modUSCorrection: a column named Default, bare, in an empty copy of addlist.
             db.Execute("ALTER TABLE addlist ADD [Default] TEXT(1)")
