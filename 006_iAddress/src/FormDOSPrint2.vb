@@ -264,7 +264,8 @@ Partial Friend Class FormDOSPrint2
             Dim wFile As FileStream = File.Open(strPrintStr, FileMode.OpenOrCreate)
 
 
-            streamWriter = New StreamWriter(wFile, Encoding.Default)
+            ' ANSI (1252), as Encoding.Default is on an English Windows, so that the OEM option's text lands as its 437 bytes.
+            streamWriter = New StreamWriter(wFile, Encoding.GetEncoding(1252))
 
             ' Printer setup codes are written once, at the top of the output, before any label.
             If optHPJet.Checked Or optEpson.Checked Then

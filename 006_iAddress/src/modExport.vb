@@ -586,7 +586,7 @@ Module modExport
 
             D.FileLog(D.LOG_FILE_Export, Le("Counting export records2"))
             Using fs As System.IO.FileStream = New System.IO.FileStream(filename, If(append, IO.FileMode.Append, IO.FileMode.Create), IO.FileAccess.Write, IO.FileShare.None, 131072)
-                Using sw As System.IO.StreamWriter = New System.IO.StreamWriter(fs, If(characterSet = "65001", System.Text.Encoding.UTF8, System.Text.Encoding.Default))
+                Using sw As System.IO.StreamWriter = New System.IO.StreamWriter(fs, If(characterSet = "65001", System.Text.Encoding.UTF8, System.Text.Encoding.GetEncoding(1252)))
                     Dim sb As System.Text.StringBuilder = New System.Text.StringBuilder()
 
                     Dim counter As Integer = 0

@@ -471,7 +471,7 @@ Module modUtility
     End Function
     ''' <summary>
     ''' Returns the string converted from the ANSI character set into the OEM
-    ''' character set with the CharToOem API.
+    ''' character set: the text's OEM (437) bytes, handed on as ANSI (1252) text that an ANSI writer writes as those bytes.
     ''' </summary>
     ''' <param name="ansiText"></param>
     ''' <returns></returns>
@@ -481,12 +481,7 @@ Module modUtility
         If String.IsNullOrWhiteSpace(ansiText) Then
             Return ""
         Else
-            Dim srcText As String = ansiText
-            ' The destination is pre-filled to the source length so the API has one slot for each
-            ' converted character.
-            Dim rgbRetValue As String = Space(Len(srcText))
-            CharToOem(srcText, rgbRetValue)
-            Return rgbRetValue
+            Return System.Text.Encoding.GetEncoding(1252).GetString(System.Text.Encoding.GetEncoding(437).GetBytes(ansiText))
         End If
     End Function
     ''' <summary>

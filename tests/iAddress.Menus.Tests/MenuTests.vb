@@ -86,9 +86,12 @@ Public Class MenuTests
         Assert.Equal("José Müller", Rows("SELECT NAME1 FROM addlist").Rows(0)(0))
     End Sub
 
-    <Fact>
-    Public Sub FileExportDatabaseWritesTheListAsCsv()
-        Dim main = OpenJob("CA_DB", AddList, Person("ANN LEE", "150 MAIN ST", "K1A 0B1", "K1A 0B1", "V"), Person("BOB RAY", "12 KING ST", "K1P 1J9", "K1P 1J9", "V"))
+    ''' <summary>The character set chosen, Windows (code page 1252) or DOS (437), is the file's.</summary>
+    <Theory>
+    <InlineData(False, 1252)>
+    <InlineData(True, 437)>
+    Public Sub FileExportDatabaseWritesTheListAsCsv(dos As Boolean, codePage As Integer)
+        Dim main = OpenJob("CA_DB", AddList, Person("René LEE", "150 MAIN ST", "K1A 0B1", "K1A 0B1", "V"), Person("BOB RAY", "12 KING ST", "K1P 1J9", "K1P 1J9", "V"))
         Dim csv As String = Path.Combine(Root, "list.csv")
         Paths.Enqueue(csv)
         Dim started As Boolean = False
@@ -98,16 +101,18 @@ Public Class MenuTests
                      If Not started Then
                          started = True
                          export.DBType.Text = "Comma Delimited"
+                         DirectCast(If(dos, export.optDos, export.optWindows), RadioButton).Checked = True
                          ' Posted, so that the timer goes on answering the dialogs that the export opens.
                          export.BeginInvoke(New Action(AddressOf export.cmdExport.PerformClick))
-                     ElseIf File.Exists(csv) Then
+                     ElseIf File.Exists(csv) OrElse Messages.Count > 0 Then
                          export.Close()
                      End If
                      Return True
                  End Function
         Click(main.mnuExportDatabase)
 
-        Dim text As String = File.ReadAllText(csv)
+        Dim text As String = System.Text.Encoding.GetEncoding(codePage).GetString(File.ReadAllBytes(csv))
+        Assert.Contains("René LEE", text)
         Assert.Contains("150 MAIN ST", text)
         Assert.Contains("12 KING ST", text)
     End Sub

@@ -73,17 +73,23 @@ Public Class PrintTests
         Assert.Empty(Messages)
     End Sub
 
-    <Fact>
-    Public Sub DosLabelsSavedToAFileHoldTheRecords()
-        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
+    ''' <summary>The character set chosen on the printer's form, ANSI (code page 1252) or OEM (437), is the file's.</summary>
+    <Theory>
+    <InlineData(False, 1252)>
+    <InlineData(True, 437)>
+    Public Sub DosLabelsSavedToAFileHoldTheRecords(oem As Boolean, codePage As Integer)
+        Dim main = OpenJob("CA_DB", AddList, Ella, Guy.Replace("GUY ROY", "René ROY"))
         ' The labels' form prints; the printer's form saves the labels to the file that its dialog gets.
         Dim clicked As New List(Of Form)
         Script = Function(f)
+                     ' A message is answered by its default button (and kept in Messages).
+                     If TypeOf f IsNot FormDOSLabels2 AndAlso TypeOf f IsNot FormDOSPrint2 Then Return False
                      If clicked.Contains(f) Then
                          If TypeOf f Is FormDOSLabels2 AndAlso clicked.Count > 1 AndAlso Not clicked.Last.Visible Then f.Close()
                          Return True
                      End If
                      clicked.Add(f)
+                     If TypeOf f Is FormDOSPrint2 Then DirectCast(f.Controls.Find(If(oem, "optOem", "optAnsi"), True).First(), RadioButton).Checked = True
                      Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
                      f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
                      Return True
@@ -92,8 +98,9 @@ Public Class PrintTests
         Paths.Enqueue(labels)
         Click(main.mnuDOSPrint)
 
-        Dim text As String = File.ReadAllText(labels)
+        Dim text As String = System.Text.Encoding.GetEncoding(codePage).GetString(File.ReadAllBytes(labels))
         Assert.Contains("ELLA FOX" & Environment.NewLine & "500 BANK ST" & Environment.NewLine & "OTTAWA ON  K2P 1Y6", text)
+        Assert.Contains("René ROY" & Environment.NewLine & "31 RUE KING", text)
         Assert.Contains("SHERBROOKE QC  J1H 1N9", text)
         Assert.Empty(Messages)
     End Sub
