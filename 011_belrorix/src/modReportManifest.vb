@@ -616,8 +616,8 @@ Module modReportManifest
                         target = target & LeftJustify(FVS(rdrSize, "rate_code"), 7) & _
                                  RightJustify(FVS(rdrSize, "piece_price"), 11) & _
                                  RightJustify(FVS(rdrSize, "pieces"), 12) & _
-                                 RightJustify(Format(FVS(rdrSize, "pounds"), "#.0000"), 19) & _
-                                 RightJustify(Format(FVS(rdrSize, "postage"), "#.0000"), 13) & _
+                                 RightJustify(Format(FVD(rdrSize, "pounds"), "#.0000"), 19) & _
+                                 RightJustify(Format(FVD(rdrSize, "postage"), "#.0000"), 13) & _
                                  Environment.NewLine
 
                     Loop

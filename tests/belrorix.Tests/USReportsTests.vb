@@ -1,0 +1,35 @@
+Imports System.IO
+Imports belrorix
+Imports Xunit
+
+''' <summary>The sort reports of USSortRep.Doit for a job of its own: the manifest of variable pieces.</summary>
+Public Class USReportsTests
+
+    Private Shared Function Doit(job As USSortJob, s As USSortOptions) As String
+        Dim e As New EFileOptions With {.Path = Path.Combine(job.MailDatFolder, "job.zip"), .HDR_JobId = "JOB1"}
+        Return USSortJob.Within(Function() New USSortRep().Doit(job.Xml(s, e)))
+    End Function
+
+    <Fact>
+    Public Sub TheManifestSummaryGroupsVariablePiecesByWholeOuncesWithTheirPoundsAndPostage()
+        Using job As New USSortJob
+            Dim s As USSortOptions = job.Options("LETTER")
+            s.SimpleVariablePiece = True
+            ' 1, 1.5 and 2 oz in turn: the 5B pieces 1 to 5 and the AB pieces 6 and 7.
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+                db.Execute("UPDATE addlist SET US_WEIGHT_OZ = 1 + ((iAddressID - 1) MOD 3) * 0.5")
+            End Using
+
+            Assert.Equal("", Doit(job, s))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                Dim summary As String = db.GetDataTable("SELECT Data FROM Manifest_Report_Table WHERE Data LIKE 'Manifest Summary Report%'").Rows(0)(0).ToString
+                ' 1 oz: the pieces 1, 4 and 7; not over 2 oz: the 1.5 oz pieces 2 and 5 with the 2 oz pieces 3 and 6.
+                Assert.Matches("Letters Not over 1 oz[^T]+TOTAL\s+3\s+\.1875\s+1\.5000", summary)
+                Assert.Matches("Letters Not over 2 oz[^T]+5B\s+0\.5\s+3\s+\.3125\s+1\.5000\s+AB\s+0\.5\s+1\s+\.1250\s+\.5000\s+TOTAL\s+4\s+\.4375\s+2\.0000", summary)
+                Assert.DoesNotContain("Not over 0", summary)
+            End Using
+        End Using
+    End Sub
+
+End Class
