@@ -2,7 +2,7 @@ Imports System.IO
 Imports belrorix
 Imports Xunit
 
-''' <summary>The sort reports of USSortRep.Doit for a job of its own: the manifest of variable pieces.</summary>
+''' <summary>The sort reports of USSortRep.Doit for a job of its own: the manifest of variable pieces, the Marketing statement.</summary>
 Public Class USReportsTests
 
     Private Shared Function Doit(job As USSortJob, s As USSortOptions) As String
@@ -28,6 +28,28 @@ Public Class USReportsTests
                 Assert.Matches("Letters Not over 1 oz[^T]+TOTAL\s+3\s+\.1875\s+1\.5000", summary)
                 Assert.Matches("Letters Not over 2 oz[^T]+5B\s+0\.5\s+3\s+\.3125\s+1\.5000\s+AB\s+0\.5\s+1\s+\.1250\s+\.5000\s+TOTAL\s+4\s+\.4375\s+2\.0000", summary)
                 Assert.DoesNotContain("Not over 0", summary)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MarketingLettersReportsCompleteWithTheStatementPricedFromTheMarketingTable()
+        Using job As New USSortJob
+            Dim s As USSortOptions = job.Options("LETTER")
+            s.MailClass = 101
+            ' The automation letter prices, as the data download fills the Marketing table (by piece dimension too).
+            Using db As New DBOLE(Path.Combine(job.Root, "us", "US_Postage.mdb"), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE)
+                For Each level In {"5DG", "ADC"}
+                    db.Execute("INSERT INTO Marketing (Auto_PreSort, Sort_Level, PieceType, PieceDimension, Profit_or_NonProfit, Weight, EntryDiscount, PerPiecePerPound, Price, validFrom, validTo) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                               "AUTOMATION", level, "LETTER", "REGULAR", "PROFIT", 3.5, "NONE", "PER_PIECE", 0.5, "2026-01-01", "2026-12-31")
+                Next
+            End Using
+
+            Assert.Equal("", Doit(job, s))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                Assert.Equal("Marketing2025r2.pdf", db.GetDataTable("SELECT PDF FROM ReportInfo WHERE REPORT = 'Postage_Statement_Table'").Rows(0)(0))
+                Assert.Equal("3.50", db.GetDataTable("SELECT Data FROM Postage_Statement_Table WHERE Description = 'PART_A_TOTAL'").Rows(0)(0))
             End Using
         End Using
     End Sub
