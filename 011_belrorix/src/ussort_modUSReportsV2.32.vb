@@ -98,7 +98,7 @@ Partial Module ussort_modUSReportsV2
                         bg.InsertFullValuePage(db, "CHECK_MAILCLASS_MKT", "X", False, j)
                     ElseIf soptions.MailClass = 103 Then
                         bg.InsertFullValuePage(db, "CHECK_MAILCLASS_PKG", "X", False, j)
-                    ElseIf soptions.MailClass = "international" Then
+                    ElseIf CStr(soptions.MailClass) = "international" Then
                         bg.InsertFullValuePage(db, "CHECK_MAILCLASS_INT", "X", False, j)
                     End If
                     ' The rounded single-piece weight is multiplied by the merged piece count, so

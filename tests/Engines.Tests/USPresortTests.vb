@@ -10,13 +10,11 @@ Imports iAddress
 ''' </summary>
 Public Class USPresortTests
 
-    <Fact>
-    Public Sub USSortGroupsPiecesByZipIntoBundlesAndTraysWritesTheResultsBackAndReports()
-        Dim zips = {"12345", "54321", "12345", "12345", "54321", "12399", "54321"}
+    ''' <summary>A job of the ZIPs with the program's data folders, as the program's data download leaves them (the US rate tables
+    ''' without rows); the path uses the program's separator, as CreateXMLforSort expects it.</summary>
+    Private Shared Function NewUSJob(zips As String()) As String
         Dim work = NewJob("create table addlist(iAddressID integer, NAME text, [ADD] text, CITY text, STATE text, ZIP text, ZIP_4 text, DELIVERY_POINT text, CARRIER_ROUTE text, ELOT text, WALK text, BARCODE text, USPS_IMB_SERIAL text, ListOrder integer, PALLET integer, TRAY_NUM integer, BundleNum integer, QUALID integer, BAGBUN text, bundleSortNumber integer, containerSortNumber integer, RATE_CODE text, Rate_Code_Entry_Point text, Rate_Level text, Price double, Piece_Price double, Pound_Price double, Zone text, OEL text, Keyline text, JobDetailsID integer, US_WEIGHT_OZ double, US_THICKNESS_IN double)",
                           zips.Select(Function(z, i) "insert into addlist(iAddressID, NAME, [ADD], CITY, STATE, ZIP) values (" & (i + 1) & ",'P" & i & "','1 MAIN ST','TOWN','NY','" & z & "')").Append("create table ReportInfo(REPORT text, TITLE text, PDF text)"))
-        ' The data folders, as the program's data download leaves them (the US rate tables without rows); the path uses
-        ' the program's separator, as CreateXMLforSort expects it.
         Dim root As String = Path.GetDirectoryName(work)
         For Each f As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"), "*", SearchOption.AllDirectories)
             Dim target As String = root & f.Substring(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data").Length)
@@ -26,29 +24,47 @@ Public Class USPresortTests
         forceUSDataPath = root & "\us"
         ImpFile.WorkName = work
         ImpFile.recordcount = zips.Length
+        Return work
+    End Function
+
+    ''' <summary>The sort of the job's pieces (USSort.DoUSSort) with the options, in quiet mode as a batch run of the program.</summary>
+    Private Shared Function Sort(work As String, soptions As USSortOptions, mdo As EFileOptions) As String
+        ImpFile.soptions = soptions
+        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            Assert.Equal("", CreateUSSortTables(db, soptions))
+        End Using
+        Dim xml As String = CreateXMLforSort(soptions, mdo, False, USSort.AppVersion)
+        ' Quiet mode, as a batch run of the program: no main menu to restore after the reports.
+        iAddSettings.quietMode = True
+        Try
+            Using sorter As New USSort With {.MailClass = soptions.MailClass, .PieceType = soptions.PieceType, .WorkName = work}
+                Return sorter.DoUSSort(mdo, soptions, xml)
+            End Using
+        Finally
+            iAddSettings.quietMode = False
+        End Try
+    End Function
+
+    Private Shared Function PdfText(pdf As String) As String
+        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return pdftotext.StandardOutput.ReadToEnd
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub USSortGroupsPiecesByZipIntoBundlesAndTraysWritesTheResultsBackAndReports()
+        Dim zips = {"12345", "54321", "12345", "12345", "54321", "12399", "54321"}
+        Dim work = NewUSJob(zips)
+        Dim root As String = Path.GetDirectoryName(work)
         Dim soptions As New USSortOptions With {.MailClass = 100, .PieceType = "LETTER", .SerialStart = 100, .Presorted = True, .SimplePresort = True,
             .PieceWeight = 1, .OrigZip = "12345", .OrigCity = "TOWN", .OrigState = "NY", .MailingDate = Today, .PostageType = "PERMIT IMPRINT"}
         soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "12345")
         soptions.Groups(0).Min = 3
         soptions.Groups(0).Max = 2
-        ImpFile.soptions = soptions
         soptions.DoMailDat = True
         Dim mdo As New EFileOptions With {.Path = Path.Combine(root, "job.zip"), .HDR_JobId = "JOB1"}
-        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
-            Assert.Equal("", CreateUSSortTables(db, soptions))
-        End Using
-        Dim xml As String = CreateXMLforSort(soptions, mdo, False, USSort.AppVersion)
 
-        Dim result As String
-        ' Quiet mode, as a batch run of the program: no main menu to restore after the reports.
-        iAddSettings.quietMode = True
-        Try
-            Using sorter As New USSort With {.MailClass = soptions.MailClass, .PieceType = soptions.PieceType, .WorkName = work}
-                result = sorter.DoUSSort(mdo, soptions, xml)
-            End Using
-        Finally
-            iAddSettings.quietMode = False
-        End Try
+        Dim result As String = Sort(work, soptions, mdo)
 
         ' "V": sorted, verified and reported.
         Assert.Equal("V", result)
@@ -68,9 +84,36 @@ Public Class USPresortTests
         Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
             Assert.True(CreatePostageFaxReport(db, statement))
         End Using
-        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & statement & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Assert.Matches("(?m)^\s*7\.00\s*$", pdftotext.StandardOutput.ReadToEnd)
+        Assert.Matches("(?m)^\s*7\.00\s*$", PdfText(statement))
+    End Sub
+
+    <Fact>
+    Public Sub ADropPointTakesItsAreasPiecesOnItsOwnPalletAndTheDropShipReportShowsThem()
+        ' Four pieces in the SCF area 123 of the drop point, three entered at the origin.
+        Dim work = NewUSJob({"12345", "54321", "12345", "12345", "54321", "12399", "54321"})
+        Dim soptions As New USSortOptions With {.MailClass = 100, .PieceType = "LETTER", .SerialStart = 100, .Presorted = True, .SimplePresort = True,
+            .PieceWeight = 4, .OrigZip = "54321", .OrigCity = "TOWN", .OrigState = "NY", .MailingDate = Today, .PostageType = "PERMIT IMPRINT", .Pallets = True}
+        soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "54321")
+        soptions.PermitHolder.CustomerName = "ACME MAILING"
+        ' The SCF as the wizard's drop point picker gives it: the facility's 9-digit ZIP.
+        soptions.USDSCF = "123450001"
+        soptions.Groups(0).Min = 3
+
+        Assert.Equal("V", Sort(work, soptions, New EFileOptions With {.Path = Path.Combine(Path.GetDirectoryName(work), "job.zip")}))
+
+        ' The drop-ship report (mnuPresortUSDropShipReport), on its background: one page, for the SCF entry.
+        Dim report As String = Path.Combine(Path.GetDirectoryName(work), "dropship.pdf")
+        Using db As New DBOLE(work, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+            Assert.True(CreateDropShipReports(db, report))
         End Using
+        Dim text As String = PdfText(report)
+        Assert.Equal(1, text.Split(ChrW(12)).Count(Function(page) page.Trim <> ""))
+        Assert.Contains("ACME MAILING", text)
+        Assert.Contains("SCF 12345", text)
+        ' 4 pieces of 4 oz: 1 pound, on the drop point's pallet: 3 in the 5-digit tray, 1 in the other.
+        Assert.Contains("1.0000", text)
+        Assert.Equal({"NUM_PALLETS_OF_TRAYS|1", "PALLETS_TRAYS_5DG|3", "PALLETS_TRAYS_OTHER|1"},
+                     Rows(work, "select Description, Data from Drop_Shipment_Table where Description like '%PALLETS%' order by Description"))
     End Sub
 
 End Class
