@@ -680,7 +680,7 @@ Module modReportManifest
 
                             target = target & LeftJustify(FVS(rdrSize, "code"), 8) & _
                                              RightJustify(FVS(rdrSize, "pieces"), 10) & _
-                                             LineUpOnCharacter(Format(FVS(rdrSize, "priceSumSum"), "#.000"), ".", 8, 10) & _
+                                             LineUpOnCharacter(Format(FVD(rdrSize, "priceSumSum"), "#.000"), ".", 8, 10) & _
                                              Environment.NewLine
 
                         End If

@@ -15,9 +15,9 @@ Public Class USReportsTests
         Using job As New USSortJob
             Dim s As USSortOptions = job.Options("LETTER")
             s.SimpleVariablePiece = True
-            ' 1, 1.5 and 2 oz in turn: the 5B pieces 1 to 5 and the AB pieces 6 and 7.
+            ' 1, 1.5 and 2 oz in turn: the 5B pieces 1 to 5 and the AB pieces 6 and 7, with no pound price.
             Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
-                db.Execute("UPDATE addlist SET US_WEIGHT_OZ = 1 + ((iAddressID - 1) MOD 3) * 0.5")
+                db.Execute("UPDATE addlist SET US_WEIGHT_OZ = 1 + ((iAddressID - 1) MOD 3) * 0.5, Pound_Price = 0")
             End Using
 
             Assert.Equal("", Doit(job, s))
@@ -28,6 +28,8 @@ Public Class USReportsTests
                 Assert.Matches("Letters Not over 1 oz[^T]+TOTAL\s+3\s+\.1875\s+1\.5000", summary)
                 Assert.Matches("Letters Not over 2 oz[^T]+5B\s+0\.5\s+3\s+\.3125\s+1\.5000\s+AB\s+0\.5\s+1\s+\.1250\s+\.5000\s+TOTAL\s+4\s+\.4375\s+2\.0000", summary)
                 Assert.DoesNotContain("Not over 0", summary)
+                ' The price summary: the 5B pieces' postage.
+                Assert.Matches("5B\s+5\s+2\.500", summary)
             End Using
         End Using
     End Sub
