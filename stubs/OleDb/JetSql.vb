@@ -2,7 +2,7 @@
 ' that the program sends into SQLite's, as far as the program's own statements need:
 ' [brackets] stay, "strings" become 'strings', #dates# become 'yyyy-MM-dd HH:mm:ss', & becomes || (its
 ' operands read through ifnull(x, ''), as Jet's & takes Null as ""),
-' ? and @name placeholders bind by position, TOP n becomes LIMIT n, DELETE * FROM, SELECT ... INTO,
+' ? and @name placeholders bind by position (a repeated @name is one parameter), TOP n becomes LIMIT n, DELETE * FROM, SELECT ... INTO,
 ' CREATE TABLE / ALTER TABLE column types (TEXT(n), MEMO, COUNTER, AUTOINCREMENT, YESNO ...),
 ' ALTER COLUMN (type or SET DEFAULT), ADD/DROP CONSTRAINT, CREATE/DROP INDEX ... ON (Jet names
 ' indexes per table), UPDATE a INNER JOIN b ... SET and UPDATE a, b SET (comma join), + on text,
@@ -226,14 +226,21 @@ Namespace Global.System.Data.OleDb
             Dim all = Tokenize(sql)
             Dim result As New List(Of JetStatement)
             Dim paramIndex As Integer = 0
+            ' A name used again is the same parameter, as Jet reads a repeated name ("?" is always a new one).
+            Dim named As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
             For Each toks As List(Of Tok) In SplitStatements(all)
                 Dim first = paramIndex
                 ' Placeholders bind by position, as OLE DB binds them.
                 Dim count As Integer = 0
                 For Each t As Tok In toks
                     If t.Kind = K.Param Then
+                        If t.Text <> "?" AndAlso named.ContainsKey(t.Text) Then
+                            t.Text = "@p" & named(t.Text).ToString()
+                            Continue For
+                        End If
                         paramIndex += 1
                         count += 1
+                        If t.Text <> "?" Then named(t.Text) = paramIndex
                         t.Text = "@p" & paramIndex.ToString()
                     End If
                 Next
