@@ -140,7 +140,7 @@ Partial Module JWiz_modSortControls
 
     ''' <summary>
     ''' Returns the first failing limit for the mail class of the current JobNumber. Any class other
-    ''' than 100, 101 or 103 returns the unsupported message, so a parcel that passed machinability
+    ''' than 100, 101, 103 or 111 returns the unsupported message, so a parcel that passed machinability
     ''' still fails under those classes.
     ''' </summary>
     Private Function CheckMailClassParcels(ByRef w As Double, ByRef l As Double, ByRef h As Double, ByRef t As Double) As String
@@ -176,6 +176,7 @@ Partial Module JWiz_modSortControls
                 If w > 240 Then '15lbs = 240 oz
                     errorString = Lt("Parcels mailed at Bound Printed Matter prices may Not weigh more than 15lbs.") & Environment.NewLine & Le("DMM 201.8.6")
                 End If
+            ElseIf typeAutomate.JobFlow(JobNumber).USSortOptions.MailClass = 111 Then 'Ground Advantage: weight, length and girth are checked on the piece screen
             Else
                 'mail class does Not support parcel pricing
                 errorString = Lt("Selected mail class does Not support parcels.")
