@@ -116,4 +116,29 @@ Public Class USPresortTests
                      Rows(work, "select Description, Data from Drop_Shipment_Table where Description like '%PALLETS%' order by Description"))
     End Sub
 
+    <Fact>
+    Public Sub GroundAdvantageParcelsAreSortedByZoneVerifiedAndWrittenToTheShippingServicesFile()
+        Dim work = NewUSJob({"12208", "12207", "12207"})
+        Dim us As String = Path.Combine(Path.GetDirectoryName(work), "us")
+        ' As the data download leaves them: the zone matrix (no exceptions; the destination area 122 in zone 1 from
+        ' every origin) and the valid ZIP Codes.
+        File.WriteAllLines(Path.Combine(us, "ZMException.txt"), {"20260101"})
+        File.WriteAllLines(Path.Combine(us, "ZMFull.txt"), {"20260101", "122" & String.Concat(Enumerable.Repeat("1 ", 999))})
+        File.Move(NewJob("create table Distinct_Zipcodes(zip text)", {"insert into Distinct_Zipcodes values ('12207')", "insert into Distinct_Zipcodes values ('12208')"}), Path.Combine(us, "CityState.mdb"))
+        ' An 8 oz 10 x 6 x 1 in rectangular parcel, as the wizard leaves it (its cubic category too), with the electronic file.
+        Dim soptions As New USSortOptions With {.MailClass = 111, .PieceType = "PARCEL", .ParcelType = "RECTANGULAR", .SerialStart = 100, .Presorted = True,
+            .PieceWeight = 8, .PieceLength = 10, .PieceHeight = 6, .PieceThickness = 1, .OrigZip = "12207", .OrigCity = "ALBANY", .OrigState = "NY",
+            .MailingDate = Today, .PostageType = "PERMIT IMPRINT", .DoShippingServicesFile = True}
+        soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "12207")
+        soptions.SetCubicType()
+
+        Assert.Equal("V", Sort(work, soptions, New EFileOptions With {.Path = Path.Combine(Path.GetDirectoryName(work), "job.manifest")}))
+
+        Assert.Equal({"1|1|1", "2|1|2", "3|1|3"}, Rows(work, "select ListOrder, Zone, PALLET from addlist order by ListOrder"))
+        ' The shipping services file: its header and a detail record for each piece.
+        Dim lines As String() = File.ReadAllLines(Directory.GetFiles(Path.GetDirectoryName(work), "*_job.manifest").Single)
+        Assert.StartsWith("H1", lines(0))
+        Assert.Equal(3, lines.Count(Function(l) l.StartsWith("D1")))
+    End Sub
+
 End Class
