@@ -108,6 +108,17 @@ Namespace Global.USPaveCLI
                 End Using
                 If pieces.Count = 0 Then Return "F No pieces with a ZIP Code to sort."
                 Progress(0.2F)
+                ' Periodicals: each piece's zone from the origin, read from the zone matrix of the data download (ZMFull.txt
+                ' beside US_Postage.mdb: a row a destination area, two characters an origin area), as the program reads it.
+                Dim zones As New Dictionary(Of String, String)
+                Dim matrix As String = IO.Path.Combine(IO.Path.GetDirectoryName(XmlValue(command, "USPostagePath").Replace("\", "/")), "ZMFull.txt")
+                Dim origin As Integer = CInt(Val(Left(XmlValue(command, "OrigZip"), 3)))
+                If mailClass = "102" AndAlso origin > 0 AndAlso IO.File.Exists(matrix) Then
+                    For Each row As String In IO.File.ReadAllLines(matrix).Skip(1).Where(Function(l) l.Length >= 3 + origin * 2)
+                        zones(row.Substring(0, 3)) = row.Substring(1 + origin * 2, 1).Trim()
+                    Next
+                End If
+                Dim zoneOf As Func(Of String, Object) = Function(zip) If(zip.Length >= 3 AndAlso zones.ContainsKey(zip.Substring(0, 3)), CObj(zones(zip.Substring(0, 3))), DBNull.Value)
 
                 ' Sorts: one for each drop point with pieces in its area, nearest entry first, then the origin's.
                 Dim entries As New List(Of Entry)
@@ -189,13 +200,13 @@ Namespace Global.USPaveCLI
                             {"ENTRYSORT", 0}, {"bundleSortNumber", d.Sort}, {"containerSortNumber", d.Sort}, {"Pallet_ID", d.Sort},
                             {"ORDER_REPORT", bundle}, {"TRAY_NUM", tray}, {"BundleNum", bundle}, {"zip", d.Code}, {"PKG_DEST", d.Code},
                             {"PRESORT_PIECES", size}, {"Automation_or_Presort", presortKind}, {"BunType", level}, {"Rate_Level", rate},
-                            {"Rate_Code", rate}, {"Rate_Code_Entry_Point", rate}, {"Price", price}})
+                            {"Rate_Code", rate}, {"Rate_Code_Entry_Point", rate}, {"Price", price}, {"Zone", zoneOf(d.Pieces(0).Zip)}})
                         qualRows.Add(New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
                             {"ENTRYSORT", 0}, {"bundleSortNumber", d.Sort}, {"containerSortNumber", d.Sort}, {"PALLET_ID", d.Sort},
                             {"ORDER_REPORT", bundle}, {"BundleNum", bundle}, {"BundlePartNum", bundle}, {"TRAY_NUM", tray}, {"TRAY_SIZE", 1},
                             {"PIECE_COUNT", size}, {"PIECE_FIRST_ID", first}, {"PIECE_LAST_ID", listOrder}, {"TRAY_LEVEL", level},
                             {"Tray_DEST", d.Code}, {"Bundle_Dest", d.Code}, {"Piece_Dest", d.Code}, {"Piece_Zip", d.Code}, {"BunType", level},
-                            {rate, size}, {"PRICE_SUM", size * price}})
+                            {rate, size}, {"PRICE_SUM", size * price}, {"Zone", zoneOf(d.Pieces(0).Zip)}})
                     End While
                 Next
                 Dim subSortRows As New List(Of Dictionary(Of String, Object))
@@ -233,7 +244,7 @@ Namespace Global.USPaveCLI
                         {"BundleNum", Function(p) p.Bundle}, {"QualID", Function(p) p.Bundle}, {"containerSortNumber", Function(p) p.Sort},
                         {"bundleSortNumber", Function(p) p.Sort}, {"BAGBUN", Function(p) p.Tray & "/" & p.Bundle}, {"RATE_CODE", Function(p) p.Level},
                         {"Rate_Code_Entry_Point", Function(p) p.Level}, {"Rate_Level", Function(p) p.Level},
-                        {"Price", Function(p) p.Price}, {"Piece_Price", Function(p) p.Price},
+                        {"Price", Function(p) p.Price}, {"Piece_Price", Function(p) p.Price}, {"Zone", Function(p) zoneOf(p.Zip)},
                         {"USPS_IMB_SERIAL", Function(p) (p.ListOrder + serialStart - 1).ToString()}}
                     Dim used = setValues.Where(Function(kv) columns.Contains(kv.Key.ToUpperInvariant())).ToList()
                     Using upd As New SqliteCommand("UPDATE [" & table & "] SET " & String.Join(", ", used.Select(Function(kv, i) "[" & kv.Key & "]=@p" & i)) & " WHERE iAddressID=@id", conn, tx)
