@@ -45,11 +45,9 @@ Public Class CAPresortTests
             iAddSettings.quietMode = False
             forceRootData = ""
         End Try
-        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & statement & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim text As String = pdftotext.StandardOutput.ReadToEnd
-            Assert.Matches("(?m)^\s*6\s*$", text)
-            Assert.Matches("(?m)^\s*\$?3\.00\s*$", text)
-        End Using
+        Dim text As String = PdfText(statement)
+        Assert.Matches("(?m)^\s*6\s*$", text)
+        Assert.Matches("(?m)^\s*\$?3\.00\s*$", text)
     End Sub
 
 End Class

@@ -34,4 +34,11 @@ Friend Module JobDb
         Return result
     End Function
 
+    ''' <summary>The text of a printed report (a PDF), read back with pdftotext.</summary>
+    Friend Function PdfText(pdf As String) As String
+        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return pdftotext.StandardOutput.ReadToEnd
+        End Using
+    End Function
+
 End Module

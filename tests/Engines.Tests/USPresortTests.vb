@@ -45,12 +45,6 @@ Public Class USPresortTests
         End Try
     End Function
 
-    Private Shared Function PdfText(pdf As String) As String
-        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Return pdftotext.StandardOutput.ReadToEnd
-        End Using
-    End Function
-
     <Fact>
     Public Sub USSortGroupsPiecesByZipIntoBundlesAndTraysWritesTheResultsBackAndReports()
         Dim zips = {"12345", "54321", "12345", "12345", "54321", "12399", "54321"}

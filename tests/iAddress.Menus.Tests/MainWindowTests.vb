@@ -52,6 +52,13 @@ Public Class MainWindowTests
         Return main
     End Function
 
+    ''' <summary>Stops the main window's timers and hides it again.</summary>
+    Private Shared Sub HideMainWindow(main As FormMainMenu2)
+        main.NewsTimer.Enabled = False
+        main.tmrTimeout.Enabled = False
+        main.Hide()
+    End Sub
+
     <Fact>
     Public Sub TheMainWindowOpensForANewUserAndKeepsTheSessionAlive()
         Dim main As FormMainMenu2 = ShowMainWindow()
@@ -66,9 +73,7 @@ Public Class MainWindowTests
             Assert.True(main.tmrTimeout.Enabled)
             Assert.Empty(Messages)
         Finally
-            main.NewsTimer.Enabled = False
-            main.tmrTimeout.Enabled = False
-            main.Hide()
+            HideMainWindow(main)
         End Try
     End Sub
 
@@ -89,9 +94,7 @@ Public Class MainWindowTests
             Assert.Equal("Cancelled", modCACorrection.DoPOCADCorrectionBatch(New CACorrectionOptions, False))
             Assert.False(main.cmdCancel.Visible)
         Finally
-            main.NewsTimer.Enabled = False
-            main.tmrTimeout.Enabled = False
-            main.Hide()
+            HideMainWindow(main)
         End Try
     End Sub
 
