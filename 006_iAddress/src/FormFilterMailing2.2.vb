@@ -91,6 +91,7 @@ Partial Friend Class FormFilterMailing2
         ' The previously selected page is restored only if it survived the removals above.
         If SSTab1.TabPages.IndexOfKey(holdPageName) > -1 Then
             SSTab1.SelectedIndex = SSTab1.TabPages.IndexOfKey(holdPageName)
+            SSTab1.SelectedTab.Show()
         End If
     End Sub
 

@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' Address-management jobs of the main window on a small Canadian job, each started by a click on
 ''' its item, with the job file read back: removing an exact duplicate, casing the names, a
-''' province filtered out of the mailing, and a user acronym typed in, saved and read back.
+''' province filtered out of the mailing, a sorted US job's uncoded piece taken out (Presort > Filter),
+''' and a user acronym typed in, saved and read back.
 ''' </summary>
 Public Class AddressJobTests
     Inherits MenuJob
@@ -82,6 +83,35 @@ Public Class AddressJobTests
 
         Assert.Equal("NS   (Records 1);ON   (Records 2)", provinces)
         Assert.Equal({"Ann Lee", "Carl Orr"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Equal("Bob Ray", Rows("SELECT NAME1 FROM excludelist").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub PresortFilterAfterASortExcludesTheUncodedPiece()
+        ' A US job as its sort leaves it: the piece without a ZIP has no ListOrder.
+        Dim main = OpenJob("US_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [ListOrder] integer, [MERGEFILE] integer, [NAME1] varchar(60), [CITY] varchar(60), [STATE] varchar(2), [ZIP] varchar(10), [addType] varchar(1))",
+                           "INSERT INTO addlist ([ListOrder], [MERGEFILE], [NAME1], [CITY], [STATE], [ZIP], [addType]) VALUES (1, 0, 'Ann Lee', 'ALBANY', 'NY', '12207', 'S')",
+                           "INSERT INTO addlist ([ListOrder], [MERGEFILE], [NAME1], [CITY], [STATE], [ZIP], [addType]) VALUES (NULL, 0, 'Bob Ray', 'TROY', 'NY', '', 'S')")
+        zalbeRia.Setup_After_Sort()
+        ' The Post Sort page's button as the window shows it, then clicked with Uncoded checked, then Done.
+        Dim shown As Boolean? = Nothing
+        Script = Function(f)
+                     Dim filter = TryCast(f, FormFilterMailing2)
+                     If filter Is Nothing Then Return False
+                     If shown Is Nothing Then
+                         shown = filter.cmdExcludePostSort.Visible
+                         filter.chkPostSortUncoded.Checked = True
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdExcludePostSort.PerformClick))
+                     Else
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdDone.PerformClick))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuPresortFilter)
+
+        Assert.True(shown)
+        Assert.Equal("Ann Lee", Rows("SELECT NAME1 FROM addlist").Rows.Cast(Of DataRow).Single()(0))
         Assert.Equal("Bob Ray", Rows("SELECT NAME1 FROM excludelist").Rows.Cast(Of DataRow).Single()(0))
         Assert.Empty(Messages)
     End Sub

@@ -142,6 +142,7 @@ Public MustInherit Class MenuJob
         GetFormMainMenu().Dispose()
         ImpFile.CloseADO()
         ImpFile.jobLoaded = False
+        ImpFile.LastState = 0
         ImpFile.currentCountryMode = String.Empty
         ImpFile.QRCampaignID = 0
         Try
