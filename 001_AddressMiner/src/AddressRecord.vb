@@ -183,10 +183,10 @@ Friend Class AddressRecord
         End Get
         Set(ByVal Value As String)
             If Len(Value) > 0 Then
-                If Len(mvarAdd2) = 0 Then
+                If Len(mvarAdd1) = 0 Then
                     records = records + 1
                 End If
-            ElseIf Len(mvarAdd2) > 0 Then
+            ElseIf Len(mvarAdd1) > 0 Then
                 records = records - 1
             End If
             mvarAdd1 = Value
@@ -233,9 +233,9 @@ Friend Class AddressRecord
             If Len(Value) > 0 Then
                 If Len(mvarpc) = 0 Then
                     records = records + 1
-                ElseIf Len(mvarpc) > 0 Then
-                    records = records - 1
                 End If
+            ElseIf Len(mvarpc) > 0 Then
+                records = records - 1
             End If
             mvarpc = Value
         End Set
@@ -243,9 +243,10 @@ Friend Class AddressRecord
 
     Public Sub addToPostPos(ByVal vData As Short)
         Dim tmp As Short
-        ' The constructor gives every list one slot, so UBound 0 is treated as empty and slot 0 is
-        ' written in place. Otherwise the array grows by one and the value goes at the new end.
-        If UBound(mvarPostPos) = 0 Then
+        ' The constructor gives every list one unset slot (-1 for positions, Nothing for strings), so
+        ' UBound 0 with that slot still unset is treated as empty and slot 0 is written in place.
+        ' Otherwise the array grows by one and the value goes at the new end.
+        If UBound(mvarPostPos) = 0 And mvarPostPos(0) = -1 Then
             tmp = 0
         Else
             tmp = UBound(mvarPostPos) + 1
@@ -256,7 +257,7 @@ Friend Class AddressRecord
 
     Public Sub addToPrePos(ByVal vData As String)
         Dim tmp As Short
-        If UBound(mvarPrePos) = 0 Then
+        If UBound(mvarPrePos) = 0 And mvarPrePos(0) = -1 Then
             tmp = 0
         Else
             tmp = UBound(mvarPrePos) + 1
@@ -267,7 +268,7 @@ Friend Class AddressRecord
 
     Public Sub addToPost(ByVal vData As String)
         Dim tmp As Short
-        If UBound(mvarPostAdd) = 0 Then
+        If UBound(mvarPostAdd) = 0 And mvarPostAdd(0) Is Nothing Then
             tmp = 0
         Else
             tmp = UBound(mvarPostAdd) + 1
@@ -278,7 +279,7 @@ Friend Class AddressRecord
 
     Public Sub addToPre(ByVal vData As String)
         Dim tmp As Short
-        If UBound(mvarPreAdd) = 0 Then
+        If UBound(mvarPreAdd) = 0 And mvarPreAdd(0) Is Nothing Then
             tmp = 0
         Else
             tmp = UBound(mvarPreAdd) + 1
@@ -290,11 +291,11 @@ Friend Class AddressRecord
     Public Function minPos() As Short
         Dim tmp As Short
         tmp = add1Pos
-        tmp = IIf(tmp < add2Pos And tmp >= 0, tmp, add2Pos)
-        tmp = IIf(tmp < cityPos And tmp >= 0, tmp, cityPos)
-        tmp = IIf(tmp < provPos And tmp >= 0, tmp, provPos)
-        tmp = IIf(tmp < pcPos And tmp >= 0, tmp, pcPos)
-        tmp = IIf(tmp < countryPos And tmp >= 0, tmp, countryPos)
+        tmp = IIf(add2Pos < 0 Or (tmp < add2Pos And tmp >= 0), tmp, add2Pos)
+        tmp = IIf(cityPos < 0 Or (tmp < cityPos And tmp >= 0), tmp, cityPos)
+        tmp = IIf(provPos < 0 Or (tmp < provPos And tmp >= 0), tmp, provPos)
+        tmp = IIf(pcPos < 0 Or (tmp < pcPos And tmp >= 0), tmp, pcPos)
+        tmp = IIf(countryPos < 0 Or (tmp < countryPos And tmp >= 0), tmp, countryPos)
         ' All positions start at -1, so a record with no located field yields 0 here, the same as
         ' a field at position 0.
         tmp = IIf(tmp < 0, 0, tmp)  'No negatives
@@ -320,6 +321,8 @@ Friend Class AddressRecord
         ReDim mvarPostAdd(0)
         ReDim mvarPrePos(0)
         ReDim mvarPostPos(0)
+        mvarPrePos(0) = -1
+        mvarPostPos(0) = -1
         pcPos = -1
         provPos = -1
         cityPos = -1
