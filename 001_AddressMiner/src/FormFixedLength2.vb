@@ -215,6 +215,8 @@ Friend Class FormFixedLength2
                 SaveTemplateFileName = templateFileName
             End If
         Catch ex As Exception
+            SepList.Clear()
+            SepList.AddRange(tempList)
             GenericException(ex, Le("IADD:2159"))
         Finally
             ' Runs on every exit, including the early Exit Sub paths, so the preview shows
@@ -434,12 +436,15 @@ Friend Class FormFixedLength2
         For i = 0 To maxtest - 1
             Starts(i, 1) = testary(i)
         Next i
+        For i = maxtest To MaxFields
+            Starts(i, 1) = 0
+        Next i
     End Sub
 
 #End Region
 
     Private Sub FormFixedLength2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        SampleSize = ss
+        SampleSize = Math.Min(SampleSize, ss)
     End Sub
 
     Private Sub TxtData_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtData.MouseDoubleClick
@@ -458,7 +463,17 @@ Friend Class FormFixedLength2
                 txtCreate.Text = CStr(Pos)
                 ' An existing value is removed unless it is the first entry, which is how clicking
                 ' on a bar deletes a boundary.
-                If CheckListForExisting(CStr(Pos), True) Then Exit For
+                Dim existingAt As Integer = SepList.FindIndex(Function(s) Trim(s) = CStr(Pos))
+                If CheckListForExisting(CStr(Pos), True) Then
+                    If existingAt > 0 Then
+                        Dim selectedField As Integer = CurrentField
+                        CurrentField = existingAt
+                        RecalculateColumnNames(delete:=True)
+                        CurrentField = selectedField
+                        UpdateGrid()
+                    End If
+                    Exit For
+                End If
                 SepList.Insert(I, Space(spacing - Len(CStr(Pos))) & CStr(Pos))
                 RecalculateColumnNames(delete:=False)
                 UpdateBox()
@@ -484,7 +499,7 @@ Friend Class FormFixedLength2
     End Sub
 
     Private Sub TxtEnd_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtEnd.Leave
-        If CShort(Trim(txtEnd.Text)) <> previousEnd Then
+        If Val(Trim(txtEnd.Text)) <> previousEnd Then
             ModifyEnd()
             RefreshSelected()
         End If
@@ -514,7 +529,7 @@ Friend Class FormFixedLength2
     End Sub
 
     Private Sub TxtLength_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLength.Leave
-        If CShort(Trim(txtLength.Text)) <> previousLength Then
+        If Val(Trim(txtLength.Text)) <> previousLength Then
             ModifyLength()
             RefreshSelected()
         End If
@@ -587,20 +602,25 @@ Friend Class FormFixedLength2
             For I As Integer = 1 To SampleSize
                 ' Text before the first entry, then each field closed by a bar, then whatever
                 ' follows the last entry.
-                rtf &= "\cf0 " & Mid(dataLine(I - 1), 1, GetAnyInteger(SepList.Item(0)) - 1) & "\cf1 |"
+                rtf &= "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), 1, GetAnyInteger(SepList.Item(0)) - 1)) & "\cf1 |"
                 For J As Integer = 0 To SepList.Count - 2
-                    rtf &= "\cf0 " & Mid(dataLine(I - 1), GetAnyInteger(SepList.Item(J)), GetAnyInteger(SepList.Item(J + 1)) - GetAnyInteger(SepList.Item(J))) & "\cf1 |"
+                    rtf &= "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), GetAnyInteger(SepList.Item(J)), GetAnyInteger(SepList.Item(J + 1)) - GetAnyInteger(SepList.Item(J)))) & "\cf1 |"
                 Next
-                rtf &= "\cf0" & Mid(dataLine(I - 1), GetAnyInteger(SepList.Item(SepList.Count - 1))) & "\par"
+                rtf &= "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), GetAnyInteger(SepList.Item(SepList.Count - 1)))) & "\par"
             Next
             txtData.Rtf = rtf & "}"
         Else
             txtData.Text = ""
             For I As Integer = 0 To SampleSize - 1
-                txtData.Rtf = txtData.Text & dataLine(I) & System.Environment.NewLine
+                txtData.Text = txtData.Text & dataLine(I) & System.Environment.NewLine
             Next I
         End If
     End Sub
+
+    Private Shared Function EscapeRtf(ByVal text As String) As String
+        If text Is Nothing Then Return ""
+        Return text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
 
     Private Sub InitDataDisplay()
         ' Code page 65001 is UTF-8; 1252 and 437 are looked up by number, and anything else uses
@@ -688,11 +708,11 @@ Friend Class FormFixedLength2
             txtEnd.Text = CStr(Val(SepList.Item(field)) - 1)
         ElseIf field = SepList.Count - 1 Then
             txtEnd.Text = CStr(Val(SepList.Item(field)) - 1)
-        ElseIf newEnd > Val(SepList.Item(field + 1)) Then
+        ElseIf newEnd >= Val(SepList.Item(field + 1)) Then
             MsgBox(Lt("New end can not be greater than the start of the end of the next field"), 0 + 0, Lt("Fixed Length"))
             dbGridFieldList.Rows(field - 1).Selected = True
             txtEnd.Text = CStr(Val(SepList.Item(field)) - 1)
-        ElseIf field > 0 And newEnd < Val(SepList.Item(field - 1)) Then
+        ElseIf field > 0 And newEnd <= Val(SepList.Item(field - 1)) Then
             MsgBox(Lt("New end can not be less than the the start of the field"), 0 + 0, Lt("Fixed Length"))
             dbGridFieldList.Rows(field - 1).Selected = True
             txtEnd.Text = CStr(Val(SepList.Item(field)) - 1)
@@ -746,7 +766,7 @@ Friend Class FormFixedLength2
         ElseIf newstart > Val(SepList.Item(field + 1)) - 1 Then
             MsgBox(Lt("New start can not be greater than the the end of the field"), 0 + 0, Lt("Fixed Length"))
             txtSeparatorValue.Text = CStr(Val(SepList.Item(field)))
-        ElseIf field > 0 And newstart < Val(SepList.Item(field - 1)) Then
+        ElseIf field > 0 And newstart <= Val(SepList.Item(field - 1)) Then
             MsgBox(Lt("New start can not be less than the the start of the previous field"), 0 + 0, Lt("Fixed Length"))
             txtSeparatorValue.Text = CStr(Val(SepList.Item(field)))
         Else
@@ -774,7 +794,7 @@ Friend Class FormFixedLength2
         If field = SepList.Count - 1 Then
             MsgBox(Lt("Can not change the length of the last field"), 0 + 0, Lt("Fixed Length"))
             txtLength.Text = CStr(Val(SepList.Item(field)) - Val(SepList.Item(field - 1)))
-        ElseIf newstart > Val(SepList.Item(field + 1)) Then
+        ElseIf newstart >= Val(SepList.Item(field + 1)) Then
             MsgBox(Lt("New length can not extend beyond the end of the next field"), 0 + 0, Lt("Fixed Length"))
             txtLength.Text = CStr(Val(SepList.Item(field)) - Val(SepList.Item(field - 1)))
         Else
@@ -867,7 +887,7 @@ NoInputFile:
             Dim x As Integer, i As Integer
             x = 0
             For i = 0 To columnNames.Length - 2 Step 1
-                If i = CurrentField - 1 Then i += 1
+                If i = CurrentField Then i += 1
                 newColumnNames(x) = columnNames(i)
                 x += 1
             Next i
