@@ -94,7 +94,7 @@ Friend Class FormFixedLengthByLength
         Dim i As Integer
         Dim result As Integer
 
-        For i = 0 To grdInfo.Rows.Count - 1
+        For i = 0 To grdInfo.Rows.Count - 2
             If Int32.TryParse(grdInfo.Rows(i).Cells(0).Value.ToString, result) Then
                 totalLen = totalLen + result
             End If
