@@ -5,8 +5,8 @@ Friend Class FormGetFixedLength
 	Inherits System.Windows.Forms.Form
 	''' <summary>
 	''' Shows the first 1000 characters of the file, waits for a record length, then returns the
-	''' path of the rewritten copy. The length must fit in a Short, because CShort throws above
-	''' 32767.
+	''' path of the rewritten copy. Continue only accepts a length that fits in a Short, because
+	''' CShort throws above 32767.
 	''' </summary>
 	Function GetFixedLength(ByVal fileName As String) As String
         rtbPreview.LoadFile(fileName, RichTextBoxStreamType.PlainText)
@@ -19,7 +19,7 @@ Friend Class FormGetFixedLength
 	End Function
 
 	Private Sub CmdContinue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdContinue.Click
-		If IsNumeric(txtlinenumber.Text) = False Then
+		If IsNumeric(txtlinenumber.Text) = False OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) > Short.MaxValue OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) < Short.MinValue Then
             MsgBox(Lt("Line number must be an integer"), MsgBoxStyle.Critical, Lt("Input Error"))
 			Exit Sub
 		End If
