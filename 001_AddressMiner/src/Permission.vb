@@ -16,7 +16,7 @@ Friend Class Permission
     Private Declare Function IsUserAnAdmin Lib "Shell32" Alias "#680" () As Int16
 
     Private Declare Function GetUserName Lib "advapi32.dll" Alias "GetUserNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
-    Private Declare Function LookupAccountName Lib "advapi32.dll" Alias "LookupAccountNameA" (ByRef lpSystemName As String, ByVal lpAccountName As String, ByRef sid As Object, ByRef cbSid As Integer, ByVal ReferencedDomainName As String, ByRef cbReferencedDomainName As Integer, ByRef peUse As Integer) As Integer
+    Private Declare Function LookupAccountName Lib "advapi32.dll" Alias "LookupAccountNameA" (ByRef lpSystemName As String, ByVal lpAccountName As String, ByVal sid As Byte(), ByRef cbSid As Integer, ByVal ReferencedDomainName As String, ByRef cbReferencedDomainName As Integer, ByRef peUse As Integer) As Integer
     Private Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef pTo As Object, ByRef uFrom As Object, ByVal lSize As Integer)
     Private Declare Function GetCurrentProcess Lib "kernel32" () As Integer
     Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
@@ -95,7 +95,7 @@ Friend Class Permission
 
         ' lpSystemName receives the account's domain here, not a system name; cbDomain gives that
         ' buffer's 255-character capacity.
-        vreturned = LookupAccountName(lpSystemNameString, userbuf, sidbytes(0), cbSid, lpSystemName, cbDomain, peUse)
+        vreturned = LookupAccountName(lpSystemNameString, userbuf, sidbytes, cbSid, lpSystemName, cbDomain, peUse)
 
         If vreturned <> 0 Then
             sidString = sidString & lpSystemName
