@@ -7,8 +7,8 @@ Public Class Properties
     End Sub
 
     Private Sub Add(ByVal key As String, ByVal value As String)
-        ' Hashtable.Add throws on a duplicate key, which stops the load partway.
-        m_Properties.Add(key, value)
+        ' A duplicate key replaces the earlier value.
+        m_Properties(key) = value
     End Sub
 
     Public Sub load(ByRef sr As StreamReader)
@@ -19,8 +19,8 @@ Public Class Properties
             If record = Nothing OrElse record.Length = 0 OrElse record.StartsWith("#") Then Continue Do
 
             Dim key, value As String
-            Dim keyValue As String() = record.Split("="c)
-            ' Lines without exactly one "=" are skipped, so a value containing "=" is lost.
+            Dim keyValue As String() = record.Split(New Char() {"="c}, 2)
+            ' Lines without an "=" are skipped; the value is everything after the first "=".
             If keyValue.Length() = 2 Then
                 key = keyValue(0)
                 value = keyValue(1)
