@@ -46,9 +46,9 @@ ErrHnd:
         On Error GoTo ErrHnd
         ' Closing counts as a cancel until runCorrect clears this.
         doCancel = True
+        chkHdr.CheckState = IIf(job.hasHeader, 1, 0)
         UpdateDBGridView()
         lblPreview.Text = Lt("Preview") & ": " & job.inputFile.fileName
-        chkHdr.CheckState = IIf(job.hasHeader, 1, 0)
         Exit Sub
 ErrHnd:
         Dim Er = Err()
@@ -115,6 +115,7 @@ ErrHnd:
 
             usedColumns.Add(columnName)
             DT.Columns.Add(columnName, GetType(String))
+            columnCount += 1
         Next
 
         columnMax = IIf(job.dt.Rows.Count < 15, job.dt.Rows.Count, 15)
