@@ -171,6 +171,7 @@ ErrHandler:
                             ' separator. Example: chunk "A" CR LF "B" CR LF CR LF at offset 0
                             ' gives StartPos 1, length 4.
                             If AddLabel(Mid(tempLabel, startPos, nlPos - adjustPos - startPos), lastStartPos + startPos, nlPos - adjustPos - startPos, dt, dtLabelList) = False Then
+                                FileClose(fileNum)
                                 Exit Sub
                             End If
                         End If
@@ -258,14 +259,16 @@ ErrHandler:
         Exit Sub
 
 ErrHandler:
-        Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         FileClose(fileNum)
+        Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
 
     End Sub
 
     Public Sub ConvertFormFeedLabel(ByRef FileName As String, ByVal job As AutoJob)
 
         On Error GoTo ErrHandler
+
+        Dim fileNum As Short
 
         job.outputFile.filepath = GetWorkPath("")
         job.outputFile.fileName = "tempAddressMiner"
@@ -285,7 +288,7 @@ ErrHandler:
             Dim dtLabelList As DataTable = db.GetDataTable("SELECT * FROM labels")
             Dim ddlColumns As List(Of String) = dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList()
 
-            Dim fileNum As Short = FreeFile()
+            fileNum = FreeFile()
             FileOpen(fileNum, FileName, OpenMode.Binary)
 
             Dim tempLabel As String
@@ -315,6 +318,7 @@ ErrHandler:
                     If tempStartPos > 0 Then
                         Dim s As String = Mid(tempLabel, startPos, tempStartPos - startPos)
                         If AddLabel(s, lastStartPos + startPos, tempStartPos - startPos, dt, dtLabelList) = False Then
+                            FileClose(fileNum)
                             Exit Sub
                         End If
                         startPos = tempStartPos + 1
@@ -326,7 +330,7 @@ ErrHandler:
 
                 'Return to the start of the next record.
                 If tempStartPos = -2 Then
-                    lastStartPos = lastStartPos + startPos
+                    lastStartPos = lastStartPos + Math.Max(startPos - 1, 1)
                 Else
                     lastStartPos = lastStartPos + Len(tempLabel)
                 End If
@@ -384,6 +388,7 @@ ErrHandler:
         Exit Sub
 
 ErrHandler:
+        FileClose(fileNum)
         Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         Exit Sub
 
