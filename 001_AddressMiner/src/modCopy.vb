@@ -32,8 +32,8 @@ Module modCopy
     Public Sub ShellCopy(ByVal Source As String, _
     ByVal dest As String)
         Dim xSHFileOp As SHFILEOPSTRUCT
-        xSHFileOp.pFrom = Source
-        xSHFileOp.pTo = dest
+        xSHFileOp.pFrom = Source & vbNullChar
+        xSHFileOp.pTo = dest & vbNullChar
         xSHFileOp.fFlags = FOF_NOCONFIRMMKDIR Or FOF_NOCONFIRMATION
         xSHFileOp.wFunc = FO_COPY
 
@@ -247,11 +247,13 @@ CheckDrive:
 ' A runtime error from Dir jumps here to ask for a path. The retry count is not reset.
 DriveError:
                     checkValidDrive = InputBox(Lt("Enter a valid path for your CD-Rom drive"), , checkValidDrive)
-                    Resume CheckDrive
+                    If Err.Number <> 0 Then Resume CheckDrive
                 Case 5
                     If MsgBox("Is " & checkValidDrive & " a network drive?", MsgBoxStyle.YesNo, "zalbeRia™") = DialogResult.Yes Then
                         If isValidDirectory(checkValidDrive) Then
                             Exit Function
+                        Else
+                            i = 3
                         End If
                     Else
                         i = 3
