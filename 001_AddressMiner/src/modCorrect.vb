@@ -114,9 +114,9 @@ Module modCorrect
                     ' written as empty strings.
                     cmd.Parameters(i - 1).Value = If(IsDBNull(record(i)), "", record(i))
                 Next
-                ' ADM_ID comes from a counter rather than from the row, so the rows must have IDs
-                ' 1 to N in the order returned. The third row updates ADM_ID 3.
-                cmd.Parameters(11).Value = currentRecord
+                ' ADM_ID comes from the row itself, so each row updates its own record whatever
+                ' the IDs or the order returned.
+                cmd.Parameters(11).Value = record("ADM_ID")
                 currentRecord = currentRecord + 1
                 cmd.ExecuteNonQuery()
                 pBar.pBarUpdate(True)
