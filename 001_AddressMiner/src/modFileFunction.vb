@@ -17,6 +17,13 @@ Module modfilefunction
     Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject _
        As Integer) As Integer
 
+    Private Declare Function FindClose Lib "kernel32" (ByVal hFindFile _
+       As Integer) As Integer
+
+    Private Declare Function FileTimeToLocalFileTime Lib "kernel32.dll" _
+       (ByRef lpFileTime As FILETIME, ByRef lpLocalFileTime As _
+       FILETIME) As Integer
+
     Private Declare Function FileTimeToSystemTime Lib "kernel32.dll" _
        (ByRef lpFileTime As FILETIME, ByRef lpSystemTime As _
        SYSTEMTIME) As Integer
@@ -67,8 +74,9 @@ Module modfilefunction
         Dim varResult As DateTime
         Dim st As SYSTEMTIME
         Dim vt As DateTime
-        ' The result stays at the default DateTime value if either conversion call fails.
-        If FileTimeToSystemTime(ft, st) Then
+        Dim lft As FILETIME
+        ' The result stays at the default DateTime value if any conversion call fails.
+        If FileTimeToLocalFileTime(ft, lft) <> 0 AndAlso FileTimeToSystemTime(lft, st) <> 0 Then
             If SystemTimeToVariantTime(st, vt) Then
                 varResult = vt
             End If
@@ -84,8 +92,10 @@ Module modfilefunction
         ' FindFirstFile reports the first match, so a wildcard path yields the times of whichever
         ' file it finds first.
         filehd = FindFirstFile(sfilename, wfd)
-        GetCreationTime = FileTimeToVariantTime(wfd.ftCreationTime)
-        CloseHandle(filehd)
+        If filehd <> -1 Then
+            GetCreationTime = FileTimeToVariantTime(wfd.ftCreationTime)
+            FindClose(filehd)
+        End If
     End Function
 
     ' Returns the time when the file was last accessed
@@ -95,7 +105,7 @@ Module modfilefunction
 
         filehd = FindFirstFile(sfilename, wfd)
         GetLastAccessTime = FileTimeToVariantTime(wfd.ftLastAccessTime)
-        CloseHandle(filehd)
+        FindClose(filehd)
     End Function
 
     ' Returns the time when the file was last modified
@@ -109,7 +119,7 @@ Module modfilefunction
         ' Now.
         If filehd > 0 Then
             GetLastWriteTime = FileTimeToVariantTime(wfd.ftLastWriteTime)
-            CloseHandle(filehd)
+            FindClose(filehd)
         End If
     End Function
 #End Region
@@ -193,6 +203,7 @@ Module modfilefunction
         End While
 
         ' Mid needs a start of at least 1, so an input with no non-break character starts at 1.
+        If first = 0 Then last = 0
         If first = 0 Then first = 1
         If last = -1 Then last = 0
 
