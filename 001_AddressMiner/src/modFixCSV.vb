@@ -327,16 +327,16 @@ Module modFixCSV
 
         For i = UBound(recordFields) To 0 Step -1
 
-            ' Spaces become "%" wildcards for the LIKE filter, so "St Jean" matches any name with
-            ' "St" and "Jean" separated by any text. Doubled quotes keep a quote in the field from
-            ' ending the literal.
-            currField = recordFields(i).Replace("  ", " ").Replace(" ", "%")
+            ' Each space splits the field into words that the LIKE filter joins with AND, so
+            ' "St Jean" matches any name starting with "St" and ending with "Jean". Doubled quotes
+            ' keep a quote in the field from ending the literal.
+            currField = recordFields(i).Replace("  ", " ")
 
             For Each row As DataRow In provinceTable.dt.Rows
                 If Not String.IsNullOrWhiteSpace(currField) Then
-                    Dim rows As DataRow() = provinceTable.dt.Select("MunicipalityName LIKE '" & currField.Replace("'", "''") & "'")
+                    Dim rows As DataRow() = provinceTable.dt.Select("MunicipalityName LIKE '" & currField.Replace("'", "''").Replace(" ", "%' AND MunicipalityName LIKE '%") & "'")
                     If rows.Length > 0 Then
-                        result = True
+                        result = recordFields(i)
                         foundPos = i
                         Exit For
                     End If
