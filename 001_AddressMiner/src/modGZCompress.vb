@@ -18,14 +18,20 @@ Public Function gzReadToString(ByRef filename As String) As String
     Dim returnString As String
     Dim tempString As String
     Dim fileNumber As Integer
+    Dim bytesRead As Integer
     ' At most 1024 bytes are read into this space-filled buffer, so only the start of a longer
     ' file is returned.
     returnString = Space(1024)
     fileNumber = gzopen(filename, "rb")
+    If fileNumber = 0 Then
+        gzReadToString = ""
+        Exit Function
+    End If
     tempString = returnString
-    gzread(fileNumber, tempString, 1024)
+    bytesRead = gzread(fileNumber, tempString, 1024)
     gzclose(fileNumber)
-    gzReadToString = tempString
+    If bytesRead < 0 Then bytesRead = 0
+    gzReadToString = Left(tempString, bytesRead)
 End Function
 
 End Module
