@@ -22,14 +22,14 @@ Public Function trimWhiteSpace(ByRef words As String) As String
     On Error GoTo stepDone
 
     Dim word As String = words
-    ' Tabs become spaces before Trim so edge tabs are trimmed too; CR and LF are removed only
-    ' after Trim, so "a " followed by CR LF comes back as "a " with the space kept.
+    ' Tabs become spaces before Trim so edge tabs are trimmed too; CR and LF are removed
+    ' before Trim, so "a " followed by CR LF comes back as "a".
     word = Replace(word, vbTab, " ")
-    word = Trim(word)
     ' Non-breaking spaces are removed everywhere, not turned into spaces.
     word = Replace(word, Chr(160), "")
     word = Replace(word, vbCr, "")
     word = Replace(word, vbLf, "")
+    word = Trim(word)
 
     Return word
 stepDone:
@@ -163,6 +163,7 @@ End Function
                 For Each column As DataColumn In modVars.job.dt.Columns
                     ' check for name conflicts
 
+                    strFieldName = column.ColumnName.ToString
                     If fieldsAdded.Contains(column.ColumnName.ToString) Then
                         dupCount = 2
                         While fieldsAdded.Contains(column.ColumnName.ToString & "-" & dupCount)
@@ -172,11 +173,11 @@ End Function
                         strFieldName = column.ColumnName.ToString & "-" & dupCount
                     End If
 
-                    fieldsAdded.Add(column.ColumnName.ToString)
+                    fieldsAdded.Add(strFieldName)
 
                     ' Brackets let source column names contain spaces or other characters SQL
                     ' would reject.
-                    sqlQry = sqlQry & ",[" & column.ColumnName.ToString & "] VarChar(255)" '# v1.9.4100
+                    sqlQry = sqlQry & ",[" & strFieldName & "] VarChar(255)" '# v1.9.4100
                 Next
 
 
@@ -227,7 +228,7 @@ End Function
                     ' Source column k goes to parameter k + 12, after the 12 standard columns, so
                     ' DataTable column order must match the order the columns were created in.
                     For index = 0 To (DataRow.ItemArray.Length() - 1)
-                        objCommand.Parameters(index + 12).Value = If(IsDBNull(DataRow(index).ToString()), DBNull.Value, DataRow(index).ToString())
+                        objCommand.Parameters(index + 12).Value = If(IsDBNull(DataRow(index)), DBNull.Value, DataRow(index).ToString())
                     Next
                     rowCount = rowCount + 1
 
@@ -271,6 +272,8 @@ End Function
         Dim allPurpose As New OpenFileDialog
         With allPurpose
             .Title = "Select a Data File"
+            .InitialDirectory = defaultDir
+            .FileName = defaultFile
             .Filter = "All Data Files|*.xls;*.xlsx;*.txt;*.tab;*.csv|Excel (*.xls)|*.xls|Excel 2007 (*.xlsx)|*.xlsx|Text Files (*.txt)|*.txt|Tab Delimited (*.tab)|*.tab|Comma Separated (*.csv)|*.csv|All Files [Handled as Text] (*.*)|*.*"
         End With
         Dim resultdialog As DialogResult = allPurpose.ShowDialog
