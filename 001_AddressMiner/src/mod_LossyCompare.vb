@@ -19,9 +19,9 @@ Module mod_LossyCompare
             If Left(V1, 1) = Left(V2, 1) Then
                 V1 = RTrim(Mid(V1 & " ", 2))
                 V2 = RTrim(Mid(V2 & " ", 2))
-            ElseIf Right(V1, 1) = Right(V2, 2) Then
-                V1 = Right(V1, Len(V1) - 1)
-                V2 = Right(V2, Len(V2) - 1)
+            ElseIf Right(V1, 1) = Right(V2, 1) Then
+                V1 = Left(V1, Len(V1) - 1)
+                V2 = Left(V2, Len(V2) - 1)
             ElseIf Mid(V1 & "  ", 2, 1) = Left(V2, 1) Then
                 ' A character in V1 that is followed by V2's next character counts as an extra
                 ' digit and is dropped.
@@ -155,13 +155,13 @@ Module mod_LossyCompare
             If pDiff = 1 Then
             Else
                 pDiffTemp = IsLossyCompare(Trim(Left(pRest, pDiff)), pVal)
-                If (pDiffTemp / pDiff) < pDiffSmallest Then
+                If (pDiffTemp / (pDiff - 1)) < pDiffSmallest Then
                     pMatch = Trim(Left(pRest, pDiff))
                     pDiffSmallest = pDiffTemp / (pDiff - 1)
                 End If
                 ' QuickMap returns "" for values it does not map.
                 pDiffTemp = IsLossyCompare(Trim(Left(pRest, pDiff)), QuickMap(pVal))
-                If (pDiffTemp / pDiff) < pDiffSmallest Then
+                If (pDiffTemp / (pDiff - 1)) < pDiffSmallest Then
                     pMatch = Trim(Left(pRest, pDiff))
                     pDiffSmallest = pDiffTemp / (pDiff - 1)
                 End If
