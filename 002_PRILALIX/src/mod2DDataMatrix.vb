@@ -340,7 +340,7 @@ Module mod2DDataMatrix
             Next Y
         End If
         'Add Coords all But
-        For Y = 0 To ((ECCSize + Digits) - 1)
+        For Y = 1 To (ECCSize + Digits)
             ' A codeword's eight bits form an L around its anchor, from 0x80 two left and two up
             ' to 0x01 on the anchor. The value 8 down to 1 records which bit set the module;
             ' drawing treats every value above 0 as dark.
@@ -508,8 +508,8 @@ Module mod2DDataMatrix
         '40 * 3 *x12
         '1       * 3*x12
         '===
-        While Len(inVal) < max_cw / 2 * 3
-            ' Pads with "0" to at least max_cw/2*3 characters, for example 12 when max_cw is 8.
+        While Len(inVal) < max_cw / 2 * 3 OrElse Len(inVal) < 64
+            ' Pads with "0" to at least max_cw/2*3 characters and at least 64, so position 64 is always present.
             inVal = inVal & "0"
         End While
         'First is a 238 as 238 is the 'default' mode. So doesn't need to be explicitly called. (Sec 5.2.10)
