@@ -207,9 +207,9 @@ Module modBundleLabels
 
         Next
 
-        ' The guard avoids dividing by zero when there is only one page.
+        ' The status is only updated when there is more than one page.
         If printNumPages - 1 > 0 Then
-            canLCPRPT.SetCurrentStatus("Creating Bundle labels", CShort(CDbl(printCurrentPage + 1) / CDbl(printNumPages - 1) * 100))
+            canLCPRPT.SetCurrentStatus("Creating Bundle labels", CShort(CDbl(printCurrentPage + 1) / CDbl(printNumPages) * 100))
         End If
 
     End Sub
