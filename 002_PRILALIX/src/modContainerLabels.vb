@@ -98,7 +98,7 @@ Module modContainerLabels
         Else
             SetContainerLabelDesignSimpleMachineableLetter(printContainerLabelDesignOld)
         End If
-        printContainerLabelDesignOld.labelDesign.pageTopMarginMM = printContainerLabelDesignOld.labelDesign.pageTopMarginMM + sortDetails.containerTopMarginOffset + rightMargin
+        printContainerLabelDesignOld.labelDesign.pageTopMarginMM = printContainerLabelDesignOld.labelDesign.pageTopMarginMM + sortDetails.containerTopMarginOffset + topMargin
         printContainerLabelDesignOld.labelDesign.pageLeftMarginMM = printContainerLabelDesignOld.labelDesign.pageLeftMarginMM + sortDetails.containerLeftMarginOffset + leftMargin
 
         ' Fill-page mode rounds the count up to the next multiple of 4, for example 10 becomes 12.
@@ -152,7 +152,7 @@ Module modContainerLabels
     Private Sub PrintContainerLabelsSimpleMachineablePage(ByRef pdfPrinter As PDFSharpW)
         Dim x As Double
         Dim y As Double
-        Dim containerCounter As Integer = 0
+        Dim containerCounter As Integer = printCurrentPage * printContainerLabelDesignOld.labelDesign.labelsAcross * printContainerLabelDesignOld.labelDesign.labelsDown
         pdfPrinter.SetFont(New Font("ARIALBD", 11, FontStyle.Bold))
         ' The page number "n / total" is centred in a 30 mm band just right of the label area and
         ' shrinks to fit.
@@ -190,9 +190,9 @@ Module modContainerLabels
             End If
         Next
         ' This guard avoids dividing by zero when there is only one page, so single-page jobs
-        ' report no progress here. Example: 5 pages and page index 0 give 1 / 4 * 100 = 25.
+        ' report no progress here. Example: 5 pages and page index 1 give 1 / 4 * 100 = 25.
         If printNumPages - 1 > 0 Then 'Prevent divisible by zero
-            mainReport.SetCurrentStatus("Creating Container Labels", CType(((printCurrentPage + 1) / (printNumPages - 1)) * 100, Short))
+            mainReport.SetCurrentStatus("Creating Container Labels", CType((printCurrentPage / (printNumPages - 1)) * 100, Short))
         End If
     End Sub
 
@@ -229,7 +229,7 @@ Module modContainerLabels
             End If
         End If
 
-        printContainerLabelDesign.labelDesign.pageTopMarginMM = printContainerLabelDesign.labelDesign.pageTopMarginMM + sortDetails.containerTopMarginOffset + rightMargin
+        printContainerLabelDesign.labelDesign.pageTopMarginMM = printContainerLabelDesign.labelDesign.pageTopMarginMM + sortDetails.containerTopMarginOffset + topMargin
         printContainerLabelDesign.labelDesign.pageLeftMarginMM = printContainerLabelDesign.labelDesign.pageLeftMarginMM + sortDetails.containerLeftMarginOffset + leftMargin
 
         SetMailTypeLabels(sortDetails, printLabelDetails, "")
@@ -435,7 +435,7 @@ Module modContainerLabels
         Next
         ' Same progress formula and zero guard as the simple path.
         If printNumPages - 1 > 0 Then 'Prevent divisible by zero
-            mainReport.SetCurrentStatus("Creating Container Labels", CType(((printCurrentPage + 1) / (printNumPages - 1)) * 100, Short))
+            mainReport.SetCurrentStatus("Creating Container Labels", CType((printCurrentPage / (printNumPages - 1)) * 100, Short))
         End If
     End Sub
     Public Sub PrintLabel2DProcessingStreamBox(ByRef pdfPrinter As PDFSharpW, ByRef x As Double, ByRef y As Double, ByRef inLabelDetails As LabelDetails, ByRef inContainerLabelDesign As ContainerLabelDesign)
@@ -443,11 +443,11 @@ Module modContainerLabels
             ' "STD" prints as one 24 pt line, set 3 mm lower. Any other stream prints two 20 pt
             ' lines, 7 mm apart.
             If inLabelDetails.processStream1 = "STD" Then
-                pdfPrinter.SetfontExtended("ARIALBD", 24, True, False, False, False, Drawing.Color.FromArgb(inLabelDetails.processStreamFontColor))
+                pdfPrinter.SetfontExtended("ARIALBD", 24, True, False, False, False, ColorTranslator.FromOle(inLabelDetails.processStreamFontColor))
                 pdfPrinter.PrintText(inLabelDetails.processStream1, x + .processStreamBox.x, y + .processStreamBox.y + 3)
 
             Else
-                pdfPrinter.SetfontExtended("ARIALBD", 20, True, False, False, False, Drawing.Color.FromArgb(inLabelDetails.processStreamFontColor))
+                pdfPrinter.SetfontExtended("ARIALBD", 20, True, False, False, False, ColorTranslator.FromOle(inLabelDetails.processStreamFontColor))
                 pdfPrinter.PrintText(inLabelDetails.processStream1, x + .processStreamBox.x, y + .processStreamBox.y)
                 pdfPrinter.PrintText(inLabelDetails.processStream2, x + .processStreamBox.x, y + .processStreamBox.y + 7)
 
@@ -455,7 +455,7 @@ Module modContainerLabels
             ' The large "M" is placed at the design's own flag position, outside the stream box
             ' offsets.
             If inLabelDetails.processStreamMachineable Then
-                pdfPrinter.SetfontExtended("ARIALBD", 50, True, False, False, False, Drawing.Color.FromArgb(inLabelDetails.processStreamFontColor))
+                pdfPrinter.SetfontExtended("ARIALBD", 50, True, False, False, False, ColorTranslator.FromOle(inLabelDetails.processStreamFontColor))
                 pdfPrinter.PrintText("M", x + .MachineableFlagXMM, y + .MachineableFlagYMM)
 
             End If
