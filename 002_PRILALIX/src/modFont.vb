@@ -4,9 +4,13 @@ Module modFont
 
     'Returns a font built from font data held in a byte array
 
+    ' Collections that back the returned fonts are kept for the life of the program.
+    Private ReadOnly LoadedFontCollections As New List(Of PrivateFontCollection)
+
     Public Function LoadFontResourceToFont(ByVal fontResource() As Byte, ByVal Size As Integer, ByVal Style As FontStyle) As Font
 
-        Using fms As PrivateFontCollection = New PrivateFontCollection
+        Dim fms As PrivateFontCollection = New PrivateFontCollection
+        LoadedFontCollections.Add(fms)
             ' AddMemoryFont takes a pointer to unmanaged memory, so the bytes are copied there
             ' first.
             Dim DataPointer As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(fontResource.Length)
@@ -14,12 +18,10 @@ Module modFont
             Runtime.InteropServices.Marshal.Copy(fontResource, 0, DataPointer, fontResource.Length)
 
             fms.AddMemoryFont(DataPointer, fontResource.Length)
-            Runtime.InteropServices.Marshal.FreeCoTaskMem(DataPointer)
+            ' The memory stays allocated because the collection reads it while rendering.
 
             ' Only the first family is used, and Size is in points.
             Return New Drawing.Font(fms.Families(0), Size, Style)
-
-        End Using
 
     End Function
 
