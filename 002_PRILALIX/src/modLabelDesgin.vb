@@ -638,7 +638,7 @@ Module modLabelDesgin
 
     ''' <summary>
     ''' This is the single-label pallet layout, and the legal pallet setter builds on it.
-    ''' pageInputFileNameLocation2MM and its angle are not set here, so they keep whatever value the
+    ''' pageInputFileNameRotation2Angle is not set here, so it keeps whatever value the
     ''' object held before the call.
     ''' </summary>
     Public Sub SetPalletLabelDesignLetter2D(ByRef inLabel As ContainerLabelDesign)
@@ -662,7 +662,7 @@ Module modLabelDesgin
         inLabel.labelDesign.pageJobNameLocation2MM = New Point(-10, -10)
         inLabel.labelDesign.pageInputFileNameLocation1MM = New Point(163, 15)
         inLabel.labelDesign.pageInputFileNameRotation1Angle = 270
-        inLabel.labelDesign.pageInputFileNameLocation1MM = New Point(-10, 10)
+        inLabel.labelDesign.pageInputFileNameLocation2MM = New Point(-10, 10)
 
         inLabel.logoXMM = 2
             inLabel.logoYMM = 5
