@@ -56,9 +56,10 @@ Module modPalletLabels
                 avError = CreatePallet2DLabelsInternal(MachineablePDFPrinter, dt)
             End If
         Catch ex As Exception
-            ' Exceptions are logged and not rethrown; the caller receives avError as it stood,
-            ' which is empty if the failure came before an assignment.
+            ' Exceptions are logged and not rethrown; the caller receives the exception message
+            ' in avError.
             D.FileLog(C.LOG_FILE_CA_LABEL, ex)
+            avError = "Unable to generate Pallet Labels." + System.Environment.NewLine + ex.Message
         Finally
             ' Closing in Finally releases the PDF file even when drawing fails.
             If MachineablePDFPrinter IsNot Nothing Then
@@ -245,6 +246,8 @@ Module modPalletLabels
             Dim sDAPTemp As String = dr.Item("PC").ToString.ToUpper
             If 6 = sDAPTemp.Length Then
                 printLabelDetails.line1 = Left(sDAPTemp, 3) & " " & Mid(sDAPTemp, 4)
+            Else
+                printLabelDetails.line1 = sDAPTemp
             End If
             printLabelDetails.line2 = dr.Item("Line2").ToString
             printLabelDetails.line3 = dr.Item("Line3").ToString
@@ -381,7 +384,7 @@ Module modPalletLabels
 
             ' A trailing " SH" is split off and drawn in 18-point bold, 1 mm after the measured
             ' text and 1 mm higher, for both service names.
-            If Right(inLabelDetails.MailType1, 3) = " SH" Or Right(inLabelDetails.MailType2, 3) = " SH" Then
+            If Right(inLabelDetails.MailType1, 3) = " SH" Then
                 Dim l As Double = 1
                 Dim cxMailType1 = x + .MailType1XMM
                 pdfPrinter.PrintTextH(Left(inLabelDetails.MailType1, inLabelDetails.MailType1.Length - 3), cxMailType1, y + .MailType1YMM, 6.103062)
@@ -391,6 +394,11 @@ Module modPalletLabels
                 pdfPrinter.SetFont("ARIALBD", 18, True, False)
                 pdfPrinter.PrintTextH(Right(inLabelDetails.MailType1, 3), cxMailType1, y + .MailType1YMM - 1, 7.320146)
                 pdfPrinter.SetFont("ARIALBD", 15, False, False)
+            Else
+                pdfPrinter.PrintTextH(inLabelDetails.MailType1, x + .MailType1XMM, y + .MailType1YMM, 6.103062)
+            End If
+            If Right(inLabelDetails.MailType2, 3) = " SH" Then
+                Dim l As Double = 1
                 Dim cxMailType2 = x + .MailType2XMM
                 pdfPrinter.PrintTextH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3), x + .MailType2XMM, y + .MailType2YMM, 6.103062)
                 cxMailType2 = pdfPrinter.TEXTWIDTH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3)) + cxMailType2 + l
@@ -398,7 +406,6 @@ Module modPalletLabels
                 pdfPrinter.PrintTextH(Right(inLabelDetails.MailType2, 3), cxMailType2, y + .MailType2YMM - 1, 7.320146)
                 pdfPrinter.SetFont("ARIALBD", 15, False, False)
             Else
-                pdfPrinter.PrintTextH(inLabelDetails.MailType1, x + .MailType1XMM, y + .MailType1YMM, 6.103062)
                 pdfPrinter.PrintTextH(inLabelDetails.MailType2, x + .MailType2XMM, y + .MailType2YMM, 6.103062)
             End If
             If (inLabelDetails.timeCommitted) Then
