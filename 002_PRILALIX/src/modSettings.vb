@@ -87,7 +87,7 @@ Module modSettings
         Return appPath
     End Function
     Public Function GetNewsletterPath() As String
-        Dim newsletterPath As String = AddDirSep(AddDirSep(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress", path64, "", True)) & "newsletter")
+        Dim newsletterPath As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress", path64, "", True)
 
         If newsletterPath = "" Then
 
@@ -97,6 +97,8 @@ Module modSettings
             newsletterPath = AddDirSep(AddDirSep(My.Application.Info.DirectoryPath) & Le("newsletter"))
 
 
+        Else
+            newsletterPath = AddDirSep(AddDirSep(newsletterPath) & "newsletter")
         End If
         Return newsletterPath
     End Function
@@ -417,9 +419,9 @@ Module modSettings
             result = defVal
         Else
             result = val
-            ' Only "Pallet Height mm Min" is raised to defVal. Both operands are Strings, so this
-            ' comparison follows text order rather than numeric order.
-            If sortOption = "Pallet Height mm Min" And result < defVal Then
+            ' Only "Pallet Height mm Min" is raised to defVal. Both operands are compared by their
+            ' numeric value rather than in text order.
+            If sortOption = "Pallet Height mm Min" And Val(result) < Val(defVal) Then
                 result = defVal
             End If
         End If
@@ -1436,7 +1438,7 @@ noDate:
                 SetWhatIsCurrentLanguage(1)
                 Return 1
 
-            ElseIf tmpMTI.Contains("FRENCH") Then
+            ElseIf tmpMTI.Contains("FRENCH") OrElse tmpMTI.Contains("FRANÇAIS") Then
                 SetWhatIsCurrentLanguage(2)
                 Return 2
             End If
@@ -1501,7 +1503,7 @@ noCurrentLanguage:
         tmpStr = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Display Job Name", "", True)
 
         ' A stored value numerically equal to 1 gives 1, and other numeric values give 0.
-        Select Case tmpStr
+        Select Case Val(tmpStr)
             Case 1
                 Return 1
             Case Else
