@@ -30,7 +30,7 @@ Public NotInheritable Class Encrypt
 
     Function EncryptDataMSAccess(ByVal plaintext As String) As String
         Dim Crypto As String = EncryptData(plaintext)
-        Crypto = plaintext.Substring(0, 20)
+        Crypto = Crypto.Substring(0, Math.Min(20, Crypto.Length))
         Return Crypto.Replace(";", "|")
 
     End Function
