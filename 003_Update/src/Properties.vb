@@ -13,9 +13,8 @@ Public Class Properties
     End Sub
 
     Private Sub Add(ByVal key As String, ByVal value As String)
-        ' Hashtable.Add throws on a repeated key, so a file that sets the same key twice stops
-        ' load with an exception.
-        m_Properties.Add(key, value)
+        ' A repeated key replaces the earlier value.
+        m_Properties(key) = value
     End Sub
 
     ''' <summary>
@@ -32,9 +31,9 @@ Public Class Properties
 
             Dim key As String
             Dim value As String
-            Dim t() As String = l.Split(New Char() {"="c})
+            Dim t() As String = l.Split(New Char() {"="c}, 2)
 
-            ' Lines with no "=" or with more than one are dropped, so a value cannot contain "=".
+            ' Lines with no "=" are dropped; the value is everything after the first "=".
             If (t.Length <> 2) Then
                 Continue Do
             End If
@@ -61,7 +60,7 @@ Public Class Properties
 
         temp = GetProperty(key)
 
-        If (temp Is Nothing) Then
+        If (Not m_Properties.ContainsKey(key)) Then
             temp = defValue
         End If
 
