@@ -16,9 +16,9 @@ Module modAccessNewer
         Else
             Dim writeDateDownloaded2 As DateTime = FileDateTime(strDownloadedAccessFile)
             Dim writeDateCurrent As DateTime = FileDateTime(strCurrentAccessFile)
-            If writeDateDownloaded2.Date = writeDateCurrent Then
+            If writeDateDownloaded2 = writeDateCurrent Then
                 Return FileComparison.fcEquivalent
-            ElseIf writeDateDownloaded2.Date > writeDateCurrent Then
+            ElseIf writeDateDownloaded2 > writeDateCurrent Then
                 Return FileComparison.fcNewer
             Else
                 Return FileComparison.fcOlder
@@ -40,9 +40,9 @@ Module modAccessNewer
         Else
             Dim writeDateCurrent2 As DateTime
             writeDateCurrent2 = FileDateTime(strCurrentAccessFile)
-            If downloadedDate.Date = writeDateCurrent2 Then
+            If downloadedDate.Date = writeDateCurrent2.Date Then
                 Return FileComparison.fcEquivalent
-            ElseIf downloadedDate.Date > writeDateCurrent2 Then
+            ElseIf downloadedDate.Date > writeDateCurrent2.Date Then
                 Return FileComparison.fcNewer
             Else
                 Return FileComparison.fcOlder
