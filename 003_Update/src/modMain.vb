@@ -28,6 +28,7 @@ Module modMain
 
     Private Declare Function CreateProcessA Lib "kernel32" (ByVal lpApplicationName As Integer, ByVal lpCommandLine As String, ByVal lpProcessAttributes As Integer, ByVal lpThreadAttributes As Integer, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByVal lpEnvironment As Integer, ByVal lpCurrentDirectory As Integer, ByRef lpStartupInfo As STARTUPINFO, ByRef lpProcessInformation As PROCESS_INFORMATION) As Integer
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
     Public Declare Function PostMessage Lib "user32" Alias "PostMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Object) As Integer
 
     Public Structure PROCESS_INFORMATION
@@ -187,6 +188,7 @@ Module modMain
         End If
 
         CreateProcessA(0, CommandLine, 0, 0, 1, NORMAL_PRIORITY_CLASS, 0, 0, stuStartInfo, stuProcessInfo)
+        If stuProcessInfo.hThread <> 0 Then CloseHandle(stuProcessInfo.hThread)
 
         ' Returns 0 when CreateProcess fails, because the structure is left zeroed.
         Return stuProcessInfo.hProcess
