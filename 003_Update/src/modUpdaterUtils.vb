@@ -57,6 +57,9 @@ Module modUpdaterUtils
                         ElseIf CompareVersion(strFileVersionValue, strDownloadFileVersion) Then
                             D.FileLog(C.DOWNLOAD_APP_LOG, "fcNewer: CompareVersion(" & strDownloadFileVersion & "," & strFileVersionValue & ", False) = true")
                             Return FileComparison.fcNewer
+                        ElseIf CompareVersion(strDownloadFileVersion, strFileVersionValue) Then
+                            D.FileLog(C.DOWNLOAD_APP_LOG, "fcOlder: installed version " & strFileVersionValue & " > server version " & strDownloadFileVersion)
+                            Return FileComparison.fcOlder
                         End If
                     Else
                         ' An installed file that reports no version is kept, and its date is not
