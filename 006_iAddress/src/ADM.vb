@@ -30,7 +30,7 @@ Friend Class ADM
             End If
         Catch e As Exception
             admVerLoaded = ADM_VERSION_NOTLOADED
-			SetAdmObject = CShort(Err.Number)
+			SetAdmObject = CShort(IIf(Err.Number >= Short.MinValue And Err.Number <= Short.MaxValue And Err.Number <> 0, Err.Number, -1))
 			
 		End Try
 	End Function
