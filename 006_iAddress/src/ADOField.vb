@@ -37,7 +37,7 @@ Public Class ADOField
     Private Const adIDispatch As Integer = 9
     Private Const adVariant As Integer = 12
     Private Const adBSTR As Integer = 8
-    Private Const adVarNumeric As Integer = 72
+    Private Const adVarNumeric As Integer = 139
     Private Const adDBDate As Integer = 133
     Private Const adDBTime As Integer = 134
     Private Const adDBTimeStamp As Integer = 135
