@@ -50,9 +50,10 @@ Friend Class BackGroundReport
 
 			End Using
 
-			CreateReportTable(db)
+			If Not CreateReportTable(db) Then reportID = ""
 
 		Catch ex As Exception
+			reportID = ""
 		End Try
 
 
@@ -164,7 +165,7 @@ Friend Class BackGroundReport
 							Return String.Empty
 						End If
 
-						If IsNumeric(FVS(reader, "DATA")) Or IsNumeric(SwitchNumericFormat(FVS(reader, "DATA"))) Then
+						If (IsNumeric(FVS(reader, "DATA")) Or IsNumeric(SwitchNumericFormat(FVS(reader, "DATA")))) And IsNumeric(data) Then
 							Dim no2 As Double = GetAnyNumber(data)
 							UpdateValue(dbWriteReport, reader, "DATA", Left(Replace(Format(no2, "#0." & New String("0"c, decimalPlaces)), ",", "."), 255))
 						Else
@@ -228,7 +229,7 @@ Friend Class BackGroundReport
 			cmdReadWriteReport.CommandText = "SELECT pageNumber, xCor, yCor, data FROM " & writeTable & " WHERE Description=@Description" & If(forcePage <> -1, " AND PageNumber=" & forcePage, "")
 			cmdReadWriteReport.Parameters.AddWithValue("@Description", fieldname)
 			Using readerWriteReport As OleDbDataReader = cmdReadWriteReport.ExecuteReader
-				If readerWriteReport.HasRows Then
+				If readerWriteReport.Read Then
 					Dim no As String
 					If IsNumeric(FieldValue) Then
 						no = GetAnyNumber(FieldValue)
@@ -274,16 +275,16 @@ Friend Class BackGroundReport
 					End If
 					decimalPlaces = Convert.ToInt16(row("DecimalPlaces").ToString)
 					If decimalPlaces = 0 Then
-						' The update matches on Description only, so every row for this field
-						' changes.
-						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Replace(LimitString(no2, 255), "'", "''") & "' where Description='" & Replace(fieldname, "'", "''") & "'")
+						' Without a forced page, the update matches on Description only, so every
+						' row for this field changes.
+						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Replace(LimitString(no2, 255), "'", "''") & "' where Description='" & Replace(fieldname, "'", "''") & "'" & If(forcePage <> -1, " AND PageNumber=" & forcePage, ""))
 						Return ""
 					End If
-					If IsNumeric(FVS(readerWriteReport, "DATA")) Or IsNumeric(SwitchNumericFormat(FVS(readerWriteReport, "DATA"))) Then
+					If (IsNumeric(FVS(readerWriteReport, "DATA")) Or IsNumeric(SwitchNumericFormat(FVS(readerWriteReport, "DATA")))) And IsNumeric(no2) Then
 						GetAnyNumber(no2)
-						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Convert.ToDouble(no2).ToString("####0.00") & "' where Description='" & Replace(fieldname, "'", "''") & "'")
+						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Left(Replace(Format(GetAnyNumber(no2), "#0." & New String("0"c, decimalPlaces)), ",", "."), 255) & "' where Description='" & Replace(fieldname, "'", "''") & "'" & If(forcePage <> -1, " AND PageNumber=" & forcePage, ""))
 					Else
-						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Replace(Left(no2, 255), "'", "''") & "' where Description='" & Replace(fieldname, "'", "''") & "'")
+						dbWriteReport.Execute("update " & writeTable & " set DATA='" & Replace(Left(no2, 255), "'", "''") & "' where Description='" & Replace(fieldname, "'", "''") & "'" & If(forcePage <> -1, " AND PageNumber=" & forcePage, ""))
 					End If
 					Return ""
 				Else
@@ -300,7 +301,7 @@ Friend Class BackGroundReport
 			cmdReadWriteReport.Connection = dbWriteReport.connection
 			cmdReadWriteReport.CommandText = "SELECT DATA, xCor, yCor, fontName, fontsize, fontBold, fontJustify, PageNumber, Description FROM " & writeTable
 			Using readWriteReport As OleDbDataReader = cmdReadWriteReport.ExecuteReader
-				If readWriteReport.HasRows Then
+				If Not readWriteReport.IsClosed Then
 					decimalPlaces = Convert.ToInt16(row("DecimalPlaces").ToString)
 					If decimalPlaces = 0 Then
 						tmpValue = Left(FieldValue, 255)
@@ -393,7 +394,7 @@ Friend Class BackGroundReport
 		Dim decimalPlaces As Short
 		Dim cmdCheckReport2 As OleDbCommand = New OleDbCommand()
 		cmdCheckReport2.Connection = dbWriteReport.connection
-		cmdCheckReport2.CommandText = writeTable
+		cmdCheckReport2.CommandText = "SELECT * FROM " & writeTable
 		Using readerWriteReport As OleDbDataReader = cmdCheckReport2.ExecuteReader
 			For Each row As DataRow In reportDetails.Rows
 				Dim tmpValue As String
