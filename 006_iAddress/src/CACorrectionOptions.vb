@@ -118,7 +118,7 @@ Option Explicit On
                 "</SETCOUNTRY>" & "<LANGUAGECODE>" & LanguageCodeToLanguageAlpha(LanguageCode) &
                 "</LANGUAGECODE>" & "<CITYLENGTH>" & CityLength &
                 "</CITYLENGTH>" & "<RECORRECT>" & BooleanToInteger(ReCorrect) &
-                "</RECORRECT>" & "<PCMACH>" & BooleanToInteger(False) &
+                "</RECORRECT>" & "<PCMACH>" & BooleanToInteger(Machinable) &
                 "</PCMACH>" & "<CACHEMODE>" & BooleanToInteger(CacheMode) & "</CACHEMODE>"
     End Function
     ''' <summary>
