@@ -110,12 +110,12 @@ Friend Class CAGeocode
     End Function
 
     ''' <summary>
-    ''' Coordinates use Double.ToString, which follows the current culture's decimal separator. PC1
-    ''' and PC2 are inserted without URL encoding.
+    ''' Coordinates use Double.ToString with the invariant culture, so the decimal separator is
+    ''' always a period. PC1 and PC2 are inserted without URL encoding.
     ''' </summary>
     Public Function XMlString(ByVal action As String, ByVal PC1 As String, ByVal pc2 As String, ByVal Lat1 As Double, ByVal Long1 As Double, ByVal Lat2 As Double, ByVal Long2 As Double) As String
 
-        Return "<CAPOCAD>" & "<ACTION>" & action & "</ACTION>" & "<DBPATH>" & URLEncode(GetCAGeocodePath()) & "</DBPATH>" & "<PC1>" & PC1 & "</PC1>" & "<PC2>" & pc2 & "</PC2>" & "<LAT1>" & Lat1.ToString & "</LAT1>" & "<LONG1>" & Long1.ToString & "</LONG1>" & "<LAT2>" & Lat2.ToString & "</LAT2>" & "<LONG2>" & Long2.ToString & "</LONG2>" & "</CAPOCAD>"
+        Return "<CAPOCAD>" & "<ACTION>" & action & "</ACTION>" & "<DBPATH>" & URLEncode(GetCAGeocodePath()) & "</DBPATH>" & "<PC1>" & PC1 & "</PC1>" & "<PC2>" & pc2 & "</PC2>" & "<LAT1>" & Lat1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LAT1>" & "<LONG1>" & Long1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LONG1>" & "<LAT2>" & Lat2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LAT2>" & "<LONG2>" & Long2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LONG2>" & "</CAPOCAD>"
     End Function
 
 End Class
