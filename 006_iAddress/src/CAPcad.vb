@@ -157,7 +157,7 @@ pBarError:
         If (tokens.Length > 6) Then
             iAddStatus = tokens(25)
         Else
-            iAddStatus = tokens(6).Trim()
+            pc = tokens(5).Trim()
             Return True
         End If
 
