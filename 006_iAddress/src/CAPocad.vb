@@ -102,7 +102,7 @@ Public Class CAPocad
             "<PROVINCE>" & URLEncode(province) & "</PROVINCE>" &
             "<POSTAL>" & URLEncode(postal) & "</POSTAL>" &
             "<COUNTRY>" & URLEncode(country) & "</COUNTRY>" &
-            "<LANG>" & URLEncode(languageCode) & "<LANG>" &
+            "<LANG>" & URLEncode(languageCode) & "</LANG>" &
             "</CAPOCAD>"
 
     End Function
