@@ -35,6 +35,10 @@ Friend Class CASortReports
     End If
 
     If EObjReporter2016 Is Nothing Then
+      If ProgressBar IsNot Nothing Then ProgressBar.Visible = ProgressBarVisible
+      If ProgressTitle IsNot Nothing Then ProgressTitle.Visible = ProgressTitleVisible
+      ProgressBar = Nothing
+      ProgressTitle = Nothing
       Return Lt("Canadian Report Control not loaded. (prilalix.dll)")
     End If
     DoCAReports = EObjReporter2016.DoCAReports(sortDetails.ToXml)
