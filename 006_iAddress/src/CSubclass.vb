@@ -50,10 +50,12 @@ Friend Class CSubclass
 	
 	Public Function EnableSubclass(ByRef hWnd As Integer, ByRef procAddress As Integer) As Boolean
 		
-		m_hwnd = hWnd
 		If m_lOrigWndProc <> 0 Then
 			Call MsgBox(Lt("Error: Already subclassed"), MsgBoxStyle.OkOnly, "iAddress™")
+			EnableSubclass = False
+			Exit Function
 		Else
+			m_hwnd = hWnd
 			m_lOrigWndProc = SetWindowLongPtr(m_hwnd, GWLP_WNDPROC, procAddress)
 		End If
 		If m_lOrigWndProc <> 0 Then EnableSubclass = True Else EnableSubclass = False
