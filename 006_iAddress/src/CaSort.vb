@@ -260,7 +260,7 @@ Class CASort
                 ' For these types a plan file is written only when a name was given. Reports are
                 ' produced either way.
                 If "" <> Trim(sortDetails.MailingPlanFile) Then
-                    ext = StripButExtension(sortDetails.MailingPlanFile)
+                    ext = LCase(StripButExtension(sortDetails.MailingPlanFile))
                     If ".zip" <> ext And ".txt" <> ext Then
                         ext = ".zip"
                         sortDetails.MailingPlanFile = StripExtension(sortDetails.MailingPlanFile) & ext
@@ -442,6 +442,11 @@ Class CASort
                         progTitle.Text = "'"
                     End If
                 End Try
+
+                If Not String.IsNullOrWhiteSpace(returnValue) Then
+                    ' Return execute error
+                    Return returnValue
+                End If
 
                 ssort.Stop()
                 swrite = System.Diagnostics.Stopwatch.StartNew()
