@@ -33,6 +33,9 @@ Public Class CacheLabelList
 		dbPave = New DBOLE(pavePath, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
 		Dim verificationError = VerifyPaveTables()
 		If Not String.IsNullOrWhiteSpace(verificationError) Then
+			dbPave.Close()
+			dbPave.Dispose()
+			dbPave = Nothing
 			Throw New DataException(String.Format("FPave Database is missing table information. [{0}]", verificationError))
 		End If
 	End Sub
@@ -202,7 +205,7 @@ Public Class CacheLabelList
 		If String.IsNullOrWhiteSpace(labelListName) OrElse "--" = labelListName Then : Return Nothing : End If
 		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
-		Dim LB As LabelList = Cllmm.Item(labelListName)
+		Dim LB As LabelList = If(Cllmm.ContainsKey(labelListName), Cllmm.Item(labelListName), Nothing)
 
 		If Nothing Is LB Then : Return Nothing : End If
 
@@ -283,6 +286,7 @@ Public Class CacheLabelList
 		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
 		Dim zipMappingList As New List(Of LabelList.ZipMapping)
+		If Not Cllmm.ContainsKey(labelListName) Then : Return zipMappingList : End If
 		For Each entry In Cllmm.Item(labelListName).ZipMap
 			For Each zm In entry.Value
 				Dim fromZip = zm.LabelZip
@@ -302,6 +306,7 @@ Public Class CacheLabelList
 		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
 		Dim zipMappingList As New List(Of String)
+		If Not Cllmm.ContainsKey(labelListName) Then : Return zipMappingList : End If
 		For Each entry In Cllmm.Item(labelListName).ZipMap
 			For Each zm In entry.Value
 				Dim fromZip = zm.LabelZip
