@@ -29,12 +29,12 @@ Public Class CacheOrigDest
 	End Property
 
 	''' <summary>
-	''' Builds the key from Orig and Dest uppercased with no separator, so "AB"+"C" and "A"+"BC"
-	''' share a key. Re-adding a pair stores the latest casing. Always returns True.
+	''' Builds the key from the length of Orig followed by Orig and Dest, uppercased, so "AB"+"C" and "A"+"BC"
+	''' get distinct keys. Re-adding a pair stores the latest casing. Always returns True.
 	''' </summary>
 	Public Shared Function LoadOrigDestList(Orig As String, Dest As String, ByRef cacheOrigDestMap As Dictionary(Of String, CacheOrigDest)) As Boolean
 
-		Dim key As String = (Orig & Dest).ToUpper
+		Dim key As String = (Len(Orig) & ":" & Orig & Dest).ToUpper
 		If Not cacheOrigDestMap.ContainsKey(key) Then : cacheOrigDestMap.Add(key, New CacheOrigDest) : End If
 		cacheOrigDestMap(key).Orig = Orig
 		cacheOrigDestMap(key).Dest = Dest
@@ -42,7 +42,7 @@ Public Class CacheOrigDest
 	End Function
 
 	Public Function DoesOrigDestMapExist(Orig As String, Dest As String, ByRef cacheOrigDestMap As Dictionary(Of String, CacheOrigDest)) As Boolean
-		Dim key As String = (Orig & Dest).ToUpper
+		Dim key As String = (Len(Orig) & ":" & Orig & Dest).ToUpper
 		Return cacheOrigDestMap.ContainsKey(key)
 	End Function
 
