@@ -368,7 +368,7 @@ Public Class CachePriceTables
                         ' the date window.
                         key = pieceType.ToUpper
                         If Not CachePerPricePieceMap.ContainsKey(key) Then
-                            CachePerPricePieceMap.Add(key, New PerPricePiece(pieceType, modSTDRecordSetUtils.FVD(reader, "5B"), modSTDRecordSetUtils.FVD(reader, "3B"), modSTDRecordSetUtils.FVD(reader, "AB"), modSTDRecordSetUtils.FVD(reader, "MB"), modSTDRecordSetUtils.FVD(reader, "5D"), modSTDRecordSetUtils.FVD(reader, "3D"), modSTDRecordSetUtils.FVD(reader, "AD"), modSTDRecordSetUtils.FVD(reader, "MD"), modSTDRecordSetUtils.FVD(reader, "WS"), modSTDRecordSetUtils.FVD(reader, "HD"), modSTDRecordSetUtils.FVD(reader, "HD"), modSTDRecordSetUtils.FVD(reader, "CR"), modSTDRecordSetUtils.FVD(reader, "FB")))
+                            CachePerPricePieceMap.Add(key, New PerPricePiece(pieceType, modSTDRecordSetUtils.FVD(reader, "5B"), modSTDRecordSetUtils.FVD(reader, "3B"), modSTDRecordSetUtils.FVD(reader, "AB"), modSTDRecordSetUtils.FVD(reader, "MB"), modSTDRecordSetUtils.FVD(reader, "5D"), modSTDRecordSetUtils.FVD(reader, "3D"), modSTDRecordSetUtils.FVD(reader, "AD"), modSTDRecordSetUtils.FVD(reader, "MD"), modSTDRecordSetUtils.FVD(reader, "WS"), modSTDRecordSetUtils.FVD(reader, "HDP"), modSTDRecordSetUtils.FVD(reader, "HD"), modSTDRecordSetUtils.FVD(reader, "CR"), modSTDRecordSetUtils.FVD(reader, "FB")))
                             Continue Do
                         End If
                         Throw New System.ArgumentException(modInternationalization.Lt("Duplicate Per price piece key:") & Space(1) & pieceType)
