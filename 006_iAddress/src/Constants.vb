@@ -260,7 +260,7 @@ Public Class Constants
     Public ReadOnly ADDLIST_COLUMN_COUNTY_CODE_NAME As String = "COUNTY_CODE"
     Public ReadOnly ADDLIST_COLUMN_COUNTY_CODE_SIZE As Integer = 5
 
-    Public ReadOnly ADDLIST_COLUMN_COUNTY_NAME As String = "COUNTRY"
+    Public ReadOnly ADDLIST_COLUMN_COUNTY_NAME As String = "COUNTY"
     Public ReadOnly ADDLIST_COLUMN_COUNTY_SIZE As Integer = 5
 
     Public ReadOnly ADDLIST_COLUMN_FLG_TIMEZONE_NAME As String = "FLG_TIMEZONE"
