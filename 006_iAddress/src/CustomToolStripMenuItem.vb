@@ -3,6 +3,7 @@ Public Class CustomToolStripMenuItem
 
     Private CustomEnable As Boolean = True
     Private Property OriginalForeColor As Color = Color.Empty
+    Private Property OriginalFontStyle As FontStyle = FontStyle.Regular
     ''' <summary>
     ''' Enabled always reads True and keeps the base item enabled. The requested state lives in
     ''' CustomEnable, which only changes the look and which events pass through.
@@ -24,6 +25,7 @@ Public Class CustomToolStripMenuItem
         End Get
         Set(value As System.Drawing.Font)
             MyBase.Font = value
+            OriginalFontStyle = If(value Is Nothing, FontStyle.Regular, value.Style)
             DoCustomEnableText()
         End Set
     End Property
@@ -34,9 +36,9 @@ Public Class CustomToolStripMenuItem
         End Get
         Set(value As System.Drawing.Color)
             MyBase.ForeColor = value
-            ' Only the first non-empty colour is kept for restoring. While disabled, the grey set
+            ' The last colour assigned is kept for restoring. While disabled, the grey set
             ' below overwrites the value just assigned.
-            If OriginalForeColor = Color.Empty Then OriginalForeColor = value
+            OriginalForeColor = value
             DoCustomEnableText()
         End Set
     End Property
@@ -44,9 +46,8 @@ Public Class CustomToolStripMenuItem
     Private Sub DoCustomEnableText()
         If CustomEnable Then
             If OriginalForeColor <> Color.Empty Then MyBase.ForeColor = OriginalForeColor
-            ' Re-enabling resets the style to Regular, which drops any bold or other style the
-            ' font had.
-            MyBase.Font = New Font(Me.Font, FontStyle.Regular)
+            ' Re-enabling restores the style of the last font assigned.
+            MyBase.Font = New Font(Me.Font, OriginalFontStyle)
         Else
             MyBase.ForeColor = Color.FromArgb(CType(CType(173, Byte), Integer), CType(CType(173, Byte), Integer), CType(CType(174, Byte), Integer))
             MyBase.Font = New Font(Me.Font, FontStyle.Italic)
