@@ -98,6 +98,7 @@ Public Class Customer
         City = jsonCustomer.city
         ProvState = jsonCustomer.prov
         PCZip = jsonCustomer.pc
+        Country = jsonCustomer.country
         Telephone = jsonCustomer.telephonenum
         TOUSID = jsonCustomer.tousid
         CpcExpireDate = jsonCustomer.cpcexpiredate
@@ -592,16 +593,16 @@ Public Class Customer
         Dim customerIsEnvset = Not (String.IsNullOrWhiteSpace(WLCustomerID))
 
         If Not customerIsEnvset Then
-            rtn &= System.Environment.NewLine & "<" & objectName & "_COMPANYNAME>" & CustomerName & "</" & objectName & "_COMPANYNAME>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_CONTACTNAME>" & ContactName & "</" & objectName & "_CONTACTNAME>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_ADDRESS>" & Address & "</" & objectName & "_ADDRESS>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_CITY>" & City & "</" & objectName & "_CITY>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_STATEPROVINCE>" & ProvState & "</" & objectName & "_STATEPROVINCE>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_ZIPPOSTAL>" & PCZip & "</" & objectName & "_ZIPPOSTAL>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_COUNTRY>" & Country & "</" & objectName & "_COUNTRY>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_EMAIL>" & Email & "</" & objectName & "_EMAIL>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_TELEPHONE>" & Telephone & "</" & objectName & "_TELEPHONE>"
-            rtn &= System.Environment.NewLine & "<" & objectName & "_PAFID>" & USPAFID & "</" & objectName & "_PAFID>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_COMPANYNAME>" & modStandardUtils.URLEncode(CustomerName) & "</" & objectName & "_COMPANYNAME>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_CONTACTNAME>" & modStandardUtils.URLEncode(ContactName) & "</" & objectName & "_CONTACTNAME>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_ADDRESS>" & modStandardUtils.URLEncode(Address) & "</" & objectName & "_ADDRESS>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_CITY>" & modStandardUtils.URLEncode(City) & "</" & objectName & "_CITY>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_STATEPROVINCE>" & modStandardUtils.URLEncode(ProvState) & "</" & objectName & "_STATEPROVINCE>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_ZIPPOSTAL>" & modStandardUtils.URLEncode(PCZip) & "</" & objectName & "_ZIPPOSTAL>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_COUNTRY>" & modStandardUtils.URLEncode(Country) & "</" & objectName & "_COUNTRY>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_EMAIL>" & modStandardUtils.URLEncode(Email) & "</" & objectName & "_EMAIL>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_TELEPHONE>" & modStandardUtils.URLEncode(Telephone) & "</" & objectName & "_TELEPHONE>"
+            rtn &= System.Environment.NewLine & "<" & objectName & "_PAFID>" & modStandardUtils.URLEncode(USPAFID) & "</" & objectName & "_PAFID>"
         End If
 
         Return rtn
@@ -1056,8 +1057,11 @@ Public Class Customer
         If jsonCustomer.wlcustomerid > 0 And Not String.IsNullOrWhiteSpace(jsonCustomer.customername) Then
             Return True
         End If
-        ' On a miss the object is cleared and keeps only the requested name.
+        ' On a miss the object is cleared and keeps only the requested name, with an empty
+        ' mailer ID and permit selected as in the constructor.
         ClearValues()
+        USMailerID = New USMailerIDInfo
+        USPermit = New USPermitInfo
         CustomerName = Name
         Return False
     End Function
@@ -1282,10 +1286,12 @@ Public Class Customer
         Dim result_post As String = SendRequest(C.SERVLET_SASWL_SETTINGS_URI, byteArray, "application/json", "POST")
 
         Dim SetResults As JSONSettingResult = jsonSerializer.Deserialize(Of JSONSettingResult)(result_post)
-        ' Server errors are dropped here. The cache is refreshed only after a successful
-        ' delete.
+        ' Server errors are shown as a warning here. The cache is refreshed only after a
+        ' successful delete.
         If String.IsNullOrWhiteSpace(SetResults.errormessage) Then
             SynchronizeEnvset()
+        Else
+            IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, SetResults.errormessage, Lt("Synchronize"))
         End If
     End Sub
 
@@ -1380,7 +1386,7 @@ Public Class Customer
             command.CommandText = "select Value from Save where Idx=""" & SQLDoubleQuote(pIdx) & """"
 
             Using rs As OleDb.OleDbDataReader = command.ExecuteReader
-                If rs.HasRows Then
+                If rs.Read() Then
                     InternalLoadString = FVS(rs, "Value")
                 End If
             End Using
@@ -1433,10 +1439,10 @@ Public Class Customer
                                              ByVal customerOfCustomer As Boolean) As JSONCustomer()
         Dim js As New List(Of JSONCustomer)
         Dim sql As String
-        ' This returns Nothing when the settings file is missing, but an empty array when
-        ' neither flag is set or the query fails. Callers must handle both.
+        ' This returns an empty array when the settings file is missing, when neither flag
+        ' is set or when the query fails.
         If Not IO.File.Exists(GetSettingsFile) Then
-            Return Nothing
+            Return {}
         Else
             If softwareOwner And customerOfCustomer Then
                 sql = "SELECT * FROM wlcustomer ORDER BY customername"
@@ -1682,6 +1688,7 @@ Public Class Customer
                     End If
                 Next
             End Using
+            Return String.Empty
         Else
             Return returnString
         End If
@@ -2156,7 +2163,7 @@ Public Class Customer
             Return String.Empty
         Catch ex As Exception
             GenericException(ex, Le("IADD:232"), ex.Message)
-            Return ex.Message
+            Return String.Empty
         End Try
     End Function
 
