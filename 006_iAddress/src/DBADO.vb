@@ -400,6 +400,7 @@ Public Class DBADO
                 schemaTable.MoveNext()
             End While
         Catch ex As Exception
+        Finally
             If schemaTable IsNot Nothing Then schemaTable.Close()
             schemaTable = Nothing
         End Try
@@ -414,6 +415,7 @@ Public Class DBADO
                 schemaTable.MoveNext()
             End While
         Catch ex As Exception
+        Finally
             If schemaTable IsNot Nothing Then schemaTable.Close()
             schemaTable = Nothing
         End Try
@@ -429,6 +431,9 @@ Public Class DBADO
             ' The fifth restriction of the indexes schema is TABLE_NAME. Indexes are read from
             ' dbOld, but every statement runs on this connection.
             schemaTable = dbOld.Connection.OpenSchema(ADODB.SchemaEnum.adSchemaIndexes, New Object() {Nothing, Nothing, Nothing, Nothing, sourceTable})
+            Dim indexColumns As New Dictionary(Of String, List(Of String))
+            Dim indexUnique As New Dictionary(Of String, Boolean)
+            Dim indexPrimary As New Dictionary(Of String, Boolean)
             While Not schemaTable.EOF
                 Dim indexName As String = schemaTable.Fields("INDEX_NAME").Value.ToString()
                 Dim columnName As String = schemaTable.Fields("COLUMN_NAME").Value.ToString()
@@ -436,20 +441,29 @@ Public Class DBADO
 
                 Dim isPrimary As Boolean = CBool(schemaTable.Fields("PRIMARY_KEY").Value)
 
+                If Not indexColumns.ContainsKey(indexName) Then
+                    indexColumns.Add(indexName, New List(Of String)())
+                    indexUnique.Add(indexName, isUnique)
+                    indexPrimary.Add(indexName, isPrimary)
+                End If
+                indexColumns(indexName).Add(columnName)
+                schemaTable.MoveNext()
+            End While
+            For Each indexName As String In indexColumns.Keys
+                Dim columnList As String = "[" & String.Join("], [", indexColumns(indexName)) & "]"
                 ' Primary keys are added without checking whether the target already has one. Only
                 ' ordinary indexes are skipped when a same-named index exists.
-                If isPrimary Then
-                    Execute($"ALTER TABLE [{targetTable}] ADD CONSTRAINT {indexName} PRIMARY KEY ([{columnName}])")
+                If indexPrimary(indexName) Then
+                    Execute($"ALTER TABLE [{targetTable}] ADD CONSTRAINT {indexName} PRIMARY KEY ({columnList})")
                 Else
                     If Not DoesIndexExist(targetTable, indexName) Then
-                        Dim createIndexSQL As String = "CREATE " & If(isUnique, "UNIQUE ", "") &
+                        Dim createIndexSQL As String = "CREATE " & If(indexUnique(indexName), "UNIQUE ", "") &
                         "INDEX [" & indexName & "] ON [" &
-                        targetTable & "] ([" & columnName & "])"
+                        targetTable & "] (" & columnList & ")"
                         Execute(createIndexSQL)
                     End If
                 End If
-                schemaTable.MoveNext()
-            End While
+            Next
         Finally
             If schemaTable IsNot Nothing Then schemaTable.Close()
             schemaTable = Nothing
@@ -906,7 +920,7 @@ Public Class DBADO
                 If ans = 6 Then
                     If Not (File.Exists(AddDirSep(GetApplicationPath()) + "VFPODBC.msi")) Then
                         Dim msgResult As Integer = IAddressMessage(Nothing, MessageType.mtQuestionYesNo, Lt("Unable to find the Visual Fox Pro driver installer. Would you like to be directed to the installer?"), Lt("Unable to Find Visual Fox Pro driver"))
-                        If msgResult <> vbCancel Then
+                        If msgResult = 6 Then
                             Process.Start(Le("https://www.google.com/search?q=""vfpodbc.msi""+download"))
                         End If
                     Else
@@ -921,9 +935,10 @@ Public Class DBADO
     End Sub
     Private Function getDSNConnectionString(ByVal dsnFile As String) As String
         Dim theProperties As New Properties()
-        Dim reader As StreamReader = New StreamReader(dsnFile)
-        theProperties.load(reader)
-        reader.Close()
+        Using reader As StreamReader = New StreamReader(dsnFile)
+            theProperties.load(reader)
+            reader.Close()
+        End Using
         ' Only these six keys are carried from the DSN file into the connection string; any other
         ' key in the file is dropped.
         Return "DBQ=" + theProperties.GetProperty("DBQ") +
@@ -1314,7 +1329,7 @@ Public Class DBADO
         End While
         rs.MoveFirst()
         If save > 0 Then
-            rs.Move(save)
+            rs.Move(save - 1)
         End If
         timer.Stop()
         D.FileLog(D.LOG_FILE_STOPWATCH, "Exit DBADO.RecordCount:" + timer.Elapsed.ToString())
@@ -1392,12 +1407,12 @@ Public Class DBADO
     End Sub
     'For performance monitoring
     Public Shared Sub doDebugTiming(ByRef starttime As System.DateTime, ByRef sql As String, executeType As String, CursorType As CursorTypeEnum, LockType As LockTypeEnum, Options As Int32)
-        Dim delta As Long = Date.Now.Millisecond - starttime.Millisecond
+        Dim delta As Long = CLng((Date.Now - starttime).TotalMilliseconds)
         If (delta > 100) Then
             If (executeType = "OpenRecordset") Then
-                If delta > 1000 Then D.FileLog(D.LOG_FILE_STOPWATCH, "OpenRecordset - (Time spent: " & Date.Now.Millisecond - starttime.Millisecond & " ms) Cursor: (" & CursorType & ") LockType: (" & LockType & ")  Options: (" & Options & ")  sql=" & sql)
+                If delta > 1000 Then D.FileLog(D.LOG_FILE_STOPWATCH, "OpenRecordset - (Time spent: " & delta & " ms) Cursor: (" & CursorType & ") LockType: (" & LockType & ")  Options: (" & Options & ")  sql=" & sql)
             Else
-                If delta > 1000 Then D.FileLog(D.LOG_FILE_STOPWATCH, "Execute - (Time spent: " & Date.Now.Millisecond - starttime.Millisecond & " ms sql=" & sql & ")")
+                If delta > 1000 Then D.FileLog(D.LOG_FILE_STOPWATCH, "Execute - (Time spent: " & delta & " ms sql=" & sql & ")")
 
             End If
         End If
