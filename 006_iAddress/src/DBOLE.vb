@@ -436,26 +436,38 @@ Public Class DBOLE : Implements IDisposable
     Public Sub CopyIndexes(ByRef dbOld As DBOLE, tableName As String)
         ' The Indexes schema holds one row per index column. Rows for other tables are skipped by
         ' a case-insensitive name match.
-        For Each row As DataRow In dbOld.connection.GetSchema("Indexes").Rows
-            If row("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) Then
+        Dim indexes As DataTable = dbOld.connection.GetSchema("Indexes")
+        Dim handled As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For Each row As DataRow In indexes.Rows
+            If row("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) AndAlso
+                handled.Add(row("INDEX_NAME").ToString()) Then
                 Dim primary_Key As Boolean = False
                 If row.Table.Columns.Contains("PRIMARY_KEY") AndAlso
                     Not IsDBNull(row("PRIMARY_KEY")) Then
 
                     primary_Key = Convert.ToBoolean(row("PRIMARY_KEY"))
                 End If
-                ' Primary-key rows are added with no existence check, so an error from Execute
-                ' reaches the caller. Other indexes are created only when their name is absent.
+                ' Each index is handled once with all its columns. Primary keys are added with no
+                ' existence check, so an error from Execute reaches the caller. Other indexes are
+                ' created only when their name is absent.
                 If primary_Key Then
-                    Execute($"ALTER TABLE [{tableName}] ADD CONSTRAINT {row("INDEX_NAME").ToString()} PRIMARY KEY ([{row("COLUMN_NAME").ToString()}])")
+                    Execute($"ALTER TABLE [{tableName}] ADD CONSTRAINT {row("INDEX_NAME").ToString()} PRIMARY KEY ({IndexColumnList(indexes, tableName, row("INDEX_NAME").ToString())})")
                 Else
                     If Not DoesIndexExist(tableName, row("INDEX_NAME").ToString) Then
-                        CreateIndex(tableName, row("COLUMN_NAME").ToString, row("INDEX_NAME").ToString, row("UNIQUE").ToString.GetAnyBoolean)
+                        CreateIndex(tableName, IndexColumnList(indexes, tableName, row("INDEX_NAME").ToString()), row("INDEX_NAME").ToString, row("UNIQUE").ToString.GetAnyBoolean)
                     End If
                 End If
             End If
         Next
     End Sub
+
+    Private Shared Function IndexColumnList(indexes As DataTable, tableName As String, indexName As String) As String
+        Dim cols As IEnumerable(Of DataRow) = indexes.Rows.Cast(Of DataRow)().Where(Function(r) r("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) AndAlso r("INDEX_NAME").ToString().Equals(indexName, StringComparison.OrdinalIgnoreCase))
+        If indexes.Columns.Contains("ORDINAL_POSITION") Then
+            cols = cols.OrderBy(Function(r) If(IsDBNull(r("ORDINAL_POSITION")), 0L, Convert.ToInt64(r("ORDINAL_POSITION"))))
+        End If
+        Return String.Join(", ", cols.Select(Function(r) "[" & r("COLUMN_NAME").ToString() & "]"))
+    End Function
 
     Public Function GetColumnType(tablename As String, ColumnName As String) As String
         Dim dict As Dictionary(Of String, ColumnData) = GetFieldData(tablename)
@@ -519,10 +531,15 @@ Public Class DBOLE : Implements IDisposable
                     command.Parameters.Add("?", OleDbType.[Boolean]).Value = CBool(value)
                 ElseIf TypeOf value Is Date Then
                     command.Parameters.Add("?", OleDbType.[Date]).Value = CDate(value)
+                ElseIf TypeOf value Is Long Then
+                    command.Parameters.Add("?", OleDbType.BigInt).Value = CLng(value)
+                ElseIf TypeOf value Is Decimal Then
+                    command.Parameters.Add("?", OleDbType.[Decimal]).Value = CDec(value)
+                ElseIf value Is Nothing Then
+                    command.Parameters.Add("?", OleDbType.[Variant]).Value = DBNull.Value
 
                 Else
-                    ' Any value not matched above, including Long, Decimal and Nothing, is bound
-                    ' as Binary.
+                    ' Any value not matched above is bound as Binary.
                     command.Parameters.Add("?", OleDbType.[Binary]).Value = value
                 End If
             Next
