@@ -350,8 +350,8 @@ Public Class DeliveryStatistics
                 If result Then ' new(sorted delstats.txt)-format
                     Dim data_size As Integer = DiskSmallDeliveryStatisticsProduct.SizeOf()
                     ' One record every 21 bytes, e.g. a 2100-byte file holds 100 records.
-                    records = CInt(len / data_size)
-                    For i As Long = 1 To records
+                    Dim recordCount As Long = len \ data_size
+                    For i As Long = 1 To recordCount
                         Dim buf = New Byte(data_size - 1) {}
                         ' A short read fails the whole load, and data keeps its previous value.
                         If fs.Read(buf, 0, data_size) < data_size Then Return False
