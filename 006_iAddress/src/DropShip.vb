@@ -660,7 +660,7 @@ Public Class DropShip
                 ' this list must match in case. For example, a class 100 flat with handling 2
                 ' forced to tray skips AD and returns BH.
                 If ((Not forceTray OrElse "|BH|BL|BK|BM|".Contains(SortTypes(handleIndex).MailStream) OrElse
-                        ((SortTypes(handleIndex).MailStream = "AE") AndAlso (Not SortTypes(handleIndex).ShouldBundle)))) Then
+                        ((SortTypes(handleIndex).MailStream = "AE" OrElse SortTypes(handleIndex).MailStream = "AW") AndAlso (Not SortTypes(handleIndex).ShouldBundle)))) Then
                     ' Little Tray forced to tray: No Bin Sequences
                     If (Not forceLetters OrElse SortTypes(handleIndex).MailStream = "AY") Then
                         ' Irregular parcels forced to tray: No Bin Secences
@@ -789,13 +789,13 @@ Public Class DropShip
                         ' PC3 is the three-character prefix and CNT is its piece count.
                         zipValue = FVS(dataReader, "PC3")
                         zipCount = FVI(dataReader, "CNT")
-                        If asfSchema IsNot Nothing Then
+                        If asfMapping IsNot Nothing Then
                             CountString(FindLabelListZipMapping(asfMapping, zipValue), asfOrderMapUncoded, zipCount)
                         End If
-                        If adcSchema IsNot Nothing Then
+                        If adcMapping IsNot Nothing Then
                             CountString(FindLabelListZipMapping(adcMapping, zipValue), adcOrderMapUncoded, zipCount)
                         End If
-                        If scfSchema IsNot Nothing Then
+                        If scfMapping IsNot Nothing Then
                             CountString(FindLabelListZipMapping(scfMapping, zipValue), scfOrderMapUncoded, zipCount)
                         End If
                     Loop
