@@ -153,6 +153,7 @@ Public Class EFileOptions
         '//find all the package Content
         Dim i = 0
         Dim tmp As ParcelContent
+        _PackageContent = New List(Of ParcelContent)
         Do
             tmp = New ParcelContent
             If (tmp.fromXml(xml, CStr(i)) = False) Then
@@ -163,9 +164,7 @@ Public Class EFileOptions
             i += 1
         Loop
         i = 0
-        ' The segment list is rebuilt from scratch. The package list is not cleared first:
-        ' SetPackageContent overwrites indices from 0 upward and leaves any later entries in
-        ' place.
+        ' The segment list is rebuilt from scratch, as the package list was above.
         _SegmentList = New List(Of EFileOptions.Segment)
         Dim tmpSeg As EFileOptions.Segment
         Do
