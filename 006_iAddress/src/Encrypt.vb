@@ -30,8 +30,8 @@ Public NotInheritable Class Encrypt
     End Function
 
     Public Function EncryptDataMSAccess(ByVal plaintext As String) As String
-        EncryptData(plaintext)
-        Return plaintext.Substring(0, 20).Replace(";", "|")
+        Dim ciphertext As String = EncryptData(plaintext)
+        Return ciphertext.Substring(0, Math.Min(20, ciphertext.Length)).Replace(";", "|")
     End Function
 
     Public Function EncryptData(ByVal plaintext As String) As String
