@@ -615,14 +615,13 @@ Public Class Envset
                     ' of that name's rows are skipped. This stops a second run from adding the
                     ' rows twice.
                     If Convert.ToInt32(db.GetDataTable(sql).Rows(0)("CC")) > 0 Then lookForSortOrder2011 = True
-                Else
+                End If
                     If Not lookForSortOrder2011 Then
                         ' The name and value go through SQLDoubleQuote before being placed in
                         ' quotes. An empty Type becomes 0.
                         sql = GetTemplateInsertSQL(SQLDoubleQuote(row("TemplateName").ToString), "JWiz_frmSortation2011", row("FieldName").ToString, SQLDoubleQuote(row("theValue").ToString), If(row("Type").ToString = "", 0S, Convert.ToInt16(row("Type").ToString)))
                         db.Execute(sql)
                     End If
-                End If
             Next
             SetEnvsetVersion(db, 9)
             Return True
@@ -716,12 +715,12 @@ Public Class Envset
         Try
             Dim formName As String
             Dim rec As DataTable = db.GetDataTable("Select templatename, Formname, Fieldname, theValue, type FROM GenericTemplate")
-            For i As Integer = 0 To rec.Rows.Count
+            For i As Integer = 0 To rec.Rows.Count - 1
                 formName = rec.Rows(i)("Formname").ToString
                 If formName = "frmReportOptions" Then
-                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + rec.Rows(i)("templateName").ToString + "', 'FormReportOptions', '" + rec.Rows(i)("Fieldname").ToString + "', '" + rec.Rows(i)("theValue").ToString + "', " + rec.Rows(i)("type").ToString + ")")
+                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + SQLDoubleQuote(rec.Rows(i)("templateName").ToString) + "', 'FormReportOptions', '" + SQLDoubleQuote(rec.Rows(i)("Fieldname").ToString) + "', '" + SQLDoubleQuote(rec.Rows(i)("theValue").ToString) + "', " + If(rec.Rows(i)("type").ToString = "", "NULL", rec.Rows(i)("type").ToString) + ")")
                 ElseIf formName = "frmLabelOptions" Then
-                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + rec.Rows(i)("templateName").ToString + "', 'FormLabelOptions', '" + rec.Rows(i)("Fieldname").ToString + "', '" + rec.Rows(i)("theValue").ToString + "', " + rec.Rows(i)("type").ToString + ")")
+                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + SQLDoubleQuote(rec.Rows(i)("templateName").ToString) + "', 'FormLabelOptions', '" + SQLDoubleQuote(rec.Rows(i)("Fieldname").ToString) + "', '" + SQLDoubleQuote(rec.Rows(i)("theValue").ToString) + "', " + If(rec.Rows(i)("type").ToString = "", "NULL", rec.Rows(i)("type").ToString) + ")")
                 End If
             Next
 
@@ -1108,6 +1107,7 @@ Public Class Envset
                     db.Execute(sql)
                 End If
             End If
+            SetEnvsetVersion(db, 44)
 
         Catch ex As Exception
         End Try
