@@ -84,7 +84,7 @@ Friend Class FormAddNewField
             ' the first occurrence is looked for.
             Dim location As Short = InStr(holdvalue, "<<CITY>> <<PROV>>  <<PC>> ")
             If location <> 0 Then
-                txtDefaultValue.Text = Mid(holdvalue, 1, location - 1) & Mid(holdvalue, location + 27)
+                txtDefaultValue.Text = Mid(holdvalue, 1, location - 1) & Mid(holdvalue, location + 26)
             End If
         End If
     End Sub
@@ -276,9 +276,9 @@ Friend Class FormAddNewField
                 ' requires.
                 If chkUsedefault.CheckState = Checked And chkUpdateCurrentRecs.CheckState = Checked Then
                     If chkUseNow.CheckState = Unchecked Then
-                        SetDefault = defaultDate.ToString("#yyyy/M/d#")
+                        SetDefault = defaultDate.ToString("#yyyy/M/d#", System.Globalization.CultureInfo.InvariantCulture)
                     Else
-                        SetDefault = Now().ToString("#yyyy/M/d#")
+                        SetDefault = Now().ToString("#yyyy/M/d#", System.Globalization.CultureInfo.InvariantCulture)
                     End If
                     Sql = "UPDATE Addlist SET addlist.[" & fieldName & "] = " & SetDefault
                     On Error GoTo ErrHandlerAddingDefaultValues
@@ -335,7 +335,7 @@ Friend Class FormAddNewField
 
             Sql = "select * from addlist"
             rdosql = ImpFile.DbTemp.OpenRecordSet(Sql)
-            rdosql.MoveFirst()
+            If Not (rdosql.BOF And rdosql.EOF) Then rdosql.MoveFirst()
             While rdosql.EOF = False
                 defaultValue = GetValueFromRS(fields, rdosql)
                 ' Text longer than the column is cut to its defined size. For example, 30
@@ -367,6 +367,11 @@ ErrHandler:
         Resume exitSub
 ErrHandlerAddingDefaultValues:
         MsgBox(Lt("There was an error updating field ") & txtFieldName.Text & Lt("to value ") & txtDefaultValue.Text & vbNewLine & Lt("Error: ") & Err.Number & vbNewLine & Err.Description, MsgBoxStyle.Exclamation, "iAddress™")
+        If Not rdosql Is Nothing Then
+            If rdosql.EditMode <> EditModeEnum.adEditNone Then rdosql.CancelUpdate()
+            rdosql.Close()
+            rdosql = Nothing
+        End If
         cmdAdd.Enabled = True
         Cursor.Current = System.Windows.Forms.Cursors.Default
         Resume exitSub
