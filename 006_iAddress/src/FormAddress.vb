@@ -14,6 +14,7 @@ Friend Class FormAddress
     Public Function ChooseMergeFields(ByRef inComboBox As System.Windows.Forms.ComboBox, scrollPosition As Integer, ByRef fieldNames As String(,), mergedFieldData As String) As String
         Dim i As Integer
         Dim nextFieldName As String
+        Dim rowIndex As New System.Collections.Generic.List(Of Integer)
 
         lstFields.Items.Clear()
         ' Cleared before pre-checking items, because each SetItemChecked call appends to this
@@ -23,6 +24,7 @@ Friend Class FormAddress
         For i = 0 To UBound(fieldNames, 1)
             If fieldNames(i, 0) <> "" Then
                 lstFields.Items.Add(fieldNames(i, 0))
+                rowIndex.Add(i)
                 'check current fields
                 If mergedFieldData Is Nothing Then    'show combo box encoded fields
                     If (InStr(inComboBox.Text, "[" & fieldNames(i, scrollPosition) & "]", CompareMethod.Text)) > 0 Or inComboBox.Text = fieldNames(i, scrollPosition) Then
@@ -42,8 +44,8 @@ Friend Class FormAddress
             ' Starts as a space; the final Trim removes it. Names are appended with no separator.
             nextFieldName = " "
             For Each i In lstFields.CheckedIndices
-                If Not mergeText.Contains("[" & fieldNames(i, scrollPosition) & "]") Then
-                    nextFieldName &= fieldNames(i, scrollPosition)
+                If Not mergeText.Contains("[" & fieldNames(rowIndex(i), scrollPosition) & "]") Then
+                    nextFieldName &= fieldNames(rowIndex(i), scrollPosition)
                 End If
             Next i
             inComboBox.Text = (mergeText & nextFieldName).Trim
