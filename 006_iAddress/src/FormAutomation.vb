@@ -46,7 +46,7 @@ Public Class FormAutomation
     End Sub
 
     Private Sub tmrElapsed_Tick(sender As Object, e As EventArgs) Handles tmrElapsed.Tick
-        ' Only the minutes part is shown, so after an hour the time wraps: 61 minutes reads 01:xx.
-        lblElapsed.Text = Lt("Time Elapsed:") + Space(1) + Le(String.Format("{0:D2}:{1:D2}", stopwatch.Elapsed.Minutes, stopwatch.Elapsed.Seconds))
+        ' The total minutes are shown, so after an hour 61 minutes reads 61:xx.
+        lblElapsed.Text = Lt("Time Elapsed:") + Space(1) + Le(String.Format("{0:D2}:{1:D2}", CInt(Math.Floor(stopwatch.Elapsed.TotalMinutes)), stopwatch.Elapsed.Seconds))
     End Sub
 End Class
