@@ -58,7 +58,7 @@ Friend Class FormBagBunReport2
             printDoc.Print()
             RemoveHandler printDoc.PrintPage, AddressOf PrintPageHandler
         Catch ex As Exception
-
+            modIAddressMessage.MsgBox(ex.Message, MsgBoxStyle.Critical, Lt("Creating Report (Bag/Bun):"))
         Finally
             INDICATORS(False, False, False, "-1", -1)
 
