@@ -183,7 +183,7 @@ Partial Class FormCanCorrectionOptionsLookup
         Me.chkStandardizeCity.BackColor = System.Drawing.Color.White
         Me.chkStandardizeCity.Checked = true
         Me.chkStandardizeCity.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkStandardizeCity.Cursor = System.Windows.Forms.Cursors.WaitCursor
+        Me.chkStandardizeCity.Cursor = System.Windows.Forms.Cursors.Default
         Me.chkStandardizeCity.ForeColor = System.Drawing.SystemColors.ControlText
         Me.chkStandardizeCity.Location = New System.Drawing.Point(9, 414)
         Me.chkStandardizeCity.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
@@ -194,7 +194,7 @@ Partial Class FormCanCorrectionOptionsLookup
         Me.chkStandardizeCity.Text = "Standardize City"
         Me.ToolTip1.SetToolTip(Me.chkStandardizeCity, "Apply correction to valid addresses")
         Me.chkStandardizeCity.UseVisualStyleBackColor = false
-        Me.chkStandardizeCity.UseWaitCursor = true
+        Me.chkStandardizeCity.UseWaitCursor = false
         '
         'Frame2
         '
