@@ -37,8 +37,8 @@ Friend Class FormCustomReportItem2
         rs = ImpFile.DbTemp.OpenRecordSet("bag")
     End Select
     lstFields.Items.Clear()
-    For I = 0 To ImpFile.Rstemp.Fields.Count - 1
-      lstFields.Items.Add(ImpFile.Rstemp.Fields(I).Name)
+    For I = 0 To rs.Fields.Count - 1
+      lstFields.Items.Add(rs.Fields(I).Name)
     Next
     rs.Close()
     rs = Nothing
@@ -83,7 +83,7 @@ Friend Class FormCustomReportItem2
     ' EOF and BOF both true means the recordset is empty.
     If rs.EOF And rs.BOF Then
       If MsgBox(Lt("Your query is valid but returns no results, continue?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, Me.Text) = MsgBoxResult.No Then
-        Return False
+        GoTo TestSqlExit
       End If
     End If
 
@@ -103,7 +103,7 @@ TestSqlExit:
     Exit Function
 
 TestSqlErr:
-    Dim intErrNum As Short = Err.Number
+    Dim intErrNum As Integer = Err.Number
     Dim strErrMsg As String = Err.Description
 
     MsgBox(Lt("Your sql has an error.  The returned error information is:") & System.Environment.NewLine & intErrNum & System.Environment.NewLine & strErrMsg, MsgBoxStyle.Exclamation, Me.Text)
