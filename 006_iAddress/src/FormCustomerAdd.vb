@@ -105,7 +105,9 @@ Public Class FormCustomerAdd
                     ImpFile.postalCACorrectionOptions.UpdateValid = True
                     ImpFile.postalCACorrectionOptions.StandardizeCity = False
                     ImpFile.postalCACorrectionOptions.UseAccents = False
+                    Try
                     AQOutput = caPCAD.DoSingleCorrection(ImpFile.postalCACorrectionOptions, AQvarStreetNumber, AQAddress1, AQAddress2, AQvarCity, AQvarProv, AQvarCountries, GetDataPath, GetAddCorrectDBPath(ImpFile.mailingDate, True))
+                    Finally
 
                     ImpFile.postalCACorrectionOptions.WesternStyle = VarWesternStyle
                     ImpFile.postalCACorrectionOptions.CityLength = varCityLength
@@ -120,6 +122,7 @@ Public Class FormCustomerAdd
                     ImpFile.postalCACorrectionOptions.UpdateValid = varUpdateValid
                     ImpFile.postalCACorrectionOptions.StandardizeCity = VarStandardizeCity
                     ImpFile.postalCACorrectionOptions.UseAccents = VarUseAccents
+                    End Try
                     vars = Split(AQOutput, ChrW(1))
                     If vars.Length > 7 Then VarTelephony = vars(6)
 
