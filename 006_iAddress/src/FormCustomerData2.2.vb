@@ -84,19 +84,20 @@ Partial Friend Class FormCustomerData2
 
         If lstGroups.SelectedNode Is Nothing Then Exit Sub
 
+        Dim seedIds(SeedRecordGrid2.SelectedRows.Count - 1) As String
         For r As Integer = 0 To SeedRecordGrid2.SelectedRows.Count - 1
-            ' A top-level node is a group. A child node is a record, so the seed goes into that
-            ' record's parent group.
-            If lstGroups.SelectedNode.Parent Is Nothing Then
-                seedId = SeedRecordGrid2.SelectedRows(r).Cells(0).Value.ToString
-                ' Drops the "key" prefix: "key12" gives "12".
-                groupId = Mid(lstGroups.SelectedNode.Name, 4)
-                AddToGroupJSON(seedId, groupId)
-            Else
-                seedId = SeedRecordGrid2.SelectedRows(r).Cells(0).Value.ToString
-                groupId = Mid(lstGroups.SelectedNode.Parent.Name, 4)
-                AddToGroupJSON(seedId, groupId)
-            End If
+            seedIds(r) = SeedRecordGrid2.SelectedRows(r).Cells(0).Value.ToString
+        Next
+        ' A top-level node is a group. A child node is a record, so the seed goes into that
+        ' record's parent group.
+        If lstGroups.SelectedNode.Parent Is Nothing Then
+            ' Drops the "key" prefix: "key12" gives "12".
+            groupId = Mid(lstGroups.SelectedNode.Name, 4)
+        Else
+            groupId = Mid(lstGroups.SelectedNode.Parent.Name, 4)
+        End If
+        For Each seedId In seedIds
+            AddToGroupJSON(seedId, groupId)
         Next
     End Sub
 
@@ -175,7 +176,8 @@ Partial Friend Class FormCustomerData2
                 lblIDsUpdated.Visible = companyIDsForm.LoadIDs(Me, 0)
             End Using
         Catch ex As Exception
-            'do nothing
+            lblIDsUpdated.Visible = False
+            GenericException(ex, Lt("Failed to load company IDs."))
         Finally
             cmdSave.Enabled = True
             cmdExit.Enabled = True
@@ -198,16 +200,21 @@ Partial Friend Class FormCustomerData2
                 oCust.SynchronizeEnvset()
 
                 Using oCmd As New OleDbCommand("Select GroupName from wlSeedGroup where GroupName like 'New Group%' order by GroupName desc", rs.connection)
-                    ' The newest "New Group" name sorts first, so only that one row is needed to
+                    ' Every "New Group" name is read and the highest numeric suffix is used to
                     ' work out the next number.
                     Using dr As OleDbDataReader = oCmd.ExecuteReader
                         If Not dr.Read Then
                             groupName = Le("New Group")
                         Else
-                            ' "New Group" is nine characters, so Mid from 10 is the numeric
-                            ' suffix. "New Group7" gives "7" and a bare "New Group" counts as "1".
-                            Dim maxId As String = If(Trim(Mid(dr.FVS("GroupName"), 10)) <> "", Mid(dr.FVS("GroupName"), 10), "1")
-                            groupId = maxId
+                            Dim maxNum As Integer = 0
+                            Do
+                                ' "New Group" is nine characters, so Mid from 10 is the numeric
+                                ' suffix. "New Group7" gives "7" and a bare "New Group" counts as "1".
+                                Dim suffix As String = Trim(Mid(dr.FVS("GroupName"), 10))
+                                Dim num As Integer = 1
+                                If suffix = "" OrElse Integer.TryParse(suffix, num) Then maxNum = Math.Max(maxNum, num)
+                            Loop While dr.Read
+                            groupId = maxNum
                             ' + binds tighter than &, so the number is added before joining: "New
                             ' Group7" becomes "New Group8".
                             groupName = Le("New Group") & groupId + 1
@@ -456,6 +463,7 @@ cmdExit_ClickErr:
         Dim i As Integer
         Dim groupId As Integer
         Dim recordId As Integer
+        If lstGroups.SelectedNode Is Nothing Then Exit Sub
         Dim name As String = lstGroups.SelectedNode.Name
         ' Only record nodes contain a dash; a group node just beeps and nothing is removed.
         i = InStr(name, "-", CompareMethod.Text)
