@@ -207,7 +207,6 @@ Partial Friend Class FormCustomerData2
 
     Public Sub FormLoadToTab(ByRef tabNum As Short, Optional ByRef isolatePage As Boolean = False)
         Try
-            ShowDialog()
             ' A tab number past the last page is ignored.
             If tabNum < SSTab1.TabPages.Count Then
                 If SSTab1.TabPages(tabNum).Visible Then
@@ -224,7 +223,12 @@ Partial Friend Class FormCustomerData2
 
                 SSTab1.TabPages(tabNum).Visible = True
                 SSTab1.SelectedIndex = tabNum
+                ' Shown first returns the form to page 0, so the page is selected again once the
+                ' form is shown.
+                Dim requestedTab As Short = tabNum
+                AddHandler Shown, Sub() SSTab1.SelectedIndex = requestedTab
             End If
+            ShowDialog()
 
         Catch ex As Exception
             GenericException(ex, "IADD:2152", Lt("Failed to load customer data"))
@@ -548,10 +552,12 @@ Partial Friend Class FormCustomerData2
     ''' pointer.
     ''' </summary>
     Private Sub LstGroups_MouseUp(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs) Handles lstGroups.MouseUp
-        Dim contextMenu As New ContextMenuStrip
+        Dim contextMenu As ContextMenuStrip
         Dim contextItem As ToolStripItem
 
         If eventArgs.Button = MouseButtons.Right Then
+            contextMenu = New ContextMenuStrip
+            AddHandler contextMenu.Closed, Sub(s, a) BeginInvoke(New MethodInvoker(AddressOf contextMenu.Dispose))
 
             If lstGroups.GetNodeAt(eventArgs.X, eventArgs.Y) IsNot Nothing Then
                 'if it has a -, then it is a seed record and add/remove menu to delete it from group
