@@ -26,8 +26,9 @@ Partial Friend Class FormCustomerData2
 
         Dim dtSeed As DataTable = DBOLE.GetDataTable(modSettings.GetSettingsFile, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "", sql)
         Dim cntRecs As Integer = dtSeed.Rows.Count
+        If cntRecs = 0 Then Return infoReturned
         Dim row As DataRow
-        ' This reads the first row only, so the ID is expected to match a record.
+        ' This reads the first row only. An ID that matches no record returns an empty string.
         row = dtSeed.Rows(0)
 
         ' Each non-blank part is upper-cased and trimmed, then added as "  [PART]" with two
