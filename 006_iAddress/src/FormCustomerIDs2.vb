@@ -21,13 +21,9 @@ Friend Class FormCustomerIDs2
         If Not Cancel Then
             theCustomer.SetCPCNumber(txtCPCAccountNumber.Text)
             theCustomer.SetCPPublicationNumber(txtCPCContractNumber.Text)
-            ' The terms-of-use ID is copied back to the customer data form only for type "I"
-            ' customers.
-            If theCustomer.jsonCustomer.type = "I" Then
-                customerDataForm.txtMainTOUID.Text = txtTermsOfUseID.Text
-            Else
-                MsgBox("wrong", MsgBoxStyle.OkOnly, "iAddress™")
-            End If
+            ' The terms-of-use ID is copied back to the customer data form for every customer
+            ' type.
+            customerDataForm.txtMainTOUID.Text = txtTermsOfUseID.Text
         End If
         Return Not Cancel
     End Function
