@@ -77,6 +77,16 @@ Public Class FormCustomerSeedAdd
                 ' Runs on Exit Sub or an exception too, so the wait cursor never sticks.
                 Windows.Forms.Cursor.Current = Cursors.Default
             End Try
+            txtFirstName.Text = f.FNAM
+            txtLastName.Text = f.LNAM
+            txtName1.Text = f.NAME1
+            txtName2.Text = f.name2
+            txtName3.Text = f.name3
+            txtAdd.Text = f.ADD
+            txtAdd2.Text = f.add2
+            txtSeedCity.Text = f.city
+            txtSeedProv.Text = f.PROV_STATE
+            txtSeedPC.Text = f.PC_ZIP
         End If
 
         cancel = False
