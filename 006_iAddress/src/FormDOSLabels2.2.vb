@@ -374,7 +374,7 @@ Partial Friend Class FormDOSLabels2
         Else
             MsgBox(Lt("Template saved"), MsgBoxStyle.OkOnly, "iAddress™")
         End If
-        SetTemplateList(cmbTemplates.Text)
+        SetTemplateList(templateName)
 
     End Sub
 
@@ -422,7 +422,7 @@ Partial Friend Class FormDOSLabels2
             dtCurrentRow = CurrentPosition
             DisplayLabelCheckField()
         Else
-            CurrentPosition = dt.Rows.Count
+            CurrentPosition = dt.Rows.Count - 1
             dtCurrentRow = CurrentPosition
             DisplayLabelCheckField()
         End If
@@ -536,7 +536,7 @@ Partial Friend Class FormDOSLabels2
             initialLoad = True
 
             Dim i As Integer
-            For i = 0 To 1
+            For i = 0 To 8
                 CmbRight(i).Items.Clear()
                 'UPGRADE_WARNING: Couldn't resolve default property of object CmbRight().Items. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 CmbRight(i).Items.Add("")
