@@ -146,11 +146,11 @@ Partial Friend Class FormDOSLabels2
                 combinecount = GetAnyInteger(txtLabelWidth.Text) - Size1 - 1
 
                 If combinecount > 0 Then
-                    ' Half of what remains after the second separator. CShort rounds halves to
-                    ' even. With width 40 and a 6-character code, combinecount is 33 and midpoint
-                    ' is 16, giving 6+1+16+1+16 = 40. A combinecount of 32 gives CShort(15.5) =
-                    ' 16, and 34 gives CShort(16.5) = 16.
-                    midpoint = CShort((combinecount - 1) / 2)
+                    ' Half of what remains after the second separator. Integer division drops any
+                    ' half. With width 40 and a 6-character code, combinecount is 33 and midpoint
+                    ' is 16, giving 6+1+16+1+16 = 40. A combinecount of 32 gives 15, and 34
+                    ' gives 16.
+                    midpoint = CShort((combinecount - 1) \ 2)
 
                     ' A field shorter than its half is kept whole, and the other field gets all
                     ' the leftover room. Example: width 40, code 6, second field 10, so the third
@@ -167,7 +167,7 @@ Partial Friend Class FormDOSLabels2
                 Else
                     ' The postal code leaves no room for another field, so only the postal code is
                     ' kept.
-                    SBuff = Buff1.Substring(0, GetAnyInteger(txtLabelWidth.Text))
+                    SBuff = Strings.Left(Buff1, GetAnyInteger(txtLabelWidth.Text))
                 End If
 
             ElseIf F2 = "PC" Then
@@ -178,7 +178,7 @@ Partial Friend Class FormDOSLabels2
                 Dim combinecount As Integer
                 combinecount = GetAnyInteger(txtLabelWidth.Text) - Size2 - 1
                 If combinecount > 0 Then
-                    midpoint = CShort((combinecount - 1) / 2)
+                    midpoint = CShort((combinecount - 1) \ 2)
 
                     If Size1 < midpoint Then
                         SBuff = Buff1 & Space(1) & Buff2 & Space(1) & Buff3.Substring(0, combinecount - Size1 - 1)
@@ -190,17 +190,16 @@ Partial Friend Class FormDOSLabels2
 
                     End If
                 Else
-                    SBuff = Buff2.Substring(0, GetAnyInteger(txtLabelWidth.Text))
+                    SBuff = Strings.Left(Buff2, GetAnyInteger(txtLabelWidth.Text))
                 End If
             ElseIf F3 = "PC" Then
 
-                ' Same split with the postal code last. CInt rounds halves to even just as CShort
-                ' does.
+                ' Same split with the postal code last.
                 Dim midpoint As Integer
                 Dim combinecount As Integer
                 combinecount = GetAnyInteger(txtLabelWidth.Text) - Size3 - 1
                 If combinecount > 0 Then
-                    midpoint = CInt((combinecount - 1) / 2)
+                    midpoint = CInt((combinecount - 1) \ 2)
 
                     If Size1 < midpoint Then
                         SBuff = Buff1 & Space(1) & Buff2.Substring(0, combinecount - Size1 - 1) & Space(1) & Buff3
@@ -210,7 +209,7 @@ Partial Friend Class FormDOSLabels2
                         SBuff = Buff1.Substring(0, midpoint) & Space(1) & Buff2.Substring(0, midpoint) & Space(1) & Buff3
                     End If
                 Else
-                    SBuff = Buff3.Substring(0, GetAnyInteger(txtLabelWidth.Text))
+                    SBuff = Strings.Left(Buff3, GetAnyInteger(txtLabelWidth.Text))
                 End If
             Else
                 ' No postal code field. The joined text is cut at the label width, so the third
