@@ -69,10 +69,12 @@ Friend Class FormDSF2
 
         html &= "</div></body></html>"
 
-        ' Document is not available until the blank page loads, and DoEvents lets it load before
-        ' Write.
+        ' Document is not available until the blank page loads, and DoEvents is pumped until it
+        ' loads before Write.
         Me.wwwQuote.Navigate(New System.Uri(Le("about:blank")))
-        Application.DoEvents()
+        Do While Me.wwwQuote.Document Is Nothing OrElse Me.wwwQuote.ReadyState <> WebBrowserReadyState.Complete
+            Application.DoEvents()
+        Loop
         Me.wwwQuote.Document.Write(html)
     End Sub
 
