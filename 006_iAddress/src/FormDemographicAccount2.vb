@@ -21,7 +21,7 @@ Friend Class FormDemographicAccount2
         html += Le("width: 120px;")
         html += Le("height: 120px;")
         html += Le("-webkit-animation: spin 2s linear infinite; /* Safari */")
-        Le("animation: spin 2s linear infinite;}")
+        html += Le("animation: spin 2s linear infinite;}")
 
 
         html += Le("@-webkit-keyframes spin {") 'Safari
