@@ -54,6 +54,7 @@ Friend Class FormDemographicData2
         ReDim againsts(0)
         ReDim sums(0)
 		ReDim filters(0)
+		lstFilters.Items.Clear()
 		Me.ShowDialog(parent)
 	End Sub
 	
@@ -301,7 +302,7 @@ ErrHand:
         For Each newNode In treeCategories.Nodes
             If newNode.Checked Then
                 added = False
-                If againsts(0).index = 0 Then
+                If againsts(0).key = "" Then
                     againsts(0) = CopyNode(newNode)
                 Else
                     ReDim Preserve againsts(UBound(againsts) + 1)
@@ -336,6 +337,7 @@ ErrHand:
                 top = "(" + CStr(count(i)) + modInternationalization.Le(" fields) ") + names(i)
                 mainFont = New Font(cmdAgainstApply.Font.Name, cmdAgainstApply.Font.SizeInPoints)
                 textSize = TextRenderer.MeasureText(top, mainFont)
+                mainFont.Dispose()
 
                 If textSize.Width > itemWidth Then itemWidth = textSize.Width
                 lstAgainst.Items.Add(top)
@@ -356,7 +358,7 @@ ErrHand:
 		Dim treeNode As System.Windows.Forms.TreeNode
         ClearTree()
         For i = 0 To UBound(againsts)
-            If againsts(i).index <> 0 Then
+            If againsts(i).key <> "" Then
                 treeNode = GetTreeNode(againsts(i).key)
                 If Not treeNode Is Nothing Then
                     treeNode.Checked = againsts(i).checked
@@ -547,7 +549,7 @@ ErrHand:
         For Each newNode In treeCategories.Nodes
             If newNode.Checked Then
                 added = False
-                If sums(0).index = 0 Then
+                If sums(0).key = "" Then
                     sums(0) = CopyNode(newNode)
                 Else
                     ReDim Preserve sums(UBound(sums) + 1)
@@ -582,6 +584,7 @@ ErrHand:
                 top = "(" + CStr(count(i)) + modInternationalization.Le(" fields) ") + names(i)
                 mainFont = New Font(cmdAgainstApply.Font.Name, cmdAgainstApply.Font.SizeInPoints)
                 textSize = TextRenderer.MeasureText(top, mainFont)
+                mainFont.Dispose()
 
                 If textSize.Width > itemWidth Then itemWidth = textSize.Width
                 lstSums.Items.Add(top)
@@ -605,7 +608,7 @@ ErrHand:
 		Dim treeNode As System.Windows.Forms.TreeNode
         ClearTree()
         For i = 0 To UBound(sums)
-            If sums(i).index <> 0 Then
+            If sums(i).key <> "" Then
                 treeNode = GetTreeNode(sums(i).key)
                 If Not treeNode Is Nothing Then
                     treeNode.Checked = sums(i).checked
@@ -814,7 +817,7 @@ ErrHand:
         Dim connection As Short
         connection = CShort(e.UserState)
         readString(connection) = ""
-        If e.Cancelled = False Then
+        If e.Cancelled = False AndAlso e.Error Is Nothing Then
             readString(connection) = New System.Text.UTF8Encoding().GetString(e.Result)
         End If
     End Sub
@@ -913,7 +916,7 @@ ErrHand:
 		readString(Index) = ""
     	site_Renamed = GetUrlPage(webClients(Index).URL)
         ' Single-value pages overwrite slot 0, which is what webProcess returns.
-        If "Lookup" = site_Renamed Or "OpenJob" = site_Renamed Or "AccountInfo" = site_Renamed Or "ReserveAccounting" = site_Renamed Then
+        If "Lookup" = site_Renamed Or "OpenJob" = site_Renamed Or "AccountInfo" = site_Renamed Or "ReserveAccounting" = site_Renamed Or "CloseJob" = site_Renamed Then
             'We are expecting a single value only, it must be zero or success
             demoDownloadData(0).str2 = strState
         ElseIf "Filter" = site_Renamed Or "Append" = site_Renamed Or "SimpleFilter" = site_Renamed Or "SimpleAppend" = site_Renamed Then
