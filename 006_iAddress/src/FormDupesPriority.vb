@@ -14,10 +14,10 @@ Partial Friend Class FormDupesPriority
 	Public Sub ShowDupePriority(ByRef parent As FormDupesPriorityMain2, ByRef dupeOptions As DupeOptions)
 
 		LoadDupeOptions(dupeOptions)
-		Me.ShowDialog(parent)
-		' This runs whether the dialog ended through Ok (Hide) or Cancel (Close), so the on-screen
-		' choices are written back either way.
-		RetrieveDupePriorities(parent, dupeOptions)
+		If Me.ShowDialog(parent) = System.Windows.Forms.DialogResult.OK Then
+			' Only Ok sets the dialog result to OK, so choices are written back only then.
+			RetrieveDupePriorities(parent, dupeOptions)
+		End If
         ' ShowDialog does not dispose the form, so the controls stay readable by
         ' RetrieveDupePriorities above; Close runs only after they have been read.
         Me.Close()
@@ -145,16 +145,12 @@ Partial Friend Class FormDupesPriority
 
             'sequential
             If Not StringInObjectListBox(Me.lstPriorityOptionsRemoved, Le("SEQUENTIAL")) Then
-                ' The value is stored trimmed and uppercased before it is validated. The blank
+                ' The value is stored trimmed and uppercased once it is validated. The blank
                 ' first combo entry therefore saves as an empty string.
-                .SequentialField = Trim(Me.cmbColumnNames.Text).ToUpper
-                If Trim(Me.cmbColumnNames.Text) <> "" Then
-                    If Not StringInObjectComboBox(Me.cmbColumnNames, Me.cmbColumnNames.Text) Then
-                        Call MsgBox(Lt("The Field you entered for sequential Order is not a valid field"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "iAddress™")
-                        ' Leaving here skips the priority-order rebuild and the comparison type
-                        ' below for this call.
-                        Exit Sub
-                    End If
+                If Trim(Me.cmbColumnNames.Text) <> "" AndAlso Not StringInObjectComboBox(Me.cmbColumnNames, Me.cmbColumnNames.Text) Then
+                    Call MsgBox(Lt("The Field you entered for sequential Order is not a valid field"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "iAddress™")
+                Else
+                    .SequentialField = Trim(Me.cmbColumnNames.Text).ToUpper
                 End If
 
                 If Me.optAscending.Checked Then
@@ -213,6 +209,13 @@ Partial Friend Class FormDupesPriority
 		Call MoveUp(Me.lstFilesMerged)
 	End Sub
 	Private Sub CmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
+		If Not StringInObjectListBox(Me.lstPriorityOptionsRemoved, Le("SEQUENTIAL")) Then
+			If Trim(Me.cmbColumnNames.Text) <> "" AndAlso Not StringInObjectComboBox(Me.cmbColumnNames, Me.cmbColumnNames.Text) Then
+				Call MsgBox(Lt("The Field you entered for sequential Order is not a valid field"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "iAddress™")
+				Exit Sub
+			End If
+		End If
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 		' Hiding a modal form ends ShowDialog without disposing it, which hands control back to
 		' ShowDupePriority.
 		Me.Hide()
@@ -251,19 +254,20 @@ Partial Friend Class FormDupesPriority
 		Me.lstFilesMerged.Items.Clear()
 		Me.lstFilesMerged.Items.Clear()
 		' With no stored file priorities, every merged file is listed in merge order. Otherwise
-		' only files whose MergeId is stored are listed, still in merge order rather than stored
-		' priority order.
+		' only files whose MergeId is stored are listed, in stored priority order.
 		If dupeOptions.priorities.dupeMergeFilePriorityArray.Count = 0 Then
 			For Each merge As MergedFileDetails In ImpFile.mergedFiles.getList()
 				lstFilesMerged.Items.Add(StripPathName(merge.FileName))
 			Next
 
 		Else 
-			For Each merge As MergedFileDetails In ImpFile.mergedFiles.getList()
-				If dupeOptions.priorities.dupeMergeFilePriorityArray.Contains(merge.MergeId) Then
+			For Each mergeId As Object In dupeOptions.priorities.dupeMergeFilePriorityArray
+				For Each merge As MergedFileDetails In ImpFile.mergedFiles.getList()
+					If merge.MergeId = mergeId Then
 
-					Me.lstFilesMerged.Items.Add(StripPathName(merge.FileName))
-				End If
+						Me.lstFilesMerged.Items.Add(StripPathName(merge.FileName))
+					End If
+				Next
 			Next
 
 		End If
@@ -693,11 +697,20 @@ Partial Friend Class FormDupesPriority
                 If Not StringInObjectListBox(lstFieldLength, "CITY") Then
                     Me.lstFieldLength.Items.Add("CITY")
                 End If
-                If Not StringInObjectListBox(lstFieldLength, "PROV") Then
-                    Me.lstFieldLength.Items.Add("PROV")
-                End If
-                If Not StringInObjectListBox(lstFieldLength, "PC") Then
-                    Me.lstFieldLength.Items.Add("PC")
+                If ImpFile.currentCountryMode = "US_DB" Then
+                    If Not StringInObjectListBox(lstFieldLength, "STATE") Then
+                        Me.lstFieldLength.Items.Add("STATE")
+                    End If
+                    If Not StringInObjectListBox(lstFieldLength, "ZIP") Then
+                        Me.lstFieldLength.Items.Add("ZIP")
+                    End If
+                Else
+                    If Not StringInObjectListBox(lstFieldLength, "PROV") Then
+                        Me.lstFieldLength.Items.Add("PROV")
+                    End If
+                    If Not StringInObjectListBox(lstFieldLength, "PC") Then
+                        Me.lstFieldLength.Items.Add("PC")
+                    End If
                 End If
                 If DoesColumnExistInRecordset(ImpFile.Rstemp, "FNAM") = True Then
                     If Not StringInObjectListBox(lstFieldLength, "FNAM") Then
