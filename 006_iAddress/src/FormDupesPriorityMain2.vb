@@ -405,7 +405,7 @@ L0:
                 correctionCACancelled = True
             End If
 
-            Dim minsTaken = Now.Subtract(start).Minutes
+            Dim minsTaken = CInt(Math.Floor(Now.Subtract(start).TotalMinutes))
 
 
             If Not abortDupeCheck Then
@@ -462,7 +462,6 @@ L0:
         Try
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-            Call DoPrintCommonReport(ImpFile.dupeOptions, dupeResult, Nothing)
             Call DoPrintCommonReport(ImpFile.dupeOptions, dupeResult, Nothing)
 
         Catch ex As Exception
