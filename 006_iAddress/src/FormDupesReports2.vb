@@ -95,9 +95,9 @@ Friend Class FormDupesReports2
 
 
     ''' <summary>
-    ''' Every click on the tab strip rebuilds and reloads the selected report.
+    ''' Every change of the selected tab, by mouse or keyboard, rebuilds and reloads the selected report.
     ''' </summary>
-    Private Sub SstDupeReports_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sstDupeReports.Click
+    Private Sub SstDupeReports_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sstDupeReports.SelectedIndexChanged
         DoShowReports()
     End Sub
 End Class
