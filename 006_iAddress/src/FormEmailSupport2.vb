@@ -431,9 +431,10 @@ Friend Class FormEmailSupport2
                 UploadToSpecific()
             End With
         Catch ex As Exception
+            GenericException(ex, Lt("Failed to send email."))
         End Try
 
-        ' Reached whatever happened in the Try, since the Catch is empty.
+        ' Reached whatever happened in the Try, since the Catch does not rethrow.
         downloading = False
     End Sub
 
