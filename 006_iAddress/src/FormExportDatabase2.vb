@@ -290,7 +290,7 @@ Friend Class FormExportDatabase2
 
         ' The QR Code option is offered only for dBase, Excel or Access types when the job has a
         ' nonzero QRCampaignID.
-        If ((Strings.Left(DBType.Text, 5).ToUpper = "DBASE" Or DBType.Text.Contains("EXCEL") Or DBType.Text.Contains("ACCESS")) And ImpFile.QRCampaignID <> 0) Then
+        If ((Strings.Left(DBType.Text, 5).ToUpper = "DBASE" Or DBType.Text.ToUpper.Contains("EXCEL") Or DBType.Text.ToUpper.Contains("ACCESS")) And ImpFile.QRCampaignID <> 0) Then
             chkQRCodeNewLine.Visible = True
         Else
             chkQRCodeNewLine.Visible = False
@@ -433,8 +433,6 @@ Friend Class FormExportDatabase2
 
                 End If
             Catch ex As Exception
-                'do nothing
-            Finally
                 enableCanadian = False
             End Try
             msg = "12"
@@ -551,6 +549,8 @@ Friend Class FormExportDatabase2
                                             If intCustomSize < 50 Then
                                                 intCustomSize = 50
                                             End If
+                                        Else
+                                            intCustomSize = ColumnSize0
                                         End If
                                     End If
                                 End Using
@@ -577,9 +577,9 @@ Friend Class FormExportDatabase2
                         sCreate = sCreate & "[" & sFieldName & "] TEXT(255), "
                     End If
                     i += 1
-                    If CType((i / ProgressBar1.Maximum) * 100, Int16) < ProgressBar1.Maximum Then
-                        ProgressBar1.Value = CType((i / ProgressBar1.Maximum) * 100, Int16)
-                        lblPbarInfo.Text = Lt("Modifying database for DBase Export") & Le(" - ") & ProgressBar1.Value & Le("%")
+                    If i < ProgressBar1.Maximum Then
+                        ProgressBar1.Value = i
+                        lblPbarInfo.Text = Lt("Modifying database for DBase Export") & Le(" - ") & CType((i / ProgressBar1.Maximum) * 100, Int16) & Le("%")
                         Me.ProgressBar1.Invalidate()
                         Me.ProgressBar1.Update()
                         Me.lblPbarInfo.Invalidate()
@@ -831,6 +831,7 @@ Friend Class FormExportDatabase2
 
         Catch ex As Exception
             errorHappened = True
+            result = "Failed"
             ' The numbers are read through Err, which VB sets inside the Catch. 429 offers the
             ' Access Database Engine installer, 3437 gives the file-size message and 53 the
             ' missing-path message.
@@ -1055,9 +1056,8 @@ Friend Class FormExportDatabase2
                         If answer = MsgBoxResult.Yes Then
                             ' Keeps the old extension in the name and appends the right one. For
                             ' example, "list.dat" exported as Comma Delimited becomes
-                            ' "list_dat.csv". The slice treats the last four characters as a dot
-                            ' plus three letters.
-                            DBSave.FileName = Mid(DBSave.FileName, 1, Len(DBSave.FileName) - 4) & "_" & Strings.Right(DBSave.FileName, 3) & GetExtension(DBType.Text)
+                            ' "list_dat.csv". The old extension may be of any length.
+                            DBSave.FileName = StripExtension(DBSave.FileName) & "_" & Mid(StripButExtension(DBSave.FileName), 2) & GetExtension(DBType.Text)
                         Else
                             exportOptions.exportFile = String.Empty
                             Exit Sub
@@ -1158,7 +1158,7 @@ Friend Class FormExportDatabase2
             chkCorrectedOnly.Enabled = True
             chkValidOnly.Enabled = True
             chkInncorrectOnly.Enabled = True
-            chkUncodedOnly.Enabled = True
+            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
             chkQuestionable.Enabled = True
         End If
     End Sub
@@ -1182,8 +1182,8 @@ Friend Class FormExportDatabase2
             chkCorrectedOnly.Enabled = True
             chkValidOnly.Enabled = True
             chkInncorrectOnly.Enabled = True
-            chkUncodedOnly.Enabled = True
-            chkForeignOnly.Enabled = True
+            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
+            chkForeignOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 2)
         End If
     End Sub
 
@@ -1200,7 +1200,7 @@ Friend Class FormExportDatabase2
             chkUncodedOnly.Enabled = False
         Else
             chkUnSortedEnd.Enabled = True
-            chkUncodedOnly.Enabled = True
+            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
         End If
     End Sub
 
