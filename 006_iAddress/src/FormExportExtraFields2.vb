@@ -53,9 +53,8 @@ Friend Class FormExportExtraFields2
         ' SetFieldsSelected.
         ReDim FieldNames(lstFields.Items.Count)
         SetFieldsSelected(True, True)
-        ' When nothing was stored, GetDefaultSelected has just reassigned editExports to the
-        ' default list.
-        Me.txtDisplay.Text = editExports
+        ' The display is rebuilt from the fields SetFieldsSelected has just checked and recorded.
+        UpdateDisplay()
 
         ' Push up the window
         Me.ShowDialog(parent)
