@@ -138,6 +138,7 @@ Friend Class FormExportSQL2
                 Exit Sub
             End If
             GenericException(ex, "IADD:2070b", Lt("Failed to load ODBC connections"))
+            Exit Sub
         End Try
 
         ' The form only collects settings, and the file is written after it closes.
