@@ -102,7 +102,7 @@ Friend Class FormFieldFormatting
                 Dim words As String() = Split(acronymLong(i), "|")
                 For k As Integer = 1 To words.Length - 1
                     Pos = InStr(spaceParam, " " & words(k).Trim.ToUpper & " ", CompareMethod.Text)
-                    If Pos > 0 And words(k) <> "" Then
+                    If Pos = 1 And words(k) <> "" Then
                         Dim lenReplace As Integer = Len(words(k))
                         ' Index k is reused in the short list. This relies on chunk i of
                         ' acronymLong and acronymFast holding the same number of pipe-separated
@@ -208,7 +208,7 @@ Friend Class FormFieldFormatting
         Else
             '*** implement rule capitalization
             If ruleCap Then
-                If InStr("AAA|DBA|CAA|CAW|CEO|CIBC|CFO|CIO|COO|CSIS|IMF|IT|", fuparam, CompareMethod.Text) > 0 Then
+                If InStr("|AAA|DBA|CAA|CAW|CEO|CIBC|CFO|CIO|COO|CSIS|IMF|IT|", fuparam, CompareMethod.Text) > 0 Then
                     PCaps = Strings.Left(param, spacePos).ToUpper & If(nextWord, " ", "")
                     param = Mid(param, spacePos + 1).Trim
                     Exit Function
@@ -317,7 +317,7 @@ Friend Class FormFieldFormatting
             Do Until ImpFile.Rstemp.EOF
 
                 For Each Nme As String In DBFields.SelectedItems
-                    If Not IsDBNull(ImpFile.Rstemp.Fields(Nme)) Then
+                    If Not IsDBNull(ImpFile.Rstemp.Fields(Nme).Value) Then
                         outval = ""
                         inval = Trim(FVSADODB(ImpFile.Rstemp.Fields(Nme)))
 
@@ -515,23 +515,29 @@ Done:
 
                 Dim shortFileListAll As New StringBuilder("|")
                 Dim longFileListAll As New StringBuilder("|")
+                Dim fastList As New List(Of String) From {""}
+                Dim longList As New List(Of String) From {""}
+                Dim fastUpperList As New List(Of String) From {""}
                 For Each row As DataRow In dt.Rows
                     ' The split test runs before appending, so a chunk can run past 200 characters
                     ' by one entry. Every chunk starts with "|" and each entry ends with "|",
                     ' which lets PCaps look up "|WORD|" as a whole entry with one InStr per chunk.
                     If longFileListAll.Length > 200 Then
-                        acronymFast.Add(shortFileListAll.ToString())
-                        acronymLong.Add(longFileListAll.ToString())
-                        acronymFastUpper.Add(shortFileListAll.ToString.ToUpper)
+                        fastList.Add(shortFileListAll.ToString())
+                        longList.Add(longFileListAll.ToString())
+                        fastUpperList.Add(shortFileListAll.ToString.ToUpper)
                         shortFileListAll.Clear.Append("|")
                         longFileListAll.Clear.Append("|")
                     End If
                     shortFileListAll.Append(row("short").ToString() & "|")
                     longFileListAll.Append(row("long").ToString() & "|")
                 Next
-                acronymFast.Add(shortFileListAll.ToString())
-                acronymLong.Add(longFileListAll.ToString())
-                acronymFastUpper.Add(shortFileListAll.ToString.ToUpper)
+                fastList.Add(shortFileListAll.ToString())
+                longList.Add(longFileListAll.ToString())
+                fastUpperList.Add(shortFileListAll.ToString.ToUpper)
+                acronymFast = fastList.ToArray()
+                acronymLong = longList.ToArray()
+                acronymFastUpper = fastUpperList.ToArray()
             End Using
 
 
