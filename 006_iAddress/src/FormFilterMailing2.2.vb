@@ -294,8 +294,8 @@ err_cmdExcludeBasic_Click:
                 ImpFile.DbTemp.Execute("insert into excludelist select * FROM addlist WHERE " & fieldsToCheck)
                 ImpFile.DbTemp.Execute("delete from addlist where " & fieldsToCheck)
             Else
-                ImpFile.DbTemp.Execute("insert into excludelist select * FROM addlist WHERE " & fieldsToCheck & " and mergefile <> -1")
-                ImpFile.DbTemp.Execute("delete from addlist where " & fieldsToCheck & " and mergefile <> -1")
+                ImpFile.DbTemp.Execute("insert into excludelist select * FROM addlist WHERE (" & fieldsToCheck & ") and mergefile <> -1")
+                ImpFile.DbTemp.Execute("delete from addlist where (" & fieldsToCheck & ") and mergefile <> -1")
             End If
 
             Call PopulateList()
@@ -321,6 +321,11 @@ err_cmdExcludeBasic_Click:
         Using adb As New DBOLE(AddDirSep(GetDataPath()) & "PostalFilter.mdb", DB.DatabaseTypeEnum.Access2000, DB.OpenModeEnum.READ, False, "")
             ' The province is upper-cased. The count goes into the SQL unquoted, so it must be
             ' numeric.
+            If Not Integer.TryParse(txtCountDupe.Text, Nothing) Then
+                MsgBox(Lt("Value entered must be numeric"), MsgBoxStyle.OkOnly, "iAddress™")
+                txtCountDupe.Focus()
+                Exit Sub
+            End If
             adb.Execute("insert into CountProvinceFilter (Province, Count) values ('" & txtCountProvince.Text.ToUpper().Replace("'", "''") & "'," & txtCountDupe.Text & ")")
             txtCountProvince.Text = String.Empty
             txtCountDupe.Text = String.Empty
@@ -329,7 +334,7 @@ err_cmdExcludeBasic_Click:
     End Sub
 
     Private Sub CmdCustomRemovePostal_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCustomRemovePostal.Click
-        If lstCustomFilterPostal.SelectedIndex > 0 Then
+        If lstCustomFilterPostal.SelectedIndex <> -1 Then
             Using adb As New DBOLE(AddDirSep(GetDataPath()) & "PostalFilter.mdb", DB.DatabaseTypeEnum.Access2000, DB.OpenModeEnum.READ, False, "")
                 adb.Execute("delete from postalFilter where postalCode='" & lstCustomFilterPostal.Items.Item(lstCustomFilterPostal.SelectedIndex).ToString().Replace("'", "''") & "'")
                 txtAddPostal.Text = String.Empty
