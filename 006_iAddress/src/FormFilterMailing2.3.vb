@@ -72,7 +72,7 @@ Partial Friend Class FormFilterMailing2
                                                     obj = StringReplace(obj, Chr(10), " ")
                                                 End If
                                                 If chkTab.Checked Then
-                                                    obj = StringReplace(obj, Chr(11), " ")
+                                                    obj = StringReplace(obj, Chr(9), " ")
                                                 End If
                                                 If chkFormFeed.Checked Then
                                                     obj = StringReplace(obj, Chr(12), " ")
@@ -196,6 +196,7 @@ Partial Friend Class FormFilterMailing2
         End If
         If txtGeoPieces.Text <> "" Then
             'exclude by pieces
+            If Not IsNumeric(txtGeoPieces.Text) Then Exit Sub
             Try
                 ' Ascending order when the close option is chosen, so the nearest records are
                 ' taken first; only geocoded records are considered.
@@ -204,6 +205,7 @@ Partial Friend Class FormFilterMailing2
                 ' CShort throws on non-numeric text or values above 32767, and the Finally still
                 ' closes the recordset.
                 For i As Integer = 1 To CShort(txtGeoPieces.Text)
+                    If rs.EOF Then Exit For
                     ' Builds a list such as "12, 15, 20, " for up to the requested count, stopping
                     ' early at the end of the recordset.
                     strTemp = strTemp & FVSADODB(rs.Fields("iAddressID")) & ", "
@@ -211,6 +213,7 @@ Partial Friend Class FormFilterMailing2
                     If rs.EOF Then Exit For
                 Next
                 ' Drops the trailing ", " before the list goes into IN (...).
+                If strTemp.Length = 0 Then Exit Sub
                 strTemp = Mid(strTemp, 1, strTemp.Length - 2)
             Finally
                 If rs IsNot Nothing Then rs.Close()
@@ -304,6 +307,7 @@ Partial Friend Class FormFilterMailing2
     ''' </summary>
     Sub DoRandomSelection()
         Dim recordCount As Integer
+        Dim startCount As Integer = addlistCount
         Dim recordsToRemove As Long
         Dim i As Integer
         Dim temp As Single
@@ -358,7 +362,7 @@ Partial Friend Class FormFilterMailing2
                     ' Uncorrectable records are removed first, each copied field by field into
                     ' excludelist before it is deleted.
                     rs2 = ImpFile.DbTemp.OpenRecordSet("SELECT * FROM ADDLIST WHERE VALID = 'U'")
-                    rs2.MoveFirst()
+                    If Not rs2.EOF Then rs2.MoveFirst()
                     While recordsToRemove > 0 And Not rs2.EOF
                         If FVIADODB(rs2.Fields("MERGEFILE"), 0) <> -1 Or filterSeeds = True Then
                             rs_exc.AddNew()
@@ -447,7 +451,7 @@ message_1:
         ImpFile.Rstemp.Close()
         ImpFile.Rstemp = ImpFile.DbTemp.OpenRecordSet("addlist")
 
-        ImpFile.recordcount -= recordCount
+        ImpFile.recordcount -= startCount - recordCount
         ' Recounts addlist, which also refreshes ImpFile.recordcount when a job is loaded.
         SetRandomSelectLabel()
         txtNumberOfRecords.Text = ""
