@@ -327,10 +327,10 @@ PROC_EXIT:
                         results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
                            + fName + " = '' or " + fName + " = ' '")
                     Else
-                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where " _
-                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
-                        results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
-                           + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
+                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where (" _
+                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
+                        results.RecordsDeleted += db.Execute("Delete from addlist where (" + fName + " is null or " _
+                           + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
                     End If
 
                 ElseIf provName <> "" Then
@@ -379,10 +379,10 @@ PROC_EXIT:
                         results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
                            + fName + " = '' or " + fName + " = ' '")
                     Else
-                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where " _
-                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
-                        results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
-                           + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
+                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where (" _
+                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
+                        results.RecordsDeleted += db.Execute("Delete from addlist where (" + fName + " is null or " _
+                           + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
                     End If
 
                 ElseIf fsaName <> "" Then
@@ -439,10 +439,10 @@ PROC_EXIT:
                         results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
                            + fName + " = '' or " + fName + " = ' '")
                     Else
-                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where " _
-                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
-                        results.RecordsDeleted += db.Execute("Delete from addlist where " + fName + " is null or " _
-                           + fName + " = '' or " + fName + " = ' ' and mergefile <> -1")
+                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where (" _
+                             + fName + " is null or " + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
+                        results.RecordsDeleted += db.Execute("Delete from addlist where (" + fName + " is null or " _
+                           + fName + " = '' or " + fName + " = ' ') and mergefile <> -1")
                     End If
 
                 ElseIf fsaName <> "" And fsaName.Length > 3 Then
