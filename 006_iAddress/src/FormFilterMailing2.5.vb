@@ -220,10 +220,10 @@ Partial Friend Class FormFilterMailing2
                 'Insert it in the exclude list for cities
                 If strCity = "Empty" Then
                     If filterSeeds = True Then
-                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where " & stateOrProv & " is null or city = '' or city = ' '")
+                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where city is null or city = '' or city = ' '")
                         results.RecordsDeleted += db.Execute("Delete from addlist where city is null or city = '' or city = ' '")
                     Else
-                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where (" & stateOrProv & " is null or city = '' or city = ' ') and mergefile <> -1")
+                        results.RecordsInserted += db.Execute("insert into excludelist select * from addlist where (city is null or city = '' or city = ' ') and mergefile <> -1")
                         results.RecordsDeleted += db.Execute("Delete from addlist where (city is null or city = '' or city = ' ') and mergefile <> -1")
                     End If
                 ElseIf strCity <> "" Then
@@ -311,9 +311,13 @@ Partial Friend Class FormFilterMailing2
                             rsExcludelist.AddNew()
                             'Loop thru the fields
                             For i As Integer = 0 To rsAddlist.Fields.Count - 1
-                                ' This branch copies every field as a string, with no empty-string
-                                ' skip.
-                                rsExcludelist.Fields(rsAddlist.Fields(i).Name).Value = FVSADODB(rsAddlist.Fields(i))
+                                ' This branch copies string fields as strings and other fields as
+                                ' their stored value, with no empty-string skip.
+                                If DBADO.IsColumnString(rsAddlist.Fields(i).Type) Then
+                                    rsExcludelist.Fields(rsAddlist.Fields(i).Name).Value = FVSADODB(rsAddlist.Fields(i))
+                                Else
+                                    rsExcludelist.Fields(rsAddlist.Fields(i).Name).Value = rsAddlist.Fields(i).Value
+                                End If
                             Next i
                             rsExcludelist.Update()
                             'delete from addlist
