@@ -305,8 +305,8 @@ Friend Class FormFixedLength2
 
             SepList.RemoveAt(CurrentField)
 
-            ' Must run before CurrentField is decremented. It drops the name at CurrentField - 1,
-            ' so the merged field keeps the removed row's name.
+            ' Must run before CurrentField is decremented. It drops the name at CurrentField, so
+            ' the merged field keeps the name of the field before it.
             RecalculateColumnNames(True)
             UpdateBox()
             UpdateGrid()
@@ -495,12 +495,13 @@ Friend Class FormFixedLength2
         For N = 0 To N1 - 1
             Starts(N, 1) = temp(N)
         Next
+        If N1 <= MaxFields Then Starts(N1, 1) = 0
     End Sub
 
     Private Sub FormFixedLength2_Load(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Load
-        ' Load runs inside ShowDialog, after DoCommon has sampled the file, so this value applies
-        ' only to later redraws.
-        SampleSize = 50
+        ' Load runs inside ShowDialog, after DoCommon has sampled the file, so the count of
+        ' sampled lines is kept for later redraws.
+        SampleSize = Math.Min(SampleSize, ss)
     End Sub
 
     Private Sub TxtData_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtData.MouseDoubleClick
@@ -528,7 +529,16 @@ Friend Class FormFixedLength2
 
                     ' A click on an existing start, such as on its bar, removes that start
                     ' instead; the first start is never removed.
-                    If CheckListForExisting(CStr(newStart), True) Then Exit For
+                    Dim oldIndex As Integer = SepList.FindIndex(Function(s) Trim(s) = CStr(newStart))
+                    If CheckListForExisting(CStr(newStart), True) Then
+                        If oldIndex > 0 Then
+                            CurrentField = oldIndex
+                            RecalculateColumnNames(True)
+                            UpdateGrid()
+                            CurrentField -= 1
+                        End If
+                        Exit For
+                    End If
 
                     ' txtCreate.Text is set above because RecalculateColumnNames(False) finds the
                     ' new entry by that text.
@@ -557,7 +567,7 @@ Friend Class FormFixedLength2
 
     Private Sub TxtEnd_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles txtEnd.Enter
         ' Remembered so Leave reapplies only a changed end.
-        previousEnd = CShort(Trim(txtEnd.Text))
+        previousEnd = GetAnyShort(Trim(txtEnd.Text))
     End Sub
 
     Private Sub TxtEnd_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles txtEnd.Leave
@@ -595,7 +605,7 @@ Friend Class FormFixedLength2
 
     Private Sub TxtLength_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles txtLength.Leave
         ' Get the current value of Length
-        Dim Length As Short = CShort(Trim(txtLength.Text))
+        Dim Length As Short = GetAnyShort(Trim(txtLength.Text))
         If Length <> previousLength Then
             ModifyLength()
             RefreshSelected()
@@ -694,13 +704,13 @@ Friend Class FormFixedLength2
 
             For I = 1 To SampleSize
                 ' SepList(0) is normally 1, so the text before the first bar is empty.
-                tmpBuffer = tmpBuffer & "\cf0 " & Mid(dataLine(I - 1), 1, GetAnyInteger(SepList(0)) - 1) & "\cf1 |"
+                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), 1, GetAnyInteger(SepList(0)) - 1)) & "\cf1 |"
 
                 For D = 0 To SepList.Count - 2
-                    tmpBuffer = tmpBuffer & "\cf0 " & Mid(dataLine(I - 1), GetAnyInteger(SepList(D)), GetAnyInteger(SepList(D + 1)) - GetAnyInteger(SepList(D))) & "\cf1 |"
+                    tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), GetAnyInteger(SepList(D)), GetAnyInteger(SepList(D + 1)) - GetAnyInteger(SepList(D)))) & "\cf1 |"
                 Next
 
-                tmpBuffer = tmpBuffer & "\cf0" & Mid(dataLine(I - 1), GetAnyInteger(SepList(SepList.Count - 1))) & "\par"
+                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), GetAnyInteger(SepList(SepList.Count - 1)))) & "\par"
             Next
             txtData.Rtf = tmpBuffer & "}"
         Else
@@ -711,6 +721,11 @@ Friend Class FormFixedLength2
             Next I
         End If
     End Sub
+
+    Private Shared Function EscapeRtfText(ByVal text As String) As String
+        If text Is Nothing Then Return ""
+        Return text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
 
     ' Displays the data lines without anything else.
 
@@ -832,7 +847,7 @@ Friend Class FormFixedLength2
                     ' The new boundary must lie between this field's start and the following
                     ' start. With starts 1, 10, 20, 31, ending row 1 at 14 moves the next start to
                     ' 15.
-                    If End_Renamed > Val(SepList(stField + 1)) Then
+                    If End_Renamed >= Val(SepList(stField + 1)) Then
                         num = "New end can not be greater than the start of the end of the next field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         dbGridFieldList.Rows(RowID - 1).Selected = True
@@ -842,7 +857,7 @@ Friend Class FormFixedLength2
 
                     'Check the end value of the preceding one - If start of the current is less, then not valid. If equal, then invalid
                     'Unless an inclusive end date is defined
-                    If stField > 0 And End_Renamed < Val(SepList(stField - 1)) Then
+                    If stField > 0 And End_Renamed <= Val(SepList(stField - 1)) Then
                         num = "New end can not be less than the the start of the field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         dbGridFieldList.Rows(RowID - 1).Selected = True
@@ -920,7 +935,7 @@ Friend Class FormFixedLength2
                         txtSeparatorValue.Text = CStr(Val(SepList(stField)))
                         Exit Sub
                     End If
-                    If stField > 0 And Start < Val(SepList(stField - 1)) Then
+                    If stField > 0 And Start <= Val(SepList(stField - 1)) Then
                         Dim num As String = "New start can not be less than the the start of the previous field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         txtSeparatorValue.Text = CStr(Val(SepList(stField)))
@@ -963,7 +978,7 @@ Friend Class FormFixedLength2
                     txtLength.Text = CStr(Val(SepList(stField)) - Val(SepList(stField - 1)))
                     Exit Sub
                 Case Else
-                    If End_Renamed > Val(SepList(stField + 1)) Then
+                    If End_Renamed >= Val(SepList(stField + 1)) Then
                         str = "New length can not extend beyond the end of the next field"
                         MsgBox(Lt(str), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         txtLength.Text = CStr(Val(SepList(stField)) - Val(SepList(stField - 1)))
@@ -1010,6 +1025,7 @@ Friend Class FormFixedLength2
         filename = fixedFilePath & "\" & fixedFileName
 
         ' reset all the data
+        SampleSize = ss
 
         For _whichAddressField = 0 To MaxFields
             ' fi doubles as a loop counter here; Process takes a fresh number from FreeFile before
@@ -1063,7 +1079,7 @@ DoCommonHandler:
             Dim temp(columnNames.Length - 1) As String
             count = 0
             For I = 0 To columnNames.Length - 2
-                If I = CurrentField - 1 Then
+                If I = CurrentField Then
                     I = I + 1
                 End If
                 temp(count) = columnNames(I)
