@@ -70,7 +70,7 @@ Friend Class FormFixedLengthByLength
         Dim total As Integer = 0
         Dim d As Integer
         For i As Integer = 0 To grdInfo.Rows.Count - 1
-            If Integer.TryParse(grdInfo.Rows(i).Cells(0).Value.ToString, d) Then
+            If Integer.TryParse(Convert.ToString(grdInfo.Rows(i).Cells(0).Value), d) Then
                 total += d
             End If
         Next
