@@ -79,7 +79,7 @@ Friend Class FormFixedLengthExport2
                         fldSize = CInt(rs.Fields(i).DefinedSize)
                     End If
                     'update K for third grid column
-                    val = CInt(count + fldSize)
+                    val = CInt(count + fldSize - 1)
                     dataGrid.Rows.Add(rs.Fields(i).Name, count, val, fldSize)
                     count = val + 1
                 Next i
@@ -248,6 +248,7 @@ LocalError:
         ' Change Field Size
         If dataGrid.SelectedCells.Count = 0 Then Return
         currentRow = dataGrid.SelectedCells(0).RowIndex
+        If String.IsNullOrWhiteSpace(txtLength.Text) Then Return
         ' The typed text is stored as is. SetDataGrid recomputes start and end from it.
         dataGrid(3, currentRow).Value = txtLength.Text
         SetDataGrid()
@@ -260,7 +261,7 @@ LocalError:
         currentRow = dataGrid.SelectedCells(0).RowIndex
         ' The swapped start and end cells are overwritten by SetDataGrid. Only the field name and
         ' length really move.
-        If currentRow <= dataGrid.RowCount - 3 Then
+        If currentRow <= dataGrid.RowCount - 2 Then
             Dim tmpField As String
             Dim tmpIndex As String
             Dim tmpStart As String
@@ -503,7 +504,7 @@ LocalError:
             Next
 
             'delete trailing rows with no values
-            While rownum < dataGrid.Rows.Count - 1
+            While rownum < dataGrid.Rows.Count
                 dataGrid.Rows.RemoveAt(dataGrid.Rows.Count - 1)
             End While
 
@@ -591,10 +592,12 @@ LocalError:
         Next lField
 
         Preview()
+        Me.Cursor = System.Windows.Forms.Cursors.Default
         Exit Sub
 
 LocalError:
 
+        Me.Cursor = System.Windows.Forms.Cursors.Default
         ' Error 32755 ends the load without a message. Other errors are shown.
         If Err.Number <> 32755 Then
             MsgBox(Lt("Error number: ") & CStr(Err.Number) & Environment.NewLine & Err.Description, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, Lt("Error"))
