@@ -44,9 +44,15 @@ Friend Class FormGenerateGAReport2
     End Sub
 
     Private Sub CmdClear_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdClear.Click
-        ' Every listed item is moved back to the selection list before the report list is emptied.
+        ' Every listed item except "Custom" is moved back to the selection list before the report
+        ' list is emptied. A cleared "Custom" entry re-enables the add button instead.
         For i As Short = 0 To lstInReport.Items.Count - 1
-            lstSelectFrom.Items.Add(lstInReport.Items.Item(i))
+            If lstInReport.Items.Item(i) <> "Custom" Then
+                lstSelectFrom.Items.Add(lstInReport.Items.Item(i))
+            Else
+                cmdCustomItem.Enabled = True
+                cmdEditCustomItem.Enabled = False
+            End If
         Next
 
         Me.lstInReport.Items.Clear()
@@ -880,6 +886,7 @@ Friend Class FormGenerateGAReport2
                 Loop
             End If
         End If
+        rsTemp.Close()
         Return reportText
 ' Reached only when the custom SQL fails to open; after the message it falls through to
 ' handleError. Neither label sets a return value, so the function yields Nothing, which & joins as
@@ -887,6 +894,7 @@ Friend Class FormGenerateGAReport2
 handleNoGood:
         MsgBox(Lt("There was an error with the SQL query submitted") & Environment.NewLine & Lt("Please check the SQL statement and try again"), , "iAddress™")
 handleError:
+        If rsTemp IsNot Nothing Then rsTemp.Close()
 
     End Function
 
