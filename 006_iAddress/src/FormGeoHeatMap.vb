@@ -152,7 +152,7 @@ Public Class FormGeoHeatMap
                     For i As Integer = 0 To _adox_tbl.Rows.Count - 1
                         heatHTML.AppendLine("            heatmapData.push(new ol.Feature({")
                         ' fromLonLat takes longitude first, then latitude.
-                        heatHTML.AppendLine("                geometry: new ol.geom.Point(ol.proj.fromLonLat([" & _adox_tbl.Rows(i).Item("rlongitude").ToString() & "," & _adox_tbl.Rows(i).Item("rlatitude").ToString() & "])),")
+                        heatHTML.AppendLine("                geometry: new ol.geom.Point(ol.proj.fromLonLat([" & Convert.ToString(_adox_tbl.Rows(i).Item("rlongitude"), Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(_adox_tbl.Rows(i).Item("rlatitude"), Globalization.CultureInfo.InvariantCulture) & "])),")
                         ' DataRow lookup by name ignores case, so this matches the recordCount
                         ' alias. The count becomes the point's heat weight.
                         heatHTML.AppendLine("                weight: " & _adox_tbl.Rows(i).Item("RecordCount").ToString)
@@ -161,6 +161,7 @@ Public Class FormGeoHeatMap
                 End If
             End Using
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             If _st Then
                 ImpFile.OpenADO()
@@ -180,7 +181,7 @@ Public Class FormGeoHeatMap
         heatHTML.AppendLine("                view: new ol.View({")
         ' Longitude comes first here as well. These are the whole-Canada values unless a province
         ' was picked.
-        heatHTML.AppendLine("                    center: ol.proj.fromLonLat([" & centre_Longitude.ToString & ", " & centre_Latitude.ToString & "]),")
+        heatHTML.AppendLine("                    center: ol.proj.fromLonLat([" & centre_Longitude.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & centre_Latitude.ToString(Globalization.CultureInfo.InvariantCulture) & "]),")
         heatHTML.AppendLine("                    zoom: " & defaultZoom.ToString)
         heatHTML.AppendLine("                })")
         heatHTML.AppendLine("            })")
