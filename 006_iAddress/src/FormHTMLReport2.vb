@@ -55,8 +55,8 @@ Friend Class FormHTMLReport2
         Dim ctrl As System.Windows.Forms.Control
 
         If Not viewForm Is Nothing Then
-            If controls.GetType Is GetType(System.Windows.Forms.Form.ControlCollection) Then
-                For Each ctrl In CType(controls, System.Windows.Forms.Form.ControlCollection)
+            If TypeOf controls Is System.Windows.Forms.Control.ControlCollection Then
+                For Each ctrl In CType(controls, System.Windows.Forms.Control.ControlCollection)
                     ' Option Compare Text makes this name match ignore case. Matching radio
                     ' buttons are checked, and other controls have their children searched.
                     If ctrl.Name = "optAll" And ctrl.GetType Is GetType(System.Windows.Forms.RadioButton) Then
