@@ -43,9 +43,9 @@ Public Class FormImportCustomerList
                         Using dt = New DataTable
                             da.Fill(dt)
 
-                            ' With nothing to import the user is asked anyway; No records the
+                            ' With rows to import the user is asked first; No records the
                             ' migration as done and leaves before the completion message.
-                            If dt.Rows.Count = 0 Then
+                            If dt.Rows.Count > 0 Then
                                 Dim result As MsgBoxResult = modIAddressMessage.MsgBox(Lt("Would you like to import your customer list and contract information from iAddress version 4.0?"), MsgBoxStyle.YesNo, "iAddress™")
 
                                 If result = MsgBoxResult.No Then
