@@ -160,7 +160,12 @@ exit_function:
                 If loginDetails = Lt("Authentication return to login.") Then
                     lblInformation.Text = Lt("Authentication failure")
                 End If
-                lblInformation.Visible = True
+                If retries < 2 Then
+                    retries += 1
+                    lblInformation.Visible = True
+                Else
+                    Close()
+                End If
                 Return
             End If
 
