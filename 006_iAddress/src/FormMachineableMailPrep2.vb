@@ -41,11 +41,13 @@ Friend Class FormMachineableMailPrep2
             MsgBox(Lt("Mail size must be selected."), MsgBoxStyle.OkOnly, "iAddress™")
             GoTo getout
         End If
-        ' Choosing None assigns nothing, so monoPalType keeps whatever value it held before.
+        ' Choosing None sets monoPalType to the same unset value used by the reset below.
         If optPallet.Checked = True Then
             ImpFile.CASortOptions.monoPalType = "Pallet"
         ElseIf optMonotainer.Checked = True Then
             ImpFile.CASortOptions.monoPalType = "Monotainer"
+        Else
+            ImpFile.CASortOptions.monoPalType = - 1
         End If
         If txtOfficeOfDeposit.Text.Trim.Length > 0 Then
             ImpFile.CASortOptions.officeOfDeposit = txtOfficeOfDeposit.Text
@@ -54,10 +56,10 @@ Friend Class FormMachineableMailPrep2
             GoTo getout
         End If
         ImpFile.CASortOptions.officeOfDepositPC = ""
-		If IsNumeric(Me.txtNumberOfContainerLables.Text) = True Then 
-			' IsNumeric accepts decimals and large values. CShort rounds 2.5 to 2 and 3.5 to 4,
-			' and throws above 32767.
-			ImpFile.CASortOptions.machineableLabelsOnlyNumberOfContainers = CShort(Me.txtNumberOfContainerLables.Text)
+		Dim containerCount As Short
+		If Short.TryParse(Me.txtNumberOfContainerLables.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, containerCount) Then 
+			' Only whole numbers that fit in a Short are accepted.
+			ImpFile.CASortOptions.machineableLabelsOnlyNumberOfContainers = containerCount
 			If Me.ChkFillLabelPage.CheckState = System.Windows.Forms.CheckState.Checked Then
 				ImpFile.CASortOptions.machineableLabelsOnlyContaiersFillPage = True
 			Else
@@ -67,9 +69,11 @@ Friend Class FormMachineableMailPrep2
             MsgBox(Lt("Number of Container Labels required must be numeric."), MsgBoxStyle.OkOnly, "iAddress™")
             GoTo getout
         End If
-		' A non-numeric pallet count is ignored without a message and keeps the previous value.
+		' A blank or non-numeric pallet count means no pallet labels.
 		If IsNumeric(Me.txtNumberOfPalletLables.Text) = True Then 
 			ImpFile.CASortOptions.machineableLabelsOnlyNumberOfPallets = CShort(Me.txtNumberOfPalletLables.Text)
+		Else
+			ImpFile.CASortOptions.machineableLabelsOnlyNumberOfPallets = 0
 		End If
 		ImpFile.CASortOptions.machineableLabelsOnly = True
 		If Me.cmdCustomerName.Text = "" Then
