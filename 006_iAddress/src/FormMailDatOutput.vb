@@ -217,6 +217,7 @@ Public Class FormMailDatOutput
         Else
             ' The list is new, but the segment objects are shared with ImpFile.mdo, so date and
             ' pallet edits reach them even if the dialog is cancelled.
+            If LoadSegment() Is Nothing Then MsgBox(Lt("Failed to load job information."), MsgBoxStyle.OkOnly, "iAddress™")
             For Each seg As EFileOptions.Segment In ImpFile.mdo.SegmentList
                 segmentList.Add(seg)
             Next
@@ -373,9 +374,13 @@ Public Class FormMailDatOutput
             Return
         End If
 
-        ' The new ID is the listed count plus one, so with two segments listed the new one gets ID
-        ' 3.
-        Dim newSegment As New EFileOptions.Segment(lstSegments.Items.Count + 1) With {.MailingDate = ImpFile.soptions.MailingDate}
+        ' The new ID is the highest existing ID plus one, so with segments 1 and 3 the new one gets
+        ' ID 4.
+        Dim maxID As Integer = 0
+        For Each seg As EFileOptions.Segment In segmentList
+            If seg.ID > maxID Then maxID = seg.ID
+        Next
+        Dim newSegment As New EFileOptions.Segment(maxID + 1) With {.MailingDate = ImpFile.soptions.MailingDate}
 
         For i As Integer = 0 To chkLstPallets.Items.Count - 1 Step 1
             If chkLstPallets.GetItemChecked(i) Then
