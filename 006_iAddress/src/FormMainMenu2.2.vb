@@ -112,6 +112,7 @@ Partial Friend Class FormMainMenu2
         ' Option Compare Text makes this comparison case-insensitive, so a rename that only
         ' changes letter case does nothing.
         If ImpFile.JOBNAME <> lblJobName.Text Then
+            Dim oldJobName As String = ImpFile.JOBNAME
             ImpFile.JOBNAME = lblJobName.Text
             Dim path As String = GetWorkPath(String.Concat(ImpFile.JOBNAME, ".pjf64"))
             ' This path comparison is case-insensitive as well, so a path differing only in case
@@ -123,6 +124,8 @@ Partial Friend Class FormMainMenu2
                     If MsgBox(Lt("There is already a file named ") & ImpFile.JOBNAME & ".pjf64" _
                           & Lt(" in the working/AutoSave directory. Do you want to overwrite this file?"),
                            MsgBoxStyle.YesNo, "iAddress™") = MsgBoxResult.No Then
+                        ImpFile.JOBNAME = oldJobName
+                        lblJobName.Text = oldJobName
                         Exit Sub
                     End If
                     ' The existing file is deleted only after the user agrees to overwrite it, so
