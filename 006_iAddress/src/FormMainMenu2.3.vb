@@ -456,6 +456,7 @@ Partial Friend Class FormMainMenu2
             ' overwritten.
             ImpFile.filename = fn
             ImpFile.path = path
+            MergeFlag = False
             Setup_Before_Validation()
 
             Exit Sub
