@@ -201,6 +201,7 @@ Partial Friend Class FormMainMenu2
             End If
 
             Cursor.Current = Cursors.Default
+            Me.Cursor = Cursors.Default
             SAVED = False
         End Try
 
@@ -678,6 +679,7 @@ ErrorHandler:
         ' the darker one at the bottom.
         Dim brGradient As Brush = New LinearGradientBrush(rectArea, Color.FromArgb(81, 128, 255), Color.FromArgb(37, 71, 173), LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(brGradient, rectArea)
+        brGradient.Dispose()
     End Sub
 
 #End Region
