@@ -237,6 +237,7 @@ Partial Friend Class FormMainMenu2
         ShowPDF(dlgSave.FileName)
 
         ' Exits before the handler label so a successful run does not fall into the error code.
+        dlgSave.Dispose()
         dlgSave = Nothing
         Exit Sub
 herr:
@@ -249,6 +250,7 @@ herr:
                 GenericError(Err, "IADD 2126: An unexpected error has occurred while trying to create or display the Geocoding report.")
             End If
         End If
+        If dlgSave IsNot Nothing Then dlgSave.Dispose()
         dlgSave = Nothing
     End Sub
 
@@ -485,7 +487,10 @@ herr:
         If 1 = lines Then
             InfoVisibility.SetVisible(Me)
             With lblImportFile
-                Dim stringHeight As Single = .CreateGraphics.MeasureString("X", .Font).Height
+                Dim stringHeight As Single
+                Using g As System.Drawing.Graphics = .CreateGraphics
+                    stringHeight = g.MeasureString("X", .Font).Height
+                End Using
                 ' Height is the line height per line plus 3 pixels between lines. With one line
                 ' this is just the text height.
                 .Height = CInt(lines * stringHeight) + (lines - 1) * 3
@@ -512,13 +517,15 @@ herr:
             ' the edge and does not stand out.
             Dim rc As New Rectangle(Point.Empty, e.Item.Size)
             If e.Item.Selected Then
-                Dim b As New SolidBrush(Theme.GetHighlight(CurrentTheme.COLOR_THEME_MENUBACK))
-                e.Graphics.FillRectangle(b, rc)
-                e.Graphics.DrawRectangle(New Pen(b), CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                Using b As New SolidBrush(Theme.GetHighlight(CurrentTheme.COLOR_THEME_MENUBACK)), p As New Pen(b)
+                    e.Graphics.FillRectangle(b, rc)
+                    e.Graphics.DrawRectangle(p, CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                End Using
             Else
-                Dim b As New SolidBrush(CurrentTheme.COLOR_THEME_MENUBACK)
-                e.Graphics.FillRectangle(b, rc)
-                e.Graphics.DrawRectangle(New Pen(b), CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                Using b As New SolidBrush(CurrentTheme.COLOR_THEME_MENUBACK), p As New Pen(b)
+                    e.Graphics.FillRectangle(b, rc)
+                    e.Graphics.DrawRectangle(p, CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                End Using
             End If
         End Sub
     End Class
@@ -528,20 +535,23 @@ herr:
         Protected Overrides Sub OnRenderMenuItemBackground(ByVal e As ToolStripItemRenderEventArgs)
             Dim rc As New Rectangle(Point.Empty, e.Item.Size)
             If e.Item.Selected Then
-                Dim b As New SolidBrush(Theme.GetHighlight(CurrentTheme.COLOR_THEME_MENUBACK))
-                e.Graphics.FillRectangle(b, rc)
-                e.Graphics.DrawRectangle(New Pen(b), CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                Using b As New SolidBrush(Theme.GetHighlight(CurrentTheme.COLOR_THEME_MENUBACK)), p As New Pen(b)
+                    e.Graphics.FillRectangle(b, rc)
+                    e.Graphics.DrawRectangle(p, CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                End Using
             Else
                 ' A top-level item (no owner) is drawn transparent when not selected, so the strip
                 ' background shows through. Dropdown items use the theme menu colour.
                 If e.Item.OwnerItem Is Nothing Then
-                    Dim b As New SolidBrush(Color.Transparent)
-                    e.Graphics.FillRectangle(b, rc)
-                    e.Graphics.DrawRectangle(New Pen(b), CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                    Using b As New SolidBrush(Color.Transparent), p As New Pen(b)
+                        e.Graphics.FillRectangle(b, rc)
+                        e.Graphics.DrawRectangle(p, CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                    End Using
                 Else
-                    Dim b As New SolidBrush(CurrentTheme.COLOR_THEME_MENUBACK)
-                    e.Graphics.FillRectangle(b, rc)
-                    e.Graphics.DrawRectangle(New Pen(b), CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                    Using b As New SolidBrush(CurrentTheme.COLOR_THEME_MENUBACK), p As New Pen(b)
+                        e.Graphics.FillRectangle(b, rc)
+                        e.Graphics.DrawRectangle(p, CInt(1), CInt(0), rc.Width - 2, rc.Height - 1)
+                    End Using
                 End If
             End If
         End Sub
