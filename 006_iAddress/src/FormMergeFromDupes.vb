@@ -74,7 +74,7 @@ Public Class FormMergeFromDupes
         If startingDupe = 0 Then
             ' The aggregate always returns a row, so only a zero startingDupe below shows that no
             ' set was found.
-            query = "SELECT min([Dupes]) as minDupe FROM [addlist] WHERE ([dupes] > 0) ORDER BY [Dupes] "
+            query = "SELECT min([Dupes]) as minDupe FROM [addlist] WHERE ([dupes] > 0)"
             Using cmd = New OleDbCommand(query, db.connection)
                 Using rs = cmd.ExecuteReader
                     If rs.Read Then startingDupe = FVI(rs, "minDupe")
@@ -139,8 +139,7 @@ Public Class FormMergeFromDupes
         Dim deleteRecordsArray As New List(Of String)
 
         If CheckToSeeIfAnyDupesLeft() = False Then
-            CleanUp()
-            Dim query = "DELETE * FROM [addlist] WHERE [dupes] = " & currentDupeNumber
+            Dim query = "DELETE * FROM [addlist] WHERE [dupes] = " & currentDupeNumber & " And [isdupe]=-1"
             db.Execute(query)
             CleanUp()
             Exit Sub
@@ -634,7 +633,7 @@ Public Class FormMergeFromDupes
     ''' Just realigning after a change and this corrects it.
     ''' </summary>
     Private Sub AdjustCellDimensions()
-        For i As Integer = 0 To DupesGrid.Columns.Count - 1
+        For i As Integer = 0 To Math.Min(DupesGrid.Columns.Count, GridNewRecord.Columns.Count) - 1
             ' Columns are matched by position. This holds because both grids are bound to a query
             ' on the same fields.
             GridNewRecord.Columns(i).Width = DupesGrid.Columns(i).Width
