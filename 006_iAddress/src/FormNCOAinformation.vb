@@ -72,10 +72,10 @@ Partial Friend Class FormNCOAinformation
             Text = Text & Mid(Source, 1, lt1 - 1)
             Source = Mid(Source, lt1 + 1)
             lt1 = InStr(Source, ">")
-            ' A "<" with no closing ">" or "</>" returns before rtb.Text is set, so the box keeps
-            ' what it showed before.
+            ' A "<" with no closing ">" or "</>" is kept as plain text with the rest of the message.
             If lt1 = 0 Then
-                Exit Sub
+                Text = Text & "<" & Source
+                Exit Do
             End If
             colour(iTag) = Mid(Source, 1, lt1 - 1)
             Source = Mid(Source, lt1 + 1)
@@ -84,7 +84,9 @@ Partial Friend Class FormNCOAinformation
             starts(iTag) = Len(Text)
             lt1 = InStr(Source, "</>")
             If lt1 = 0 Then
-                Exit Sub
+                Text = Text & "<" & colour(iTag) & ">" & Source
+                colour(iTag) = ""
+                Exit Do
             End If
             ends(iTag) = lt1 - 1
             Text = Text & Mid(Source, 1, lt1 - 1)
