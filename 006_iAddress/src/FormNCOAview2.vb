@@ -457,9 +457,9 @@ Friend Class FormNCOAview2
                         nc_city = Replace(nc_city, "'", "''")
                         nc_state = Replace(nc_state, "'", "''")
                         nc_zip = Replace(nc_zip, "'", "''")
-                        ' In this path FindCountry receives the already-escaped text, and its
-                        ' result goes into the SQL unchanged.
-                        nc_country = modStandardUtils.FindCountry(Replace(nc_country, "'", "''"))
+                        ' The raw country is normalized first, and FindCountry's result is what
+                        ' gets escaped.
+                        nc_country = Replace(modStandardUtils.FindCountry(nc_country), "'", "''")
 
 
                         ' Only one row changes per statement, because the join is narrowed to a
