@@ -81,10 +81,11 @@ Public Class FormODBCConnections
 
     Private Sub CmdManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdManager.Click
         Try
-            Dim p As Process = Process.Start("odbcad32.exe")
-            ' Blocks until the administrator exits, so the reload in Finally sees any DSNs added
-            ' or removed.
-            p.WaitForExit()
+            Using p As Process = Process.Start("odbcad32.exe")
+                ' Blocks until the administrator exits, so the reload in Finally sees any DSNs added
+                ' or removed.
+                p.WaitForExit()
+            End Using
         Catch ex As Exception
             GenericException(ex, Lt("Failed to start ODBC administrator."))
         Finally
