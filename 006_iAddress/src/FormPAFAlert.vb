@@ -18,6 +18,7 @@ Public Class FormPAFAlert
         isEndUser = False
         LoadNAICSDictionary()
         SetControls(mainCustomer)
+        cancel = True
         ShowDialog(parent)
 
         If Not cancel Then
@@ -87,6 +88,7 @@ Public Class FormPAFAlert
         isEndUser = True
         LoadNAICSDictionary()
         SetControls(endUserCustomer)
+        cancel = True
         ShowDialog(parent)
 
         If Not cancel Then
