@@ -23,6 +23,8 @@ Public Class FormPAFAlert2
     SetControls(mainCustomer, endUserCustomer, isBrokerExists)
     ShowDialog(parent)
 
+    If cancel Then Return "cancel"
+
     If Not isBrokerExists Then
       newPAFBrokerResult = NewPAFBroker(parent, mainCustomer, SendToDashboard, isTest)
       ' A response containing "tempLogin.xhtml" counts as a successful broker registration, and
