@@ -29,6 +29,7 @@ Partial Class FormPCT2
     End Function
 
     Public Function OpenPCT(ByRef parent As Form, ByVal showPCList As Boolean, ByVal showSeedTab As Boolean, ByVal showSuppressTab As Boolean) As Boolean
+        cancel = True
         SetInformationCaptions()    ' Set words on tabs
         ' All three pages are looked up before any removal. Removing a page shifts the indices of
         ' the pages after it.
@@ -211,7 +212,9 @@ Partial Class FormPCT2
                     ' with Kill. The dialog's own prompt would ask twice.
                     SaveDialog.OverwritePrompt = False
                     SaveDialog.InitialDirectory = GetUserOutputPath()
-                    SaveDialog.ShowDialog(Me)
+                    If SaveDialog.ShowDialog(Me) <> DialogResult.OK Then
+                        Exit Sub
+                    End If
                     newMailFileName = SaveDialog.FileName
                 End Using
                 SaveUserOutputPath(StripFileName(newMailFileName))
@@ -235,6 +238,8 @@ Partial Class FormPCT2
                 Me.Close()
             End If
         Catch ex As Exception
+            LogIt(ex.Message, 2, False)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "iAddress™")
         Finally
             ' Runs on every exit path, including the early exit after declining the overwrite and
             ' after Close.
@@ -599,11 +604,11 @@ Partial Class FormPCT2
             Dim i As Integer
             For i = target.Items.Count - 1 To 0 Step -1
                 ' Existing entries read "Field IN choice", so a prefix match finds a field that
-                ' already has a filter. The match also hits longer names: picking "Zip" is refused
+                ' already has a filter. The prefix includes " IN ", so picking "Zip" is not refused
                 ' when "Zip4 IN ..." exists. Option Compare Text makes the comparison
                 ' case-insensitive.
-                If target.Items.Item(i).ToString.Length >= Len(Source.Items.Item(Source.SelectedIndex)) _
-                    AndAlso target.Items.Item(i).ToString.Substring(0, Len(Source.Items.Item(Source.SelectedIndex))) = Source.Items.Item(Source.SelectedIndex).ToString Then
+                If target.Items.Item(i).ToString.Length >= Len(Source.Items.Item(Source.SelectedIndex).ToString & " IN ") _
+                    AndAlso target.Items.Item(i).ToString.Substring(0, Len(Source.Items.Item(Source.SelectedIndex).ToString & " IN ")) = Source.Items.Item(Source.SelectedIndex).ToString & " IN " Then
                     MsgBox(Lt("Field already being filtered.") + Environment.NewLine + _
                        Lt("Update or Remove the existing filter criterias"), MsgBoxStyle.OkOnly, "iAddress™")
                     Exit Sub
