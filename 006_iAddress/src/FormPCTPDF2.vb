@@ -161,14 +161,13 @@ ErrorHandler:
         If File.Exists(PDFFile) Then
 
             ' Style 52 is Yes/No with an exclamation icon, and 7 is No. No abandons the run; Yes
-            ' deletes the existing file here.
+            ' lets the existing file be deleted once the other checks pass.
             If 7 = MsgBox(Lt("PDF file already exists (" & PDFFile & ")") & ". Do you want to overwrite the file?", 52, Lt("OVERWRITE?")) Then
 
                 GoTo ExitFunction
 
             Else
-                'continue, delete file
-                Kill(PDFFile)
+                'continue, file is deleted after the checks below
 
             End If
 
@@ -216,6 +215,8 @@ ErrorHandler:
         End If
 
 
+        If File.Exists(PDFFile) Then Kill(PDFFile)
+
         ' The parenthesised arguments are passed as copies, so the call cannot write back into the
         ' controls. An empty template string means no background.
         sErr = modDraw2DDataMatrix.PrintPCTFileToPDFFile(PDFFile,
@@ -250,7 +251,7 @@ FileNameGoesHere:
         With ShowOpen
             .Title = Lt("Generate PDF File")
             .FileName = AddDirSep(GetUserOutputPath()) & "PostalCodeTargeting.pdf"
-            .Filter = "PDF File (*.PDF)|*.pdf|"
+            .Filter = "PDF File (*.PDF)|*.pdf"
             .FilterIndex = 1
         End With
 
@@ -274,7 +275,8 @@ FileNameGoesHere:
         If File.Exists(filename) Then
             ' Style 51 is Yes/No/Cancel with an exclamation icon. 7 is No, which reopens the save
             ' dialog for another name.
-            If 7 = MsgBox(Lt("The file selected already exists, overwrite?"), CType(51, Microsoft.VisualBasic.MsgBoxStyle), Lt("OVERWRITE?")) Then
+            i = MsgBox(Lt("The file selected already exists, overwrite?"), CType(51, Microsoft.VisualBasic.MsgBoxStyle), Lt("OVERWRITE?"))
+            If 7 = i Then
 
                 GoTo FileNameGoesHere
             Else
