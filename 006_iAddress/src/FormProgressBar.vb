@@ -7,6 +7,7 @@ Friend Class FormProgressBar
     Inherits System.Windows.Forms.Form
 
     Dim CalledFromForm As String
+    Dim closingFromCode As Boolean
     ''' <summary>
     ''' Reset to False on each load and set only by Cancel; callers poll it.
     ''' </summary>
@@ -41,7 +42,9 @@ Friend Class FormProgressBar
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0
         CalledFromForm = ""
+        closingFromCode = True
         Me.Close()
+        closingFromCode = False
     End Sub
 
     Public Sub SetValue(ByRef value As Short)
@@ -76,9 +79,9 @@ Friend Class FormProgressBar
     Private Sub FormProgressBar_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
-        ' Any close reported as UserClosing is cancelled, so the window's close box does nothing;
-        ' closes for other reasons proceed.
-        If UnloadMode = System.Windows.Forms.CloseReason.UserClosing Then
+        ' A close reported as UserClosing is cancelled unless it comes from unloadForm, so the
+        ' window's close box does nothing; closes for other reasons proceed.
+        If UnloadMode = System.Windows.Forms.CloseReason.UserClosing AndAlso Not closingFromCode Then
             Cancel = True
         End If
         eventArgs.Cancel = Cancel
