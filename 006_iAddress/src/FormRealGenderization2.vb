@@ -35,6 +35,8 @@ Friend Class FormRealGenderization2
 	''' </summary>
 	Private Sub FormRealGenderization2_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         Dim i As Integer
+        Dim savedColumn As String = Me.cmbColumn.Text
+        Dim savedUpdateCol As String = Me.txtUpdateCol.Text
         cmbColumn.Items.Clear()
 
         'for genderization language options, we use '[USER_]LANG' indicator and don't care about mode, so the following is only aesthetic
@@ -80,9 +82,14 @@ Friend Class FormRealGenderization2
             End If
 		Next 
 
-        ' The update column is set again because the selection may have changed while the list was
-        ' rebuilt.
-        Me.txtUpdateCol.Text = Me.cmbColumn.Text & "_Prefix"
+        ' A column already chosen keeps its update-column name; otherwise the update column follows
+        ' the default selection.
+        If Not String.IsNullOrEmpty(savedColumn) Then
+            Me.cmbColumn.Text = savedColumn
+            Me.txtUpdateCol.Text = savedUpdateCol
+        Else
+            Me.txtUpdateCol.Text = Me.cmbColumn.Text & "_Prefix"
+        End If
 	End Sub
     Public Sub DoGenderization(ByVal colName As String, ByVal genderColName As String)
         Dim count As Integer
@@ -123,9 +130,9 @@ Friend Class FormRealGenderization2
                     End If
 
                     lastLoop = ""
-                    If (optLangIndicator.Checked And nd.DoesFieldExist("addlist", "USER_LANG")) Then
+                    If (optLangIndicator.Checked And ImpFile.DbTemp.DoesFieldExist("addlist", "USER_LANG")) Then
                         lastLoop = "USER_LANG"
-                    ElseIf nd.DoesFieldExist("addlist", "LANG") Then
+                    ElseIf ImpFile.DbTemp.DoesFieldExist("addlist", "LANG") Then
                         lastLoop = "LANG"
                     End If
                     count = 0
@@ -170,8 +177,8 @@ Friend Class FormRealGenderization2
                         ' behind, so only the database row advances. 0 and 1 advance only the
                         ' record. A database row is not advanced on a match, so repeated record
                         ' names all match it.
-                        While Not tds.EOF And Not DS.EOF
-                            compareResult = DupStrComp(nm.ToUpper, tnm.ToUpper)
+                        While Not tds.EOF
+                            If DS.EOF Then compareResult = 1 Else compareResult = DupStrComp(nm.ToUpper, tnm.ToUpper)
                             Select Case compareResult
                                 Case 0 'We have a match
                                     If optEnglish.Checked Then
