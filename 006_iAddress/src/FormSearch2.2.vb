@@ -115,6 +115,7 @@ Partial Class FormSearch2
 			' The list is re-enabled even when a load fails, so the user can pick again.
 			Cursor.Current = Cursors.Default
 			Me.lstCity.Enabled = True
+			Me.lblSearching.Visible = False
 			Application.DoEvents()
 		End Try
 
