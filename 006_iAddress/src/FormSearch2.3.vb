@@ -255,8 +255,9 @@ Partial Friend Class FormSearch2
             ResetGrid()
             While Not rs.EOF
                 showFlag = False
+                HighestSortValue = 0
                 ' With an empty filter every row is shown. The loop below still sets the score to
-                ' the length of the last non-article word, so the score stays 0 only when the name
+                ' the length of the longest non-article word, so the score stays 0 only when the name
                 ' is empty or only articles.
                 If filterText = "" Then
                     HighestSortValue = 0
@@ -275,7 +276,7 @@ Partial Friend Class FormSearch2
                     End If
                     If WordIsArticle(SubString) Then 'make sure it is not just an artical (a,an,the,)
                     ElseIf (InStr(filterText, SubString, CompareMethod.Text) > 0) Or Trim(filterText) = "" Then
-                        HighestSortValue = SubString.Length
+                        If SubString.Length > HighestSortValue Then HighestSortValue = SubString.Length
                         showFlag = True
                     End If
                 End While
@@ -340,9 +341,9 @@ Partial Friend Class FormSearch2
                             Type1 = Type1.Trim()
                             Station = FVSADODB(rs.Fields("StreetName"))
                             ' French street types go before the name, for example RUE PRINCIPALE.
-                            ' An empty StreetName throws on Substring, and the exception ends the
-                            ' whole load.
-                            If IsFrench(Type1) And (IsNumeric(Station.Substring(0, 1)) = False) Then
+                            ' An empty StreetName gives an empty first character, which is not
+                            ' numeric.
+                            If IsFrench(Type1) And (IsNumeric(Mid(Station, 1, 1)) = False) Then
                                 arrData(2) = Type1 & Space(1) & Trim(Station & Space(1) & FVSADODB(rs.Fields("StreetDirCode")))
                             Else
                                 arrData(2) = Station & Space(1) & Trim(Type1 & Space(1) & FVSADODB(rs.Fields("StreetDirCode")))
