@@ -114,9 +114,9 @@ Partial Friend Class FormSearch2
                             strStreetType = splitArray(9).Trim
                             strStreetDirection = splitArray(8)
                             ' A French street type goes before the name unless the name starts
-                            ' with a digit. An empty field 8 makes Substring throw, which ends the
-                            ' load through the Catch.
-                            If IsFrench(strStreetType) And Not IsNumeric(strStreetDirection.Substring(0, 1)) Then
+                            ' with a digit. An empty field 8 counts as not starting with a
+                            ' digit.
+                            If IsFrench(strStreetType) And Not IsNumeric(VB.Left(strStreetDirection, 1)) Then
                                 stringArray(2) = strStreetType & " " & (strStreetDirection & " " & splitArray(10)).Trim
                             Else
                                 stringArray(2) = strStreetDirection & " " & (strStreetType & " " & splitArray(10)).Trim
