@@ -46,10 +46,10 @@ Partial Friend Class FormSearch2
                     End If
                 End If
             End If
-            ' The button is re-enabled only when no exception occurs; the Finally block restores
-            ' only the cursor and fonts.
-            cmdLookupStreet.Enabled = True
+            ' The Finally block re-enables the button and restores the cursor and fonts, even
+            ' when an exception occurs.
         Finally
+            cmdLookupStreet.Enabled = True
             Cursor = Cursors.Default
             ChangeFonts(1)
         End Try
@@ -86,9 +86,9 @@ Partial Friend Class FormSearch2
                 ' rows match either way. For example, 24 Mod 2 = 0, so only '2' and '3' rows
                 ' qualify.
                 If GetAnyNumber(txtNumber.Text) Mod 2 = 0 Then
-                    Call LoadGrid("SELECT * FROM Common_Address WHERE ProvinceCode='" & GetProvinceSymbolFromCmb(cmbProvince) & "' and MunicipalityName = """ & SQLDoubleQuote(lstCity.SelectedItem.ToString) & """ and streetname = """ & SQLDoubleQuote(lstStreets.SelectedItem.ToString) & """ and StreetAddressFromNumber<=" & Val(Trim(txtNumber.Text)) & " and StreetAddressToNumber>=" & Val(Trim(txtNumber.Text)) & " and (StreetAddressSequence='2' or StreetAddressSequence='3') order by StreetName, StreetAddressFromNumber ", "")
+                    Call LoadGrid("SELECT * FROM Common_Address WHERE ProvinceCode='" & GetProvinceSymbolFromCmb(cmbProvince) & "' and MunicipalityName = """ & SQLDoubleQuote(municipality) & """ and streetname = """ & SQLDoubleQuote(lstStreets.SelectedItem.ToString) & """ and StreetAddressFromNumber<=" & Val(Trim(txtNumber.Text)) & " and StreetAddressToNumber>=" & Val(Trim(txtNumber.Text)) & " and (StreetAddressSequence='2' or StreetAddressSequence='3') order by StreetName, StreetAddressFromNumber ", "")
                 Else
-                    Call LoadGrid("SELECT * FROM Common_Address WHERE ProvinceCode='" & GetProvinceSymbolFromCmb(cmbProvince) & "' and MunicipalityName = """ & SQLDoubleQuote(lstCity.SelectedItem.ToString) & """ and streetname = """ & SQLDoubleQuote(lstStreets.SelectedItem.ToString) & """ and StreetAddressFromNumber<=" & Val(Trim(txtNumber.Text)) & " and StreetAddressToNumber>=" & Val(Trim(txtNumber.Text)) & " and (StreetAddressSequence='1' or StreetAddressSequence='3') order by StreetName, StreetAddressFromNumber ", "")
+                    Call LoadGrid("SELECT * FROM Common_Address WHERE ProvinceCode='" & GetProvinceSymbolFromCmb(cmbProvince) & "' and MunicipalityName = """ & SQLDoubleQuote(municipality) & """ and streetname = """ & SQLDoubleQuote(lstStreets.SelectedItem.ToString) & """ and StreetAddressFromNumber<=" & Val(Trim(txtNumber.Text)) & " and StreetAddressToNumber>=" & Val(Trim(txtNumber.Text)) & " and (StreetAddressSequence='1' or StreetAddressSequence='3') order by StreetName, StreetAddressFromNumber ", "")
                 End If
             End If
         Else
@@ -247,9 +247,9 @@ Partial Friend Class FormSearch2
             idx = 0
         End If
         For i As Integer = idx To lstStreets.Items.Count - 1
-            ' Under Option Compare Text, Like ignores case. Any ?, # or [ in the search text acts
-            ' as a wildcard, not a literal.
-            If lstStreets.Items.Item(i).ToString Like "*" & Me.txtStreetSearch.Text.Trim.ToUpper & "*" Then
+            ' Under Option Compare Text, Like ignores case. Any ? or # in the search text acts as a
+            ' wildcard, while [ is matched literally.
+            If lstStreets.Items.Item(i).ToString Like "*" & Replace(Me.txtStreetSearch.Text.Trim.ToUpper, "[", "[[]") & "*" Then
                 lstStreets.SetSelected(i, True)
                 Exit Sub
             End If
@@ -259,7 +259,7 @@ Partial Friend Class FormSearch2
         ' unchanged.
         idx = lstStreets.SelectedIndex
         For i As Integer = 0 To idx
-            If lstStreets.Items.Item(i).ToString Like "*" & Me.txtStreetSearch.Text.Trim.ToUpper & "*" Then
+            If lstStreets.Items.Item(i).ToString Like "*" & Replace(Me.txtStreetSearch.Text.Trim.ToUpper, "[", "[[]") & "*" Then
                 lstStreets.SetSelected(i, True)
                 Exit Sub
             End If
