@@ -124,7 +124,7 @@ Partial Friend Class FormSearch2
                 validValue = "U"
 
             ElseIf upsResult.Substring(0, 1) = "C" Or upsResult.Substring(0, 1) = "V" Then
-                If PostalMatch Or editMode Then
+                If PostalMatch Then
                     txtStatus.Text = "Correct"
                     ' Additional logic for valid or corrected addresses
                     If upsResult.Substring(0, 1) = "V" Then
