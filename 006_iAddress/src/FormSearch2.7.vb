@@ -470,9 +470,9 @@ Partial Friend Class FormSearch2
         Next i
         ' did not find an exact match beginning with the selected character, now try any ocurrence
         For i = 0 To (lstStreets.Items.Count - 1)
-            ' The search text becomes part of a Like pattern, so *, ?, # and [ typed by the user
-            ' act as wildcards; Option Compare Text makes the match ignore case.
-            If lstStreets.Items.Item(i).ToString Like "*" & txtStreetSearch.Text.Trim.ToUpper & "*" Then
+            ' The search text becomes part of a Like pattern, so *, ? and # typed by the user
+            ' act as wildcards while [ is matched literally; Option Compare Text makes the match ignore case.
+            If lstStreets.Items.Item(i).ToString Like "*" & Replace(txtStreetSearch.Text.Trim.ToUpper, "[", "[[]") & "*" Then
                 lstStreets.SetSelected(i, True)
                 Exit Sub
             End If
