@@ -132,6 +132,8 @@ Partial Friend Class FormSearch2
             ' If the FSA-filtered query finds nothing, the streets are fetched again by city and
             ' province only.
             If DBADO.RecordCount(rs, ImpFile.DbTemp) = 0 Then
+                rs.Close()
+                rs = Nothing
                 rs = PostalDB.OpenRecordSet("SELECT StreetName, MunicipalityName From Common_Address where MunicipalityName = """ & sCityName.Replace("""", """""") & """ and ProvinceCode='" & GetProvinceSymbolFromCmb(cmbProvince) & "' GROUP BY StreetName, MunicipalityName ORDER BY StreetName")
             End If
 
