@@ -31,7 +31,7 @@ Partial Class FormSelectAddress2
 			Call DBScroll_Change(0)
 
 			' The loop ends only once the name is neither blank nor the new-template placeholder;
-			' answering Yes to the overwrite prompt blanks the name and asks again.
+			' answering No to the overwrite prompt blanks the name and asks again.
 			Do While String.IsNullOrWhiteSpace(templateName) OrElse templateName = Template.STR_NEW_TEMPLATE
 
 				Using inputBox As New FormInputBox
@@ -45,7 +45,7 @@ Partial Class FormSelectAddress2
 				' Check for an existing template file
 				Dim template2 As New Template
 				If template2.SetTemplateByTemplateName(templateName, String.Empty, Template.TemplateType.AddressMapping) Then
-					If (MsgBox(Lt("Are you sure you want to update this template '" & AddDirSep(modSettings.GetTemplatePath()) & templateName & ".tpl'? "), vbYesNo + vbQuestion, "iAddress™") = vbYes) Then
+					If (MsgBox(Lt("Are you sure you want to update this template '" & AddDirSep(modSettings.GetTemplatePath()) & templateName & ".tpl'? "), vbYesNo + vbQuestion, "iAddress™") = vbNo) Then
 						'Go back and ask the user to rename the file.
 						templateName = String.Empty
 					Else
@@ -221,7 +221,7 @@ Partial Class FormSelectAddress2
 				txtJobName.Text = m_sConnect.Substring(4, m_sConnect.Length - 5)
 			ElseIf m_sConnect.StartsWith("ODBC") Then
 				If (m_sConnect.IndexOf("=") <> -1) Then
-					txtJobName.Text = m_sConnect.Substring(m_sConnect.IndexOf("="))
+					txtJobName.Text = m_sConnect.Substring(m_sConnect.IndexOf("=") + 1)
 				Else
 					txtJobName.Text = m_sConnect.Substring(4)
 				End If
@@ -506,7 +506,7 @@ Partial Class FormSelectAddress2
 		If newScrollValue > 0 Then
 			' This will only be relevant when they are merged fields.
 			For counter = 0 To 27
-				If LstOptions(counter).Text.Contains(",") And Not entriesMerged(counter) Is Nothing Then
+				If LstOptions(counter).Text.Contains(",") And Not String.IsNullOrWhiteSpace(entriesMerged(counter)) Then
 					' split a string into its different fields
 					strarray = Split(entriesMerged(counter), ",")
 
