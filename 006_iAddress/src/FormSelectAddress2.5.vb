@@ -127,7 +127,8 @@ Partial Friend Class FormSelectAddress2
             'we can still get the original text in the add1, add2, city, prov, pc, lang, country fields.            
             Dim s As String
             ' Every input column name, each followed by "|"; items "A" and "B" give "A|B|". The
-            ' text is appended to whatever fileOptions already holds.
+            ' text is rebuilt on each OK press.
+            fileOptions.allInputFieldsPiped = ""
             For Each s In LstOptions(0).Items
                 fileOptions.allInputFieldsPiped &= s & "|"
             Next
@@ -280,6 +281,7 @@ Partial Friend Class FormSelectAddress2
 
             End If
         Catch ex As Exception
+            Me.Enabled = True
             GenericException(ex, Le("IADD:2041"), "")
 
         Finally
