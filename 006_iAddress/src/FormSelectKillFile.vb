@@ -30,7 +30,7 @@ Friend Class FormSelectKillFile
             If lstFiles.GetSelected(i) Then
                 ' List positions are mapped back to merge numbers because removed files are left
                 ' out of the list.
-                killFile(j) = ImpFile.mergedFiles.GetMergeNumberFromListPosition(i)
+                killFile(j) = ImpFile.mergedFiles.getList.ElementAt(i).MergeId
 
                 j = j + 1
             End If
@@ -52,11 +52,11 @@ Friend Class FormSelectKillFile
 		
 		If IsAllocated(killFile) Then
 			Dim i As Integer
-            For i = 0 To killFile.Length - 1
-                ' Each stored value minus one is used as a list index, and values past the end are
-                ' ignored.
-                If lstFiles.Items.Count > (killFile(i) - 1) Then
-                    lstFiles.SetSelected(killFile(i) - 1, True)
+            For i = 0 To lstFiles.Items.Count - 1
+                ' Each list position is mapped to its merge number, and the item is selected when
+                ' that number was stored.
+                If Array.IndexOf(killFile, ImpFile.mergedFiles.getList.ElementAt(i).MergeId) >= 0 Then
+                    lstFiles.SetSelected(i, True)
                 End If
             Next i
 		End If
