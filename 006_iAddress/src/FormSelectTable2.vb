@@ -7,6 +7,7 @@ Option Explicit On
 ''' </summary>
 Friend Class FormSelectTable2
 	Inherits System.Windows.Forms.Form
+  Private mPopupMenu As System.Windows.Forms.ContextMenuStrip
   Private Sub CmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdcancel.Click
 
     ' "NOTSELECTED" is how the caller learns that the dialog was cancelled.
@@ -80,7 +81,11 @@ Friend Class FormSelectTable2
               ' QuoteIdentifier uses the driver's own quote characters, so names with spaces or
               ' keywords still count.
               cmd.CommandText = "SELECT COUNT(*) as TRows FROM " & qb.QuoteIdentifier(strTableName, cnt)
-              rc = cmd.ExecuteScalar.ToString
+              Try
+                rc = cmd.ExecuteScalar.ToString
+              Catch exCount As Exception
+                GoTo NextOne
+              End Try
 
               Dim lvi As New ListViewItem
               If Len(strTableName) < 50 Or tbx = "" Then
@@ -194,8 +199,8 @@ NextOne:
       INDICATORS(False, False, False, "-1", -1)
     End Try
 
-    ' Decides on tblCount, not on the number of listed items.
-    If tblCount = 1 Then
+    ' Decides on tblCount, and takes the table only when it was actually listed.
+    If tblCount = 1 AndAlso lstTables.Items.Count = 1 Then
       globalTableNameVariable = lstTables.Items(0).SubItems(0).Text
 
     Else
@@ -231,7 +236,9 @@ NextOne:
   Private Sub Lsttables_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstTables.MouseUp
     ' The menu is offered only when a row is selected.
     If eventArgs.Button = System.Windows.Forms.MouseButtons.Right And Me.lstTables.SelectedItems.Count <> 0 Then
+      If mPopupMenu IsNot Nothing Then mPopupMenu.Dispose()
       Dim fm As New System.Windows.Forms.ContextMenuStrip
+      mPopupMenu = fm
       Dim mi As System.Windows.Forms.ToolStripMenuItem
 
       mi = DirectCast(fm.Items.Add("Select"), System.Windows.Forms.ToolStripMenuItem)
@@ -304,5 +311,12 @@ NextOne:
 
   Private Sub FormSelectTable2_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
     UpdateCaptions(Me)
+  End Sub
+
+  Private Sub FormSelectTable2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    If mPopupMenu IsNot Nothing Then
+      mPopupMenu.Dispose()
+      mPopupMenu = Nothing
+    End If
   End Sub
 End Class
