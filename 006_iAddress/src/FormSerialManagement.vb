@@ -131,7 +131,7 @@ Public Class FormSerialManagement
         cmdLockAutomationAccount.Enabled = False
         If 0 <> dgvSerials.SelectedRows.Count Then
             ' Option Compare Text makes this comparison case-insensitive anyway.
-            cmdLockAutomationAccount.Enabled = ("AUTOMATION" = dgvSerials.SelectedRows(0).Cells(1).Value.ToString.ToUpper)
+            cmdLockAutomationAccount.Enabled = (Lt("AUTOMATION") = dgvSerials.SelectedRows(0).Cells(1).Value.ToString.ToUpper)
         End If
     End Sub
 
@@ -140,7 +140,7 @@ Public Class FormSerialManagement
 
         ' The status is checked again here because the selection may have changed since the button
         ' was enabled.
-        If "AUTOMATION" <> dgvSerials.SelectedRows(0).Cells(1).Value.ToString.ToUpper Then Return
+        If Lt("AUTOMATION") <> dgvSerials.SelectedRows(0).Cells(1).Value.ToString.ToUpper Then Return
 
         If DialogResult.Yes = MessageBox.Show(Lt("Locking this account will tie it to this machine.") & Environment.NewLine & Lt("It will only be valid on this machine for running automation jobs.") & Environment.NewLine & Lt("Are you sure you want to proceed?"), Lt("Locking Automation User"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) Then
             Dim sReply As String
