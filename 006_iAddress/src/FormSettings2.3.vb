@@ -178,10 +178,10 @@ Partial Friend Class FormSettings2
 
         '######## Enterprise Options / Sort Options
 
-        If Trim(txtCANumOfStars.Text) <> "" And IsNumeric(txtCANumOfStars.Text) AndAlso CShort(txtCANumOfStars.Text) >= 2 Then
+        If Trim(txtCANumOfStars.Text) <> "" And IsNumeric(txtCANumOfStars.Text) AndAlso CDbl(txtCANumOfStars.Text) >= 2 Then
             ' The lower bound is checked in the outer condition and the upper bound here, so the
             ' field is reset to 2 or to 5 to match the rule that failed.
-            If CShort(txtCANumOfStars.Text) > 5 Then
+            If CDbl(txtCANumOfStars.Text) > 5 Then
                 MsgBox(Lt("There is a 5 star maximum for the OEL."), MsgBoxStyle.OkOnly, "iAddress™")
                 ' The integer is converted to the text "5"; the user must save again for it to be
                 ' stored.
@@ -433,16 +433,16 @@ Partial Friend Class FormSettings2
                 txtMonotainerMaxHeight.Focus()
                 Return False
             End If
-            ' Only the in-province minimum is compared with the maximum here.
-            If CShort(txtMonotainerMinHeightInProv.Text) > CShort(txtMonotainerMaxHeight.Text) Then
+            ' Both minimums are compared with the maximum here.
+            If CShort(txtMonotainerMinHeightInProv.Text) > CShort(txtMonotainerMaxHeight.Text) Or CShort(txtMonotainerMinHeightOutProv.Text) > CShort(txtMonotainerMaxHeight.Text) Then
                 MsgBox(Lt("The maximum height of a monotainer can not be less than the minimum"), MsgBoxStyle.OkOnly, "iAddress™")
                 txtMonotainerMaxHeight.Text = txtMonotainerMinHeightInProv.Text
                 txtMonotainerMaxHeight.Focus()
                 Return False
             End If
 
-            ' An invalid day count only shows a message. ok stays True, the save goes on, and
-            ' neither delete setting is written, so the earlier values remain.
+            ' An invalid day count shows a message and the save reports failure; neither delete
+            ' setting is written, so the earlier values remain.
             If chkAutoSaveDelete.CheckState = CheckState.Checked Then
                 If txtDays.Text <> "" And IsNumeric(txtDays.Text) Then
                     Dim numDays As Short
@@ -453,6 +453,8 @@ Partial Friend Class FormSettings2
                     SetAutoSaveDeleteNumberDays(CStr(numDays))
                 Else
                     MsgBox(Lt("Number of days entered is invalid"), MsgBoxStyle.OkOnly, "iAddress™")
+                    txtDays.Focus()
+                    Return False
                 End If
             Else
                 SetDeleteAutoSave("False")
