@@ -17,11 +17,11 @@ Public Class FormSimpleSelect
         End If
 
         'Show the dialog and wait for it to be closed.
-        Me.ShowDialog()
+        Dim result As DialogResult = Me.ShowDialog()
 
         'Test for Cancel happen, else get the selected item
         Dim selectedItem As Object
-        If Me.cmbItemSelect.SelectedIndex > -1 Then
+        If result = DialogResult.OK AndAlso Me.cmbItemSelect.SelectedIndex > -1 Then
             ' Combo order matches itemList, so this returns the caller's object, not its display
             ' string.
             selectedItem = itemList(Me.cmbItemSelect.SelectedIndex)
@@ -40,6 +40,7 @@ Public Class FormSimpleSelect
     End Sub
 
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
+        Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 End Class
