@@ -184,7 +184,7 @@ Friend Class FormSplitDatabase2
     End Sub
     Private Sub ChkUncoded_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkUncoded.CheckStateChanged
 
-        ' Asking for unsorted records frees both country boxes. Clearing it locks only the current
+        ' Asking for unsorted records frees both country boxes. Clearing it locks and clears only the current
         ' database's country again and leaves the other box as it was.
         If chkUncoded.CheckState = System.Windows.Forms.CheckState.Checked Then
             Me.chkCAN.Enabled = True
@@ -193,8 +193,10 @@ Friend Class FormSplitDatabase2
             'disable canada or USA db from being selected if already set for that db
             If ImpFile.currentCountryMode = "CA_DB" Then
                 Me.chkCAN.Enabled = False
+                Me.chkCAN.CheckState = System.Windows.Forms.CheckState.Unchecked
             ElseIf ImpFile.currentCountryMode = "US_DB" Then
                 Me.chkUSA.Enabled = False
+                Me.chkUSA.CheckState = System.Windows.Forms.CheckState.Unchecked
             End If
         End If
     End Sub
