@@ -322,9 +322,15 @@ Friend Class FormStartupScreen2
 
 
         ' Each name column is sized to the width of its longest name in the list's font.
-        lstRecentJobs.Columns(0).Width = Convert.ToInt32(lstRecentJobs.CreateGraphics.MeasureString(maxLengthAll, lstRecentJobs.Font).Width)
-        lstLocalJobs.Columns(0).Width = Convert.ToInt32(lstLocalJobs.CreateGraphics.MeasureString(maxLengthLocal, lstLocalJobs.Font).Width)
-        lstRemoteJobs.Columns(0).Width = Convert.ToInt32(lstRemoteJobs.CreateGraphics.MeasureString(maxLengthRemote, lstRemoteJobs.Font).Width)
+        Using g As Graphics = lstRecentJobs.CreateGraphics()
+            lstRecentJobs.Columns(0).Width = Convert.ToInt32(g.MeasureString(maxLengthAll, lstRecentJobs.Font).Width)
+        End Using
+        Using g As Graphics = lstLocalJobs.CreateGraphics()
+            lstLocalJobs.Columns(0).Width = Convert.ToInt32(g.MeasureString(maxLengthLocal, lstLocalJobs.Font).Width)
+        End Using
+        Using g As Graphics = lstRemoteJobs.CreateGraphics()
+            lstRemoteJobs.Columns(0).Width = Convert.ToInt32(g.MeasureString(maxLengthRemote, lstRemoteJobs.Font).Width)
+        End Using
     End Sub
     Private Function WLStateDescriptions() As String
         Return "Duplicates"
