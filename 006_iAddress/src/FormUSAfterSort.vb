@@ -104,8 +104,8 @@ Friend Class FormUSAfterSort
 	''' </summary>
 	Private Function CheckText(inputText As String) As String
 		If String.IsNullOrWhiteSpace(inputText) Then inputText = "0"
-		If GetAnyShort(inputText) > 99 Then inputText = "99"
 		If GetAnyShort(inputText) < 0 Then inputText = Math.Abs(GetAnyShort(inputText)).ToString
+		If GetAnyShort(inputText) > 99 Then inputText = "99"
 		Return inputText
 	End Function
 
