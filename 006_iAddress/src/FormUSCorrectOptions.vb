@@ -106,7 +106,7 @@ Friend Class FormUSCorrectOptions
             strSaveString = "TwoLine"
             Call SaveUSCorrectionOption(strSaveString, 1)
             ImpFile.USCorrectionOptions.Force_one_line = False
-            ImpFile.USCorrectionOptions.Two_line_output = False
+            ImpFile.USCorrectionOptions.Two_line_output = True
         End If
 
         SetMainCaption("Correction Options Set")
