@@ -34,7 +34,7 @@ Friend Class FormGetFixedLength
 
     Private Sub CmdContinue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdContinue.Click
         'Check it it is a number, and if not then
-        If Not IsNumeric(txtlinenumber.Text) Then
+        If Not IsNumeric(txtlinenumber.Text) OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) > Short.MaxValue OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) < Short.MinValue Then
             MsgBox(Lt("Line number must be an integer"), MsgBoxStyle.Critical, Lt("Input Error"))
             'redisplay.
             Exit Sub
