@@ -14,7 +14,7 @@ Friend Class FormGetFixedLength
 
     End Function
     Private Sub CmdContinue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdContinue.Click
-        If Not IsNumeric(txtlinenumber.Text) Then
+        If Not IsNumeric(txtlinenumber.Text) OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) > Short.MaxValue OrElse System.Math.Round(CDbl(txtlinenumber.Text), 0) < Short.MinValue Then
             MsgBox(Lt("Line number must be an integer"), MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, Lt("Input Error"))
             Exit Sub
         End If
