@@ -160,9 +160,11 @@ Module modSettings
         End If
     End Function
     Function GetNewsletterPath() As String
-        GetNewsletterPath = AddDirSep(AddDirSep(gReg.ReadRegistryKey(IADDRESS_APP, path64, "", True)) & "newsletter")
+        GetNewsletterPath = gReg.ReadRegistryKey(IADDRESS_APP, path64, "", True)
         If GetNewsletterPath = "" Then
             GetNewsletterPath = AddDirSep(AddDirSep(My.Application.Info.DirectoryPath) & Le("newsletter"))
+        Else
+            GetNewsletterPath = AddDirSep(AddDirSep(GetNewsletterPath) & "newsletter")
         End If
     End Function
     Function GetPrintingVerticalSpacing() As Double
