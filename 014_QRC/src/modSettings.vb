@@ -235,9 +235,11 @@ Module modSettings
 
     Public Function GetNewsletterPath() As String
         'Returns the path to the directory containing the application newsletter .
-        GetNewsletterPath = AddDirSep(AddDirSep(gReg.ReadRegistryKey(IADDRESS_APP, path64, "", True)) & "newsletter")
+        GetNewsletterPath = gReg.ReadRegistryKey(IADDRESS_APP, path64, "", True)
         If GetNewsletterPath = "" Then
             GetNewsletterPath = AddDirSep(AddDirSep(My.Application.Info.DirectoryPath) & Le("newsletter"))
+        Else
+            GetNewsletterPath = AddDirSep(AddDirSep(GetNewsletterPath) & "newsletter")
         End If
     End Function
 
