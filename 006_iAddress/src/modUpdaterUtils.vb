@@ -90,6 +90,9 @@ Module modUpdaterUtils
                           currentFileVersion & _
                           ", False) = true")
                 Return modUpdaterUtils.FileComparison.fcNewer
+            ElseIf CompareVersion(strDownloadFileVersion, currentFileVersion) Then
+                D.FileLog(C.DOWNLOAD_APP_LOG, "fcOlder: installed version " & currentFileVersion & " > server version " & strDownloadFileVersion)
+                Return modUpdaterUtils.FileComparison.fcOlder
             End If
 
         End If
