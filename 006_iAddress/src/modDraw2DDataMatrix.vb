@@ -147,7 +147,7 @@ Module modDraw2DDataMatrix
     Private Sub PrintEndHandler(sender As Object, args As PrintEventArgs)
 		GetFormProgressBar.SetCaption(Lt("Complete"))
         Threading.Thread.Sleep(1000)
-        GetFormProgressBar.Close()
+        GetFormProgressBar.unloadForm()
     End Sub
 	''' <param name="size">Physically a 2.25 inch data matrix is 21 by 87.5 mils (26 by 26). Since this is a square
 	''' code all we need to do is set one side in my
