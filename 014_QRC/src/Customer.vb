@@ -295,16 +295,16 @@ Public Class Customer
         ' reloads everything else from the local cache by id. Without an id, the full address
         ' block is written. Mailer ID and permit appear in their "a-b" ToString form.
         If String.IsNullOrWhiteSpace(WLCustomerID) Then
-            cust &= Environment.NewLine & "<" & objectName & "_COMPANYNAME>" & CustomerName & "</" & objectName & "_COMPANYNAME>"
-            cust &= Environment.NewLine & "<" & objectName & "_CONTACTNAME>" & ContactName & "</" & objectName & "_CONTACTNAME>"
-            cust &= Environment.NewLine & "<" & objectName & "_ADDRESS>" & Address & "</" & objectName & "_ADDRESS>"
-            cust &= Environment.NewLine & "<" & objectName & "_CITY>" & City & "</" & objectName & "_CITY>"
-            cust &= Environment.NewLine & "<" & objectName & "_STATEPROVINCE>" & ProvState & "</" & objectName & "_STATEPROVINCE>"
-            cust &= Environment.NewLine & "<" & objectName & "_ZIPPOSTAL>" & PCZip & "</" & objectName & "_ZIPPOSTAL>"
-            cust &= Environment.NewLine & "<" & objectName & "_COUNTRY>" & Country & "</" & objectName & "_COUNTRY>"
-            cust &= Environment.NewLine & "<" & objectName & "_EMAIL>" & Email & "</" & objectName & "_EMAIL>"
-            cust &= Environment.NewLine & "<" & objectName & "_TELEPHONE>" & Telephone & "</" & objectName & "_TELEPHONE>"
-            cust &= Environment.NewLine & "<" & objectName & "_PAFID>" & USPAFID & "</" & objectName & "_PAFID>"
+            cust &= Environment.NewLine & "<" & objectName & "_COMPANYNAME>" & URLEncode(CustomerName) & "</" & objectName & "_COMPANYNAME>"
+            cust &= Environment.NewLine & "<" & objectName & "_CONTACTNAME>" & URLEncode(ContactName) & "</" & objectName & "_CONTACTNAME>"
+            cust &= Environment.NewLine & "<" & objectName & "_ADDRESS>" & URLEncode(Address) & "</" & objectName & "_ADDRESS>"
+            cust &= Environment.NewLine & "<" & objectName & "_CITY>" & URLEncode(City) & "</" & objectName & "_CITY>"
+            cust &= Environment.NewLine & "<" & objectName & "_STATEPROVINCE>" & URLEncode(ProvState) & "</" & objectName & "_STATEPROVINCE>"
+            cust &= Environment.NewLine & "<" & objectName & "_ZIPPOSTAL>" & URLEncode(PCZip) & "</" & objectName & "_ZIPPOSTAL>"
+            cust &= Environment.NewLine & "<" & objectName & "_COUNTRY>" & URLEncode(Country) & "</" & objectName & "_COUNTRY>"
+            cust &= Environment.NewLine & "<" & objectName & "_EMAIL>" & URLEncode(Email) & "</" & objectName & "_EMAIL>"
+            cust &= Environment.NewLine & "<" & objectName & "_TELEPHONE>" & URLEncode(Telephone) & "</" & objectName & "_TELEPHONE>"
+            cust &= Environment.NewLine & "<" & objectName & "_PAFID>" & URLEncode(USPAFID) & "</" & objectName & "_PAFID>"
         End If
         Return cust
     End Function
@@ -658,6 +658,7 @@ Public Class Customer
         City = jsonCustomer.city
         ProvState = jsonCustomer.prov
         PCZip = jsonCustomer.pc
+        Country = jsonCustomer.country
         Telephone = jsonCustomer.telephonenum
         TOUSID = jsonCustomer.tousid
         CpcExpireDate = jsonCustomer.cpcexpiredate
@@ -776,7 +777,7 @@ Public Class Customer
         ' The Idx is quoted with double quotes. Only the first matching row is used.
         command.CommandText = "select Value from Save where Idx=""" & SQLDoubleQuote(pIdx) & """"
         Using envRS As OleDbDataReader = command.ExecuteReader
-            If envRS.HasRows Then
+            If envRS.Read() Then
                 returnString = FVS(envRS, "Value")
             End If
         End Using
@@ -831,15 +832,15 @@ Public Class Customer
         Return jsc(0)
     End Function
     ''' <summary>
-    ''' Returns Nothing when the settings file is missing. It returns an empty array when both flags
-    ''' are False or the query fails.
+    ''' Returns an empty array when the settings file is missing, when both flags are False or when
+    ''' the query fails.
     ''' </summary>
     Private Shared Function GetCustomersList(softwareOwner As Boolean, customerOfCustomer As Boolean) As JSONCustomer()
         Dim sql As String
         Dim list As New List(Of JSONCustomer)
         Dim envDB As DBOLE = Nothing
         If (Not File.Exists(GetSettingsFile)) Then
-            Return Nothing
+            Return {}
         Else
             If softwareOwner And customerOfCustomer Then
                 sql = "SELECT * FROM wlcustomer ORDER BY customername"
@@ -1222,6 +1223,7 @@ Public Class Customer
                     End If
                 Next
             End Using
+            Return String.Empty
         Else
             Return result_post
         End If
@@ -1608,7 +1610,7 @@ Public Class Customer
             Return String.Empty
         Catch ex As Exception
             Dim ok As Boolean = GenericException(ex, Le("IADD:232"), ex.Message)
-            Return ex.Message
+            Return String.Empty
         End Try
     End Function
     ''' <summary>
