@@ -97,10 +97,10 @@ Friend Class CAGeocode
                         "<DBPATH>" & URLEncode(GetCAGeocodePath) & "</DBPATH>" & _
                         "<PC1>" & PC1 & "</PC1>" & _
                         "<PC2>" & pc2 & "</PC2>" & _
-                        "<LAT1>" & Lat1.ToString & "</LAT1>" & _
-                        "<LONG1>" & Long1.ToString & "</LONG1>" & _
-                        "<LAT2>" & Lat2.ToString & "</LAT2>" & _
-                        "<LONG2>" & Long2.ToString & "</LONG2>" & _
+                        "<LAT1>" & Lat1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LAT1>" & _
+                        "<LONG1>" & Long1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LONG1>" & _
+                        "<LAT2>" & Lat2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LAT2>" & _
+                        "<LONG2>" & Long2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</LONG2>" & _
                     "</CAPOCAD>"
     End Function
 #End Region
