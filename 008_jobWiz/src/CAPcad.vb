@@ -106,7 +106,7 @@ L0: ' An Error Has Popped !
         If (resultList.Length > 6) Then
             iAddStatus = resultList(6)
         Else
-            iAddStatus = resultList(6).Trim
+            pc = resultList(5).Trim
             Return True
         End If
         If (resultList.Length > 7) Then
