@@ -187,11 +187,10 @@ Public Class EFileOptions
 
         Dim i As Integer = 0
         Dim newcontent As ParcelContent
+        _PackageContent = New List(Of ParcelContent)
         Do
             newcontent = New ParcelContent
             If newcontent.fromXml(xml, CStr(i)) Then
-                ' Package contents are not cleared first. Entries beyond the last index found here
-                ' stay as they were.
                 SetPackageContent(newcontent, i)
             Else
                 Exit Do
