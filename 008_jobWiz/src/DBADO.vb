@@ -361,6 +361,7 @@ Public Class DBADO
                 r.MoveNext()
             End While
         Catch ex As Exception
+        Finally
             If r IsNot Nothing Then
                 r.Close()
             End If
@@ -377,6 +378,7 @@ Public Class DBADO
                 r.MoveNext()
             End While
         Catch ex As Exception
+        Finally
             If r IsNot Nothing Then
                 r.Close()
             End If
@@ -395,26 +397,38 @@ Public Class DBADO
             ' is made on this connection. There is no Catch, so a failure propagates after the
             ' recordset is closed.
             rsIndex = dbOld.Connection.OpenSchema(SchemaEnum.adSchemaIndexes, New Object() {Nothing, Nothing, Nothing, Nothing, sourceTable})
+            Dim indexColumns As New Dictionary(Of String, List(Of String))
+            Dim indexUnique As New Dictionary(Of String, Boolean)
+            Dim indexPrimary As New Dictionary(Of String, Boolean)
             While Not rsIndex.EOF
                 Dim indexName As String = rsIndex.Fields("INDEX_NAME").Value.ToString
                 Dim columnName As String = rsIndex.Fields("COLUMN_NAME").Value.ToString
                 Dim is_unique As Boolean = rsIndex.Fields("UNIQUE").Value
                 Dim primaryKey As Boolean = rsIndex.Fields("PRIMARY_KEY").Value
+                If Not indexColumns.ContainsKey(indexName) Then
+                    indexColumns.Add(indexName, New List(Of String))
+                    indexUnique.Add(indexName, is_unique)
+                    indexPrimary.Add(indexName, primaryKey)
+                End If
+                indexColumns(indexName).Add(columnName)
+                rsIndex.MoveNext()
+            End While
+            For Each indexName As String In indexColumns.Keys
+                Dim columnList As String = "[" + String.Join("], [", indexColumns(indexName)) + "]"
                 ' The primary key constraint is added without first checking whether one exists.
                 ' Other indexes are skipped when an index of the same name is already on the
                 ' target.
-                If primaryKey Then
-                    Me.Execute(String.Format("ALTER TABLE [{0}] ADD CONSTRAINT {1} PRIMARY KEY ([{2}])", targetTable, indexName, columnName))
+                If indexPrimary(indexName) Then
+                    Me.Execute(String.Format("ALTER TABLE [{0}] ADD CONSTRAINT {1} PRIMARY KEY ({2})", targetTable, indexName, columnList))
                 Else
                     If Not Me.DoesIndexExist(targetTable, indexName) Then
-                        Dim sql = "CREATE " + If(is_unique, "UNIQUE ", "") +
+                        Dim sql = "CREATE " + If(indexUnique(indexName), "UNIQUE ", "") +
                          "INDEX [" + indexName + "] " +
-                         "ON [" + targetTable + "] ([" + columnName + "])"
+                         "ON [" + targetTable + "] (" + columnList + ")"
                         Me.Execute(sql)
                     End If
                 End If
-                rsIndex.MoveNext()
-            End While
+            Next
         Finally
             If rsIndex IsNot Nothing Then
                 rsIndex.Close()
@@ -819,9 +833,10 @@ Public Class DBADO
     ''' </summary>
     Private Function getDSNConnectionString(dsnFile As String) As String
         Dim dsn As New Properties()
-        Dim reader As New StreamReader(dsnFile)
-        dsn.load(reader)
-        reader.Close()
+        Using reader As New StreamReader(dsnFile)
+            dsn.load(reader)
+            reader.Close()
+        End Using
         Return "DBQ=" + dsn.GetProperty("DBQ") + ";" +
         "DefaultDir=" + dsn.GetProperty("DefaultDir") + ";" +
         "DRIVER=" + dsn.GetProperty("DRIVER") + ";" +
@@ -1135,7 +1150,7 @@ Public Class DBADO
             Return 0
         End If
         ' The scan moves the cursor. Afterwards it returns to the first record and moves forward
-        ' by the position saved here.
+        ' to the 1-based position saved here.
         Dim r As Integer = MaximumInteger(rs.AbsolutePosition)
         rs.MoveFirst()
         While Not rs.EOF
@@ -1143,7 +1158,7 @@ Public Class DBADO
             rs.MoveNext()
         End While
         rs.MoveFirst()
-        If r > 0 Then rs.Move(r)
+        If r > 0 Then rs.Move(r - 1)
         s.Stop()
         D.FileLog(D.LOG_FILE_STOPWATCH, "Exit DBADO.RecordCount:" + s.Elapsed.ToString)
         Return rCount
