@@ -644,9 +644,10 @@ Public Class DBADO
 
     Private Function getDSNConnectionString(dsnFile As String) As String
         Dim p As New Properties
-        Dim sr As New StreamReader(dsnFile)
-        p.load(sr)
-        sr.Close()
+        Using sr As New StreamReader(dsnFile)
+            p.load(sr)
+            sr.Close()
+        End Using
         ' The keys are written in a fixed order, with Exclusive defaulting to "0". The result
         ' looks like "DBQ=..;DefaultDir=..;DRIVER=..;DriverId=..;Exclusive=0;FIL=..;".
         Return "DBQ=" & p.GetProperty("DBQ") & _
@@ -1335,12 +1336,12 @@ Public Class DBADO
             rs.MoveNext()
         End While
         ' The walk changes the current record, so the cursor is sent back to the first record and
-        ' then moved pos records forward from there.
+        ' then moved forward to record pos again.
         rs.MoveFirst()
 
         ' Reposition to the original record.
         If pos > 0 Then
-            rs.Move(pos)
+            rs.Move(pos - 1)
         End If
         Return count
     End Function
