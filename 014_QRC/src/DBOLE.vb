@@ -435,25 +435,36 @@ Public Class DBOLE
     Public Sub CopyIndexes(ByRef dbOld As DBOLE, tableName As String)
         ' Structure is read from dbOld and written to this connection. The Indexes schema returns
         ' one row per index column.
-        For Each row As DataRow In dbOld.connection.GetSchema("Indexes").Rows
-            If row("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) Then
+        Dim indexes As DataTable = dbOld.connection.GetSchema("Indexes")
+        Dim handled As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For Each row As DataRow In indexes.Rows
+            If row("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) AndAlso
+                handled.Add(row("INDEX_NAME").ToString()) Then
                 Dim primaryKey As Boolean = False
                 If row.Table.Columns.Contains("PRIMARY_KEY") AndAlso Not IsDBNull(row("PRIMARY_KEY")) Then
                     primaryKey = Convert.ToBoolean(row("PRIMARY_KEY"))
                 End If
-                ' Primary keys are added with no existence check, so an exception from Execute
-                ' reaches the caller. Non-key indexes are skipped when the name already exists on
-                ' this table.
+                ' Each index is handled once with all its columns. Primary keys are added with no
+                ' existence check, so an exception from Execute reaches the caller. Non-key indexes
+                ' are skipped when the name already exists on this table.
                 If primaryKey Then
-                    Execute(String.Format("ALTER TABLE [{0}] ADD CONSTRAINT {1} PRIMARY KEY ([{2}])", tableName, row("INDEX_NAME").ToString(), row("COLUMN_NAME").ToString()))
+                    Execute(String.Format("ALTER TABLE [{0}] ADD CONSTRAINT {1} PRIMARY KEY ({2})", tableName, row("INDEX_NAME").ToString(), IndexColumnList(indexes, tableName, row("INDEX_NAME").ToString())))
                 Else
                     If Not DoesIndexExist(tableName, row("INDEX_NAME").ToString()) Then
-                        CreateIndex(tableName, row("COLUMN_NAME").ToString(), row("INDEX_NAME").ToString(), modStandardUtils.GetAnyBoolean(row("UNIQUE").ToString()))
+                        CreateIndex(tableName, IndexColumnList(indexes, tableName, row("INDEX_NAME").ToString()), row("INDEX_NAME").ToString(), modStandardUtils.GetAnyBoolean(row("UNIQUE").ToString()))
                     End If
                 End If
             End If
         Next
     End Sub
+
+    Private Shared Function IndexColumnList(indexes As DataTable, tableName As String, indexName As String) As String
+        Dim cols As IEnumerable(Of DataRow) = indexes.Rows.Cast(Of DataRow)().Where(Function(r) r("TABLE_NAME").ToString().Equals(tableName, StringComparison.OrdinalIgnoreCase) AndAlso r("INDEX_NAME").ToString().Equals(indexName, StringComparison.OrdinalIgnoreCase))
+        If indexes.Columns.Contains("ORDINAL_POSITION") Then
+            cols = cols.OrderBy(Function(r) If(IsDBNull(r("ORDINAL_POSITION")), 0L, Convert.ToInt64(r("ORDINAL_POSITION"))))
+        End If
+        Return String.Join(", ", cols.Select(Function(r) "[" & r("COLUMN_NAME").ToString() & "]"))
+    End Function
 
     Public Function GetColumnType(tablename As String, ColumnName As String) As String
         Dim FieldData As Dictionary(Of String, ColumnData) = GetFieldData(tablename)
@@ -533,6 +544,12 @@ Public Class DBOLE
                     command.Parameters.Add("?", OleDbType.Boolean).Value = CBool(obj)
                 ElseIf TypeOf obj Is DateTime Then
                     command.Parameters.Add("?", OleDbType.Date).Value = CDate(obj)
+                ElseIf TypeOf obj Is Long Then
+                    command.Parameters.Add("?", OleDbType.BigInt).Value = CLng(obj)
+                ElseIf TypeOf obj Is Decimal Then
+                    command.Parameters.Add("?", OleDbType.Decimal).Value = CDec(obj)
+                ElseIf obj Is Nothing Then
+                    command.Parameters.Add("?", OleDbType.Variant).Value = DBNull.Value
                 Else
                     command.Parameters.Add("?", OleDbType.Binary).Value = obj
                 End If
