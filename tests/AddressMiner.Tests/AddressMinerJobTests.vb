@@ -56,6 +56,29 @@ Public Class AddressMinerJobTests
     End Sub
 
     <Fact>
+    Public Sub RunKeepsEveryLabelOfAFormFeedLabelFileLongerThanOneRead()
+        Dim folder As String = NewFolder()
+        Dim input As String = Path.Combine(folder, "labels.txt")
+        ' 500 labels of 43 characters: one of them crosses the end of the first 20480-character read.
+        File.WriteAllText(input, String.Concat(Enumerable.Repeat("Jim Beam" & vbCrLf & "77 Queen St" & vbCrLf & "Kingston ON K7L 3N6" & Chr(12), 500)))
+        Dim xml As String = "<adm><input_file>" & input & "</input_file><reject_file>" & Path.Combine(folder, "labels.rej") & "</reject_file>" &
+                            "<label_file>Y</label_file><label_type>2</label_type></adm>"
+
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, AddressOf PressDefaultButtons
+        answer.Start()
+        Dim result As String = New ADMMain().Run("mid(ret,2)", New Label, New ProgressBar, New Button, xml)
+        answer.Stop()
+
+        Assert.StartsWith("1", result)
+        Using db As New DBOLE(result.Substring(1), DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
+            Dim names As List(Of String) = db.GetDataTable("select F12 from addlist").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("F12"))).ToList()
+            Assert.Equal(500, names.Count)
+            Assert.All(names, Sub(n) Assert.Equal("Jim Beam", n))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FixUncorrectableFindsPostalCodeProvinceCityAndAddressLine()
         NewFolder()
         ' The city is cut from the field that holds the province; the address line is the first

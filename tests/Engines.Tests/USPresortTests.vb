@@ -135,4 +135,15 @@ Public Class USPresortTests
         Assert.Equal(3, lines.Count(Function(l) l.StartsWith("D1")))
     End Sub
 
+    ''' <summary>The sort's delivery statistics (delstats.txt, 21-byte records) load when the file ends in a part record.</summary>
+    <Fact>
+    Public Sub DeliveryStatisticsLoadTheWholeRecordsOfAFileEndingInAPartRecord()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "delstats" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        File.WriteAllBytes(Path.Combine(folder, "delstats.txt"), System.Text.Encoding.ASCII.GetBytes("12207C001").Concat(New Byte(22) {}).ToArray())
+        Dim stats As New DeliveryStatistics
+        Assert.True(stats.LoadDelStat(folder))
+        Assert.Equal("12207C001", stats.data.Single().carrierRoute)
+    End Sub
+
 End Class

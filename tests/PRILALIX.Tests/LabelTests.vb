@@ -61,6 +61,23 @@ Public Class LabelTests
     End Sub
 
     <Fact>
+    Public Sub SimpleMachineableContainerLabelsPrintOneLabelPerContainer()
+        Dim sortDetails As CASortDetails = NewSortedJob()
+        sortDetails.ContainerLabelFile = Path.Combine(Path.GetDirectoryName(sortDetails.PJFFile), "simple.pdf")
+        sortDetails.MachineableLabelsOnly = True
+        sortDetails.MachineableLabelsOnlyNumberOfContainers = 5
+
+        Assert.Equal("", New CANLCPRPT().DoCAReports(sortDetails.ToXml))
+
+        ' Four labels go on a letter page, so the second page holds the fifth container only.
+        Using doc As PdfDocument = PdfDocument.Open(sortDetails.ContainerLabelFile)
+            Assert.Equal(2, doc.NumberOfPages)
+            Dim text As String = doc.GetPage(2).Text.Replace(" ", "")
+            Assert.Equal(1, (text.Length - text.Replace("DestinationPlant", "").Length) \ "DestinationPlant".Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetMailTypeLabelsPutsFrenchFirstInQuebecAndWhiteTextForOversize()
         Dim sortDetails As New CASortDetails
         sortDetails.mailType = 11

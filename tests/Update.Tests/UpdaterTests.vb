@@ -89,6 +89,48 @@ Public Class UpdaterTests
     End Sub
 
     <Fact>
+    Public Sub SilentUpdateKeepsAnInstalledFileOfHigherVersionThoughTheDownloadIsDatedLater()
+        Dim root As String = NewRoot()
+        Dim src As String = Path.Combine(root, "tmp", "iAddressUpdate", "upd3")
+        Dim data As String = Path.Combine(root, "home", ".config", "iAddress", "data")
+        ' The installed file reports file version 1.0.61.0; the download is listed as 1.0.0.0.
+        Dim installed As String = Path.Combine(data, "engine.dll")
+        File.Copy(GetType(SqliteConnection).Assembly.Location, installed)
+        File.SetLastWriteTime(installed, #1/1/2020#)
+        WriteFile(Path.Combine(src, "engine.dll"), "downloaded", #1/1/2024#)
+        File.WriteAllText(Path.Combine(src, "datalist.tab"), "engine.dll" & vbTab & "$(DATA)" & vbTab & "1.0.0.0" & vbTab & "2030-01-01" & vbLf)
+
+        Dim log As String = RunUpdater(root, "/s /d upd3")
+
+        Assert.NotEqual("downloaded", File.ReadAllText(installed))
+        Assert.Contains("Kept (the installed file is newer): " & installed, log)
+    End Sub
+
+    <Fact>
+    Public Sub SilentUpdateReplacesADataFileWithoutVersionTableByOneWrittenLaterThatDay()
+        Dim root As String = NewRoot()
+        Dim src As String = Path.Combine(root, "tmp", "iAddressUpdate", "upd4")
+        Dim data As String = Path.Combine(root, "home", ".config", "iAddress", "data")
+        For Each folder As String In {src, data}
+            Directory.CreateDirectory(folder)
+            Dim fileName As String = Path.Combine(folder, "plain.mdb")
+            Using cn As New SqliteConnection("Data Source=" & fileName)
+                cn.Open()
+                Using cmd As New SqliteCommand("CREATE TABLE T (Name TEXT); INSERT INTO T VALUES ('" & Path.GetFileName(folder) & "')", cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Using
+        Next
+        File.SetLastWriteTime(Path.Combine(data, "plain.mdb"), #1/1/2024 8:00:00 AM#)
+        File.SetLastWriteTime(Path.Combine(src, "plain.mdb"), #1/1/2024 8:00:00 PM#)
+        File.WriteAllText(Path.Combine(src, "datalist.tab"), "plain.mdb" & vbTab & "$(DATA)" & vbLf)
+
+        Dim log As String = RunUpdater(root, "/s /d upd4")
+
+        Assert.Contains("Updated: " & Path.Combine(data, "plain.mdb"), log)
+    End Sub
+
+    <Fact>
     Public Sub SwitchesSilentMinimalRelaunchAndFolderAreRead()
         Dim root As String = NewRoot()
         Dim app As String = Path.Combine(root, "app")

@@ -41,6 +41,42 @@ Public Class AddressJobTests
     End Sub
 
     <Fact>
+    Public Sub PriorityDupesCancelledPrioritiesAreNotKept()
+        Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1")
+        ' The priorities' dialog: its first priority moved down, then Cancel; then the dupes' window closed.
+        Dim before As List(Of String) = Nothing
+        Dim priority As FormDupesPriority = Nothing
+        Dim stage As Integer = 0
+        Script = Function(f)
+                     If TypeOf f Is FormDupesPriority Then
+                         If stage = 1 Then
+                             stage = 2
+                             priority = DirectCast(f, FormDupesPriority)
+                             before = New List(Of String)(ImpFile.dupeOptions.priorities.priorityOrderArray)
+                             priority.lstPriorityOptions.SetSelected(0, True)
+                             priority.cmdpriorityDown.PerformClick()
+                             priority.BeginInvoke(New Action(AddressOf priority.cmdCancel.PerformClick))
+                         End If
+                         Return True
+                     End If
+                     Dim dupes = TryCast(f, FormDupesPriorityMain2)
+                     If dupes Is Nothing Then Return False
+                     If stage = 0 Then
+                         stage = 1
+                         dupes.BeginInvoke(New Action(AddressOf dupes.cmdSetPriority.PerformClick))
+                     ElseIf stage = 2 AndAlso Not priority.Visible Then
+                         stage = 3
+                         dupes.BeginInvoke(New Action(AddressOf dupes.Close))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuPriorityDupe)
+
+        Assert.Equal(3, stage)
+        Assert.Equal(before, ImpFile.dupeOptions.priorities.priorityOrderArray)
+    End Sub
+
+    <Fact>
     Public Sub UpperLowerCaseGivesTheNamesFirstCapitals()
         Dim main = ImportJob("ANN LEE,150 MAIN ST,OTTAWA,ON,K1A 0B1", "BOB RAY,12 KING ST,HALIFAX,NS,B3H 1A1")
         Dim started As Boolean = False
@@ -85,6 +121,35 @@ Public Class AddressJobTests
         Assert.Equal({"Ann Lee", "Carl Orr"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
         Assert.Equal("Bob Ray", Rows("SELECT NAME1 FROM excludelist").Rows.Cast(Of DataRow).Single()(0))
         Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub FilterMailingRecordTypeKeepsTheSeeds()
+        Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1")
+        ' Ann, uncorrectable, is a seed; Bob is valid. Both types excluded, Filter Seeds left unchecked.
+        Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            db.Execute("UPDATE addlist SET Valid = 'U', MERGEFILE = -1 WHERE NAME1 = 'Ann Lee'")
+            db.Execute("UPDATE addlist SET Valid = 'V' WHERE NAME1 = 'Bob Ray'")
+        End Using
+        Dim excluded As Boolean = False
+        Script = Function(f)
+                     Dim filter = TryCast(f, FormFilterMailing2)
+                     If filter Is Nothing Then Return False
+                     If Not excluded Then
+                         excluded = True
+                         filter.SSTab1.SelectedTab = filter._SSTab1_TabPage3
+                         filter.chkFuncorrectable.Checked = True
+                         filter.chkFvalid.Checked = True
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdExcludeRecordType.PerformClick))
+                     Else
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdDone.PerformClick))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuFilterMailing)
+
+        Assert.Equal("Ann Lee", Rows("SELECT NAME1 FROM addlist").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Equal("Bob Ray", Rows("SELECT NAME1 FROM excludelist").Rows.Cast(Of DataRow).Single()(0))
     End Sub
 
     <Fact>
@@ -158,6 +223,60 @@ Public Class AddressJobTests
         Assert.Equal({"BLVD", "BOULEVARD"}, stored.Rows.Cast(Of DataRow).Single().ItemArray)
         Assert.Equal("BLVD|BOULEVARD", reopened)
         Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub GenderizationPrefixesEveryRecordAlsoPastTheLastNameOfTheGenderDatabase()
+        Dim main = ImportJob("Ann,150 Main St,Ottawa,ON,K1A 0B1", "Zoe,12 King St,Halifax,NS,B3H 1A1")
+        ' The gender database knows Ann; Zoe sorts after its last name.
+        Using db As New DBOLE(GetGenderDatabase(), DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            db.Execute("INSERT INTO Names ([name], [sex]) VALUES ('ANN', 'F')")
+        End Using
+        Dim started As Boolean = False
+        Script = Function(f)
+                     Dim gender = TryCast(f, FormRealGenderization2)
+                     If gender Is Nothing OrElse started Then Return gender IsNot Nothing
+                     started = True
+                     gender.cmbColumn.Text = "NAME1"
+                     gender.optEnglish.Checked = True
+                     gender._txtEnglish_1.Text = "Ms."
+                     gender._txtEnglish_3.Text = "Customer"
+                     gender.BeginInvoke(New Action(AddressOf gender.cmdGenderize.PerformClick))
+                     Return True
+                 End Function
+        Click(main.mnuValidGenderization)
+
+        Assert.Equal({"Ms.", "Customer"}, Rows("SELECT NAME1_Prefix FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub MergeDupesAddAndDeleteKeepsTheRecordOfASetWithNoDuplicateLeft()
+        Dim main = OpenJob("CA_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [DUPES] integer, [ISDUPE] integer, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7))",
+                           "INSERT INTO addlist ([DUPES], [ISDUPE], [NAME1], [ADD], [ADD2], [CITY], [PROV], [PC]) VALUES (1, 0, 'ANN LEE', '150 MAIN ST', '', 'OTTAWA', 'ON', 'K1A 0B1')",
+                           "INSERT INTO addlist ([DUPES], [ISDUPE], [NAME1], [ADD], [ADD2], [CITY], [PROV], [PC]) VALUES (0, 0, 'BOB RAY', '12 KING ST', '', 'HALIFAX', 'NS', 'B3H 1A1')")
+        ' Set 1 keeps only its record (its duplicate already removed): Add & Delete, then close once answered.
+        Dim clicked As Boolean = False
+        Script = Function(f)
+                     Dim merger = TryCast(f, FormMergeFromDupes)
+                     If merger Is Nothing Then Return False
+                     If Not clicked Then
+                         clicked = True
+                         merger.BeginInvoke(New Action(AddressOf merger.cmdAddAndDelete.PerformClick))
+                     ElseIf Messages.Count > 0 AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.Visible AndAlso m.GetType.Name = "MessageBoxForm") Then
+                         merger.BeginInvoke(New Action(AddressOf merger.Close))
+                     End If
+                     Return True
+                 End Function
+        ImpFile.CloseADO()
+        Dim db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE, False, "")
+        Using merger As New FormMergeFromDupes
+            Answering(Sub() merger.DoDupeMerge(main, db, 1))
+        End Using
+        db.Dispose()
+
+        Assert.Equal({"ANN LEE", "BOB RAY"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Single(Messages, "There are no more duplicates left in this file")
     End Sub
 
 End Class

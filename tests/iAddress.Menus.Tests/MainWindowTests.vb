@@ -140,6 +140,34 @@ Public Class MainWindowTests
         Assert.Empty(Messages)
     End Sub
 
+    <Fact>
+    Public Sub CompanyInformationOpensOnTheRequestedPage()
+        ' As the address mapping's Add Customer opens it: on its second page.
+        Dim page As Integer = -1
+        Script = Function(f)
+                     Dim customers = TryCast(f, FormCustomerData2)
+                     If customers Is Nothing OrElse page <> -1 Then Return customers IsNot Nothing
+                     page = customers.SSTab1.SelectedIndex
+                     customers.BeginInvoke(New Action(AddressOf customers.Close))
+                     Return True
+                 End Function
+        Using customers As New FormCustomerData2
+            Answering(Sub() customers.FormLoadToTab(1, True))
+        End Using
+
+        Assert.Equal(1, page)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub APermitHolderNamedInTheSortOptionsComesBackAsWritten()
+        Dim options As New USSortOptions
+        options.PermitHolder.CustomerName = "A+B Mailing"
+        Dim read As New Customer
+        read.FromXml("<main>" & options.ToXml(False) & "</main>", "permitHolder")
+        Assert.Equal("A+B Mailing", read.CustomerName)
+    End Sub
+
     Public Overrides Sub Dispose()
         C = services
         Environment.SetEnvironmentVariable("IADDRESS_SERVER", serverSetting)

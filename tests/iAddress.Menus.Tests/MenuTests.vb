@@ -216,4 +216,35 @@ Public Class MenuTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PresortMailDatShowsTheChosenSavedSegmentsPallets()
+        Dim main = OpenJob("US_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [ZIP] varchar(10))",
+                           "CREATE TABLE PALLET ([Pallet_ID] integer, [Pallet_Level] varchar(10), [Pallet_Dest] varchar(20), [PRESORT_PIECES] integer)",
+                           "INSERT INTO PALLET VALUES (1, 'ADC', 'ADC DALLAS', 150)",
+                           "INSERT INTO PALLET VALUES (2, 'MXD', 'NDC DALLAS', 90)")
+        ' The job's segments as saved before: segment 1 holds pallet 1, segment 2 pallet 2.
+        ImpFile.soptions = New USSortOptions
+        ImpFile.mdo = New EFileOptions
+        For id As Integer = 1 To 2
+            Dim seg As New EFileOptions.Segment(id)
+            seg.PalletList.Add(id)
+            ImpFile.mdo.SegmentList.Add(seg)
+        Next
+        Dim shown As String = Nothing
+        Script = Function(f)
+                     Dim maildat = TryCast(f, FormMailDatOutput)
+                     If maildat Is Nothing Then Return False
+                     Try
+                         maildat.lstSegments.SelectedIndex = 1
+                         shown = String.Join(" ; ", maildat.chkLstPallets.Items.Cast(Of Object))
+                     Catch ex As Exception
+                         shown = ex.GetType.Name
+                     End Try
+                     maildat.Close()
+                     Return True
+                 End Function
+        Click(main.mnuPresortElectronicfilesMaildat)
+        Assert.Equal("NDC DALLAS - MXD (90)", shown)
+    End Sub
+
 End Class

@@ -105,6 +105,35 @@ Public Class PrintTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>
+    ''' On a label narrower than the city, province and postal code, that line is cut to the
+    ''' label's width and the postal code kept whole.
+    ''' </summary>
+    <Theory>
+    <InlineData(12, "O O K2P 1Y6")>
+    <InlineData(8, "K2P 1Y6")>
+    Public Sub DosLabelsCutThePostalCodesLineToTheLabelWidth(width As Integer, line As String)
+        Dim main = OpenJob("CA_DB", AddList, Ella)
+        Dim clicked As New List(Of Form)
+        Script = Function(f)
+                     If TypeOf f IsNot FormDOSLabels2 AndAlso TypeOf f IsNot FormDOSPrint2 Then Return False
+                     If clicked.Contains(f) Then
+                         If TypeOf f Is FormDOSLabels2 AndAlso clicked.Count > 1 AndAlso Not clicked.Last.Visible Then f.Close()
+                         Return True
+                     End If
+                     clicked.Add(f)
+                     If TypeOf f Is FormDOSLabels2 Then f.Controls.Find("txtLabelWidth", True).First().Text = CStr(width)
+                     Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
+                     f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
+                     Return True
+                 End Function
+        Dim labels As String = Path.Combine(Root, "labels.txt")
+        Paths.Enqueue(labels)
+        Click(main.mnuDOSPrint)
+
+        Assert.Contains(Environment.NewLine & line & Environment.NewLine, File.ReadAllText(labels))
+    End Sub
+
     <Fact>
     Public Sub PresortPrintAllReportsPrintsTheCanadianSortsReports()
         ' One container of one bundle on one pallet, as the Canadian sort leaves them in the job file.
