@@ -718,9 +718,9 @@ Public Class Envset
             For i As Integer = 0 To rec.Rows.Count - 1
                 formName = rec.Rows(i)("Formname").ToString
                 If formName = "frmReportOptions" Then
-                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + SQLDoubleQuote(rec.Rows(i)("templateName").ToString) + "', 'FormReportOptions', '" + SQLDoubleQuote(rec.Rows(i)("Fieldname").ToString) + "', '" + SQLDoubleQuote(rec.Rows(i)("theValue").ToString) + "', " + If(rec.Rows(i)("type").ToString = "", "NULL", rec.Rows(i)("type").ToString) + ")")
+                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES (?, 'FormReportOptions', ?, ?, ?)", rec.Rows(i)("templateName").ToString, rec.Rows(i)("Fieldname").ToString, rec.Rows(i)("theValue").ToString, rec.Rows(i)("type"))
                 ElseIf formName = "frmLabelOptions" Then
-                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES ('" + SQLDoubleQuote(rec.Rows(i)("templateName").ToString) + "', 'FormLabelOptions', '" + SQLDoubleQuote(rec.Rows(i)("Fieldname").ToString) + "', '" + SQLDoubleQuote(rec.Rows(i)("theValue").ToString) + "', " + If(rec.Rows(i)("type").ToString = "", "NULL", rec.Rows(i)("type").ToString) + ")")
+                    db.Execute("INSERT INTO GenericTemplate (templatename, Formname, Fieldname, theValue, type) VALUES (?, 'FormLabelOptions', ?, ?, ?)", rec.Rows(i)("templateName").ToString, rec.Rows(i)("Fieldname").ToString, rec.Rows(i)("theValue").ToString, rec.Rows(i)("type"))
                 End If
             Next
 
