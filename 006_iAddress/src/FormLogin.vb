@@ -160,16 +160,7 @@ exit_function:
                 If loginDetails = Lt("Authentication return to login.") Then
                     lblInformation.Text = Lt("Authentication failure")
                 End If
-                If retries < 2 Then
-                    retries += 1
-                    lblInformation.Visible = True
-                Else
-                    Close()
-                End If
-                Return
-            End If
-
-            If validLogin = 1 Then
+            ElseIf validLogin = 1 Then
                 ' Check logged in user
                 SaveLoggedInUser(txtUsername.Text, txtPassword.Text)
                 SaveLastActiveUser(txtUsername.Text, txtPassword.Text)
@@ -179,13 +170,14 @@ exit_function:
 
                 AddSavedUser(txtUsername.Text, txtPassword.Text, loginArray(1), loginArray(2), validLogin)
                 Close()
+                Return
+            End If
+            ' A failed sign-in, refused or not valid, counts against the retries.
+            If retries < 2 Then
+                retries += 1
+                lblInformation.Visible = True
             Else
-                If retries < 2 Then
-                    retries += 1
-                    lblInformation.Visible = True
-                Else
-                    Close()
-                End If
+                Close()
             End If
         Finally
             txtUsername.Enabled = True
