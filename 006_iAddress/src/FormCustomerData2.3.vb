@@ -205,6 +205,9 @@ Partial Friend Class FormCustomerData2
         Return seedRecord
     End Function
 
+    ' The page that Shown selects: the first unless FormLoadToTab asks for another.
+    Private shownPage As Short
+
     Public Sub FormLoadToTab(ByRef tabNum As Short, Optional ByRef isolatePage As Boolean = False)
         Try
             ' A tab number past the last page is ignored.
@@ -223,10 +226,7 @@ Partial Friend Class FormCustomerData2
 
                 SSTab1.TabPages(tabNum).Visible = True
                 SSTab1.SelectedIndex = tabNum
-                ' Shown first returns the form to page 0, so the page is selected again once the
-                ' form is shown.
-                Dim requestedTab As Short = tabNum
-                AddHandler Shown, Sub() SSTab1.SelectedIndex = requestedTab
+                shownPage = tabNum
             End If
             ShowDialog()
 

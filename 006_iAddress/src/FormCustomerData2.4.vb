@@ -77,7 +77,7 @@ Partial Friend Class FormCustomerData2
         grdCustomer.Rows.Clear()
 
 
-        SSTab1.SelectedIndex = 0
+        SSTab1.SelectedIndex = shownPage
 
         SetMainCustomerInformation()
 
