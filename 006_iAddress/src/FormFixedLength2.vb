@@ -704,13 +704,13 @@ Friend Class FormFixedLength2
 
             For I = 1 To SampleSize
                 ' SepList(0) is normally 1, so the text before the first bar is empty.
-                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), 1, GetAnyInteger(SepList(0)) - 1)) & "\cf1 |"
+                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), 1, GetAnyInteger(SepList(0)) - 1)) & "\cf1 |"
 
                 For D = 0 To SepList.Count - 2
-                    tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), GetAnyInteger(SepList(D)), GetAnyInteger(SepList(D + 1)) - GetAnyInteger(SepList(D)))) & "\cf1 |"
+                    tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), GetAnyInteger(SepList(D)), GetAnyInteger(SepList(D + 1)) - GetAnyInteger(SepList(D)))) & "\cf1 |"
                 Next
 
-                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtfText(Mid(dataLine(I - 1), GetAnyInteger(SepList(SepList.Count - 1)))) & "\par"
+                tmpBuffer = tmpBuffer & "\cf0 " & EscapeRtf(Mid(dataLine(I - 1), GetAnyInteger(SepList(SepList.Count - 1)))) & "\par"
             Next
             txtData.Rtf = tmpBuffer & "}"
         Else
@@ -722,7 +722,7 @@ Friend Class FormFixedLength2
         End If
     End Sub
 
-    Private Shared Function EscapeRtfText(ByVal text As String) As String
+    Private Shared Function EscapeRtf(ByVal text As String) As String
         If text Is Nothing Then Return ""
         Return text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
     End Function
