@@ -183,6 +183,7 @@ ErrorHandler:
         Exit Function
 ErrorHandler:
         ' Any failure while opening or writing the file returns False.
+        If lngFilenum > 0 Then FileClose(lngFilenum)
         Return False
     End Function
 
@@ -201,7 +202,11 @@ ErrorHandler:
         If whichReport = "US Statement of Mailing Report" Then
             sqlStmt = "SELECT * FROM US_Mailing_Summary_Report_Table"
             reportRS = ImpFile.DbTemp.OpenRecordSet(sqlStmt)
-            rtbReport.Text = FVADODB(reportRS.Fields("data"))
+            If reportRS.EOF = False Then
+                rtbReport.Text = FVADODB(reportRS.Fields("data"))
+            Else
+                rtbReport.Text = Lt("No report generated")
+            End If
 
         ElseIf whichReport = "US Qualification Report" Then
             sqlStmt = "SELECT * FROM Qualification_Report_Table"
