@@ -17,6 +17,7 @@ Friend Class FormUSSearch
     Dim StreetsList As New List(Of String)
     Dim AltStreetsList As New List(Of String)
     Dim currentZip As String
+    Dim cityListZip As String
     Dim valid As String
 
     Public USPostal As USAZip4
@@ -30,7 +31,7 @@ Friend Class FormUSSearch
     Dim ViewTable As DataTable = Nothing
 
     Private Sub CmdAddressSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddressSave.Click
-        If ViewTable Is Nothing OrElse RecordIndex < 0 OrElse RecordIndex > ViewTable.Rows.Count Then
+        If ViewTable Is Nothing OrElse RecordIndex < 0 OrElse RecordIndex >= ViewTable.Rows.Count Then
             Status.Text = Lt("No Input Record")
             Return
         End If
@@ -263,6 +264,7 @@ Friend Class FormUSSearch
         If Not String.IsNullOrWhiteSpace(list) Then
             ' Clear out the list box
             lstCity.Items.Clear()
+            cityListZip = zip
             ' Break into individual cities
             parts = list.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
             ' An empty result leaves the previous cities in the list.
@@ -346,6 +348,9 @@ Friend Class FormUSSearch
         Dim length As Integer
 
         ' get row
+        If DisplayGrid.SelectedCells.Count = 0 Then
+            Exit Sub
+        End If
         row = DisplayGrid.SelectedCells(0).RowIndex
 
         ' These are column indexes, not display positions, so user column reordering does not
@@ -625,13 +630,16 @@ Friend Class FormUSSearch
                 Exit Sub
             End If
 
+            ' A list filled by zip holds "city ST" entries, so that zip is used instead.
+            Dim cityZip As String = If(String.IsNullOrEmpty(cityListZip), Microsoft.VisualBasic.Right(lstCity.Items(lstCity.SelectedIndex).ToString(), 5), cityListZip)
+
             ' get the list of streets in this city
-            list = USPostal.getStreets(Microsoft.VisualBasic.Right(lstCity.Items(lstCity.SelectedIndex).ToString(), 5))
+            list = USPostal.getStreets(cityZip)
             ' Check if gotta list
             If Not String.IsNullOrWhiteSpace(list) Then
-                ' The last five characters of the city entry are taken as its zip, and only a zip
-                ' that has streets becomes currentZip.
-                currentZip = Microsoft.VisualBasic.Right(lstCity.Items(lstCity.SelectedIndex).ToString(), 5)
+                ' The city entry's zip is taken as above, and only a zip that has streets becomes
+                ' currentZip.
+                currentZip = cityZip
                 PopulateStreets(list)
             Else
                 ' otherwise, clean the street list
@@ -639,7 +647,7 @@ Friend Class FormUSSearch
             End If
 
             ' Get the Alternate Street List for this selected ZIP code
-            list = USPostal.getAltStreets(Microsoft.VisualBasic.Right(lstCity.Items(lstCity.SelectedIndex).ToString(), 5))
+            list = USPostal.getAltStreets(cityZip)
             If Not String.IsNullOrWhiteSpace(list) Then
                 ' if there are alternative street lists populate it
                 PopulateAltStreets(list)
@@ -1074,7 +1082,7 @@ HERE:
     Private Sub SelectState(ByRef state As String)
         Dim index As Integer
 
-        For index = 0 To cmbState.Items.Count
+        For index = 0 To cmbState.Items.Count - 1
             If UCase(Microsoft.VisualBasic.Right(Trim(cmbState.Items(index).ToString), 2)) = UCase(state) Then
                 cmbState.SelectedIndex = index
                 Exit For
@@ -1140,6 +1148,7 @@ HERE:
         ' The state code is the last two characters of the ", XX" entry.
         state = Microsoft.VisualBasic.Right(cmbState.Text, 2)
         lstCity.Items.Clear()
+        cityListZip = Nothing
         Me.Cursor = Cursors.WaitCursor
         ' Lets the cleared list and wait cursor paint before the lookup blocks the UI thread.
         Application.DoEvents()
