@@ -66,8 +66,10 @@ Friend Class FormUserGender2
                 db.Execute(sSQL)
             End If
         Finally
-            db.Close()
-            db = Nothing
+            If db IsNot Nothing Then
+                db.Close()
+                db = Nothing
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -129,8 +131,8 @@ Friend Class FormUserGender2
             ' Deletes every record with the same name and sex, so duplicates are removed together.
             Dim sSQL = "DELETE FROM userNames WHERE [name]=? and [sex]=?"
             cmd = db.PrepareStatement(sSQL)
-            cmd.Parameters.Append(cmd.CreateParameter("value1", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInputOutput, 0, gridRow.Cells(0).Value))
-            cmd.Parameters.Append(cmd.CreateParameter("value2", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInputOutput, 0, gridRow.Cells(1).Value))
+            cmd.Parameters.Append(cmd.CreateParameter("value1", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInputOutput, 0, If(gridRow.Cells(0).Value, "")))
+            cmd.Parameters.Append(cmd.CreateParameter("value2", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInputOutput, 0, If(gridRow.Cells(1).Value, "")))
             cmd.Execute()
         Catch ex As Exception
             GenericException(ex, "IADD:1036")
