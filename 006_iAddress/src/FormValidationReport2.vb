@@ -138,22 +138,22 @@ Friend Class FormValidationReport2
         Using f = New FormCustomerData2()
             If c.jsonCustomer.customername = "" Then
                 MsgBox(Lt("Please enter a customer name"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Lt("NO INPUT"))
-                f.Show()
-                f.txtname.Focus()
+                f.ActiveControl = f.txtname
+                f.ShowDialog(Me)
                 Return False
             End If
 
             If c.jsonCustomer.telephonenum = "" Then
                 MsgBox(Lt("Please enter the customer telephone number"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Lt("NO INPUT"))
-                f.Show()
-                f.txttele.Focus()
+                f.ActiveControl = f.txttele
+                f.ShowDialog(Me)
                 Return False
             End If
 
             If c.jsonCustomer.address = "" Then
                 MsgBox(Lt("Please enter an address for  your company"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Lt("NO INPUT"))
-                f.Show()
-                f.txtcustomeradd.Focus()
+                f.ActiveControl = f.txtcustomeradd
+                f.ShowDialog(Me)
                 Return False
             End If
         End Using
