@@ -40,9 +40,9 @@ Friend Class FormViewDatabaseSearch2
 		' Quotes are doubled so the name can sit inside a quoted condition.
 		search.fieldName = lstFields.Text.Replace("'","''")
 		
-		' String.Equals is case-sensitive, so only the exact list entry ID maps to iAddressID,
+		' ID maps to iAddressID in any letter case,
 		' which the field list hides under its own name.
-		If search.fieldName.Equals("ID") Then
+		If search.fieldName.Equals("ID", StringComparison.OrdinalIgnoreCase) Then
 			search.fieldName = "iAddressID"
 		End If
 		
