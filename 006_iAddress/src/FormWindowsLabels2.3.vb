@@ -236,7 +236,9 @@ Partial Friend Class FormWindowsLabels2
         pictureLocation = String.Empty
         txtPicLeft.Text = String.Empty
         txtPicTop.Text = String.Empty
+        Dim oldImage As System.Drawing.Image = tpic.Image
         tpic.Image = Nothing
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         DisplayLabel()
     End Sub
     Private Sub CmdFirstPage_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFirstPage.Click
@@ -249,12 +251,13 @@ Partial Friend Class FormWindowsLabels2
     End Sub
     Private Sub CmdFont_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFont.Click
         On Error GoTo errorHandler
-        Using dlg As New FontDialog With {.ShowEffects = True}
+        Using dlg As New FontDialog With {.ShowEffects = True, .ShowColor = True}
             With windowsPrintOptions.TextBox(currTextBox).font
                 ' With no font name set yet, the dialog opens on its own default font.
                 If Not .name = "" Then
                     dlg.Font = SetFont(.name, .fontSize, .bold, .italic, .strike, .underline)
                 End If
+                dlg.Color = System.Drawing.ColorTranslator.FromOle(.color)
                 dlg.ShowDialog()
                 .name = dlg.Font.Name
                 .fontSize = CInt(dlg.Font.Size)
@@ -287,7 +290,8 @@ errorHandler:
     End Sub
     Private Sub CmdIndiciaFont_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdIndiciaFont.Click
         On Error GoTo errorHandler
-        With New FontDialog
+        Using dlg As New FontDialog
+        With dlg
             .ShowEffects = True
             ' Unlike the text box font, the indicia font is always passed to the dialog, even with
             ' an empty name.
@@ -300,6 +304,7 @@ errorHandler:
             indiciaFont.strike = .Font.Strikeout
             indiciaFont.underline = .Font.Underline
         End With
+        End Using
         ' The indicia preview is rebuilt with the new font before the label is redrawn.
         PreviewIndicia()
         DisplayLabel()
@@ -598,7 +603,7 @@ errorHandler:
 
             ' Mid is 1-based, so inspos + 1 starts right after the caret. Example: "ABCD" with the
             ' caret at 2 keeps "AB", adds the field, then appends "CD".
-            If inspos + 1 < Len(txtLabelTemplate.Text) Then
+            If inspos < Len(txtLabelTemplate.Text) Then
                 temptext = temptext & Mid(txtLabelTemplate.Text, inspos + 1)
 
             End If
