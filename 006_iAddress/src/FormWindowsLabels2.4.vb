@@ -268,7 +268,9 @@ Partial Friend Class FormWindowsLabels2
                 Exit For
             Else
                 cmbLabelForms.Text = cmbLabelForms.Items(0).ToString
-                LabelFormsText = cmbLabelForms.Text
+                If i = cmbLabelForms.Items.Count - 1 Then
+                    LabelFormsText = cmbLabelForms.Text
+                End If
             End If
         Next
 
@@ -449,6 +451,7 @@ Partial Friend Class FormWindowsLabels2
 
         While Len(tmpTemplate) > 0 'While there are tokens in the buff
             I = InStr(tmpTemplate, "<<", CompareMethod.Text)
+            If I = 0 Then I = Len(tmpTemplate) + 1
             If I > 1 Then  ' token is not at the beginning of the text
                 ' Literal text starting with a carriage return closes the pending line, which is
                 ' appended only if it has content.
@@ -502,6 +505,7 @@ Partial Friend Class FormWindowsLabels2
 
         While Len(tmpTemplate) > 0 'While there are tokens in the buff
             I = InStr(tmpTemplate, "<<", CompareMethod.Text)
+            If I = 0 Then I = Len(tmpTemplate) + 1
             If I > 1 Then  ' token is not at the beginning of the text
                 If Asc(Microsoft.VisualBasic.Left(tmpTemplate, 1)) = 13 Then
                     If BuffTmp.Trim.Length > 0 Then
@@ -675,7 +679,7 @@ Partial Friend Class FormWindowsLabels2
 
     ''' <summary>
     ''' Expands the template of text box textBoxIndex for row currentIndex of dt into labelArray,
-    ''' one label line per element. Elements 0 to size_Renamed - 1 are cleared first.
+    ''' one label line per element. Elements 0 to size_Renamed are cleared first.
     ''' </summary>
     Public Sub SetCurrentLabel(ByRef labelArray() As String, ByRef size_Renamed As Integer, ByRef textBoxIndex As Integer, ByVal currentIndex As Integer)
 
@@ -694,6 +698,7 @@ Partial Friend Class FormWindowsLabels2
         ' CR LF too.
         oppositeText = Replace(Replace(windowsPrintOptions.TextBox(textBoxIndex).labelTemplate, vbCrLf, vbLf), vbLf, vbCrLf)
         WindowsClearLabel(labelArray, size_Renamed)
+        If UBound(labelArray) >= size_Renamed Then labelArray(size_Renamed) = ""
 
 
         ' A template that starts with a line break gets a line break in row 0, and filling moves
