@@ -542,9 +542,9 @@ EventExitSub:
 		
 		Const MSGBOXTITLE As String = "Error"
 
-		' CDbl fails on non-numeric text. Zero or a negative value is rejected and focus returned
+		' Empty or non-numeric text, zero or a negative value is rejected and focus returned
 		' to the box.
-		If (CDbl(txtPicHeight.Text) <= 0) Then
+		If (Not IsNumeric(txtPicHeight.Text) OrElse CDbl(txtPicHeight.Text) <= 0) Then
 			MsgBox(Lt("Picture height cannot be 0."), MsgBoxStyle.Critical, Lt(MSGBOXTITLE))
 			txtPicHeight.Focus()
 		Else
@@ -670,7 +670,7 @@ EventExitSub:
 		Const MSGBOXTITLE As String = "Error"
 		
 		' Zero or a negative width is rejected and focus returned to the box.
-		If (CDbl(txtPicWidth.Text) <= 0) Then
+		If (Not IsNumeric(txtPicWidth.Text) OrElse CDbl(txtPicWidth.Text) <= 0) Then
 			MsgBox(Lt("Picture width cannot be 0."), MsgBoxStyle.Critical, Lt(MSGBOXTITLE))
 			txtPicWidth.Focus()
 		Else
