@@ -126,6 +126,7 @@ Partial Friend Class FormWindowsLabels2
         ' call DisplayLabel again, and this flag makes those nested calls return at once.
         If displayingLabel Then Exit Sub
         displayingLabel = True
+        Try
 
         ' CurrentPosition is 0-based, and the record number is shown 1-based.
         txtGotoRecordNumber.Text = (CurrentPosition + 1).ToString
@@ -152,7 +153,9 @@ Partial Friend Class FormWindowsLabels2
         SetPicBoxSize()
         DrawPicBox()
 
-        displayingLabel = False
+        Finally
+            displayingLabel = False
+        End Try
 
     End Sub
 
@@ -174,9 +177,13 @@ Partial Friend Class FormWindowsLabels2
 
         ' Drawings made with CreateGraphics are not kept, so both boxes are cleared and fully
         ' redrawn on every call.
-        picBoxOneLabel.CreateGraphics.Clear(Color.White)
+        Using gOne As Graphics = picBoxOneLabel.CreateGraphics
+            gOne.Clear(Color.White)
+        End Using
 
-        picBoxPreview.CreateGraphics.Clear(Color.White)
+        Using gPreview As Graphics = picBoxPreview.CreateGraphics
+            gPreview.Clear(Color.White)
+        End Using
 
         displayPageView(CurrentPosition)
 
@@ -564,6 +571,7 @@ Partial Friend Class FormWindowsLabels2
         'find the pictured datapath and show the picture in the picture window
         'Find the text font and size and preview it here
         Dim f As Font = Nothing
+        Dim fam As FontFamily = Nothing
         Dim size As Single = 8
         Dim dt As DataTable
         Dim imgWidth As Double
@@ -600,9 +608,11 @@ Partial Friend Class FormWindowsLabels2
                                            If(indiciaFont.strike = True, FontStyle.Strikeout, FontStyle.Regular) Or
                                            If(indiciaFont.underline = True, FontStyle.Underline, FontStyle.Regular))
 
-                f = New Font(New FontFamily(indiciaFont.name), size, iStyle)
+                fam = New FontFamily(indiciaFont.name)
+                f = New Font(fam, size, iStyle)
             Else
-                f = New Font(New FontFamily("ARIAL"), size, FontStyle.Regular)
+                fam = New FontFamily("ARIAL")
+                f = New Font(fam, size, FontStyle.Regular)
             End If
 
             If dt.Rows.Count > 0 Then
@@ -623,13 +633,16 @@ Partial Friend Class FormWindowsLabels2
                         ' as Imperial. The text is centred vertically on that point.
                         top = Floor(picIndiciaPreview.ClientRectangle.Height - modWindowsPrint.ToPixels(measurementSystem, g.DpiY, "Picture Box", Convert.ToDouble(dt.Rows(0).Item("CPCpositionY")), "Imperial") - (textSize.Height / 2))
 
-                        g.DrawString(txtCPCNumber.Text, f, New SolidBrush(Color.Black), left, top)
+                        g.DrawString(txtCPCNumber.Text, f, Brushes.Black, left, top)
                     End Using
                 End If
             End If
 
         Catch ex As Exception
             GenericException(ex, Le("IADD:2367"))
+        Finally
+            If f IsNot Nothing Then f.Dispose()
+            If fam IsNot Nothing Then fam.Dispose()
         End Try
 
     End Sub
@@ -656,6 +669,7 @@ Partial Friend Class FormWindowsLabels2
         If inputText = "0" Or inputText = "" Or Not IsNumeric(inputText) Then
             'return a very small amount (Division by 0 is not possible)
             ImageSizeVariable = "0.1"
+            Return ImageSizeVariable
         End If
 
         ' With the aspect lock on, the other dimension follows the preview's client proportions.
