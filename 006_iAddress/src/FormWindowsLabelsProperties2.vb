@@ -72,6 +72,7 @@ Friend Class FormWindowsLabelsProperties2
 						txtTemplateName.Text = ""
 						winPrint.cmbTemplates.Items.Clear()
 						winPrint.SetCustomLabelsDefault()
+						Exit For
 					End If
 				End If
 			Next
@@ -241,9 +242,10 @@ Friend Class FormWindowsLabelsProperties2
 			End Using
 			MsgBox(Lt("Form Saved"), vbOKOnly, "iAddress™")
 		Catch ex As Exception
-			' Failures are only logged. The lines after the Try still reload the list and close
-			' the dialog.
+			' Failures are logged and reported, and the dialog stays open.
 			LogIt("Exception:" + ex.Message, 1, False)
+			MsgBox(Lt("The form could not be saved"), MsgBoxStyle.Exclamation, "iAddress™")
+			Exit Sub
 		End Try
 		winPrint.Load_AveryDataBase()
 		' Builds the same "id (name)" text that Load parses.
@@ -565,6 +567,10 @@ Friend Class FormWindowsLabelsProperties2
 			If IsNumeric(txtLabelHeight.Text) Then
 				CopyChanges(COPY_FROM)
 				winPrint.DisplayLabel()
+			Else
+				MsgBox(Lt("The page and label parameters must be numeric"), MsgBoxStyle.Exclamation, "iAddress™")
+				txtLabelHeight.Text = "0"
+				txtLabelHeight.Focus()
 			End If
 		End If
 
