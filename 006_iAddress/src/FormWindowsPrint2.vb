@@ -166,9 +166,9 @@ Friend Class FormWindowsPrint2
 
         ' A start past the end leaves without a message and before the progress indicator is
         ' shown.
-        If CInt(txtStart.Text) > CInt(txtEnd.Text) Then GoTo abandon
+        If GetAnyInteger(txtStart.Text) > GetAnyInteger(txtEnd.Text) Then GoTo abandon
 
-        If CInt(txtStart.Text) <= 0 Then txtStart.Text = "1"
+        If GetAnyInteger(txtStart.Text) <= 0 Then txtStart.Text = "1"
 
         'Setup the printer options
         Me.Cursor = Cursors.WaitCursor
@@ -181,7 +181,7 @@ Friend Class FormWindowsPrint2
         ' Reverse starts at the end record, clamped to the row count, and the page loop walks the
         ' index downward.
         If optReverse.Checked Then
-            If CInt(txtEnd.Text) > dt.Rows.Count Then
+            If GetAnyInteger(txtEnd.Text) > dt.Rows.Count Then
                 txtEnd.Text = dt.Rows.Count.ToString
             End If
             currentPosition = GetAnyInteger(txtEnd.Text) - 1
@@ -205,7 +205,9 @@ Friend Class FormWindowsPrint2
 
         ' This catches an end below 1 once the start has been reset to 1, for example start -5 and
         ' end 0.
-        If CInt(txtStart.Text) > CInt(txtEnd.Text) Then
+        If GetAnyInteger(txtStart.Text) > GetAnyInteger(txtEnd.Text) Then
+            INDICATORS(False, False, False, "-1", -1)
+            Me.Cursor = Cursors.Default
             ProgressCaption = "End record must be greater than start record"
             MsgBox(Lt(ProgressCaption), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "iAddress™")
             Exit Sub
