@@ -10,7 +10,7 @@ Public Class GZip
    Public Function ReadFileToString(fileName As String, encoding As Encoding) As String
       Dim result As String
       Dim decompressVal() As Byte = DecompressGZip(File.ReadAllBytes(fileName))
-      result = Encoding.ASCII.GetString(decompressVal)
+      result = encoding.GetString(decompressVal)
       Return result
    End Function
 
@@ -26,7 +26,7 @@ Public Class GZip
       Dim zip As Byte() = File.ReadAllBytes(fileName)
       Dim decompressVal() As Byte = DecompressGZipHeader(zip)
       Dim result As String
-      result = Encoding.ASCII.GetString(decompressVal)
+      result = encoding.GetString(decompressVal)
       Return result
    End Function
 
