@@ -62,7 +62,9 @@ Public Class InternationalValidation
                         IAddressMessage("The international address validation subscription does not have the required records to complete this request.".Lt + vbCrLf +
                             "Records remaining".Lt + " = " & recordsRemaining & vbCrLf &
                             "Address to validate".Lt + " = " & dt.Rows.Count, modIAddressMessage.MessageType.mtInformation)
-                        Return False
+                        ' Leaving the Try closes the file first; the next block then returns False with
+                        ' no responses, and its Finally reopens the handles and clears the bar.
+                        Exit Try
                     End If
 
                     Dim index As Integer = 0
@@ -105,6 +107,7 @@ Public Class InternationalValidation
 
                         If res.Contains("""status"":400") Then
                             Application.DoEvents()
+                            res = Nothing
                         End If
 
                         ' Responses are kept as raw JSON and parsed only after every batch has
@@ -222,7 +225,7 @@ Public Class InternationalValidation
 
                         i += 1
 
-                        MovePBar(50 + (i / listOutAdd.Length * 100))
+                        MovePBar(50 + (i / listOutAdd.Length * 50))
                     Next
 
                     obTransaction.Commit()
@@ -239,7 +242,9 @@ Public Class InternationalValidation
             Return DoReport(internationalOptions, displayReport)
 
         Catch ex As Exception
+            If FullCorrection Then ImpFile.OpenADO()
             Auto_Save_Job("InternationalValidationFailed", True, False)
+            FullCorrection = ImpFile.CloseADO()
             modIAddressMessage.IAddressMessageException(ex, modIAddressMessage.MessageType.mtFatal, Lt("Failed to complete international address validation."), Lt("International address validation Failed"))
             Return False
         Finally
