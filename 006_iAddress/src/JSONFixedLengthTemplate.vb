@@ -86,9 +86,9 @@ Public Class JSONFixedLengthTemplate
             For i As Integer = 0 To newValue.Length - 1
                 bytes(i) = Byte.Parse(newValue(i))
             Next
-            ' The text is split only where a line feed is followed by a carriage return. An empty
+            ' The text is split where a carriage return is followed by a line feed. An empty
             ' array still leaves one empty entry in Values.
-            lines = Split(System.Text.Encoding.UTF8.GetString(bytes), vbLf & vbCr)
+            lines = Split(System.Text.Encoding.UTF8.GetString(bytes), vbCrLf)
             Values.Clear()
             For j As Integer = 0 To lines.Length - 1
                 Values.Add(lines(j))
