@@ -145,7 +145,7 @@ Public Class JSONGenericTemplate
         ' The reader must already be positioned on the first row of the template, and rows must be
         ' grouped by TemplateID.
         Me.New()
-        ' Any exception is swallowed, leaving whatever was loaded up to that point.
+        ' Any exception is passed on to the caller.
         Try
             Me.TemplateID = FVI(reader, "TemplateID")
             Me.TemplateName = FVS(reader, "TemplateName")
@@ -160,19 +160,20 @@ Public Class JSONGenericTemplate
                 Me.AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
             End While
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
     Private Function IsInternalTemplate() As Boolean
         ' The = comparisons are case-insensitive under Option Compare Text. List.Contains is
-        ' case-sensitive, so TemplateName must match the upper-case list entries exactly.
+        ' case-sensitive, so it is given a comparer that ignores case.
         If TemplateName = Le("DO NOTHING") OrElse TemplateName = ToFrench("DO NOTHING", False) Then Return True
         If FormName = Le("frmLabelOptions") OrElse FormName = Le("FormLabelOptions") Then
             'label templates
-            Return INTERNAL_LABELS.Contains(TemplateName)
+            Return INTERNAL_LABELS.Contains(TemplateName, StringComparer.OrdinalIgnoreCase)
         ElseIf FormName = Le("frmReportOptions") OrElse FormName = Le("FormReportOptions") Then
             'report templates
-            Return INTERNAL_REPORTS.Contains(TemplateName)
+            Return INTERNAL_REPORTS.Contains(TemplateName, StringComparer.OrdinalIgnoreCase)
         End If
         Return False
     End Function
