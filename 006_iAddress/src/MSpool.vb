@@ -3,7 +3,7 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Module MSpool
-    Private Declare Function GetProfileString Lib "kernel32" Alias "GetProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As Object, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer) As Integer
+    Private Declare Function GetProfileString Lib "kernel32" Alias "GetProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer) As Integer
 
     Public Sub SelectDefaultPrinter(ByRef Lst As System.Windows.Forms.ComboBox)
         Dim iTmp As Short
@@ -60,6 +60,7 @@ Module MSpool
         di.pDataType = "RAW"
         ' Open the printer.
         RawPrinterHelper.OpenPrinter(PrnName, PrinterHandle, pd)
+        Try
         ' Start a document.
         RawPrinterHelper.StartDocPrinter(PrinterHandle, 1, di)
         ' Start a page.
@@ -81,11 +82,13 @@ Module MSpool
             FileGet(i, B)
             RawPrinterHelper.WritePrinter(PrinterHandle, B(0), B.Length, lReturn)
         End If
-        FileClose(i)
+        Finally
+        If i <> 0 Then FileClose(i)
 
         RawPrinterHelper.EndPagePrinter(PrinterHandle)
         RawPrinterHelper.EndDocPrinter(PrinterHandle)
         RawPrinterHelper.ClosePrinter(PrinterHandle)
+        End Try
     End Sub
 
     ''' <summary>
