@@ -17,9 +17,9 @@ Friend Class MenuImage
     Public Function AddIcon(ByRef oImage As System.Drawing.Image, ByRef iMenu As Short, ByRef iSubMenu As Short) As Boolean
         On Error GoTo PROC_ERR
         AddIcon = True
-        ' The key joins both positions with no separator, so menu 1 item 12 and menu 11 item 2
-        ' both give "KEY112"; a repeated key raises an error and returns False.
-        oPics.Add(oImage, "KEY" & CStr(iMenu) & CStr(iSubMenu))
+        ' The key joins both positions with a "_" separator, so menu 1 item 12 gives "KEY1_12"
+        ' and menu 11 item 2 gives "KEY11_2"; a repeated key raises an error and returns False.
+        oPics.Add(oImage, "KEY" & CStr(iMenu) & "_" & CStr(iSubMenu))
         Exit Function
 PROC_ERR:
         MsgBox(Err().Description, MsgBoxStyle.Critical, Lt("Easy Menu Images Error!"))
@@ -30,6 +30,7 @@ PROC_ERR:
         On Error GoTo PROC_ERR
         Dim i As Integer
         Dim j As Integer
+        Dim lngBmp As Integer
         CreateMenu = True
         'get the menu
         lngMenu = GetMenu(lFormHandle)
@@ -39,9 +40,11 @@ PROC_ERR:
             For j = 0 To GetMenuItemCount(lngSubMenu) - 1
                 lngMenuItemID = GetMenuItemID(lngSubMenu, j)
                 On Error Resume Next
-                ' Keys are 1-based to match AddIcon, so loop position i=0, j=2 reads "KEY13";
+                ' Keys are 1-based to match AddIcon, so loop position i=0, j=2 reads "KEY1_3";
                 ' Resume Next skips items with no stored icon.
-                lngRet = SetMenuItemBitmaps(lngMenu, lngMenuItemID, 0, oPics.Item("KEY" & i + 1 & j + 1), oPics.Item("KEY" & i + 1 & j + 1))
+                lngBmp = 0
+                lngBmp = New System.Drawing.Bitmap(CType(oPics.Item("KEY" & i + 1 & "_" & j + 1), System.Drawing.Image)).GetHbitmap().ToInt32()
+                If lngBmp <> 0 Then lngRet = SetMenuItemBitmaps(lngMenu, lngMenuItemID, 0, lngBmp, lngBmp)
                 On Error GoTo 0
             Next j
         Next i
