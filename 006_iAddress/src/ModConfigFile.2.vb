@@ -61,9 +61,9 @@ Partial Module ModConfigFile
             Case 1
                 With typeAutomate.JobFlow(Index).automationExportOption
                     If .DupeExport.Count > ExportIterator Then
-                        ' The count check uses ExportIterator, but the copy is always taken from
-                        ' element 0 of the dupe list.
-                        currentExport = typeAutomate.JobFlow(Index).automationExportOption.DupeExport(0).Clone
+                        ' The count check and the copy both use ExportIterator as the position
+                        ' in the dupe list.
+                        currentExport = typeAutomate.JobFlow(Index).automationExportOption.DupeExport(ExportIterator).Clone
                     Else
                         currentExport = New ExportOptions
                     End If
@@ -71,9 +71,9 @@ Partial Module ModConfigFile
             Case 2
                 With typeAutomate.JobFlow(Index).automationExportOption
                     If .CommonExport.Count > ExportIterator Then
-                        ' The count check uses ExportIterator, but the copy is always taken from
-                        ' element 0 of the common list.
-                        currentExport = typeAutomate.JobFlow(Index).automationExportOption.CommonExport(0).Clone
+                        ' The count check and the copy both use ExportIterator as the position
+                        ' in the common list.
+                        currentExport = typeAutomate.JobFlow(Index).automationExportOption.CommonExport(ExportIterator).Clone
                     Else
                         currentExport = New ExportOptions
                     End If
@@ -345,7 +345,7 @@ Partial Module ModConfigFile
         ' Matching is case-insensitive through Option Compare Text. Several names here appear
         ' again in IsEdgeParameter with an EDGE_ prefix.
         Select Case value
-            Case "US_EXPORT_FILE_NAME", "SAVE_PERIODICAL_REPORTS", "SAVE_POSTAGE_FAX", "SAVE_PRODUCTION_REPORT_TO_FILE", "SAVE_QUALIFICATION_REPORT_TO_FILE", "SAVE_MANIFEST_REPORT_TO_FILE", "SAVE_CASS", "PALLET_PLACARD_PDF", "CONTAINER_BAG_PDF", "PACKAGE_TAG_PDF", "BUNDLE_PDF", "MONOTAINER_PALLET_PDF", "MAILING_PLAN_FILE", "SAVE_REPORT_CORRECTED_TO_FILE", "SAVE_REPORT_CONTAINER_TO_FILE", "SAVE_DELIVERY_TO_FILE", "SAVE_STATEMENT_OF_MAILING_TO_PDF_FILE", "SAVE_STATEMENT_OF_MAILING_TO_FILE", "SAVE_VALIDATION_REPORT_TO_PDF_FILE", "SAVE_REPORT_UNCORRECTABLE_TO_FILE", "SAVE_VALIDATION_REPORT_TO_PDF_FILE", "NCOA_EXPORT_FILENAME", "NCOA_PRINT_TRANSACTION_FILENAME", "DEMOGRAPHIC_FILE_NAME", "DUPES_SAVE_COMMON_REPORT", "DUPES_SAVE_DUPE_REPORT", "EXPORT_FILE_NAME", "PCT_EXPORT_FILENAME", "PCT_REPORT_FILENAME", "SAVE_FILE_CORRECTED", "SAVE_FILE_SORTED", "US_RPT", "REPORT_FILE", "US_MAILDAT_SAVEPATH", "US_ELECTRONIC_SAVEPATH"
+            Case "US_EXPORT_FILE_NAME", "SAVE_PERIODICAL_REPORTS", "SAVE_POSTAGE_FAX", "SAVE_PRODUCTION_REPORT_TO_FILE", "SAVE_QUALIFICATION_REPORT_TO_FILE", "SAVE_MANIFEST_REPORT_TO_FILE", "SAVE_CASS", "PALLET_PLACARD_PDF", "CONTAINER_BAG_PDF", "PACKAGE_TAG_PDF", "BUNDLE_PDF", "MONOTAINER_PALLET_PDF", "MAILING_PLAN_FILE", "SAVE_REPORT_CORRECTED_TO_FILE", "SAVE_REPORT_CONTAINER_TO_FILE", "SAVE_DELIVERY_TO_FILE", "SAVE_STATEMENT_OF_MAILING_TO_PDF_FILE", "SAVE_STATEMENT_OF_MAILING_TO_FILE", "SAVE_VALIDATION_REPORT_TO_PDF_FILE", "SAVE_REPORT_UNCORRECTABLE_TO_FILE", "SAVE_VALIDATION_REPORT_TO_FILE", "NCOA_EXPORT_FILENAME", "NCOA_PRINT_TRANSACTION_FILENAME", "DEMOGRAPHIC_FILE_NAME", "DUPES_SAVE_COMMON_REPORT", "DUPES_SAVE_DUPE_REPORT", "EXPORT_FILE_NAME", "PCT_EXPORT_FILENAME", "PCT_REPORT_FILENAME", "SAVE_FILE_CORRECTED", "SAVE_FILE_SORTED", "US_RPT", "REPORT_FILE", "US_MAILDAT_SAVEPATH", "US_ELECTRONIC_SAVEPATH"
                 Return True
             Case Else
                 Return False
