@@ -59,26 +59,26 @@ Public Class ParcelContent
         Dim strXml As String
 
         If objectName <> "" Then
-            strXml = "<PARCELCONTENT name='" & objectName & "'>" & Environment.NewLine
+            strXml = "<PARCELCONTENT name='" & Replace(fixXml(objectName), "'", "&apos;") & "'>" & Environment.NewLine
         Else
             strXml = "<PARCELCONTENT>" & Environment.NewLine
         End If
-        strXml &= "<mvarCustomsCategoryArticle>" & Me._CustomsCategoryArticle & "</mvarCustomsCategoryArticle>" & Environment.NewLine
-        strXml &= "<mvarCustomsDescription>" & Me._CustomsDescription & "</mvarCustomsDescription>" & Environment.NewLine
+        strXml &= "<mvarCustomsCategoryArticle>" & fixXml(Me._CustomsCategoryArticle) & "</mvarCustomsCategoryArticle>" & Environment.NewLine
+        strXml &= "<mvarCustomsDescription>" & fixXml(Me._CustomsDescription) & "</mvarCustomsDescription>" & Environment.NewLine
         strXml &= "<mvarValue>" & Me._Value & "</mvarValue>" & Environment.NewLine
         strXml &= "<mvarOunces>" & Me._Ounces & "</mvarOunces>" & Environment.NewLine
 
         strXml &= "</PARCELCONTENT>"
 
-        Return fixXml(strXml)
+        Return strXml
     End Function
 
     Private Function fixXml(ByRef xml As String) As String
         'just fix anything with problem chars (like used for foreign chars in CAPS)
         Dim newStr As String
         ' Ampersands must be replaced before quotes. Reversed, a quote would become &quot; and
-        ' then &amp;quot;. Apostrophes and angle brackets pass through unchanged.
-        newStr = Replace(Replace(xml, "&", "&amp;"), """", "&quot;")
+        ' then &amp;quot;. Less-than signs are escaped too; apostrophes only in the single-quoted name.
+        newStr = Replace(Replace(Replace(xml, "&", "&amp;"), """", "&quot;"), "<", "&lt;")
         Return newStr
     End Function
 
@@ -115,12 +115,12 @@ Public Class ParcelContent
         ' Loads only children of a PARCELCONTENT whose first attribute equals index, compared
         ' without case under Option Compare Text. Any such child returns True, even one with an
         ' unknown tag.
-        If UCase(node.ParentNode.Name) = "PARCELCONTENT" AndAlso node.ParentNode.Attributes(0).InnerText = index Then
+        If UCase(node.ParentNode.Name) = "PARCELCONTENT" AndAlso node.ParentNode.Attributes.Count > 0 AndAlso node.ParentNode.Attributes(0).InnerText = index Then
             Select Case UCase(node.Name)
                 Case Is = "MVARCUSTOMSCATEGORYARTICLE"
-                    Me._CustomsCategoryArticle = URLDecode((node.InnerText))
+                    Me._CustomsCategoryArticle = node.InnerText
                 Case Is = "MVARCUSTOMSDESCRIPTION"
-                    Me._CustomsDescription = URLDecode((node.InnerText))
+                    Me._CustomsDescription = node.InnerText
                 Case Is = "MVARVALUE"
                     Me._Value = GetAnyNumber(node.InnerText)
                 Case Is = "MVAROUNCES"
