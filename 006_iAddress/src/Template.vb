@@ -955,7 +955,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
             Next
 
             Using db As New DBOLE(GetSettingsFile, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
-                If Not db.DoesTableExist("TemplateTable") Then
+                If Not db.DoesTableExist("GenericTemplate") Then
                     Return Lt("Address template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
                 End If
 
