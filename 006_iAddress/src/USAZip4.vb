@@ -26,8 +26,9 @@ Implements IDisposable
     Friend Function DoSingleCorrection(add As String, add2 As String, city As String, prov As String, pc As String, urbanization As String, firmName As String) As String
         If Not isOpen Then
             ' This reopens with the options and path from the last openData call, and its reply is
-            ' not checked here.
-            openData(usCorrectionOptions, DBPath)
+            ' returned if the session is still closed afterwards.
+            Dim openRes = openData(usCorrectionOptions, DBPath)
+            If Not isOpen Then Return openRes
         End If
 
         Return usZip4.doExecute(SingleAddressXMLPart(add, add2, "", "", city, prov, pc, urbanization, firmName))
@@ -122,7 +123,7 @@ Implements IDisposable
     Friend Function getStreetExtended(preDir As String, streetname As String, suffix As String, postDir As String, currentZip As String, recordType As String) As String
         If Not isOpen Then Return ""
 
-        Return usZip4.doExecute("<USZIP4>" & "<ACTION>GETSTREETSEXTENDED</ACTION>" & "<STREETPREDIR>" & preDir & "</STREETPREDIR>" & "<STREETNAME>" & streetname & "</STREETNAME>" & "<STREETSUFFIX>" & suffix & "</STREETSUFFIX>" & "<STREETPOSTDIR>" & postDir & "</STREETPOSTDIR>" & "<ZIP>" & currentZip & "</ZIP>" & "<RECORDTYPE>" & recordType & "</RECORDTYPE>" & "</USZIP4>")
+        Return usZip4.doExecute("<USZIP4>" & "<ACTION>GETSTREETSEXTENDED</ACTION>" & "<STREETPREDIR>" & URLEncode(preDir) & "</STREETPREDIR>" & "<STREETNAME>" & URLEncode(streetname) & "</STREETNAME>" & "<STREETSUFFIX>" & URLEncode(suffix) & "</STREETSUFFIX>" & "<STREETPOSTDIR>" & URLEncode(postDir) & "</STREETPOSTDIR>" & "<ZIP>" & URLEncode(currentZip) & "</ZIP>" & "<RECORDTYPE>" & URLEncode(recordType) & "</RECORDTYPE>" & "</USZIP4>")
     End Function
 
 End Class
