@@ -193,6 +193,7 @@ Public Class USAddress
                         End If
                     End If
                     If iAddressIDParam.Value.ToString.Equals("-1") Then
+                        dbOLETransaction.Commit()
                         FixStatus(totalRecords, currentPosition)
                         Return aRecord
                     End If
@@ -354,6 +355,7 @@ Public Class USAddress
                     ' This runs after the DPV branch, so a correction code longer than one
                     ' character sets DefaultValue to "Y" or "N" again, even for records whose DPV
                     ' check failed.
+                    Dim correctCode As String = val(CORRECT_CODE_INDEX)
                     SaveCorrectData(CorrectParam, CorrectTextParam, DefaultValueParam, cols, val(CORRECT_CODE_INDEX), doesNotFit)
                     ' The high-rise and rural counters read DefaultValue, so they must stay after
                     ' SaveCorrectData.
@@ -375,12 +377,12 @@ Public Class USAddress
 
                     End If
 
-                    ' This tests the stored code. When the code did not fit its column,
-                    ' CorrectParam is blank and nothing is counted.
+                    ' The A7 test reads the stored code. When the code did not fit its column,
+                    ' CorrectParam is blank and it is not counted. The RD test reads the code as returned.
                     If IsCodeThere(CorrectParam.Value.ToString, "A7") Then
                         USCorResults.EwsRejectCount += 1
                     End If
-                    If IsCodeThere(CorrectParam.Value.ToString, "RD") Then
+                    If IsCodeThere(correctCode, "RD") Then
                         CommentParam.Value = "Y"
                         USCorResults.RDICount += 1
                     End If
