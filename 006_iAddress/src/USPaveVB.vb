@@ -134,7 +134,7 @@ Public Class USPaveVB : Implements IDisposable
         End If
 
         If OODZip.StartsWith("09") Or OODZip.StartsWith("340") Or OODZip.StartsWith("96") Then
-            Dim y As ZoneExeptionRecord = zoneMailOutboundMilitary.Find(Function(p) p.ozRangeStart <= OODZip And p.ozRangeEnd >= OODZip And p.dzRangeStart <= zip And p.dzRangeEnd >= zip)
+            Dim y As ZoneExeptionRecord = zoneMailInboundMilitary.Find(Function(p) p.ozRangeStart <= OODZip And p.ozRangeEnd >= OODZip And p.dzRangeStart <= zip And p.dzRangeEnd >= zip)
             If Not IsNothing(y) Then Return y.zone & ""
         End If
 
@@ -329,7 +329,9 @@ Public Class USPaveVB : Implements IDisposable
 
     Private Function groundAdvantageSort(ByRef soptions As USSortOptions, ByRef mdo As EFileOptions) As String
         Dim palletBaseFee As Double
-        Dim zPrice() As Double = groundAdvantagePrice(soptions, palletBaseFee)
+        Dim zPrice() As Double
+        sortRecords.Clear()
+        palletRecords.Clear()
 
         If soptions.IsPaveSort Then
             ' With SerialStart at 0, serials run from list order - 1.
