@@ -5,7 +5,7 @@ Imports USPaveCLI
 Public Class USPaveVerifyVB
     Implements IDisposable
     Private disposedValue As Boolean
-    Private ReadOnly uspv As New USPaveVerify()
+    Private ReadOnly uspv As USPaveVerify
 
     Public Sub New(ByRef _parent As USSort)
         uspv = New USPaveVerify
@@ -91,7 +91,7 @@ Public Class USPaveVerifyVB
                             ' Only a side under 0.25 in, floored to 0, gives a zero volume.
                             If cubicFoot = 0 Then cubicFoot = 0.1 '0.1 smallest allowed
 
-                            cubic = cubicFoot.ToString("F1")
+                            cubic = cubicFoot.ToString("F1", System.Globalization.CultureInfo.InvariantCulture)
                         End If
                     ElseIf .ParcelType = "SOFTPACK" Then
                         ' Soft packs use length plus thickness; height is ignored.
