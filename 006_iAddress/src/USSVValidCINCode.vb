@@ -89,7 +89,7 @@ Module USSVValidCINCode
                     Else
                         Return String.Format("CIN Verbiage: PSV or PSVC is for Bound Printed Matter.{0}", vbCrLf)
                     End If
-                Case "MKT//PSV", "MKT/PSVC"
+                Case "MKT/PSV", "MKT/PSVC"
                     If (soptions.MailClass = 103 OrElse soptions.MailClass = 101) Then
                     Else
                         Return String.Format("CIN Verbiage: STD/PSV or STD/PSVC is for Standard or Bound Printed Matter.{0}", vbCrLf)
