@@ -415,7 +415,7 @@ Public Class USSort
 
                     If Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_CONTAINER", "", True)) <> "" And CurrentContainer <> "" Then
                         If pfDb.DoesFieldExist("addlist", "BREAKS") Then
-                            pfDb.Execute("UPDATE addlist SET BREAKS = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_BUNDLE", "", True)), "'", "''") & "' & BREAKS, bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_CONTAINER", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentContainer & ")")
+                            pfDb.Execute("UPDATE addlist SET BREAKS = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_CONTAINER", "", True)), "'", "''") & "' & BREAKS, bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_CONTAINER", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentContainer & ")")
                         Else
                             pfDb.Execute("UPDATE addlist SET bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_CONTAINER", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentContainer & ")")
                         End If
@@ -423,7 +423,7 @@ Public Class USSort
 
                     If Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_PALLET", "", True)) <> "" And CurrentPallet <> "" Then
                         If pfDb.DoesFieldExist("addlist", "BREAKS") Then
-                            pfDb.Execute("UPDATE addlist SET BREAKS = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_BUNDLE", "", True)), "'", "''") & "' & BREAKS, bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_PALLET", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentPallet & ")")
+                            pfDb.Execute("UPDATE addlist SET BREAKS = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_PALLET", "", True)), "'", "''") & "' & BREAKS, bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_PALLET", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentPallet & ")")
                         Else
                             pfDb.Execute("UPDATE addlist SET bagbun = '" & Replace(Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "BREAK_MARK_PALLET", "", True)), "'", "''") & "' & BagBun WHERE listorder in (" & CurrentPallet & ")")
                         End If
