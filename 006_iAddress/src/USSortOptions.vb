@@ -984,7 +984,7 @@ Public Class USSortOptions
         ret &= "<" & preFix & "suppressOptional3DGPallet>" & BooleanToYesNo(SuppressOptional3DGPallet) & "</" & preFix & "suppressOptional3DGPallet>" & Environment.NewLine
         ret &= "<" & preFix & "flatDoesntQualifyMachinable>" & BooleanToYesNo(FlatDoesntQualifyMachinable) & "</" & preFix & "flatDoesntQualifyMachinable>" & Environment.NewLine
         ret &= "<" & preFix & "DMMRef>" & DMMRef & "</" & preFix & "DMMRef>" & Environment.NewLine
-        ret &= "<" & preFix & "simpleCarrierRoute>N</" & preFix & "simpleCarrierRoute>" & Environment.NewLine
+        ret &= "<" & preFix & "simpleCarrierRoute>" & BooleanToYesNo(SimpleCarrierRoute) & "</" & preFix & "simpleCarrierRoute>" & Environment.NewLine
         ret &= "<" & preFix & "simpleCarrierRouteAutomation>" & BooleanToYesNo(SimpleCarrierRouteAutomation) & "</" & preFix & "simpleCarrierRouteAutomation>" & Environment.NewLine
         ret &= "<" & preFix & "simpleCarrierRouteMachinable>" & BooleanToYesNo(SimpleCarrierRouteMachinable) & "</" & preFix & "simpleCarrierRouteMachinable>" & Environment.NewLine
         ret &= "<" & preFix & "simpleCarrierRouteNonMachinable>" & BooleanToYesNo(SimpleCarrierRouteNonMachinable) & "</" & preFix & "simpleCarrierRouteNonMachinable>" & Environment.NewLine
@@ -1428,7 +1428,7 @@ Public Class USSortOptions
                 Case "USEIMB"
                     UseIMB = YesToBoolean(node.InnerText)
                 Case "USEWHICHIMB"
-                    UseWhichIMB = YesToBoolean(node.InnerText)
+                    UseWhichIMB = node.InnerText
                 Case "DOMAILDAT"
                     DoMailDat = YesToBoolean(node.InnerText)
                 Case "DOSHIPPINGSERVICESFILE"
