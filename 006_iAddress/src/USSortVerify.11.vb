@@ -406,7 +406,7 @@ Partial Module USSortVerify
             ' groups are not reported.
             If soptions.MailClass = 100 AndAlso (rw.SortType = 3 OrElse rw.SortType = 4) Then
                 If rw.Cnt < 500 Then
-                    msg = "First Class Presorted pieces do not meet the minimum of 500 pieces required.\n"
+                    msg = "First Class Presorted pieces do not meet the minimum of 500 pieces required." & Environment.NewLine
                     Return msg
                 End If
             End If
