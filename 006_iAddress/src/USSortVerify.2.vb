@@ -218,8 +218,8 @@ Partial Module USSortVerify
             End If
         End If
 
-        ' Counts joined address rows on an existing pallet that have a ListOrder but no
-        ' containerSortNumber. Any such row adds the warning below.
+        ' Counts pallets with no address rows, and joined address rows on an existing pallet
+        ' that have a ListOrder but no containerSortNumber. Any such row adds the warning below.
         tableCountCheck = 0
         'See if there's any pallets with no pieces on them.
         tableCountCheck = (From pallet In dtm.Pallet Group Join add In dtm.Addlist
@@ -228,7 +228,7 @@ Partial Module USSortVerify
                             Into addGroup = Group
                             From x In addGroup.DefaultIfEmpty()
                             Where (x Is Nothing OrElse x.IsNull("containerSortNumber")) AndAlso
-                            (x IsNot Nothing AndAlso Not x.IsNull("ListOrder"))
+                            (x Is Nothing OrElse Not x.IsNull("ListOrder"))
                             Select x).Count
         If tableCountCheck <> 0 Then sbWarningMessage.AppendLine("The pallet information shows pallets with no pieces on them.")
 
