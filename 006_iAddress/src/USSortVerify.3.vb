@@ -44,6 +44,10 @@ Partial Module USSortVerify
         Dim lastbundleType As String = String.Empty
         Dim isBadCourt As Boolean = False
         Dim destPresortPieces As Long = 0
+        Dim lastUsMinIn10 As Integer = 0
+        Dim lastUsMin As Integer = 0
+        Dim lastUsAveIn As Integer = 0
+        Dim lastCourtesy As String = String.Empty
 
         ' Rows arrive grouped by bundle type and destination with presort pieces descending, so
         ' the smallest bundle of a destination comes last. The first undersized bundle in a
@@ -94,10 +98,10 @@ Partial Module USSortVerify
 
             ' Over 20 lb (320 oz), the limit becomes the piece count that weighs 320 oz; at 4 oz a
             ' piece that is 80. Despite its name, bundleTotalThickness holds a piece count.
-            If (((maxBundleIn / piSize) * bundleweight) / 16) > 20 Then
+            If ((maxBundleIn * bundleweight) / 16) > 20 Then
                 bundleTotalThickness = 320.0 / bundleweight
             Else
-                bundleTotalThickness = maxBundleIn / piSize
+                bundleTotalThickness = maxBundleIn
             End If
 
             ' Pieces that fit under 10 lb (160 oz), never more than 10; at 20 oz a piece that is
@@ -184,6 +188,10 @@ Partial Module USSortVerify
                 usMinIn = minFSS
             End If
 
+            If ErrString <> bunDest Then
+                isBadCourt = False
+            End If
+
             ' Option Compare Text makes this and the other code comparisons case-insensitive.
             If bunType = "FSS" Then
                 If bunPresort > minFSS Then
@@ -229,38 +237,60 @@ Partial Module USSortVerify
             End If
 
             ' A change of destination closes the previous one. Its total is checked against limits
-            ' computed for the current bundle, not the previous one.
+            ' kept from its own last bundle.
             If ErrString <> bunDest Then 'New Dest
                 ' Zero only before the first bundle, so nothing is checked until a destination has
                 ' been accumulated.
                 If destPresortPieces > 0 Then
                     If lastbundleType = "FSS" Then
-                        If destPresortPieces < usMinIn10 Then
-                            msgFinal.AppendLine(String.Format("Destination FSS pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", usMinIn10, ErrString, lastbundleType))
+                        If destPresortPieces < lastUsMinIn10 Then
+                            msgFinal.AppendLine(String.Format("Destination FSS pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMinIn10, ErrString, lastbundleType))
                         End If
                     Else
-                        If v.Courtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
-                            If destPresortPieces < usMin Then
-                                msgFinal.AppendLine(String.Format("Destination pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", usMin, ErrString, lastbundleType))
+                        If lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
+                            If destPresortPieces < lastUsMin Then
+                                msgFinal.AppendLine(String.Format("Destination pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMin, ErrString, lastbundleType))
                             End If
                         Else
-                            If destPresortPieces < usAveIn Then
-                                msgFinal.AppendLine(String.Format("Destination pallet pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", usAveIn, ErrString, lastbundleType))
+                            If destPresortPieces < lastUsAveIn Then
+                                msgFinal.AppendLine(String.Format("Destination pallet pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsAveIn, ErrString, lastbundleType))
                             End If
                         End If
                     End If
                 End If
 
-                ' Restart the running total and type for the new destination, and allow it one
-                ' undersized bundle again.
+                ' Restart the running total and type for the new destination.
                 destPresortPieces = bunPresort
                 lastbundleType = v.BunType
                 ErrString = bunDest
-                isBadCourt = False
             Else
                 destPresortPieces += bunPresort
             End If
+
+            lastUsMinIn10 = usMinIn10
+            lastUsMin = usMin
+            lastUsAveIn = usAveIn
+            lastCourtesy = v.Courtesy
         Next
+
+        ' Close the last destination.
+        If destPresortPieces > 0 Then
+            If lastbundleType = "FSS" Then
+                If destPresortPieces < lastUsMinIn10 Then
+                    msgFinal.AppendLine(String.Format("Destination FSS pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMinIn10, ErrString, lastbundleType))
+                End If
+            Else
+                If lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
+                    If destPresortPieces < lastUsMin Then
+                        msgFinal.AppendLine(String.Format("Destination pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMin, ErrString, lastbundleType))
+                    End If
+                Else
+                    If destPresortPieces < lastUsAveIn Then
+                        msgFinal.AppendLine(String.Format("Destination pallet pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsAveIn, ErrString, lastbundleType))
+                    End If
+                End If
+            End If
+        End If
 
         ' Returns an empty string when no bundle or destination breaks a limit.
         Return msgFinal.ToString
