@@ -160,6 +160,7 @@ Partial Module USSortVerify
 
         Dim lastPkgDest As String = String.Empty
         Dim lastBunType As String = String.Empty
+        Dim lastCourtesy As String = String.Empty
         Dim headerPrinted As Boolean = False
         Dim firmOpen As Long = 0
 
@@ -269,7 +270,7 @@ assignMin:
                                 $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
                         End If
 
-                    ElseIf p.Courtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
+                    ElseIf lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
                         If firmOpen < palMinVar Then
                             results.AppendLine(
                                 $"Destination pieces are less than the minimum of {palMinVar}. " &
@@ -289,15 +290,40 @@ assignMin:
                 firmOpen = bundleCount
                 lastBunType = p.BunType
                 lastPkgDest = pkgDest
+                lastCourtesy = p.Courtesy
 
                 'Set last bundle size conditions
                 palMinVar = palMin
 
             Else
                 firmOpen += presortPieces
+                lastBunType = bunType
             End If
 
         Next
+
+        If firmOpen > 0 Then
+            If lastBunType = "FSS" Then
+                If firmOpen < fssMin Then
+                    results.AppendLine(
+                        $"Destination FSS pieces are less than the minimum of {fssMin}. " &
+                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
+                End If
+
+            ElseIf lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
+                If firmOpen < palMinVar Then
+                    results.AppendLine(
+                        $"Destination pieces are less than the minimum of {palMinVar}. " &
+                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
+                End If
+            Else
+                If firmOpen < bunMin Then
+                    results.AppendLine(
+                        $"Destination pallet pieces are less than the minimum of {bunMin}. " &
+                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
+                End If
+            End If
+        End If
 
         Return results.ToString
     End Function
