@@ -178,7 +178,7 @@ Partial Module USSortVerify
 			Dim TrayThickness = rr.TrayThickness
 			Dim mp2 = rr.SortNumber
 			Dim key = FormatHashKey(mp2.ToString(), PkgDestination, trayLevel)
-			If Not goldenSortNumTrayTypes.ContainsKey(GetAnyInteger(key)) Then
+			If Not goldenSortNumTrayTypes.ContainsKey(actualCinCode) Then
 				goldenSortNumTrayTypes.Add(actualCinCode, sortType)
 			End If
 			Dim entryCode = rr.TEntryCode
@@ -571,7 +571,7 @@ Partial Module USSortVerify
 			' Rows are ordered by sort number, destination and tray number, so a destination's
 			' trays are adjacent; dr keeps adding pieces until this block runs and clears it. Here
 			' sortinfo becomes the minimum piece count the code expects for the destination.
-			If (isLastRecord OrElse PkgDestination <> rr.Pd) Then
+			If (isLastRecord OrElse PkgDestination <> qGrouped.ElementAtOrDefault(rowIndex + 1).Pd) Then
 				Dim sortinfo = 0
 				' For origin trays, the group 0 minimum is the required count.
 				If ovr Then
@@ -659,7 +659,7 @@ Partial Module USSortVerify
 							sortinfo = 10
 						End If
 					ElseIf "R" = cntrtype Then
-						sortinfo = Math.Ceiling(10 / soptions.PieceWeight / 16)
+						sortinfo = Math.Ceiling(10 / (soptions.PieceWeight / 16))
 					ElseIf "S" = cntrtype Then
 						If soptions.MailClass = USPSMailClass.Machinable_101 Then
 							If (1 = st_sortInfo(actualCinCode).Handling _
@@ -816,10 +816,9 @@ Partial Module USSortVerify
 					If kvp.Value < maxPieceCount Then
 						strUnderfilled_Trays = $"A marketing flat tray ((3)sortNumber + (9)pkgDest + trayLevel) {kvp.Key} was created underfilled ({kvp.Value}/{maxPieceCount}) that is not origin and not a valid overflow.{vbNewLine}"
 					End If
-				ElseIf soptions.MailClass = USPSMailClass.Periodicals_102 AndAlso kvp.Value < 24 Then
-					strUnderfilled_Trays = $"A flat tray ((3)sortNumber + (9)pkgDest + trayLevel) {kvp.Key} was created underfilled ({kvp.Value}) that is not origin and not a valid overflow.{vbNewLine}"
-
 				End If
+			ElseIf soptions.MailClass = USPSMailClass.Periodicals_102 AndAlso kvp.Value < 24 Then
+				strUnderfilled_Trays = $"A flat tray ((3)sortNumber + (9)pkgDest + trayLevel) {kvp.Key} was created underfilled ({kvp.Value}) that is not origin and not a valid overflow.{vbNewLine}"
 
 			End If
 		Next
