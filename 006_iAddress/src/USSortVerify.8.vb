@@ -33,10 +33,10 @@ Partial Module USSortVerify
                                                                                 Select New ProperTrayLevelResult With {.ContainerSortNumber = ContainerSortNumber, .Pallet = Pallet, .TrayNum = TrayNum, .Zip = Zip, .CRCount = grp.Count(Function(g) Not String.IsNullOrEmpty(g.CarrierRoute)), .BCRCount = grp.Count(Function(g) g.BlankCR = "BLANK"), .PCCount = grp.Count}
 
             For Each PCR As ProperTrayLevelResult In ProperCRRecordsGroup
-                ' The key is the fields joined without a separator, and it must be built the same
+                ' The key is the fields joined with a separator, and it must be built the same
                 ' way as CheckKeyZip below. Because lookups there use the tray ZIP, a tray only
                 ' gets a classification where its pieces' ZIP equals the tray ZIP.
-                Dim key As String = PCR.ContainerSortNumber.ToString + PCR.Pallet.ToString + PCR.TrayNum.ToString + PCR.Zip
+                Dim key As String = PCR.ContainerSortNumber.ToString + "|" + PCR.Pallet.ToString + "|" + PCR.TrayNum.ToString + "|" + PCR.Zip
                 ' Branch order sets the classification. Any combination not matched above falls
                 ' through to "MIXED". If a key is already present, the first classification is
                 ' kept.
@@ -72,7 +72,7 @@ Partial Module USSortVerify
 
             Dim TraysForZip5DGSDictionary As New Dictionary(Of String, Integer)
             For Each TFD As ProperTrayLevelResult In TraysForZip5DGS
-                Dim key As String = CStr(TFD.ContainerSortNumber) + CStr(TFD.Pallet) + CStr(TFD.TrayNum)
+                Dim key As String = CStr(TFD.ContainerSortNumber) + "|" + CStr(TFD.Pallet) + "|" + CStr(TFD.TrayNum)
                 If Not TraysForZip5DGSDictionary.ContainsKey(key) Then
                     TraysForZip5DGSDictionary.Add(key, TFD.Cnt)
                 End If
@@ -96,8 +96,8 @@ Partial Module USSortVerify
             Dim TraysGroupResult = From g In TraysGroup Where g.ZipCount = 1 AndAlso g.PieceCount > 71
 
             For Each TG As ProperTrayLevelTrayResults In TraysGroupResult
-                Dim CheckKey As String = CStr(TG.SortNumber) + CStr(TG.PalletID) + CStr(TG.TrayNum)
-                Dim CheckKeyZip As String = CheckKey + TG.TrayZip
+                Dim CheckKey As String = CStr(TG.SortNumber) + "|" + CStr(TG.PalletID) + "|" + CStr(TG.TrayNum)
+                Dim CheckKeyZip As String = CheckKey + "|" + TG.TrayZip
                 ' This result decides which branches can fire. M5DS and M5D need it true, while
                 ' CR5S, CR5 and 5DG need it false.
                 Dim Ascending As Boolean = dtm.IsAorC5DG(TG.TrayZip)
