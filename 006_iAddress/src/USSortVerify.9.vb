@@ -78,7 +78,7 @@ Partial Module USSortVerify
                 ' A message is raised only when both smallest trays together fit within one
                 ' container's capacity.
                 If itm.Value + AADCDict(itm.Key) <= maxPieces Then
-                    Check1point5 = $"Reduced overflow tray could have been made with AADC tray {itm.Key}, (5DG/S: {itm.Value} pieces, AADC: {AADCDict(itm.Key)} pieces)" & vbCrLf
+                    Check1point5 &= $"Reduced overflow tray could have been made with AADC tray {itm.Key}, (5DG/S: {itm.Value} pieces, AADC: {AADCDict(itm.Key)} pieces)" & vbCrLf
                 End If
             End If
         Next
@@ -103,11 +103,11 @@ Partial Module USSortVerify
                 ' The total stack thickness is compared with the threshold. For example, 35 pieces
                 ' at 0.25 give 8.75, which is at least 8.7125.
                 If (bundle.PieceTotal * soptions.PieceThickness) >= 8.7125 Then
-                    Check2 = $"A reduced overflow bundle on pallet: {bundle.PalletID} tray: {bundle.TrayNum} could have made a 1ft tray at it's specified level ({bundle.RateLevel})" & vbCrLf
+                    Check2 &= $"A reduced overflow bundle on pallet: {bundle.PalletID} tray: {bundle.TrayNum} could have made a 1ft tray at it's specified level ({bundle.RateLevel})" & vbCrLf
                 End If
             ElseIf soptions.USContainerTypeCode = "T" Then
                 If (bundle.PieceTotal * soptions.PieceThickness) >= 8.0 Then
-                    Check2 = $"A reduced overflow bundle on pallet: {bundle.PalletID} tray: {bundle.TrayNum} could have made a minimum fill flat tub at it's specified level ({bundle.RateLevel})" & vbCrLf
+                    Check2 &= $"A reduced overflow bundle on pallet: {bundle.PalletID} tray: {bundle.TrayNum} could have made a minimum fill flat tub at it's specified level ({bundle.RateLevel})" & vbCrLf
                 End If
             End If
         Next
