@@ -75,17 +75,18 @@ Partial Module USSortVerify
             'get sort labels vs list count and labels vs tray labels
 
             CbCPP(0.0625)
-            IsValidSortDetails(dtm, soptions, mdo, _listcount)
+            SortErrors &= IsValidSortDetails(dtm, soptions, mdo, _listcount)
             CbCPP(0.075)
-            IsValidTableAssociation(dtm, soptions)
+            SortErrors &= IsValidTableAssociation(dtm, soptions)
             CbCPP(0.0875)
-            IsValidBundleInfo(dtm, cacheLabelList, soptions, _listcount, sortInfos)
+            SortErrors &= IsValidBundleInfo(dtm, cacheLabelList, soptions, _listcount, sortInfos)
             CbCPP(0.1)
-            IsValidTrayInfo(dtm, cacheLabelList, soptions, LabelsOnTray3DG, LabelsOnTrayADC, LabelsOnTrayNDC, sortInfos)
+            SortErrors &= IsValidTrayInfo(dtm, cacheLabelList, soptions, LabelsOnTray3DG, LabelsOnTrayADC, LabelsOnTrayNDC, sortInfos)
             CbCPP(0.2875)
-            IsValidMinMax(dtm, soptions)
+            SortErrors &= IsValidMinMax(dtm, soptions)
 
         Catch ex As Exception
+            SortErrors &= "FError verifying sort: " & ex.Message & vbCrLf
 
         End Try
 
