@@ -25,6 +25,7 @@ Public Class WebClientArray
     ' clients 0 to 4).
     ReDim ReadString(MAX_THREADS)
     ReDim PostString(MAX_THREADS)
+    ReDim Retried(MAX_THREADS)
     ReDim StartTimer(MAX_THREADS)
     ReDim webClients(MAX_THREADS)
     For i = 0 To MAX_THREADS
@@ -53,6 +54,7 @@ Public Class WebClientArray
 
   Private ReadOnly ReadString() As String
   Private ReadOnly PostString() As String
+  Private ReadOnly Retried() As Boolean
   Public webClients() As WebClientEx
 
   Private ReadOnly StartTimer() As Long
@@ -122,6 +124,7 @@ SEARCH:
     Else
       ' The body is kept per slot so a failed request can be sent again unchanged.
       PostString(index) = postData
+      Retried(index) = False
       ExecuteURL(index, URL, PostString(index))
       Application.DoEvents()
     End If
@@ -199,8 +202,10 @@ SEARCH:
       Application.DoEvents() ' allow it to process something
       ' The CANCEL text stays in the slot, so later pulls return -1 for this client again.
       Return -1
-    ElseIf text = "FAILED" Then
-      ' This waits 30 s on the calling thread before resending the same body.
+    ElseIf text = "FAILED" And Not Retried(index) Then
+      ' This waits 30 s on the calling thread before resending the same body once; a second
+      ' failure goes on to UpdateNCOA, which keeps it as the run's error.
+      Retried(index) = True
       Threading.Thread.Sleep(30000)
       ExecuteURL(index, URL, PostString(index))
       Application.DoEvents() ' allow it to process something
@@ -214,6 +219,7 @@ SEARCH:
       ' UpdateNCOA returns -1 when there are no more pages; for example, 3 sends staticPostData &
       ' "&continuation=3".
       PostString(index) = staticPostData & "&continuation=" & retContinuation
+      Retried(index) = False
       ExecuteURL(index, URL, PostString(index))
       Application.DoEvents() ' allow it to process something
       Return -1
