@@ -66,12 +66,21 @@ Public Class WebClientHWS
                         Dim responseText As String = reader.ReadToEnd()
                         'custom error response object for better viewing (optional):
                         Dim serializer As New JavaScriptSerializer
-                        Dim res As JSONHWSErrorReturn
-                        res = serializer.Deserialize(Of JSONHWSErrorReturn)(responseText)
-                        FileLog(LOG_FILE_WEB, modInternationalization.Le("HWS Exception :") & res.message)
+                        Dim res As JSONHWSErrorReturn = Nothing
+                        Try
+                            res = serializer.Deserialize(Of JSONHWSErrorReturn)(responseText)
+                        Catch deserializeEx As Exception
+                        End Try
+                        Dim errorMessage As String = ex.Message
+                        If res IsNot Nothing AndAlso Not String.IsNullOrEmpty(res.message) Then
+                            errorMessage = res.message
+                        ElseIf Not String.IsNullOrEmpty(responseText) Then
+                            errorMessage = responseText
+                        End If
+                        FileLog(LOG_FILE_WEB, modInternationalization.Le("HWS Exception :") & errorMessage)
                         ' Thrown from inside a Catch block, this leaves the function; the
                         ' Exception clause below does not catch it.
-                        Throw New WebException(res.message, ex)
+                        Throw New WebException(errorMessage, ex)
                     End Using
                 End If
             Else
@@ -80,9 +89,9 @@ Public Class WebClientHWS
 
 
         Catch e As Exception
-            ' Failures other than WebException are only logged, and the caller then gets an empty
-            ' string.
+            ' Failures other than WebException are logged and then rethrown to the caller.
             FileLog(LOG_FILE_WEB, modInternationalization.Le("DoHWSJSON throw an exception") & inUri & Environment.NewLine & strdata & Environment.NewLine & e.Message & Environment.NewLine & e.StackTrace)
+            Throw
 
         End Try
 
@@ -92,6 +101,9 @@ Public Class WebClientHWS
 
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not disposedValue Then
+            If disposing Then
+                WebClient.Dispose()
+            End If
             disposedValue = True
         End If
     End Sub
