@@ -190,12 +190,15 @@ Public Class WinRegistry
         ReadInKeys(objSubkey)
         Dim objUserKey As RegistryKey = Registry.CurrentUser.OpenSubKey(SECTION_APP)
         ReadInKeys(objUserKey)
+        CloseKey(objUserKey)
         ' The VirtualStore copy is read only when the machine key exists, since its cache names
         ' are built from that key's name.
         If objSubkey IsNot Nothing Then
             objUserKey = FindVirtualRegistry()
             ReadInKeys(objUserKey, objSubkey.Name)
+            CloseKey(objUserKey)
         End If
+        CloseKey(objSubkey)
     End Sub
     ''' <summary>
     ''' Walks the key recursively, handling subkeys before the key's own values. The cache name
@@ -214,6 +217,7 @@ Public Class WinRegistry
             For Each keyName In objSubKey.GetSubKeyNames()
                 objKey = objSubKey.OpenSubKey(keyName)
                 ReadInKeys(objKey, cacheKeyName & PathSep & keyName)
+                CloseKey(objKey)
             Next keyName
 
             For Each valueName In objSubKey.GetValueNames()
@@ -238,10 +242,10 @@ Public Class WinRegistry
     ''' the cache.
     ''' </summary>
     Private Sub ReadFileIntoCache(ByRef filePath As String)
-        Try
-            Dim loadLimit As Integer = 10
-            While 0 < loadLimit
-                loadLimit -= 1
+        Dim loadLimit As Integer = 10
+        While 0 < loadLimit
+            loadLimit -= 1
+            Try
                 Using fs As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read)
                     Using r As New StreamReader(fs)
                         ' loadLimit is zeroed as soon as the file opens, so a successful open
@@ -270,13 +274,13 @@ Public Class WinRegistry
                         End While
                     End Using
                 End Using
-                If loadLimit > 0 Then
-                    Threading.Thread.Sleep(1000)
-                End If
-            End While
-        Catch ex As Exception
-            D.FileLog(LOG_FILE_REG, Le("In ReadFileIntoCache ") & ex.Message)
-        End Try
+            Catch ex As Exception
+                D.FileLog(LOG_FILE_REG, Le("In ReadFileIntoCache ") & ex.Message)
+            End Try
+            If loadLimit > 0 Then
+                Threading.Thread.Sleep(1000)
+            End If
+        End While
 
     End Sub
     ''' <summary>
@@ -315,6 +319,9 @@ Public Class WinRegistry
         End Try
 
     End Function
+    Private Shared Sub CloseKey(key As RegistryKey)
+        If key IsNot Nothing Then key.Close()
+    End Sub
     'open or create the virtual parent section of the iAddress registry sections
     Private Function FindVirtualRegistry() As RegistryKey
         Dim reg As RegistryKey
@@ -333,15 +340,19 @@ Public Class WinRegistry
             Return Nothing
         End If
         For Each subName In regParent.GetSubKeyNames
-            pathProfile = regParent.OpenSubKey(subName).GetValue("ProfileImagePath").ToString()
+            Using regProfile As RegistryKey = regParent.OpenSubKey(subName)
+                pathProfile = regProfile.GetValue("ProfileImagePath").ToString()
+            End Using
             ' Option Compare Text makes this "=" case-insensitive. If the profile folder name
             ' differs from the user name, nothing matches and Nothing is returned. The subkey name
             ' is the profile's SID, and the VirtualStore key under HKEY_USERS\<SID>_Classes is
             ' created when absent.
             If Mid(pathProfile, InStrRev(pathProfile, "\", -1, CompareMethod.Text) + 1) = sid Then
+                regParent.Close()
                 Return OpenOrCreateKey(Registry.Users, subName & "_Classes" & "\VirtualStore\MACHINE\SOFTWARE\WOW6432Node\Flagship\iAddress")
             End If
         Next
+        regParent.Close()
         Return Nothing
     End Function
 
@@ -465,12 +476,15 @@ Public Class WinRegistry
         Try
             If path.ToUpper().StartsWith(HKEY_LOCAL_MACHINE_STR) Then
                 path = path.Replace(HKEY_LOCAL_MACHINE_STR, "")
-                objSubKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
-                objSubKey = objSubKey.OpenSubKey(path)
+                Using baseKey As RegistryKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                    objSubKey = baseKey.OpenSubKey(path)
+                End Using
                 If objSubKey IsNot Nothing Then
-                    ' GetValue returns Nothing for a missing value. ToString then throws, and the
-                    ' Catch turns that into defaultResult.
-                    Return objSubKey.GetValue(key).ToString
+                    Using objSubKey
+                        ' GetValue returns Nothing for a missing value. ToString then throws, and the
+                        ' Catch turns that into defaultResult.
+                        Return objSubKey.GetValue(key).ToString
+                    End Using
                 End If
             Else
                 mySetting = My.Computer.Registry.GetValue(path, key, defaultResult)
@@ -501,27 +515,30 @@ Public Class WinRegistry
         Dim sKey As RegistryKey
         Try
             If hKey = HKEY_CLASSES_ROOT Then
-                Registry.ClassesRoot.CreateSubKey(strPath)
+                CloseKey(Registry.ClassesRoot.CreateSubKey(strPath))
                 sKey = Registry.ClassesRoot.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_CURRENT_CONFIG Then
-                Registry.CurrentConfig.CreateSubKey(strPath)
+                CloseKey(Registry.CurrentConfig.CreateSubKey(strPath))
                 sKey = Registry.CurrentConfig.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_CURRENT_USER Then
-                Registry.CurrentUser.CreateSubKey(strPath)
+                CloseKey(Registry.CurrentUser.CreateSubKey(strPath))
                 sKey = Registry.CurrentUser.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_LOCAL_MACHINE Then
-                If ReadWindowsRegistryKey(HKEY_LOCAL_MACHINE_STR, strPath, "") = strValue Then
+                If ReadWindowsRegistryKey(HKEY_LOCAL_MACHINE_STR & strPath, strValue, "") = strdata Then
                     'The registry value is already the same
                     Return REGISTRY_UPDATE_SUCCESSFULL
                 End If
-                Registry.LocalMachine.CreateSubKey(strPath)
+                CloseKey(Registry.LocalMachine.CreateSubKey(strPath))
                 sKey = Registry.LocalMachine.OpenSubKey(strPath, True)
             Else
                 Return INVALID_HKEY_INTERGER_PASSED
             End If
             If sKey IsNot Nothing Then
-                sKey.SetValue(strValue, strdata)
-                sKey.Close()
+                Try
+                    sKey.SetValue(strValue, strdata)
+                Finally
+                    sKey.Close()
+                End Try
             Else
                 Return INVALID_PATH_PASSED
             End If
