@@ -95,7 +95,7 @@ Public Class PhoneValidation
                     ' the job's record count once some phones are blank or already validated.
                     If recordsRemaining < dataTable.Rows.Count Then
                         IAddressMessage(Lt("The phone validation subscription does not have the required records to complete this request.") & vbNewLine & Lt("Records remaining") & " = " & recordsRemaining & vbNewLine & Lt("Phone to validate") & " = " & dataTable.Rows.Count, MessageType.mtInformation)
-                        Return False
+                        Exit Try
                     End If 'recordsRemaining < dataTable.Rows.Count
 
                     Dim indexRow As Int32 = 0
@@ -126,8 +126,9 @@ Public Class PhoneValidation
 
                         If resultString.Contains("""status"":400") Then
                             Application.DoEvents()
+                        Else
+                            resultList.Add(UTF8toAnsi(resultString))
                         End If
-                        resultList.Add(UTF8toAnsi(resultString))
                         indexLoop += 1
                         ' Fetching fills the first half of the bar, e.g. 10 of 40 rows done gives
                         ' 10 / 40 / 2 * 100 = 12.5.
