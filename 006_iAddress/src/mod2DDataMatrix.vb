@@ -313,7 +313,7 @@ Module mod2DDataMatrix
         ' Each codeword is drawn as an eight-module shape anchored at its stored location, which
         ' holds bit 0. Relative to the anchor, bit 7 is at (-2,-2), bit 4 at (-1,-1), bit 3 at
         ' (0,-1) and bit 2 at (-2,0).
-        For x = 0 To ECCSize + dataSize - 1
+        For x = 1 To ECCSize + dataSize
 
             ' Negative locations mark codewords whose eight modules are fixed cells near the
             ' corners; these are set in the Else branch.
@@ -570,8 +570,8 @@ Module mod2DDataMatrix
     ''' </summary>
     Public Sub encodeX12(ByRef inValInt() As Short, ByVal inVal As String, ByRef max_cw As Short)
 
-        ' Pads with "0" to max_cw × 1.5 characters, e.g. 66 for 44 codewords.
-        Do While Len(inVal) < (max_cw / 2 * 3)
+        ' Pads with "0" to max_cw × 1.5 characters and at least 64, e.g. 66 for 44 codewords.
+        Do While Len(inVal) < (max_cw / 2 * 3) Or Len(inVal) < 64
             inVal = inVal + "0"
             'now store in integer format
         Loop
@@ -608,7 +608,7 @@ Module mod2DDataMatrix
         For j = 1 To Len(iv)
 
             c = Mid(iv, j, 1)
-            If ((c >= "A") And (c <= "Z")) Then
+            If ((AscW(c) >= 65) And (AscW(c) <= 90)) Then
                 ivChar = ivChar & Chr(Asc(c) - 65 + 14)
 
             ElseIf ((c >= "0") And (c <= "9")) Then
@@ -627,7 +627,7 @@ Module mod2DDataMatrix
                 ivChar = ivChar & ChrW(1) & Chr(Asc(c) - 58 + 15)
             ElseIf ((c >= "[") And (c <= "_")) Then
                 ivChar = ivChar & ChrW(1) & Chr(Asc(c) - 91 + 22)
-            ElseIf ((c >= ChrW(96)) And (c <= ChrW(127))) Then
+            ElseIf ((AscW(c) >= 96) And (AscW(c) <= 127)) Then
                 ' Codes 96–127 map to 0–31 in the Shift 3 set.
                 ivChar = ivChar & ChrW(2) & Chr(Asc(c) - 96)
             End If
