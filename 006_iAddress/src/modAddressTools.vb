@@ -110,7 +110,7 @@ Module modAddressTools
         stringVal = stringVal.ToUpper
         ' Only dotted or spaced forms match here, and Contains is case-sensitive, hence the
         ' ToUpper first.
-        Return stringVal.Contains("R.R.") OrElse stringVal.Contains("R R") OrElse stringVal.Contains("R. R.")
+        Return stringVal.Contains("R.R.") OrElse Text.RegularExpressions.Regex.IsMatch(stringVal, "\bR R") OrElse stringVal.Contains("R. R.")
     End Function
 
     Function IsApartment(stringVal As String) As Boolean
@@ -146,7 +146,7 @@ Module modAddressTools
     ''' </summary>
     Function IsOrdinal(stringVal As String) As Boolean
         stringVal = stringVal.ToUpper
-        If stringVal.Contains("1ST") OrElse stringVal.Contains("2ND") OrElse stringVal.Contains("3RD") OrElse stringVal.Contains("4TH") OrElse stringVal.Contains("5TH") OrElse stringVal.Contains("6TH") OrElse stringVal.Contains("7TH") OrElse stringVal.Contains("8TH") OrElse stringVal.Contains("9TH") OrElse stringVal.Contains("0TH") Then
+        If stringVal.Contains("1ST") OrElse stringVal.Contains("2ND") OrElse stringVal.Contains("3RD") OrElse stringVal.Contains("4TH") OrElse stringVal.Contains("5TH") OrElse stringVal.Contains("6TH") OrElse stringVal.Contains("7TH") OrElse stringVal.Contains("8TH") OrElse stringVal.Contains("9TH") OrElse stringVal.Contains("0TH") OrElse stringVal.Contains("1TH") OrElse stringVal.Contains("2TH") OrElse stringVal.Contains("3TH") Then
             Return True
         Else
             Return False
