@@ -85,8 +85,9 @@ Partial Module modAutomate
               File.Move(fileName, newFilename)
               IAddressMessage(Nothing, MessageType.mtloginfo, fileName & Space(1) & Lt("renamed to") & Space(1) & newFilename, "")
             Catch ex As IO.IOException
-              ' A failed rename is reported here and is not passed on to HandleExistingOutput.
+              ' A failed rename is reported here and then passed on to HandleExistingOutput.
               GenericException(ex, Le("IADD:2365"))
+              Throw
             End Try
             Exit Do
           End If
@@ -307,7 +308,7 @@ ProcessExit:
     If DoesColumnExistInRecordset(rs, Column) = False Then
       msg = Lt("The column") & " " & Column & " " & Lt("does not exist in the input file.")
       IAddressMessage(Nothing, MessageType.mtFatal, msg, Lt("Column doesn't exist"))
-      problemOccurred = False
+      problemOccurred = True
       Exit Sub
     End If
 
@@ -333,7 +334,7 @@ ProcessExit:
     If DoesColumnExistInRecordset(rs, Column) = False Then
       msg = Lt("The column") & " " & Column & " " & Lt("does not exist in the input file.")
       IAddressMessage(Nothing, MessageType.mtFatal, msg, Lt("Column doesn't exist"))
-      problemOccurred = False
+      problemOccurred = True
       Exit Sub
     End If
 
