@@ -213,9 +213,9 @@ Partial Module modAutomate
                         If jobFlow(index).caSortOptions.doSortation Then
                             blDoSortation = True
                         ElseIf jobFlow(index).caSortOptions.sortOnlyIf95Percent Then
-                            ' The check is strictly greater than 95, so a job at exactly 95
-                            ' percent valid skips the sort.
-                            If GetPercentValid() > 95 Then
+                            ' The check is 95 or greater, so a job at exactly 95 percent valid
+                            ' is sorted.
+                            If GetPercentValid() >= 95 Then
                                 blDoSortation = True
                             Else
                                 blDoSortation = False
