@@ -56,7 +56,7 @@ Partial Module modAutomate
 					End Select
 				End If
 
-				If .fixedLengthTemplate <> "" Or .fixedLengthTemplateList <> "" Or .tabDelimited = True Or .specifyDelimiter <> "" Then
+				If .fixedLengthTemplate <> "" Or .fixedLengthTemplateList <> "" Or .tabDelimited = True Or .specifyDelimiter <> "" Or .csvDelimited = True Then
 					' The schema.ini file is written beside the input file, so an input in a
 					' folder that cannot be written to is first copied to the work path. The
 					' copy's attributes are reset to Normal.
