@@ -388,7 +388,7 @@ Partial Module modAutomate
                     Do_3_DB2.chkExtraControlFields.Checked = GetAnyBoolean(typeAutomate.JobFlow(index).exportCorrectExtraValues.ToString)
                 End If
                 If IO.File.Exists(typeAutomate.JobFlow(index).exportCorrectFile) Then FileSystem.Kill(typeAutomate.JobFlow(index).exportCorrectFile)
-                ClearExtrasRegistry("CA_DB")
+                ClearExtrasRegistry("US_DB")
 
                 exportfilename = typeAutomate.JobFlow(index).exportCorrectFile
 
