@@ -390,10 +390,11 @@ Partial Module modAutomate
             .chkExportColumnHeaders.Checked = exportOptions.exportColumnHeader
             .chkCertExport.Checked = JobFlow(index).USSortOptions.USExportPaveFile
 
-            ' 65001 is the Windows code page for UTF-8. Any other value leaves the UTF-8 option as
-            ' the form already had it.
+            ' 65001 is the Windows code page for UTF-8. Any other value clears the UTF-8 option.
             If exportOptions.exportCharacterSet = "65001" Then
                 .optUTF8.Checked = True
+            Else
+                .optUTF8.Checked = False
             End If
 
             Return .DoDatabaseExport(String.Empty, exportFilename, exportOptions.exportTemplate)
