@@ -233,6 +233,7 @@ Partial Module modAutomate
                 x = InStr(1, newString, "START=", 1)
                 If x = 1 Then
                     ON_START = CShort(Trim(Mid(newString, x + 6)))
+                    normalExportMatch = -1
                 End If
                 x = InStr(1, newString, "FILE=", 1)
                 If x = 1 Then
