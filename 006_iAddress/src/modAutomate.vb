@@ -289,7 +289,7 @@ Public Class MergedFiles
         For Each md As MergedFileDetails In list
             If md.MergeId = inMergFileID Then
                 list.Remove(md)
-                activeCount -= 1
+                If Not md.Removed Then activeCount -= 1
                 Return
             End If
         Next
@@ -300,6 +300,7 @@ Public Class MergedFiles
     ''' when the list is empty.
     ''' </summary>
     Public Sub removeLast()
+        If Not list.Last.Removed Then activeCount -= 1
         list.Last.remove()
     End Sub
 
@@ -328,6 +329,7 @@ Public Class MergedFiles
         list.Clear()
         ' Resetting to 0 makes the next add(name) start again at id 1.
         lastMergeID = 0
+        activeCount = 0
     End Sub
 
     Friend Function getFileName(inMergFileID As Integer) As String
@@ -558,7 +560,7 @@ Friend Class JobWizardUS
                     GenericError(Err, "US Job Wizard is out of date, please update.")
                 End If
             Finally
-                If previousPauseState Then Setup_RestoreState()
+                If previousPauseState = False Then Setup_RestoreState()
             End Try
         End If
     End Sub
