@@ -39,7 +39,7 @@ Public Const BIF_RETURNFSANCESTORS As Integer = 8
 Public Const BIF_EDITBOX As Integer = 16
 Public Const BIF_VALIDATE As Integer = 32
 Public Const BIF_NEWDIALOGSTYLE As Integer = 64
-Public Const BIF_USENEWUI As Boolean = (BIF_NEWDIALOGSTYLE Or BIF_EDITBOX)
+Public Const BIF_USENEWUI As Integer = (BIF_NEWDIALOGSTYLE Or BIF_EDITBOX)
 Public Const BIF_BROWSEINCLUDEURLS As Integer = 128
 Public Const BIF_UAHINT As Integer = 256
 Public Const BIF_NONEWFOLDERBUTTON As Integer = 512
@@ -109,9 +109,13 @@ Function ShowBrowseForFolder(ByRef ownerForm As Form, Optional ByRef caption As 
         'Pad with a reserved size
         sPath = Space(MAX_PATH)
         'returns directory selection
-        SHGetPathFromIDList(xx, sPath)
-        'trim any extra padding
-        sPath = Left(sPath, InStr(sPath, Chr(0)) - 1)
+        If SHGetPathFromIDList(xx, sPath) Then
+            'trim any extra padding
+            sPath = Left(sPath, InStr(sPath, Chr(0)) - 1)
+        Else
+            sPath = ""
+        End If
+        CoTaskMemFree(xx)
     End If
 
     'function return
@@ -148,6 +152,8 @@ Public Function GetFolder(hWndModal As Integer, ByRef StartFolder As String, ByR
         End If
         If StartFolder <> "" Then
             mstrSTARTFOLDER = StartFolder & Chr(0)
+        Else
+            mstrSTARTFOLDER = ""
         End If
     End With
     iRtn = SHBrowseForFolder(X)
