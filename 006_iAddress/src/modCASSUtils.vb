@@ -83,10 +83,10 @@ Module modCASSUtils
                             modUSUtilityDB.InsertHeaderField(strRecord, Replace(rst.Fields("data").Value, "/", ""), 449, 8)
                         Case "Total Records eLot Coded"
                             modUSUtilityDB.InsertHeaderField(strRecord, rst.Fields("data").Value, 457, 6)
-                        Case "Carrier Route Valid From Date"
+                        Case "eLot Valid From Date"
                             modUSUtilityDB.InsertHeaderField(strRecord, rst.Fields("data").Value, 463, 8)
                             modUSUtilityDB.InsertHeaderField(strRecord, rst.Fields("data").Value, 297, 8)
-                        Case "Carrier Route Valid To Date"
+                        Case "eLot Valid To Date"
                             modUSUtilityDB.InsertHeaderField(strRecord, rst.Fields("data").Value, 471, 8)
                         Case "Total High-rise Default"
                             modUSUtilityDB.InsertHeaderField(strRecord, rst.Fields("data").Value, 501, 6)
