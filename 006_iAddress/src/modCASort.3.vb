@@ -70,7 +70,7 @@ Partial Module modCASort
 
                 If ImpFile.CASortOptions.restructure Then
                     Dim dtRestructure As DataTable = db.GetDataTable("select sum(restructure) as t from bundle")
-                    If dtRestructure.Rows.Count > 0 Then
+                    If dtRestructure.Rows.Count > 0 AndAlso Not IsDBNull(dtRestructure.Rows(0).Item("t")) Then
                         restructureCount = CInt(dtRestructure.Rows(0).Item("t"))
                     End If
 
@@ -391,9 +391,10 @@ Partial Module modCASort
                                 strBuilderErrors.Append(report.InsertFullValuePage(db, "SORT_PIECE_PRICE_TOTAL_" & nCnt, TextUnitPrice(errorStrings(jj).piecePriceTotal, True, False), False, pageCnt))
                                 strBuilderErrors.Append(report.InsertFullValuePage(db, "SORT_COST_TOTAL_" & nCnt, TextPrice(CDec(errorStrings(jj).pieces - errorStrings(jj).restructuredPieces) * errorStrings(jj).piecePriceTotal, False, False), True, pageCnt))
 
-                                ' For restructured pieces, the same numbered fields are written
-                                ' again, this time with the restructured count and zero prices.
+                                ' For restructured pieces, the next numbered fields are written
+                                ' with the restructured count and zero prices.
                                 If ImpFile.CASortOptions.restructure And errorStrings(jj).restructuredPieces > 0 Then
+                                    nCnt += 1
                                     strBuilderErrors.Append(report.InsertFullValuePage(db, "SORT_PIECES_" & nCnt, CStr(errorStrings(jj).restructuredPieces), False, pageCnt))
                                     strBuilderErrors.Append(report.InsertFullValuePage(db, "SORT_RESTRUCTURE_" & nCnt, CStr(errorStrings(jj).restructuredPieces), False, pageCnt))
                                     strBuilderErrors.Append(report.InsertFullValuePage(db, "SORT_PIECE_WEIGHT_" & nCnt, CStr(errorStrings(jj).pieceWeight), False, pageCnt))
