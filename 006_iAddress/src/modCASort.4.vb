@@ -231,7 +231,7 @@ Partial Module modCASort
 
                             ' Restructured pieces are reported only when the restructure option is
                             ' on.
-                            If ImpFile.CASortOptions.restructure Then .restructuredPieces = Convert.ToInt32(priceListTable.Rows(i).Item("RestructureCount")) Else .restructuredPieces = 0
+                            If ImpFile.CASortOptions.restructure AndAlso IsNumeric(priceListTable.Rows(i).Item("RestructureCount")) Then .restructuredPieces = Convert.ToInt32(priceListTable.Rows(i).Item("RestructureCount")) Else .restructuredPieces = 0
                             .piecePrice = Convert.ToDecimal(recordSet.Rows(0).Item("BasePrice"))
                             .pieceWeight = averageWeight
 
@@ -272,7 +272,7 @@ Partial Module modCASort
                 Next
             End Using
 
-            SortServiceEntries(ret, LBound(ret), ret.Length - 1)
+            If ret.Length > 0 Then SortServiceEntries(ret, LBound(ret), ret.Length - 1)
 
             Return ret
         Catch e As Exception
@@ -347,6 +347,7 @@ Partial Module modCASort
     Public Sub CreateCAMachineableLabels(ByRef displayPDF As Boolean)
         Dim filename As String
         Dim labelFile As String = ""
+        Dim anyAppended As Boolean = False
         Dim newPDF As PDFSharpW = Nothing
 
         filename = modStandardUtils.GenerateUniqueFileInTempFolder(Le("MachineableLabels"), Le(".pdf"))
@@ -360,6 +361,7 @@ Partial Module modCASort
                 labelFile = CreateCAContainerLabels(False, False, False, "", False)
                 If Not String.IsNullOrWhiteSpace(labelFile) Then
                     newPDF.AppendPDF(labelFile)
+                    anyAppended = True
                     IO.File.Delete(labelFile)
                 End If
             End If
@@ -371,6 +373,7 @@ Partial Module modCASort
                 labelFile = CreateCAPalletLabels(False, 1)
                 If Not String.IsNullOrWhiteSpace(labelFile) Then
                     newPDF.AppendPDF(labelFile)
+                    anyAppended = True
                     IO.File.Delete(labelFile)
                 End If
             End If
@@ -388,9 +391,9 @@ Partial Module modCASort
             If newPDF IsNot Nothing Then newPDF.EndDoc()
         End Try
 
-        ' labelFile holds only the last label set attempted. When it is empty, the combined PDF is
+        ' When no label set was appended, the combined PDF is
         ' deleted instead of shown.
-        If labelFile = "" Then
+        If Not anyAppended Then
             If IO.File.Exists(filename) Then Kill(filename)
         Else
             If displayPDF Then ShowPDF(filename)
@@ -533,6 +536,7 @@ Partial Module modCASort
             End Using
 
         Catch ex As Exception
+            Return ex.Message
         End Try
 
         Return String.Empty
@@ -573,7 +577,7 @@ L0:
 
         ' The whole report is drawn as one string on one page, because HasMorePages is never set.
         ' Courier New keeps the report's columns aligned.
-        args.Graphics.DrawString(text, printFont, New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10, 10)
+        args.Graphics.DrawString(text, printFont, System.Drawing.Brushes.Black, 10, 10)
 
     End Sub
 
