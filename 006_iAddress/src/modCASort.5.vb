@@ -126,6 +126,7 @@ Partial Module modCASort
 
                     totalCount = 0
                     totalCost = 0
+                    If ImpFile.CASortOptions.phantomMail AndAlso ImpFile.CASortResults.getTotalSortedCount() < ImpFile.CASortOptions.minVolumePerDeposit Then PhantomCnt = ImpFile.CASortOptions.minVolumePerDeposit - ImpFile.CASortResults.getTotalSortedCount()
 
                     ' SOMOptions is only built here and is appended after the header block
                     ' further down. The header needs totalWeightKG, which the service entries
