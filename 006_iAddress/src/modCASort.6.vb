@@ -332,7 +332,7 @@ Partial Module modCASort
 
 				Dim zipped As Boolean = False
 
-				If ext.Equals(".zip") Then zipped = True
+				If ext = ".zip" Then zipped = True
 
 				CreateMailingPlanFile(sortDetails, zipped, progBar, progTitle)
 			End If
