@@ -61,7 +61,7 @@ Partial Module modCASort
 
                 outXML.WriteLine("</MailingPlanHeader>")
                 outXML.Close()
-                SaveField(db, "MP_PRINT_EST", sortDetails.mailingPlanID)
+                If strReturn = "" Then SaveField(db, "MP_PRINT_EST", sortDetails.mailingPlanID)
             End Using
 
 
@@ -187,7 +187,6 @@ Partial Module modCASort
 
         Dim bagCtr As Integer
         Dim bagCount As Integer
-        Dim bundleCode As Integer = 0
 
         Dim Service469PostalZoneShowOnCustomerReports As Boolean
         Dim reportStr As New System.Text.StringBuilder
@@ -230,8 +229,8 @@ Partial Module modCASort
                 End If
 
                 Using bagRST As DataTable = db.GetDataTable("SELECT * FROM bag ORDER BY monopal, contain")
-                    ' Both tables are ordered by container, so one forward pass over the bundles,
-                    ' with bundleCode kept across bags, takes each bag's bundles in turn.
+                    ' For each bag the bundles with its container number are selected from the
+                    ' bundle table, in bundle order.
                     Using bundleRST As DataTable = db.GetDataTable("SELECT * FROM bundle WHERE contain > 0 ORDER BY CONTAIN, BUNDLE")
                         'grab bag stuff first 
                         bagCount = bagRST.Rows.Count
@@ -284,8 +283,7 @@ Partial Module modCASort
                                 reportStr.AppendLine(Lt("Bun #") & Space(3) & Lt("Count") & Space(3) & If(ImpFile.CASortOptions.variableThickness, Lt("THICK") & Space(4), String.Empty) & "TYPE" & Space(4) & "WALK" & Space(4) & If(Service469PostalZoneShowOnCustomerReports, Lt("Distance") & Space(4), String.Empty) & Lt("Office"))
 
                                 'bundles
-                                While (bundleCode < bundleRST.Rows.Count) AndAlso (bagCtr = FVI(bundleRST.Rows(bundleCode), "CONTAIN"))
-                                    Dim bundleRow As DataRow = bundleRST.Rows(bundleCode)
+                                For Each bundleRow As DataRow In bundleRST.Select("CONTAIN = " & bagCtr, "BUNDLE")
                                     bnd = FVS(bundleRow, "BUNDLE")
                                     If Service469PostalZoneShowOnCustomerReports Then
                                         itemStr = SpacePad(bnd, 8) & SpacePad(FVS(bundleRow, "COUNT"), 8) & If(ImpFile.CASortOptions.variableThickness, SpacePad(FVD(bundleRow, "THICKNESS").ToString("#.000"), 9), String.Empty) & SpacePad(FVS(bundleRow, "BUNTYPE"), 8) & SpacePad(FVS(bundleRow, "walk"), 8) & If(Service469PostalZoneShowOnCustomerReports, SpacePad(FVS(bundleRow, "Rate_Code"), 12), String.Empty) & SpacePad(FVS(bundleRow, "PC"), 7) & FVS(bundleRow, "CITY") & Space(1) & FVS(bundleRow, "PROV") & Space(1) & FVS(bundleRow, "DFN")
@@ -294,8 +292,7 @@ Partial Module modCASort
                                         itemStr = SpacePad(bnd, 8) & SpacePad(FVS(bundleRow, "COUNT"), 8) & If(ImpFile.CASortOptions.variableThickness, SpacePad(FVD(bundleRow, "THICKNESS").ToString("#.000"), 9), String.Empty) & SpacePad(FVS(bundleRow, "BUNTYPE"), 8) & SpacePad(FVS(bundleRow, "walk"), 8) & SpacePad(FVS(bundleRow, "PC"), 7) & FVS(bundleRow, "CITY") & Space(1) & FVS(bundleRow, "PROV") & Space(1) & FVS(bundleRow, "DFN")
                                     End If
                                     reportStr.AppendLine(itemStr)
-                                    bundleCode += 1
-                                End While
+                                Next
 
                                 itemStr = Lt("Totals:") & Space(2) & Lt("Bundles:") & Space(1) & FVS(bagRow, "TotalBundle") & Space(2) & Lt("Pieces:") & Space(1) & FVS(bagRow, "TotalPieces") & Space(2) & Lt("Weight:") & Space(1) & FVS(bagRow, "TotalWeight") & Le(" kg.  ") & FVD(bagRow, "PercentFull").ToString("#.0") & "% " & Lt("Full")
 
