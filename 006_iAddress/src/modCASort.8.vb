@@ -82,6 +82,10 @@ Partial Module modCASort
                                 ' zero.
                                 pieces = 0
                                 bundleCount = 0
+                            Else
+                                runningTotal = runningTotal + pieces
+                                pieces = 0
+                                bundleCount = 0
                             End If
 
                             monoPalNo = FVI(rs, "MONOPAL")
@@ -146,9 +150,9 @@ Partial Module modCASort
         End If
         Dim index As Integer = walk.IndexOf("(")
         If index > 0 Then
-            ' Cuts off the character just before "(" as well, so "12 (A)" gives "12". A "(" at
+            ' Cuts off everything from "(" on and trims the rest, so "12 (A)" gives "12". A "(" at
             ' position 0 is left as it is.
-            walk = walk.Substring(0, index - 1)
+            walk = Trim(walk.Substring(0, index))
         End If
         Return RemoveSpace(walk)
     End Function
