@@ -381,6 +381,7 @@ Partial Module modCASort
 
             'sort settings only
             ImpFile.CASortOptions = DirectCast([caSortOption].Clone, CASortOptions)
+            ImpFile.CASortOptions.restructure = sortDetails.Restructure
             ' The job file gets the text form of the mapped codes, not the raw input, so different
             ' input aliases are saved the same way.
             ImpFile.CASortOptions.sortType = GetTextMailingType(sortDetails.mailType)
