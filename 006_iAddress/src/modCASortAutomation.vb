@@ -91,6 +91,7 @@ Partial Module modCASort
                             ' Re-sorts with the changed details. The summary then reflects this
                             ' second result.
                             lSortResult = DoCASort(lCasortDetails, typeAutomate.JobFlow(index).caSortOptions, typeAutomate.JobFlow(index).caCorrectionOption, GetFormMainMenu.ProgressBar, GetFormMainMenu.lblautoview)
+                            If lSortResult = False Then Exit Sub
 
                         End If
                     End If
