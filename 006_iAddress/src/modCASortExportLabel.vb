@@ -15,7 +15,7 @@ Module modCASortExportLabel
 
             ' Any error from the dialog jumps to Jump and leaves silently.
             On Error GoTo Jump
-            dlg.ShowDialog()
+            If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
             On Error GoTo 0
 
             filename = dlg.FileName
@@ -54,7 +54,7 @@ Module modCASortExportLabel
         ImpFile.DbTemp.Close()
         ImpFile.DbTemp = Nothing
 
-        doExportAllLabelsToMDB(filename)
+        exportReopeningWorkDbOnError(filename)
         'reopen
 
         ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
@@ -63,6 +63,16 @@ Module modCASortExportLabel
         Exit Sub
 Jump:
         Exit Sub
+    End Sub
+
+    Private Sub exportReopeningWorkDbOnError(ByVal fileName As String)
+        Try
+            doExportAllLabelsToMDB(fileName)
+        Catch
+            ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
+            ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
+            Throw
+        End Try
     End Sub
 
     Public Sub doExportAllLabelsToMDB(ByVal fileName As String)
