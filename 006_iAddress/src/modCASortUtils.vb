@@ -831,7 +831,7 @@ Module modCASortUtils
     ''' </summary>
     Public Function GenerateESTName(ByVal mailingPlanID As String, ByRef Machineable As Boolean) As String
         If Machineable Then
-            Return "EST_" & Now.ToString("yyMMddhhmmss") & "_mech"
+            Return "EST_" & Now.ToString("yyMMddHHmmss") & "_mech"
         Else
             ' A mailingPlanID of Nothing also equals String.Empty in VB, so it returns an empty
             ' name too.
