@@ -197,10 +197,14 @@ Module modCompact
 						Dim tmp As String
 						For intI As Integer = 0 To dboOrg.connection.GetSchema("Tables").Rows.Count - 1
 							tmp = dboOrg.connection.GetSchema("Tables").Rows(intI)("TABLE_NAME").ToString.ToUpper()
-							' ADDLIST is left out along with the uncopied tables, so it gets no
-							' indexes here.
-							If Not (tmp.StartsWith("MSYS")) And Not (tmp = "ADDLIST") And Not (tmp = "BUNDLE") And Not (tmp = "BAG") And Not (tmp = "PALLET") Then
+							' The uncopied tables are left out. ADDLIST gets its indexes and the
+							' VALID text default here, as in the manual compact.
+							If Not (tmp.StartsWith("MSYS")) And Not (tmp = "BUNDLE") And Not (tmp = "BAG") And Not (tmp = "PALLET") Then
 								dboNew.CopyIndexes(dboOrg, tmp)
+								If tmp = "ADDLIST" Then
+									'added specific default value because ODBC copy does not copy text default
+									dboNew.Execute("ALTER TABLE addlist ALTER COLUMN VALID SET DEFAULT 'U'")
+								End If
 							End If
 						Next
 					End Using
