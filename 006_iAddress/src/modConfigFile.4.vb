@@ -174,7 +174,7 @@ Partial Module ModConfigFile
         With typeAutomate.JobFlow(index).USSortOptions
             ' PieceType is compared under Option Compare Text, so "parcel" matches too.
             If .MailClass.ToString.Equals("100") AndAlso .PieceType = "PARCEL" AndAlso
-               .MailingDate < New Date(2023, 7, 9) Then
+               .MailingDate >= New Date(2023, 7, 9) Then
                 IAddressMessage(Nothing, MessageType.mtloginfo,
                     Lt("USPS has discontinued First Class Parcels on July 9 2023."), Le("iAddress"))
                 returnMsg &= Lt("USPS has discontinued First Class Parcels on July 9 2023.")
