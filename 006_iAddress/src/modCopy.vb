@@ -27,16 +27,16 @@ Module modCopy
             pBar.Value = 0
             pBar.Update()
         End If
-        Dim filesTotal As Integer = 0
-        Dim filesCopied As Integer = 0
+        Dim filesTotal As Long = 0
+        Dim filesCopied As Long = 0
         ' First pass totals the bytes so the bar tracks bytes moved, not file count.
         For Each fi As System.IO.FileInfo In New System.IO.DirectoryInfo(fromDir).GetFiles()
-            filesTotal = CInt(filesTotal + fi.Length)
+            filesTotal = filesTotal + fi.Length
         Next fi
         For Each fi As System.IO.FileInfo In New System.IO.DirectoryInfo(fromDir).GetFiles()
             ' An existing file of the same name in the target is replaced.
             moveFile(fi.FullName, System.IO.Path.Combine(toDir, fi.Name), True)
-            filesCopied = CInt(filesCopied + fi.Length)
+            filesCopied = filesCopied + fi.Length
 
             If filesTotal <> 0 Then
                 If pBar IsNot Nothing Then
@@ -101,7 +101,8 @@ CheckDrive:
                         Exit Function
                     End If
                 Case 4
-                    GoTo NotValidDrive
+                    Msg = "Enter a valid path for your CD-Rom drive"
+                    CheckValidDrive = InputBox(Lt(Msg), , CheckValidDrive)
                 Case 5
                     GoTo AtLoop
             End Select
@@ -114,6 +115,7 @@ NotValidDrive:
 AtLoop:
         If MsgBox("Is " & CheckValidDrive & " a network drive?", MsgBoxStyle.YesNo, "iAddress™") = MsgBoxResult.Yes Then
             If Not IsValidDirectory(CheckValidDrive) Then
+                errCounter = 3
                 GoTo CheckDrive
             Else
                 Return CheckValidDrive
