@@ -110,7 +110,6 @@ Module modDatabase
                 x = InStr(header, "|", CompareMethod.Text)
                 retDMACcode = Left(header, x - 1)
             Else
-                header = Left(header, x - 1)
                 retEndDate = header
             End If
             LoadFSCDate = True
@@ -241,7 +240,7 @@ Module modDatabase
             ' A current set that starts after the future one means the folders are in reverse
             ' order, so they are swapped through a temporary folder. The three moves must keep
             ' this order, since each one frees the path the next one fills.
-            If CDSD1 > DNSD1 Then 'If the future file is now the current
+            If CDSD1 > DNSD1 And DNSD1 <> Date.FromOADate(0) Then 'If the future file is now the current
                 Dim MyFolder As String = AddDirSep(GetDataCurrentPath())
                 Dim tmpCDFolder As String = MyFolder & Le("tmp")
                 MakeDirectory(tmpCDFolder)
@@ -628,7 +627,7 @@ L4:
     End Sub
 
     Public Function DMDStartDate(Optional ByRef inDate As DateTime = Nothing) As String
-        If IsNothing(inDate) Then inDate = DateTime.Now()
+        If inDate = New Date() Then inDate = DateTime.Now()
         ' Reloads on first use and whenever the requested day differs from the cached mailing
         ' date; a reload replaces the state read by every other accessor.
         If lDMDStartDate = "" Or inDate.Date <> lmailDate.Date Then DMDLoadInfo(inDate)
@@ -779,7 +778,7 @@ L4:
         If IsNothing(inDate) Then inDate = DateTime.Now()
         If IsNothing(lCORSDate1) Or inDate.Date <> lmailDate.Date Then DMDLoadInfo(inDate)
         'If DMD1 is invalidated, LCPDb_DMD_Startdate will equal lCOR1
-        If lCORStartDate1 <> "" Then
+        If lCORStartDate1 <> "" And lCORSDate1 <> Date.FromOADate(0) Then
             CORSDate = lCORSDate1
         ElseIf lCORStartDate2 <> "" Then
             CORSDate = lCORSDate2
@@ -795,7 +794,7 @@ L4:
         If IsNothing(inDate) Then inDate = DateTime.Now()
         If IsNothing(lCOREndDate1) Or IsNothing(lCOREndDate2) Or inDate.Date <> lmailDate.Date Then DMDLoadInfo(inDate)
         'If DMD1 is invalidated, LCPDb_DMD_Startdate will equal lCOR1
-        If lCOREndDate2 <> "" Then
+        If lCOREndDate2 <> "" And lCOREDate2 <> Date.FromOADate(0) Then
             COREDate = lCOREDate2
         ElseIf lCOREndDate1 <> "" Then
             COREDate = lCOREDate1
@@ -823,22 +822,22 @@ L4:
     End Function
 
     Public Function DMDStartDate1asDate() As DateTime
-        If IsNothing(lDMDSDate1) Then DMDLoadInfo(DateTime.Now())
+        If lDMDSDate1 = New Date() Then DMDLoadInfo(DateTime.Now())
         DMDStartDate1asDate = lDMDSDate1
     End Function
 
     Public Function DMDEndDate1asDate() As DateTime
-        If IsNothing(lDMDEDate1) Then DMDLoadInfo(DateTime.Now())
+        If lDMDEDate1 = New Date() Then DMDLoadInfo(DateTime.Now())
         DMDEndDate1asDate = lDMDEDate1
     End Function
 
     Public Function DMDStartDate2asDate() As DateTime
-        If IsNothing(lDMDSDate2) Then DMDLoadInfo(DateTime.Now())
+        If lDMDSDate2 = New Date() Then DMDLoadInfo(DateTime.Now())
         DMDStartDate2asDate = lDMDSDate2
     End Function
 
     Public Function DMDEndDate2asDate() As DateTime
-        If IsNothing(lDMDEDate2) Then DMDLoadInfo(DateTime.Now())
+        If lDMDEDate2 = New Date() Then DMDLoadInfo(DateTime.Now())
         DMDEndDate2asDate = lDMDEDate2
     End Function
 
