@@ -36,12 +36,12 @@ Module modDownloadUpdateCommon
 			End If
 			updater = C.UPDATER_EXE_FULL_PATH
 			If IO.File.Exists(updater) Then
-				updater = updater & " " & options
+				updater = """" & updater & """ " & options
 				Shell(updater, AppWinStyle.NormalFocus, False)
 			Else
 				If IO.File.Exists(AddDirSep(GetAppDataLocaliAddress()) + C.UPDATE_APP) Then
 					IO.File.Copy(AddDirSep(GetAppDataLocaliAddress()) + C.UPDATE_APP, updater)
-					Shell(updater, AppWinStyle.NormalFocus, False)
+					Shell("""" & updater & """ " & options, AppWinStyle.NormalFocus, False)
 				Else
 					MsgBox(Lt("Unable to locate Updater") & Environment.NewLine & updater & Environment.NewLine & Environment.NewLine & Lt("Download Software Updates to resolve this problem."), MsgBoxStyle.OkOnly, "iAddress™")
 					Exit Sub
