@@ -55,6 +55,7 @@ Module modDownloadUpdates
                 Process.Start(psi)
             Catch ex2 As Exception
                 MsgBox(Lt("Unable to locate") & " " & AddDirSep(GetApplicationPath()) + C.DOWNLOAD_APP & Lt(" or you do not have permission to access it."), 16, Lt("Download Updates"))
+                Return False
             End Try
 		End Try
 		Return True
