@@ -3,7 +3,7 @@ Option Compare Text
 Imports System.Drawing.Printing
 
 Module modDraw2DDataMatrix
-	Private printPage As Short
+	Private printPage As Integer
 	Private printCopy As Short
 	Sub draw(ByRef inVal As String, ByRef picBox As PictureBox, ByRef size As Short)
 		Dim objPDF As New OBJPrinter
@@ -86,17 +86,17 @@ Module modDraw2DDataMatrix
 
         printList = New List(Of String)
         Dim fnum As Short = FreeFile()
-        Dim lnum As Short = 0
+        Dim lnum As Integer = 0
         Dim inTxt As String
         FileOpen(fnum, PCTFileName, OpenMode.Input)
         Dim fromRecord As Short
-        Dim toRecord As Short
+        Dim toRecord As Integer
         If _printDocument.PrinterSettings.PrintRange = PrintRange.SomePages Then
             fromRecord = _printDocument.PrinterSettings.FromPage
             toRecord = _printDocument.PrinterSettings.ToPage
         Else
             fromRecord = 1
-            toRecord = Short.MaxValue
+            toRecord = Integer.MaxValue
         End If
         Do While Not EOF(fnum)
             Application.DoEvents()
@@ -128,11 +128,11 @@ Module modDraw2DDataMatrix
     Private Sub PrintPageHandler(sender As Object, args As PrintPageEventArgs)
         Dim forCount As Single = printPage * printCopy
         Dim maxCount As Single = printList.Count * _printDocument.PrinterSettings.Copies
-        draw2DDataMatrix(objprint, "C40", printList.Item(printPage), _size, _xMM, _yMM, 22)
+        draw2DDataMatrix(objprint, "C40", printList.Item(printPage - 1), _size, _xMM, _yMM, 22)
         GetFormProgressBar.SetCaption(Lt("Generating Barcodes " & forCount.ToString & "/" & maxCount.ToString))
         GetFormProgressBar.SetValue((forCount / maxCount) * 100)
 
-        If printPage < printList.Count - 1 Then
+        If printPage < printList.Count Then
             printPage += 1
             args.HasMorePages = True
             Exit Sub
