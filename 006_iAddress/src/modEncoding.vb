@@ -65,9 +65,9 @@ Module modEncoding
 
 	Public Function UTF8toAnsi(ByVal utf8Val As String) As String
 
-		' Encoding.ASCII keeps only characters 0-127. Anything else becomes "?", so "café" comes
-		' back as "caf?".
-		Dim ansiEncoding As Encoding = Encoding.ASCII
+		' Encoding.Default is the system ANSI code page. Only characters that code page cannot
+		' represent become "?".
+		Dim ansiEncoding As Encoding = Encoding.Default
 		Dim utf8Encoding As Encoding = Encoding.UTF8
 
 		' Convert the string into a byte array.
