@@ -70,10 +70,11 @@ Module modEventManager
                 End If
                 file.WriteLine("<Deposit>" & "<LocationSeqNumber>" & depositLocationNum & "</LocationSeqNumber><DepositDate>" & sMailingDate & "</DepositDate><DailyShipmentNumber>" & shipmentNum & "</DailyShipmentNumber>")
                 ' The mailing number is passed as GenerateXMLBurst's depositLocationNum, which
-                ' filters bags by Mailing. This return value is replaced by "" at the end, so only
-                ' an exception here gives a non-empty result.
+                ' filters bags by Mailing. A non-empty return value stops the loop and is passed
+                ' back to the caller.
                 GenerateXMLDeposit = GenerateXMLBurst(file, sortDetails, mailingNum, shipmentNum, db)
                 file.WriteLine("</Deposit>")
+                If GenerateXMLDeposit <> "" Then Exit Function
                 ' This only affects a following row with a blank mailing. Otherwise the number is
                 ' overwritten from Sequence.
                 shipmentNum = shipmentNum + 1
@@ -151,17 +152,18 @@ Module modEventManager
                             file.WriteLine("<ContainerId>" & Reformat1DBarcodeValue(rs.Rows(i).Item("BARCODE").ToString()) & "</ContainerId>")
                             file.WriteLine("<LevelOfAccess>" & GetLevelOfAccess(rs.Rows(i).Item("FieldType").ToString()) & "</LevelOfAccess>")
                             file.WriteLine("<GroupingsInContainer>" & rs.Rows(i).Item("sumBundle").ToString() & "</GroupingsInContainer>")
-                            file.WriteLine("<ContainerType>" & containerTypeAlpha & "</ContainerType>")
+                            file.WriteLine("<ContainerType>" & palletTypeAlpha & "</ContainerType>")
                             PrintXMLGroup(file, rs.Rows(i).Item("MONOPAL").ToString().Trim(), "0", db)
                             file.WriteLine("</Container>")
                             i = i + 1
                             'the Do While check above should get all the parent containers, this is just insurance
                             If i < rs.Rows.Count Then
                                 lastPc = rs.Rows(i).Item("pc").ToString().Trim()
+                                If lastPc = "" Then
+                                    lastPc = "O0O0O0"
+                                End If
                                 If Not (lastPc = pc) Then
                                     i = i - 1
-                                ElseIf lastPc = "" Then
-                                    lastPc = "O0O0O0"
                                 End If
                             End If
                         Loop
@@ -185,7 +187,7 @@ Module modEventManager
                     End If
                     lastPc = pc
                     file.WriteLine("<Burst>")
-                    file.WriteLine("<PostalCode>" & rs.Rows(i).Item("PC").ToString() & "</PostalCode>")
+                    file.WriteLine("<PostalCode>" & pc & "</PostalCode>")
                     ' Formatting with en-CA and two decimals keeps "." as the separator whatever
                     ' the user's locale, e.g. 12.5 gives "12.50".
                     file.WriteLine("<Weight>" & sortDetails.PieceWeightGrams.ToString("F2", System.Globalization.CultureInfo.CreateSpecificCulture("en-CA")) & "</Weight>")
@@ -204,10 +206,11 @@ Module modEventManager
                         i = i + 1
                         If i < rs.Rows.Count Then
                             lastPc = rs.Rows(i).Item("pc").ToString().Trim()
+                            If lastPc = "" Then
+                                lastPc = "O0O0O0"
+                            End If
                             If Not (lastPc = pc) Then
                                 i = i - 1
-                            ElseIf lastPc = "" Then
-                                lastPc = "O0O0O0"
                             End If
                         End If
                         file.WriteLine("</ParentContainer>")
