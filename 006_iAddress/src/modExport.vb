@@ -101,7 +101,7 @@ Module modExport
                             DBADO.CreateDatabase(.fileName, My.Resources.EmptyACCDB, False)
                             TableName = "[" & .fileName & "].addlist"
                         End If
-                        txtAuditTableNamewithDatabase = "[;database=" & StripFileName(.fileName) & "\" & StripExtension(StripPathName(.fileName)) & "].audit"
+                        txtAuditTableNamewithDatabase = "[;database=" & .fileName & "].audit"
                     Case "Access 2000"
                         If .accessAppendTable Then
                             'use existing file properties
@@ -427,6 +427,7 @@ Module modExport
 
         SetPBar(Lt("Counting export records"))
         D.FileLog(D.LOG_FILE_STOPWATCH, "Enter ExportDelimitedOLD")
+        Dim rs As ADODB.Recordset = Nothing
         Dim watch As Stopwatch = Stopwatch.StartNew()
         watch.Reset()
         watch.Start()
@@ -436,7 +437,7 @@ Module modExport
             ' This removes only that exact WHERE text, spacing included.
             SQL = SQL.Replace("WHERE  Valid='V'  or Valid='C'  or (Valid not in ('C', 'V'))", " ")
 
-            Dim rs As ADODB.Recordset = exportDB.OpenRecordSet(SQL)
+            rs = exportDB.OpenRecordSet(SQL)
             D.FileLog(D.LOG_FILE_Export, Le("before count"))
             Dim recordCount As Long = DBADO.RecordCount(rs, ImpFile.DbTemp)
             D.FileLog(D.LOG_FILE_Export, Le("after count"))
@@ -549,6 +550,10 @@ Module modExport
             GenericException(ex, Le("IADD:1042"))
             Return False
         Finally
+            If rs IsNot Nothing Then
+                rs.Close()
+                rs = Nothing
+            End If
             UnsetPBar()
         End Try
     End Function
@@ -728,10 +733,10 @@ Module modExport
                             If .uniqueIDFileType = "TEXT" Then
                                 If Len(tempValue) > 1 Then
                                     If Mid(tempValue, 1, 1) <> quotes Or Mid(tempValue, Len(tempValue), 1) <> quotes Then
-                                        tempValue = quotes & tempValue & quotes
+                                        tempValue = quotes & Replace(tempValue, quotes, quotes & quotes) & quotes
                                     End If
                                 Else
-                                    tempValue = quotes & tempValue & quotes
+                                    tempValue = quotes & Replace(tempValue, quotes, quotes & quotes) & quotes
                                 End If
                             ElseIf .uniqueIDFileType = "NUMERIC" Then
                                 tempValue = Replace(tempValue, quotes, "")
