@@ -103,8 +103,8 @@ Module modExportDatabase
                         ' The main table gets only sorted rows, those with a listorder.
                         ' OrigWhereClause gets the same option filter with listorder IS NULL, and
                         ' that complement is what the purged tables are filtered by later.
-                        OrigWhereClause = "WHERE (" & Mid(whereClause, 4) & ") AND (listorder IS NULL)"
-                        whereClause = "WHERE (" & Mid(whereClause, 4) & ") AND listorder IS NOT NULL "
+                        OrigWhereClause = "WHERE (" & Mid(whereClause, 5) & ") AND (listorder IS NULL)"
+                        whereClause = "WHERE (" & Mid(whereClause, 5) & ") AND listorder IS NOT NULL "
                     Else
                         OrigWhereClause = " WHERE listorder IS NULL"
                         whereClause = " WHERE listorder IS NOT NULL "
@@ -529,6 +529,7 @@ Module modExportDatabase
                     If fieldName.ToUpper.Equals("IADDRESSID") AndAlso Not isSelected AndAlso exportOptions.exportOriginalOrder Then
                         isSelected = True
                         selectFirstPartField = "[" & fieldName & "]"
+                        viewByFields = "[" & fieldName & "]"
                     End If
 
                     ' Both lists gain an entry together, so orderByFields holds each selected
@@ -1009,7 +1010,7 @@ Module modExportDatabase
                 ' Mid(Trim(…), 6) drops the leading "WHERE" keyword. Example: " WHERE Valid='V' "
                 ' becomes "WHERE IsDupe=True AND ( Valid='V')".
                 WhereC = "WHERE IsDupe=True AND (" & Mid(Trim(WhereC), 6) & ")"
-                OWhereC = "WHERE IsDupe=True" & " AND (" & Mid(Trim(OWhereC), 6) & ")"
+                OWhereC = If(String.IsNullOrWhiteSpace(OWhereC), "WHERE IsDupe=True", "WHERE IsDupe=True" & " AND (" & Mid(Trim(OWhereC), 6) & ")")
             Else
                 WhereC = "WHERE IsDupe=True"
                 OWhereC = "WHERE IsDupe=True"
@@ -1017,7 +1018,7 @@ Module modExportDatabase
         ElseIf dupeRet = 1002 Then
             If Not String.IsNullOrWhiteSpace(WhereC) Then
                 WhereC = "WHERE Dupes<>0 AND (" & Mid(Trim(WhereC), 6) & ")"
-                OWhereC = "WHERE Dupes<>0 AND (" & Mid(Trim(OWhereC), 6) & ")"
+                OWhereC = If(String.IsNullOrWhiteSpace(OWhereC), "WHERE Dupes<>0 ", "WHERE Dupes<>0 AND (" & Mid(Trim(OWhereC), 6) & ")")
             Else
                 WhereC = "WHERE Dupes<>0 "
                 OWhereC = "WHERE Dupes<>0 "
