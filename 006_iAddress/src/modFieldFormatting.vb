@@ -255,7 +255,7 @@ Module modFieldFormatting
         End If
 
         If formatOptions.ruleCapitalization Then
-            If InStr("AAA|DBA|CAA|CAW|CEO|CIBC|CFO|CIO|COO|CSIS|IMF|IT|", mac) > 0 Then
+            If InStr("|AAA|DBA|CAA|CAW|CEO|CIBC|CFO|CIO|COO|CSIS|IMF|IT|", mac) > 0 Then
                 shortWord = Left(param, x).ToUpper() & IIf(posSpace, " ", "").ToString
                 param = Mid(param, (x + 1)).Trim() 'C.M.A. business acronyms
                 Return shortWord
