@@ -88,8 +88,8 @@ Module modfilefunction
         Ch = ""
         Do While Ch = ""
             i = i - 1
-            ' At i = 0 the "n" ends the loop. For an empty temp this leaves endtemp = 1 and Start1
-            ' = 1, and Mid returns "".
+            ' At i = 0 the "n" ends the loop. For an empty temp, or one of breaks only, Start1 stays
+            ' 0, endtemp is then set to 0, and Mid returns "".
             If i = 0 Then Ch = "n" Else Ch = Mid(temp, i, 1)
             If (Ch <> Chr(13) And Ch <> Chr(10)) Then
                 endtemp = i + 1 - Start1
@@ -97,6 +97,7 @@ Module modfilefunction
                 Ch = ""
             End If
         Loop
+        If Start1 = 0 Then endtemp = 0
         If Start1 = 0 Then Start1 = 1
         If endtemp = -1 Then endtemp = 0
         Clean = Mid(temp, Start1, endtemp)
