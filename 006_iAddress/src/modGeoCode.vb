@@ -90,8 +90,8 @@ Module modGeoCode
         ' The copy runs before the delete so no row is lost between the two statements. Rows with
         ' mergefile = -1 are never moved. SELECT * requires excludelist to have addlist's columns
         ' in the same order.
-        ImpFile.DbTemp.Execute("insert into excludelist select * FROM addlist WHERE " & fieldsToCheck & " and mergefile <> -1")
-        ImpFile.DbTemp.Execute("delete from addlist where " & fieldsToCheck & " and mergefile <> -1")
+        ImpFile.DbTemp.Execute("insert into excludelist select * FROM addlist WHERE (" & fieldsToCheck & ") and mergefile <> -1")
+        ImpFile.DbTemp.Execute("delete from addlist where (" & fieldsToCheck & ") and mergefile <> -1")
     End Sub
 
     Public Function autoDoGeocodeFiltering(ByRef geoFarthestClosest As Boolean, ByRef geoCloser As Integer, ByRef geoFarther As Integer, ByRef geoNumPieces As Integer, ByRef geoUncoded As Boolean) As Boolean
@@ -110,7 +110,7 @@ Module modGeoCode
 
             ' A distance range takes priority. geoNumPieces is only used when geoCloser is 0 and
             ' geoFarther is 40076 (or 0, which means no upper limit).
-            If geoCloser <> 0 Or geoFarther <> 40076 Then
+            If geoCloser <> 0 Or (geoFarther <> 40076 And geoFarther <> 0) Then
                 'need to get the longitude and latitude of the pc
                 If geoFarther = 0 Then geoFarther = 40076
                 where = "FLG_DISTANCE > " & CStr(geoFarther) & " OR FLG_DISTANCE < " & CStr(geoCloser) & _
