@@ -245,7 +245,7 @@ Module modGetFileVersion
     End Function
     ''' <summary>
     ''' Rebuilds the path one segment at a time and asks Dir$ for each segment's stored name. The
-    ''' third character must be ":" for a drive path or "\" for a UNC path; otherwise the result
+    ''' second character must be ":" for a drive path or "\" for a UNC path; otherwise the result
     ''' starts empty.
     ''' </summary>
     Private Function ConvertToLongPath(ByRef sShortPath As String) As String
@@ -254,14 +254,14 @@ Module modGetFileVersion
         Dim lWhackPosition As Integer, lLastWhackPosition As Integer
 
         ' First three characters are the drive letter and the colon
-        Dim start As String = sShortPath.Substring(2, 1)
+        Dim start As String = sShortPath.Substring(1, 1)
 
         ' Test for UNC-Path
         If start = "\" Then
             ' For UNC-Paths the first three characters and the ServerName
             ' before the whack of the share name are skipped
             lWhackPosition = sShortPath.IndexOf("\", 1, 1, StringComparison.Ordinal)
-            lLastWhackPosition = sShortPath.IndexOf("\", lWhackPosition + 1, StringComparison.Ordinal)
+            lLastWhackPosition = sShortPath.IndexOf("\", lWhackPosition + 1, StringComparison.Ordinal) + 1
             sLongPath = sShortPath.Substring(0, lLastWhackPosition - 1)
 
         ElseIf start = ":" Then
@@ -276,7 +276,7 @@ Module modGetFileVersion
         ' InStr returns 0 once no backslash follows, which ends the loop.
         Do Until lWhackPosition = 0
             'Build up the path one whack at a time
-            Dim smallPath As String = sShortPath.Substring(lLastWhackPosition + 1, (lWhackPosition - lLastWhackPosition - 1))
+            Dim smallPath As String = sShortPath.Substring(lLastWhackPosition, (lWhackPosition - lLastWhackPosition - 1))
             ' Dir$ gives the name of the matching entry, or "" when nothing matches, leaving that
             ' segment empty. Each call also resets Dir's enumeration.
             sLongPath = sLongPath & "\" & Dir$(sLongPath & "\" & smallPath, FileAttribute.Directory)
@@ -287,7 +287,7 @@ Module modGetFileVersion
         Loop
 
         ' Get the last fragment that has had no "whack" in it
-        Dim lastPath As String = sShortPath.Substring(lLastWhackPosition + 1)
+        Dim lastPath As String = sShortPath.Substring(lLastWhackPosition)
         ' The last segment may be a file; the Directory attribute still matches plain files as
         ' well as folders.
         sLongPath = sLongPath & "\" & Dir$(sLongPath & "\" & lastPath, FileAttribute.Directory)
