@@ -534,7 +534,7 @@ Module modGuessCode
                 Return True
             Case "PENNSYLVANIA", "PA", "P_A"
                 Return True
-            Case "PURETO RICO", "PR", "P_R"
+            Case "PUERTO RICO", "PURETO RICO", "PR", "P_R"
                 Return True
             Case "RHODE ISLAND", "RI", "R_I", "RHODE_ISLAND", "RHODE-ISLAND", "RHODEISLAND"
                 Return True
@@ -552,7 +552,7 @@ Module modGuessCode
                 Return True
             Case "VIRGIN ISLANDS", "VI", "VIRGIN_ISLANDS", "VIRGIN-ISLANDS", "VIRGINISLANDS", "V ISLANDS", "V_ISLANDS"
                 Return True
-            Case "VIRGINA", "VA", "V_A", "VIGRINA"
+            Case "VIRGINIA", "VIRGINA", "VA", "V_A", "VIGRINA"
                 Return True
             Case "WASHINGTON", "WA", "W_A", "WASH"
                 Return True
@@ -663,7 +663,7 @@ Module modGuessCode
         Dim returnpc As String
 
         If Len(pc) = 7 Then
-            If Mid(pc, 4, 1) = " " Or Mid(pc, 4, 1) = "=" Then
+            If Mid(pc, 4, 1) = " " Or Mid(pc, 4, 1) = "-" Then
                 temppc = Mid(pc, 1, 3) & Mid(pc, 5, 3)
             End If
         Else
@@ -801,7 +801,7 @@ Module modGuessCode
         Dim Result As String
         Dim ResultArr() As String = New String() {}
 
-        Pos = InStr(Name, " ", CompareMethod.Text)
+        Pos = InStr(Trim(Name), " ", CompareMethod.Text)
 
         If Pos = 0 And Len(Name) = 0 Then
             Return Name
@@ -1011,7 +1011,7 @@ Module modGuessCode
                         'Could the value be a city ?
                         If Len(cityval) > 5 AndAlso Len(cityval) < 27 AndAlso Not IsNumeric(Microsoft.VisualBasic.Left(cityval, 1)) AndAlso Not IsNumeric(Microsoft.VisualBasic.Right(cityval, 1)) AndAlso
                             Disregard_Cities_that_Sound_like_Names(cityval) = False AndAlso
-                                Table_DistinctPreferedCityName.Select("ucase(Prefered_City)='" & cityval.Replace("'", "''").ToUpper & "'").Length > 0 Then
+                                Table_DistinctPreferedCityName.Select("Prefered_City='" & cityval.Replace("'", "''").ToUpper & "'").Length > 0 Then
                             'Found a match for city so return row
                             Return j
                         End If
@@ -1231,8 +1231,8 @@ Module modGuessCode
                 ' The first pass always lands here, since currentPos is then exactly 50. It goes
                 ' back to the first record and jumps to a random row from 0 to recordCount - 2.
                 ' With 200 records that is row 0 to 198.
+                rstemp.MoveFirst()
                 If currentPos = 50 OrElse currentPos > recordCount - 1 Then
-                    rstemp.MoveFirst()
                     currentPos = Floor((recordCount - 1) * Rnd())
                 End If
                 For l As Integer = 0 To currentPos - 1
@@ -1417,10 +1417,11 @@ Module modGuessCode
                             us_records += 1
                         End If
 
-                        rstemp.MoveFirst()
                         For k As Long = 0 To number_of_cycles_through_each_us_record
+                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
                         Next
+                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
 
                     ' Each share is rounded to two decimals before scaling. With 40 US and 35
@@ -1451,10 +1452,11 @@ Module modGuessCode
                             ElseIf IsNumeric(us_zipcode) AndAlso us_zipcode.Length = 5 AndAlso IsZipcode(us_pave, us_zipcode) Then
                                 us_records += 1
                             End If
-                            rstemp.MoveFirst()
                             For k As Long = 0 To number_of_cycles_through_each_us_record
+                                If rstemp.EOF Then rstemp.MoveFirst()
                                 rstemp.MoveNext()
                             Next
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
                         usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                         caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
@@ -1479,10 +1481,11 @@ Module modGuessCode
                         If IsProvince(workingstate) Then
                             ca_records += 1
                         End If
-                        rstemp.MoveFirst()
                         For k As Long = 0 To number_of_cycles_through_each_us_record
+                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
                         Next
+                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                     usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                     caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
@@ -1508,10 +1511,11 @@ Module modGuessCode
                         If IsProvince(workingprov) Then
                             ca_records += 1
                         End If
-                        rstemp.MoveFirst()
                         For k As Long = 0 To number_of_cycles_through_each_us_record
+                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
                         Next
+                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                     usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                     caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
