@@ -310,8 +310,8 @@ Module modGuessCodeDBTable
                 "PIECE", "RM", "ROOM", "SALLE", "STE", "SUITE", "TH", "TOWNHOUSE", "TWNHSE", "UN", "UNIT", "UNITE", "RR", "RURAL ROUTE", "ROUTE", "R.R.", "P.O.", "POBOX", "PO", "BOX"}
             For i = 0 To dataTable.Rows.Count - 1
                 If i > 10 Then Exit Sub
-                If dataTable.Columns.Count < ADD + 1 Then
-                    Dim cont As String = dataTable.Columns(ADD + 1).ColumnName.Trim()
+                If dataTable.Columns.Count > ADD + 1 Then
+                    Dim cont As String = dataTable.Rows(i)(ADD + 1).ToString.Trim()
                     If String.IsNullOrWhiteSpace(cont) Then
                     Else
                         i = i + 1
@@ -423,7 +423,7 @@ Module modGuessCodeDBTable
             Case "OREGON", "OR", "O_R" : Return True
             Case "PALAU", "PW" : Return True
             Case "PENNSYLVANIA", "PA", "P_A" : Return True
-            Case "PURETO RICO", "PR", "P_R" : Return True
+            Case "PUERTO RICO", "PURETO RICO", "PR", "P_R" : Return True
             Case "RHODE ISLAND", "RI", "R_I", "RHODE_ISLAND", "RHODE-ISLAND", "RHODEISLAND" : Return True
             Case "SOUTH CAROLINA", "SC", "S_C", "SOUTH_CAROLINA", "SOUTH-CAROLINA", "SOUTHCAROLINA", "S CAROLINA", "S_CAROLINA", "S-CAROLINA", "SCAROLINA" : Return True
             Case "SOUTH DAKOTA", "SD", "SOUTH_DAKOTA", "SOUTH-DAKOTA", "SOUTHDAKOTA" : Return True
@@ -432,7 +432,7 @@ Module modGuessCodeDBTable
             Case "UTAH", "UT", "U_T" : Return True
             Case "VERMONT", "VT", "V_T" : Return True
             Case "VIRGIN ISLANDS", "VI", "VIRGIN_ISLANDS", "VIRGIN-ISLANDS", "VIRGINISLANDS", "V ISLANDS", "V_ISLANDS" : Return True
-            Case "VIRGINA", "VA", "V_A", "VIGRINA" : Return True
+            Case "VIRGINIA", "VIRGINA", "VA", "V_A", "VIGRINA" : Return True
             Case "WASHINGTON", "WA", "W_A", "WASH" : Return True
             Case "WEST VIRGINIA", "WV", "WEST_VIRGINIA", "WEST-VIRGINIA", "WESTVIRGINIA", "W VIRGINIA", "W-VIRGINIA", "WVIRGINIA" : Return True
             Case "WISCONSIN", "WI", "W_I" : Return True
@@ -760,7 +760,7 @@ Module modGuessCodeDBTable
             Jjj = 0
             Do While Jjj < MaxT
                 For j = 0 To dataTable.Columns.Count - 1
-                    If DBTable.IsColumnNumeric(dataTable.Columns(j)) = True Then
+                    If DBTable.IsColumnString(dataTable.Columns(j)) = True Then
                         strquecol = dataTable.Rows(Jjj)(j).ToString
                         ' Candidates are 6 to 26 characters long, start and end with a non-digit,
                         ' and are not in the list of person-like names.
@@ -769,7 +769,7 @@ Module modGuessCodeDBTable
                                 If Not Disregard_Cities_that_Sound_like_Names(strquecol) Then
                                     ' Quotes are doubled for the DataTable.Select filter
                                     ' expression.
-                                    If Table_DistinctPreferedCityName.Select("ucase(Prefered_City)='" & strquecol.Replace("'", "''").ToUpper & "'").Length > 0 Then
+                                    If Table_DistinctPreferedCityName.Select("Prefered_City='" & strquecol.Replace("'", "''").ToUpper & "'").Length > 0 Then
                                         Return j
                                     End If
                                 End If
@@ -1045,6 +1045,7 @@ findcityWzip:
             loopEnd = dataTable.Rows.Count
             iteration = 1
         End If
+        Dim sampled As Integer = CInt(Math.Ceiling(loopEnd / iteration))
 
         ' Tested first, so a machine without US city data never opens the database.
         If System.IO.File.Exists(modStandardUtils.AddDirSep(modUSSettings.GetUSDataCurrentPath()) & "CityState.mdb") = False Then
@@ -1081,8 +1082,8 @@ findcityWzip:
 
                     myint = myint + iteration
                 Loop
-                usPercentageDBT = Round((US_Addresses / loopEnd), 2) * 100
-                caPercentageDBT = Round((CA_Addresses / loopEnd), 2) * 100
+                usPercentageDBT = Round((US_Addresses / sampled), 2) * 100
+                caPercentageDBT = Round((CA_Addresses / sampled), 2) * 100
                 otherPercentageDBT = Round(100 - (usPercentageDBT + caPercentageDBT), 2)
                 If US_Addresses > CA_Addresses Then
                     Return "US_DB"
@@ -1105,8 +1106,8 @@ findcityWzip:
                     End If
                     myint = myint + iteration
                 Loop
-                usPercentageDBT = Round((US_Addresses / loopEnd), 2) * 100
-                caPercentageDBT = Round((CA_Addresses / loopEnd), 2) * 100
+                usPercentageDBT = Round((US_Addresses / sampled), 2) * 100
+                caPercentageDBT = Round((CA_Addresses / sampled), 2) * 100
                 otherPercentageDBT = Round(100 - (usPercentageDBT + caPercentageDBT), 2)
                 If US_Addresses > CA_Addresses Then
                     Return "US_DB"
@@ -1129,8 +1130,8 @@ findcityWzip:
                     End If
                     myint = myint + iteration
                 Loop
-                usPercentageDBT = Round((US_Addresses / loopEnd), 2) * 100
-                caPercentageDBT = Round((CA_Addresses / loopEnd), 2) * 100
+                usPercentageDBT = Round((US_Addresses / sampled), 2) * 100
+                caPercentageDBT = Round((CA_Addresses / sampled), 2) * 100
                 otherPercentageDBT = Round(100 - (usPercentageDBT + caPercentageDBT), 2)
                 If US_Addresses > CA_Addresses Then
                     Return "US_DB"
@@ -1154,8 +1155,8 @@ findcityWzip:
                     myint = myint + iteration
                 Loop
 
-                usPercentageDBT = Round((US_Addresses / loopEnd), 2) * 100
-                caPercentageDBT = Round((CA_Addresses / loopEnd), 2) * 100
+                usPercentageDBT = Round((US_Addresses / sampled), 2) * 100
+                caPercentageDBT = Round((CA_Addresses / sampled), 2) * 100
                 otherPercentageDBT = Round(100 - (usPercentageDBT + caPercentageDBT), 2)
                 If US_Addresses > CA_Addresses Then
                     Return "US_DB"
