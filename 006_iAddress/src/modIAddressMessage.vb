@@ -265,7 +265,7 @@ Module modIAddressMessage
             If Not (C.isProduction) Then
                 text = text & Environment.NewLine & ex.StackTrace
             End If
-            Return IAddressMessageErr(msgType, text, title, errSource:=ex.Source, errDescription:=ex.Message)
+            Return IAddressMessageErr(msgType, text, title, errNumber:=System.Runtime.InteropServices.Marshal.GetHRForException(ex), errSource:=ex.Source, errDescription:=ex.Message)
 
         End If
 
@@ -323,7 +323,7 @@ Module modIAddressMessage
         End If
 
         If String.IsNullOrWhiteSpace(title) Then title = "iAddress™"
-        Return IAddressMessageErr(msgType, msg, title, errDescription:=down, errSource:=iaddresssErrorCode)
+        Return IAddressMessageErr(msgType, msg, title, errNumber:=If(ex IsNot Nothing, System.Runtime.InteropServices.Marshal.GetHRForException(ex), 0), errDescription:=down, errSource:=iaddresssErrorCode)
 
     End Function
 
@@ -358,9 +358,9 @@ Module modIAddressMessage
     ''' Replaces the default MsgBx so we can control the use of the GUI or the command line.
     ''' </summary>
     Public Function MsgBox(ByVal Prompt As String, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As String = "iAddress™") As MsgBoxResult
-        ' iAddSettings must be set before any call. In quiet mode every prompt answers Cancel (2),
+        ' A Nothing iAddSettings shows the dialog. In quiet mode every prompt answers Cancel (2),
         ' so OK/Cancel questions read as cancelled.
-        If iAddSettings.quietMode Then
+        If iAddSettings IsNot Nothing AndAlso iAddSettings.quietMode Then
             'log only, no gui.
             MsgBox = DialogResult.Cancel
             LogIt(Prompt.ToString, 2, False)
