@@ -34,6 +34,7 @@ Module modIEnvelope
 
         ' The automation flag is on only while the export form runs.
         typeAutomate.Automation_ON = True
+        Try
         Using FormExport As New FormExportDatabase2
             FormExport.DBType.Text = "Comma Delimited"
             FormExport.chkSurroundWitQuotes.Checked = True
@@ -41,7 +42,9 @@ Module modIEnvelope
             FormExport.chkOrgOrder.Checked = False
             FormExport.DoDatabaseExport(String.Empty, fileSpec, String.Empty)
         End Using
+        Finally
         typeAutomate.Automation_ON = False
+        End Try
         ' The save file is built only after the export, and it is given the exported file's path.
         CreateIEnvelopeIEN(saveSpec, fileSpec)
 
