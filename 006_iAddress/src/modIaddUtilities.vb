@@ -178,7 +178,8 @@ Module modIaddUtilities
         Catch ex As Exception
             ' Only the current row's pending edit is discarded. Rows already saved by Update stay
             ' converted.
-            cTempRS.CancelUpdate()
+            If Not cTempRS Is Nothing Then cTempRS.CancelUpdate()
+            GenericException(ex, Lt("Error converting OEM characters."))
         Finally
             If Not cTempRS Is Nothing Then cTempRS.Close() : cTempRS = Nothing
         End Try
@@ -452,7 +453,7 @@ ErrHandler:
             Case "POST OFFICE"
                 streetType = "PO"
             Case "CENTRE"
-                streetType = "C"
+                streetType = "CTR"
             Case "CARRE"
                 streetType = "CAR"
             Case "CARREFOUR"
@@ -574,7 +575,7 @@ ErrHandler:
 
         For i = 1 To xlwork.worksheets.count()
             If InStr(globalTableNameVariable, xlwork.worksheets(i).Name) <> 0 Then
-                xlsheet = xlwork.worksheets(1)
+                xlsheet = xlwork.worksheets(i)
             End If
         Next
 
@@ -698,7 +699,7 @@ ErrHandler:
         fixTemp = False
         fixdbTemp = False
 
-        If Not (ImpFile.DbTemp IsNot Nothing And ImpFile.DbTemp.DoesFieldExist("addlist", newField)) Then
+        If Not (ImpFile.DbTemp IsNot Nothing AndAlso ImpFile.DbTemp.DoesFieldExist("addlist", newField)) Then
             If Not ImpFile.Rstemp Is Nothing Then
                 'Close temporary work database
                 fixTemp = True
@@ -733,18 +734,21 @@ ErrHandler:
             End If
 
             Dim db As DBADO = DBADO.OpenDatabase(ImpFile.WorkName)
-            db.Execute(strExecute)
-            db.Close()
+            Try
+                db.Execute(strExecute)
+            Finally
+                db.Close()
 
-            If fixdbTemp Then
-                'Reopen temporary work database
-                ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
-            End If
-            ' Rstemp is reopened on the DbTemp reopened just above.
-            If fixTemp Then
-                'Reopen master table
-                ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
-            End If
+                If fixdbTemp Then
+                    'Reopen temporary work database
+                    ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
+                End If
+                ' Rstemp is reopened on the DbTemp reopened just above.
+                If fixTemp Then
+                    'Reopen master table
+                    ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
+                End If
+            End Try
 
 
             Dim bCloseDBTemp As Boolean = False
@@ -869,6 +873,8 @@ ErrHandler:
         Catch ex As System.Exception
             AddField = ""
             Exit Function
+        Finally
+            FORM_FIELD_LIST.Dispose()
         End Try
 
     End Function
@@ -1097,7 +1103,7 @@ ErrHandler:
                         'DR339
                         errorString = "Unable to retrieve dates"
                         Dim splitData() As String = Split(results, "|")
-                        If splitData.Length - 1 > 0 Then
+                        If splitData.Length - 1 > 2 Then
                             ' Parts 2 and 3 are read as year in characters 1-4, month in 6-7 and
                             ' day in 9-10.
                             startDate = DateSerial(CInt(Mid(splitData(2), 1, 4)), CInt(Mid(splitData(2), 6, 2)), CInt(Mid(splitData(2), 9, 2)))
@@ -1140,7 +1146,7 @@ ErrHandler:
         End If
 
         ' Step between samples, e.g. 1000 records with 100 samples gives 9.
-        advanceValue = Convert.ToInt32((DBADO.RecordCount(rstemp, ImpFile.DbTemp) / maxFieldSize) - 1)
+        advanceValue = Math.Max(1, Convert.ToInt32((DBADO.RecordCount(rstemp, ImpFile.DbTemp) / maxFieldSize) - 1))
 
         Using MyAccess As DBOLE = New DBOLE(AddDirSep(GetUSDataCurrentPath()) + "CityState.mdb", DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
             Using dataAdapter = New System.Data.OleDb.OleDbDataAdapter("SELECT zip FROM Distinct_Zipcodes GROUP BY zip", MyAccess.connection)
@@ -1168,8 +1174,8 @@ ErrHandler:
                 If IsNumeric(lookupZip) AndAlso IsZipcode(ZipCodeDT, lookupZip) Then
                     count = count + 1
                 End If
-                If startRecord + advanceValue > maxFieldSize Then
-                    startRecord = index
+                If startRecord + index * advanceValue > DBADO.RecordCount(rstemp, ImpFile.DbTemp) - 1 Then
+                    maxFieldSize = index
                     Exit For
                 End If
                 Try
@@ -1206,8 +1212,8 @@ ErrHandler:
                 If IsState(FVSADODB(rstemp.Fields(state)).Trim()) = True Then
                     count = count + 1
                 End If
-                If startRecord + advanceValue > DBADO.RecordCount(rstemp, ImpFile.DbTemp) Then
-                    startRecord = index
+                If startRecord + index * advanceValue > DBADO.RecordCount(rstemp, ImpFile.DbTemp) - 1 Then
+                    maxFieldSize = index
                     Exit For
                 End If
                 Try
@@ -1271,9 +1277,9 @@ ErrHandler:
                     End If
                     i = i + advanceRecords
                     If i > ImpFile.recordcount Then
-                        ' On this exit k is reduced so it equals the number of records examined,
-                        ' which is the divisor below.
-                        k = k - 1
+                        ' On this exit k is moved one past the sample just read, so k - 1 equals
+                        ' the number of records examined, which is the divisor below.
+                        k = k + 1
                         Exit For
                     End If
                     Try
@@ -1292,7 +1298,7 @@ ErrHandler:
                 MovePBar(100)
                 Application.DoEvents()
                 ' For example, 45 matches in 60 samples gives 75.
-                caPercentage = Math.Round(count / k, 2) * 100
+                caPercentage = Math.Round(count / (k - 1), 2) * 100
                 otherPercentage = Math.Round(100 - caPercentage, 2)
                 usPercentage = 0
 
