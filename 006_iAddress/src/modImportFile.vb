@@ -812,7 +812,7 @@ Module modImportFile
                 ' Combined city fields, postal code lists and PCT files fill province and postal
                 ' code by splitting. Those columns are created here, and their flags are set so no
                 ' second copy is added below.
-                If inFileOption.IsOneFieldCityProvPC Or inFileOption.PC_List Or inFileOption.IsOneFieldCityProv Or inFileOption.PCTFileName <> "" Then
+                If (inFileOption.IsOneFieldCityProvPC Or inFileOption.PC_List Or inFileOption.IsOneFieldCityProv Or inFileOption.PCTFileName <> "") And Not provflag Then
                     If inFileOption.country = "US_DB" Then
                         columns.Add(New ADOField(C.ADDLIST_COLUMN_STATE_NAME, 202, C.ADDLIST_COLUMN_STATE_SIZE, Nothing))
                         columns.Add(New ADOField("ORIGSTATE", 202, C.ADDLIST_COLUMN_STATE_SIZE, Nothing))
@@ -1126,12 +1126,12 @@ jumpToSearchRenameMerge:
                 Dim sql As String = ""
                 ' A factor of 1 issues no UPDATE. A weight factor of 0.5 turns 8 into 4.
                 If inFileOption.US_WeightMultiplyFactor <> 1 Then
-                    sql &= "[US_WEIGHT_OZ]=[US_WEIGHT_OZ]*" & inFileOption.US_WeightMultiplyFactor
+                    sql &= "[US_WEIGHT_OZ]=[US_WEIGHT_OZ]*" & Convert.ToString(inFileOption.US_WeightMultiplyFactor, System.Globalization.CultureInfo.InvariantCulture)
                 End If
 
                 If inFileOption.US_ThicknessMultiplyFactor <> 1 Then
                     If sql <> "" Then sql &= ", "
-                    sql &= "[US_THICKNESS_IN]=[US_THICKNESS_IN]*" & inFileOption.US_ThicknessMultiplyFactor
+                    sql &= "[US_THICKNESS_IN]=[US_THICKNESS_IN]*" & Convert.ToString(inFileOption.US_ThicknessMultiplyFactor, System.Globalization.CultureInfo.InvariantCulture)
                 End If
 
                 If Not sql = "" Then
@@ -1258,7 +1258,7 @@ jumpToSearchRenameMerge:
                         Continue For
                     End If
                     If (MapFields(counter) = "CITY" And (inFileOption.IsOneFieldCityProv Or inFileOption.IsOneFieldCityProvPC Or inFileOption.PC_List)) Then
-                        prov = "" : city = "" : pc = ""
+                        prov = "" : city = "" : pc = "" : service = "" : service2 = ""
                         n = TrimS(FVSADODB(ImpFile.rsADO.Fields(counter)))
                         ' A failed split keeps the whole text as the city.
                         If inFileOption.IsOneFieldCityProvPC Then
@@ -1393,6 +1393,7 @@ jumpToSearchRenameMerge:
 
         Catch ex As Exception
             GenericException(ex, Le("IADD:2358"))
+            Throw
         Finally
             If rs IsNot Nothing Then
                 Try
@@ -1617,6 +1618,7 @@ restartInsert:
                     End If
                 Else
                     GenericException(ex, "IADD:2329", Lt("Error occurred during import."))
+                    Throw
                 End If
             End Try
         Finally
@@ -1715,7 +1717,11 @@ restartInsert:
                                 End If
                             End If
                         ElseIf inFileOption.PC_List Then
-                            pc = full
+                            If inFileOption.country = "US_DB" Then
+                                service2 = full
+                            Else
+                                pc = full
+                            End If
                         End If
                         rs.Fields("ORIGCITY").Value = city.Trim
                         rs.Fields("CITY").Value = city.Trim
@@ -1912,8 +1918,8 @@ restartInsert:
                 While Not parser.EndOfData
                     Try
                         currentRow = parser.ReadFields()
-                        rs.AddNew()
                         If currentRow.Length = 4 Then
+                            rs.AddNew()
                             rs.Fields("ADD").Value = currentRow(0)
                             rs.Fields("CITY").Value = currentRow(1)
                             rs.Fields("PROV").Value = currentRow(2)
@@ -2230,7 +2236,7 @@ restartInsert:
             If Right(str_Renamed, 1) = delimiters(i) Then
                 str_Renamed = str_Renamed.Substring(0, Len(str_Renamed) - 1)
             Else
-                If IsNumeric(str_Renamed.Substring(0, 1)) Then
+                If IsNumeric(Right(str_Renamed, 1)) Then
                     str_Renamed = str_Renamed.Substring(0, Len(str_Renamed) - 1)
                 End If
             End If
