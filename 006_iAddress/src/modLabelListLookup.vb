@@ -626,6 +626,8 @@ Module modLabelListLookup
                     Else
                         LabelList = "--"
                     End If
+                ElseIf "CR" = sortLevel Then
+                    LabelList = ""
                 ElseIf "5DGS" = sortLevel Then
                     LabelList = "--"
                 ElseIf "5DG" = sortLevel Then 'Condition MUST BE BEFORE 3DG since it's 3 digits
@@ -1185,12 +1187,12 @@ Module modLabelListLookup
             ' This step and the one below depend on mailClass100 in opposite ways, so at most one
             ' of them rewrites the prefix. A leading OMX becomes MXD when the flag is False; on an
             ' OMX sort with the flag True, MXD becomes OMX.
-            If Not mailClass100 AndAlso trayLine.Substring(0, 3) = "OMX" Then
+            If Not mailClass100 AndAlso Left(trayLine, 3) = "OMX" Then
                 traylineTrunc = trayLine.Substring(4, trayLine.Length - 4)
                 trayLine = "MXD " & traylineTrunc
             End If
             If OMXsort Then
-                If mailClass100 AndAlso trayLine.Substring(0, 3) = "MXD" Then
+                If mailClass100 AndAlso Left(trayLine, 3) = "MXD" Then
                     traylineTrunc = trayLine.Substring(4, trayLine.Length - 4)
                     trayLine = "OMX " & traylineTrunc
                 End If
@@ -1242,9 +1244,9 @@ Module modLabelListLookup
                     End If
                 Else
                     ' Mixed ADC, AADC and NDC levels are checked from the origin's 3-digit prefix
-                    ' instead of the package ZIP. sortLevel must be at least four characters to
-                    ' reach this test.
-                    If sortLevel.Substring(0, 4) = "MAAD" OrElse sortLevel.Substring(0, 4) = "MADC" OrElse sortLevel.Substring(0, 4) = "MNDC" Then
+                    ' instead of the package ZIP. sortLevel is compared on its first four
+                    ' characters.
+                    If Left(sortLevel, 4) = "MAAD" OrElse Left(sortLevel, 4) = "MADC" OrElse Left(sortLevel, 4) = "MNDC" Then
                         inZipCode = soptions.OrigZip.Substring(0, 3)
                     End If
                     ' Any level without a "5" in its name, other than FSS and FSF, is matched at
