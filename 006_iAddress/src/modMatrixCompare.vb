@@ -58,6 +58,8 @@ Module modMatrixCompare
 				pWordWeight = 10
 			ElseIf Len(pChar) < 7 Then 
 				pWordWeight = 2
+			Else
+				pWordWeight = 1
 			End If
 			Dim q As Integer
 			Dim m As String
@@ -146,7 +148,11 @@ Module modMatrixCompare
 		' Get the Manhatten edit Distance
 		Dim manhattenDist As Integer = Lev(string1, string2)
         ' calculate % match (relative to the combined length of the strings)
-        dPercentMatch = 100 - ((manhattenDist / (Len(string1) + Len(string2))) / 10) * 100
+        If Len(string1) + Len(string2) = 0 Then
+            dPercentMatch = 100
+        Else
+            dPercentMatch = 100 - ((manhattenDist / (Len(string1) + Len(string2))) / 10) * 100
+        End If
 		' eliminate negative values
 		If dPercentMatch < 0 Then dPercentMatch = 0
 		' return % match value
