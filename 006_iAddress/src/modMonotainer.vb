@@ -49,7 +49,7 @@ Module modMonotainer
 				RecCnt = DBADO.RecordCount(rs, ImpFile.DbTemp)
 				Do While RecCnt > MinTainer
 					MpPal = FindMonotainer(RecCnt, MinTainer, MaxTainer)
-					If MpPal > MinTainer Then
+					If MpPal >= MinTainer Then
 						RecCnt = RecCnt - MpPal
 						MPCount = MPCount + 1
 						' Tags the next MpPal records, in recordset order, with this container
