@@ -228,8 +228,8 @@ Module modNewsFeed
                     If -1 = year Then Continue For
                     Select Case True
                         Case upperLine.Contains("THE NEWSLETTER FOR")
-                            ' An issue is added to its language's list only when the next
-                            ' issue heading starts.
+                            ' An issue is added to its language's list when the next issue
+                            ' heading starts or when parsing ends.
                             If currentblurb IsNot Nothing Then
                                 If 1 = currentblurb.Language Then newsletters.Add(currentblurb)
                                 If 2 = currentblurb.Language Then newsletter.Add(currentblurb)
@@ -260,6 +260,10 @@ Module modNewsFeed
                     End Select
             End Select
         Next
+        If currentblurb IsNot Nothing Then
+            If 1 = currentblurb.Language Then newsletters.Add(currentblurb)
+            If 2 = currentblurb.Language Then newsletter.Add(currentblurb)
+        End If
         If 1 = currentLanguage Then
             Return newsletters
         ElseIf 2 = currentLanguage Then
@@ -324,6 +328,15 @@ Module modNewsFeed
         Return 0
     End Function
     ''' <summary>
+    ''' Gathers fonts set on the child controls themselves, skipping the inherited font.
+    ''' </summary>
+    Private Sub CollectOwnFonts(parent As Control, ambientFont As Drawing.Font, fonts As List(Of Drawing.Font))
+        For Each c As Control In parent.Controls
+            If c.Font IsNot ambientFont AndAlso Not fonts.Contains(c.Font) Then fonts.Add(c.Font)
+            CollectOwnFonts(c, ambientFont, fonts)
+        Next
+    End Sub
+    ''' <summary>
     ''' Only absolute http or https URLs are started; an empty or other link does nothing.
     ''' </summary>
     Private Sub OpenNewsletterLink(link As String)
@@ -338,7 +351,17 @@ Module modNewsFeed
     ''' error label is added after whatever panels were already added.
     ''' </summary>
     Public Sub LoadNewsletterBlurbs(ByRef newsPanel As FlowLayoutPanel, htmlString As String, ByVal currentLanguage As Short)
+        Dim removed(newsPanel.Controls.Count - 1) As Control
+        newsPanel.Controls.CopyTo(removed, 0)
+        Dim oldFonts As New List(Of Drawing.Font)
+        CollectOwnFonts(newsPanel, newsPanel.Font, oldFonts)
         newsPanel.Controls.Clear()
+        For Each c As Control In removed
+            c.Dispose()
+        Next
+        For Each f As Drawing.Font In oldFonts
+            f.Dispose()
+        Next
         Try
             Dim newsletters As List(Of NewsletterBlurb) = ProcessNewsFeed(htmlString, currentLanguage)
             ' An unreadable feed (Nothing) and a feed with no issues show the same message.
