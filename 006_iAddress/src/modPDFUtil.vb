@@ -33,7 +33,7 @@ Module modPDFUtil
                 If String.IsNullOrWhiteSpace(sPath) Then Return String.Empty
                 ' The user has already agreed to overwrite, so the old file is removed now and the
                 ' caller writes to a fresh path.
-                If File.Exists(sPath) Then File.Delete(sPath)
+                If File.Exists(sPath) AndAlso StripButExtension(sPath) = ".pdf" Then File.Delete(sPath)
             End Using
 
             'make sure filename has '.pdf' extension
@@ -127,7 +127,7 @@ Module modPDFUtil
     End Sub
     Public Sub PrintPDFFile(PDFFileName As String)
         Try
-            Dim printDlg As PrintDialog = New PrintDialog()
+            Using printDlg As PrintDialog = New PrintDialog()
             Dim pd As Printing.PrintDocument = New Printing.PrintDocument()
             Dim p As New Printing.PageSettings
 
@@ -147,6 +147,7 @@ Module modPDFUtil
             If DialogResult.OK = printDlg.ShowDialog() Then
                 modPDFUtil.PrintPDFFile(printDlg.PrinterSettings, p, PDFFileName)
             End If
+            End Using
         Catch ex As Exception
             GenericException(ex, "IADD:2375")
         End Try
