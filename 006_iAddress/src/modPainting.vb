@@ -25,6 +25,7 @@ Module modPainting
         frmplatteClrs = FrmPlatteBlend
         FrmPlatteGradient.InterpolationColors = frmplatteClrs
         grph.FillRectangle(FrmPlatteGradient, pltepnl)
+        FrmPlatteGradient.Dispose()
     End Sub
     Public Sub PaintDiagonalGradient(ByRef ctrl As Control, grph As Drawing.Graphics)
         If ctrl.Width = 0 OrElse ctrl.Height = 0 Then Exit Sub
@@ -48,6 +49,7 @@ Module modPainting
         FrmPlatteGradient.InterpolationColors = frmplatteClrs
         FrmPlatteGradient.RotateTransform(45) ' Rotate by 45 degrees, adjust as necessary
         grph.FillRectangle(FrmPlatteGradient, pltepnl)
+        FrmPlatteGradient.Dispose()
     End Sub
 
 End Module
