@@ -41,9 +41,9 @@ Module modPostSort
                 ' counts, and exactly 500 on either side is not flagged. The 500 test runs first,
                 ' so a drop across both limits reports 500.
                 If numPieces * (oldWeight / 16) > 500 And (numPieces * (newWeight / 16)) < 500 Then
-                    Return Lt("A pallet that was over the minimum of 500lbs is now below said minimum.") & Le(" (") & Math.Round(numPieces * (newWeight / 16), 4) & Le(" lbs < ") & numPieces * oldWeight & Le(" lbs)")
+                    Return Lt("A pallet that was over the minimum of 500lbs is now below said minimum.") & Le(" (") & Math.Round(numPieces * (newWeight / 16), 4) & Le(" lbs < ") & Math.Round(numPieces * (oldWeight / 16), 4) & Le(" lbs)")
                 ElseIf numPieces * (oldWeight / 16) > 250 And numPieces * (newWeight / 16) < 250 Then
-                    Return Lt("A pallet that was over the minimum of 250lbs is now below said minimum.") & Le(" (") & Math.Round(numPieces * (newWeight / 16), 4) & Le(" lbs < ") & numPieces * oldWeight & Le(" lbs)")
+                    Return Lt("A pallet that was over the minimum of 250lbs is now below said minimum.") & Le(" (") & Math.Round(numPieces * (newWeight / 16), 4) & Le(" lbs < ") & Math.Round(numPieces * (oldWeight / 16), 4) & Le(" lbs)")
                 End If
                 ' This limit uses the new weight alone, so a pallet that was already over it is
                 ' also reported.
