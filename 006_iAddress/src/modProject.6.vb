@@ -329,34 +329,34 @@ SavePartialJobErr:
         Try
 
             If (jobVersion < VERSION_1) Then
-                ApplyJobFileUpdateVersion1(db)
+                If Not ApplyJobFileUpdateVersion1(db) Then Throw New Exception("Job file update to version 1 failed")
             End If
 
             If (jobVersion < VERSION_2) Then
-                ApplyJobFileUpdateVersion2(db)
+                If Not ApplyJobFileUpdateVersion2(db) Then Throw New Exception("Job file update to version 2 failed")
             End If
             If (jobVersion < VERSION_4) Then
-                ApplyJobFileUpdateVersion4(db)
+                If Not ApplyJobFileUpdateVersion4(db) Then Throw New Exception("Job file update to version 4 failed")
             End If
             If (jobVersion < VERSION_5) Then
-                ApplyJobFileUpdateVersion5(db)
+                If Not ApplyJobFileUpdateVersion5(db) Then Throw New Exception("Job file update to version 5 failed")
             End If
             If (jobVersion < VERSION_6) Then
-                ApplyJobFileUpdateVersion6(db)
+                If Not ApplyJobFileUpdateVersion6(db) Then Throw New Exception("Job file update to version 6 failed")
             End If
             If (jobVersion < VERSION_7) Then
-                ApplyJobFileUpdateVersion7(db)
+                If Not ApplyJobFileUpdateVersion7(db) Then Throw New Exception("Job file update to version 7 failed")
             End If
 
             If (jobVersion < VERSION_8) Then
-                ApplyJobFileUpdateVersion8(db)
+                If Not ApplyJobFileUpdateVersion8(db) Then Throw New Exception("Job file update to version 8 failed")
             End If
             If (jobVersion < VERSION_9) Then
-                ApplyJobFileUpdateVersion9(db)
+                If Not ApplyJobFileUpdateVersion9(db) Then Throw New Exception("Job file update to version 9 failed")
             End If
 
             If (jobVersion < VERSION_10) Then
-                ApplyJobFileUpdateVersion10(db)
+                If Not ApplyJobFileUpdateVersion10(db) Then Throw New Exception("Job file update to version 10 failed")
             End If
         Catch exp As Exception
             GenericException(exp, Lt("Failed to update job file to latest version"))
@@ -371,7 +371,7 @@ SavePartialJobErr:
                 db.AddDatabaseField("addlist", "Status", 30, "")
             End If
 
-            If Not ImpFile.dbADO.DoesFieldExist("addlist", "Comment") Then
+            If Not db.DoesFieldExist("addlist", "Comment") Then
                 db.AddDatabaseField("addlist", "Comment", 30, "")
             End If
             SetJobFileVersion(db, VERSION_1)
@@ -408,13 +408,13 @@ SavePartialJobErr:
             If ImpFile.currentCountryMode = "US_DB" Then
 
                 If Not db.DoesFieldExist("addlist", "Piece_Price") Then
-                    db.Execute("ALTER TABLE [addlist] Add Column [Piece_Price] double)")
+                    db.Execute("ALTER TABLE [addlist] Add Column [Piece_Price] double")
                 End If
                 If Not db.DoesFieldExist("addlist", "Pound_Price") Then
-                    db.Execute("ALTER TABLE [addlist] Add Column [Pound_Price] double DEFAULT 0)")
+                    db.Execute("ALTER TABLE [addlist] Add Column [Pound_Price] double DEFAULT 0")
                 End If
             End If
-            SetJobFileVersion(VERSION_4)
+            SetJobFileVersion(db, VERSION_4)
             IUpdated = True
         Catch ex As Exception
             IUpdated = False
@@ -430,7 +430,7 @@ SavePartialJobErr:
             If (ImpFile.currentCountryMode = "CA_DB" AndAlso (Not db.DoesFieldExist(ADDLIST_TABLE, "MVUP_CODES"))) Then
                 db.AddDatabaseField(ADDLIST_TABLE, "MVUP_CODES", 30, "")
             End If
-            SetJobFileVersion(VERSION_5)
+            SetJobFileVersion(db, VERSION_5)
             IUpdated = True
         Catch ex As Exception
             IUpdated = False
