@@ -121,18 +121,18 @@ Module modRegistration
         ' character. x(0) is the user and x(1) is the password.
         Dim x() As String = DecryptCipher(GetLoggedInUserKey.ToCharArray).Split(Chr(0))
         ' The password is sent under both passwd and password.
-        Return "user=" & x(0) & "&passwd=" & x(1) & "&password=" & x(1) & "&scode=WL"
+        Return "user=" & x(0) & "&passwd=" & If(x.Length > 1, x(1), String.Empty) & "&password=" & If(x.Length > 1, x(1), String.Empty) & "&scode=WL"
     End Function
 
 
     Public Function GetUserPasswordScodeArray() As String()
         Dim x() As String = DecryptCipher(GetLoggedInUserKey.ToCharArray).Split(Chr(0))
-        Return New String() {"user=" & x(0), "passwd=" & x(1), "password=" & x(1), "scode=WL"}
+        Return New String() {"user=" & x(0), "passwd=" & If(x.Length > 1, x(1), String.Empty), "password=" & If(x.Length > 1, x(1), String.Empty), "scode=WL"}
     End Function
 
     Public Function GetUserPasswordV5String() As String
         Dim x() As String = DecryptCipher(GetLoggedInUserKey.ToCharArray).Split(Chr(0))
-        Return "user=" & x(0) & "&passwd=" & x(1)
+        Return "user=" & x(0) & "&passwd=" & If(x.Length > 1, x(1), String.Empty)
     End Function
 
     ''118083 added to get password correctly
@@ -140,8 +140,8 @@ Module modRegistration
         Dim nvc As New NameValueCollection
         Dim x() As String = DecryptCipher(GetLoggedInUserKey.ToCharArray).Split(Chr(0))
         nvc.Add("user", x(0))
-        nvc.Add("passwd", x(1))
-        nvc.Add("password", x(1))
+        nvc.Add("passwd", If(x.Length > 1, x(1), String.Empty))
+        nvc.Add("password", If(x.Length > 1, x(1), String.Empty))
         Return nvc
     End Function
 
