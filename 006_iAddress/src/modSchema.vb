@@ -216,6 +216,7 @@ Module modSchema
             End If
 
             FileClose(fn)
+            CloseSchema()
 
         Catch ex As Exception
             ' On failure, the flag file is released and deleted here.
@@ -433,6 +434,7 @@ Module modSchema
                 FileClose(fn)
                 fn = -1
             End If
+            CloseSchema()
 
         End Try
 
@@ -484,12 +486,14 @@ Module modSchema
 
                     ReDim fieldData(NumColumns - 1)
 
-                    ' Entries stay Nothing only if no line is parsed.
+                    ' Entries left Nothing when no line is parsed get the Text 255 default.
                     lookAheadDataTypes(filename, filepath, delimiter, fieldData)
+                    For i = 0 To NumColumns - 1
+                        If fieldData(i) Is Nothing Then fieldData(i) = New TextFieldData()
+                    Next
 
                     If header Then
-                        ' GetHeaderRow must return at least NumColumns fields, or the indexing
-                        ' below fails and the Catch reports it.
+                        ' A column with no header field is named F plus its position.
                         la = GetHeaderRow(filename, filepath, delimiter, characterSet, textDelimiter)
                     Else
                         ' This gives NumColumns + 1 empty entries, so every column is named F plus
@@ -499,7 +503,7 @@ Module modSchema
 
                     For i = 1 To NumColumns
 
-                        If Len(la(i - 1)) = 0 Then
+                        If i > la.Length OrElse Len(la(i - 1)) = 0 Then
                             Col = "F" & i.ToString()
                         Else
                             Col = la(i - 1)
@@ -739,7 +743,7 @@ Module modSchema
 
         If File.Exists(tempheaderFilename) Then File.Delete(tempheaderFilename)
 
-        Using s As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(tempheaderFilename, False, System.Text.Encoding.ASCII)
+        Using s As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(tempheaderFilename, False, System.Text.Encoding.UTF8)
 
             s.Write(useThisLine)
             s.Close()
