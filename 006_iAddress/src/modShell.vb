@@ -72,7 +72,7 @@ Module modShell
     ''' Starts the program elevated and hidden, then blocks the calling thread until it exits.
     ''' </summary>
     Public Sub ShellAndWaitAdmin(ByVal prog_path As String, ByVal program_name As String, ByVal args As String, ByVal HWND As Object)
-        Const INFINITE = 65535
+        Const INFINITE = &HFFFFFFFF
         Const SYNCHRONIZE = 1048576
         Dim SEI As SHELLEXECUTEINFO = Nothing
         ' ShellExecuteEx checks cbSize against the structure layout it expects.
@@ -141,6 +141,12 @@ BADFILE:
         cmdProcess.Arguments = args
 
         p = Process.Start(cmdProcess)
-        p.WaitForExit()
+        Try
+            p.BeginOutputReadLine()
+            p.BeginErrorReadLine()
+            p.WaitForExit()
+        Finally
+            p.Dispose()
+        End Try
     End Sub
 End Module
