@@ -17,6 +17,7 @@ Module modShowReports
 
         If DBADO.RecordCount(DB, ImpFile.DbTemp) < 1 Then
             MsgBox(Lt("Statement of Mailing does not exist"), MsgBoxStyle.OkOnly, "iAddress™")
+            DB.Close()
             Exit Sub
         End If
 
@@ -28,6 +29,7 @@ Module modShowReports
             data = data & "<data>" & vbCrLf & "<pagenum>" & FVADODB(DB.Fields("id")) & "</pagenum>" & vbCrLf & "<x>0</x>" & vbCrLf & "<y>0</y>" & vbCrLf & "<value>" & FVADODB(DB.Fields("data")) & "</value>" & vbCrLf & "<fontsize>8</fontsize>" & vbCrLf & "</data>" & vbCrLf
             DB.MoveNext()
         Loop
+        DB.Close()
 
         data = data & "</report>"
 
