@@ -34,7 +34,8 @@ Module modStandardFileUtils
         ' FileShare.None makes this throw IOException while another process holds the file open,
         ' and the exception is not caught here.
         Using readStream As New FileStream(filename, FileMode.Open, FileAccess.Read, FileShare.None)
-            readStream.Read(fileBytes, 0, fileBytes.Length)
+            Dim bytesRead As Integer = readStream.Read(fileBytes, 0, fileBytes.Length)
+            Array.Resize(fileBytes, bytesRead)
             fileBytes = RemoveByteOrderMark(fileBytes, ourEncoding)
             fileText = ourEncoding.GetString(fileBytes)
         End Using
@@ -56,14 +57,14 @@ Module modStandardFileUtils
                 End If
             End If
         Catch caught As IO.IOException
-            ' If the existing target cannot be deleted, nothing is copied and no error reaches the
+            ' If the existing target cannot be deleted, nothing is copied and the error reaches the
             ' caller.
-            Exit Sub
+            Throw
         End Try
         ' now read file and write to new file,
         '      don't copy first 3 bytes if UTF8 BOM exists
         Using oldFileStream As New IO.FileStream(originalFilename, FileMode.Open, FileAccess.Read, FileShare.None)
-            Using newFileStream As New IO.FileStream(newFilename, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Using newFileStream As New IO.FileStream(newFilename, FileMode.CreateNew, FileAccess.ReadWrite, FileShare.None)
                 ' There is one pass per 1000-byte chunk: a 2500-byte file takes 3 reads and an
                 ' empty file takes none.
                 For readCount As Int32 = 0 To CInt(Math.Ceiling(oldFileStream.Length / bytesPerReadWrite)) - 1
