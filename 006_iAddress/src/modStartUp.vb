@@ -45,7 +45,7 @@ Module modStartUp
             iAddSettings.ParseCommandLine(commandLineArgs)
 
             ProcId = "IADD:6001.234"
-            LogIt(Lt("Command Line:") & Space(1) & Environment.CommandLine, 0, False)
+            LogIt(Lt("Command Line:") & Space(1) & MaskedCommandLine(), 0, False)
             GC.Collect()
 
             ProcId = "IADD:6001.235"
@@ -282,7 +282,7 @@ Module modStartUp
 
             ProcId = "IADD:6001.9"
             If commandLineArgs.Count > 1 OrElse Not String.IsNullOrWhiteSpace(impFileName) Then
-                LogIt(Le("Command Line:") & Environment.CommandLine, 0, False)
+                LogIt(Le("Command Line:") & MaskedCommandLine(), 0, False)
 
                 If lclCommand Is Nothing Then
                     lclCommand = iAddSettings.parsedCommandLine
@@ -702,6 +702,14 @@ errprHandler:
         Return s
     End Function
 
+    Private Function MaskedCommandLine() As String
+        Dim key As String = FLGSecurity.PullAuthenticationKeyFromCommandLineArgs(New List(Of String)(Environment.GetCommandLineArgs()))
+        If String.IsNullOrEmpty(key) Then
+            Return Environment.CommandLine
+        End If
+        Return Environment.CommandLine.Replace(key, "****")
+    End Function
+
     Private Function NeedUpdate() As Boolean
         NeedUpdate = False
         Dim dataEndDate1 As String = DMDEndDate1()
@@ -712,7 +720,7 @@ errprHandler:
             NeedUpdate = True
         End If
 
-        If DateDiff(DateInterval.Day, CDate(usDataEndDate), Today) > 0 Then
+        If "" <> usDataEndDate AndAlso DateDiff(DateInterval.Day, CDate(usDataEndDate), Today) > 0 Then
             NeedUpdate = True
         End If
 
@@ -902,6 +910,7 @@ errprHandler:
 
         Catch ex As Exception
             MsgBox("Error reading the file:" & dataFile & vbNewLine & ex.Message, MsgBoxStyle.OkOnly, "iAddress™")
+            Return False
         End Try
         Return True
     End Function
@@ -952,7 +961,7 @@ errprHandler:
     End Sub
 
     Private Sub ShowBeforeWindows7Warning()
-        If 10 > Environment.OSVersion.Version.Major And 1 > Environment.OSVersion.Version.Minor Then
+        If 6 > Environment.OSVersion.Version.Major OrElse (6 = Environment.OSVersion.Version.Major AndAlso 1 > Environment.OSVersion.Version.Minor) Then
 
             IAddressMessage(Nothing, MessageType.mtInformation, Lt("iAddress has detected your Operating System is") & ": " & My.Computer.Info.OSFullName & "." & Environment.NewLine &
                        Lt("Due to evolving technology and the limitations of older operating systems, iAddress will no longer be supporting Windows versions prior to Windows 7 as of May 31st, 2022.") & Environment.NewLine &
@@ -1056,6 +1065,8 @@ errprHandler:
                 Using d As New DBOLE(databaseFile, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, String.Empty) ' share = false
                     If d.IsOpen() Then
                         isOK = True
+                    Else
+                        isOK = False
                     End If
                 End Using
             Catch ex As Exception
