@@ -91,8 +91,8 @@ Module modUSCorrectReports
 
                 ' Option Compare Text makes these comparisons case-insensitive, so "v" also counts
                 ' as valid. Any code other than V, U, C or G, including null, lands in
-                ' deletedLineCount. That count is assigned rather than added, so only the last
-                ' such group read is kept.
+                ' deletedLineCount. Each such group's count is added to it, so all of them are
+                ' kept.
                 If FVSADODB(rst.Fields("Valid")) = "V" Then
                     modifyLine = FVIADODB(rst.Fields("CC"), 0)
                 ElseIf FVSADODB(rst.Fields("Valid")) = "U" Then
@@ -102,7 +102,7 @@ Module modUSCorrectReports
                 ElseIf FVSADODB(rst.Fields("Valid")) = "G" Then
                     foreignLine = FVIADODB(rst.Fields("CC"), 0)
                 Else
-                    deletedLineCount = FVIADODB(rst.Fields("CC"), 0)
+                    deletedLineCount = deletedLineCount + FVIADODB(rst.Fields("CC"), 0)
                 End If
                 rst.MoveNext()
             Loop
