@@ -578,7 +578,7 @@ skipNon:
                         If pieces.Length - 1 = 2 Then
                             ' The stored order is zip, facility, count, but the columns show
                             ' facility before zip area, so pieces(1) comes before pieces(0).
-                            htmlString &= "<tr style='background-color:#" & IIf(x Mod 2 = 0, "FFFFFF", "DDDDDD").ToString & "'>" & _
+                            htmlString &= "<tr style='background-color:#" & IIf((x \ 2) Mod 2 = 0, "FFFFFF", "DDDDDD").ToString & "'>" & _
                                 "<td style='border:1px solid black;padding:5px;'>" & mainSplit(x) & "</td>" &
                                 "<td style='border:1px solid black;padding:5px;'>" & pieces(1) & "</td>" &
                                 "<td style='border:1px solid black;padding:5px;'>" & pieces(0) & "</td>" &
