@@ -323,6 +323,7 @@ Module modUSSortComponentStart
 
         ' The registry writes come after every early return, so a failed presort leaves the
         ' registry as it was. The prior OEL value is kept for StartUSPostSort to restore.
+        savedOELValue = Nothing
         If VALID_OEL_POSITIONS.Contains("|" & soptions.OELPosition & "|") Then
             savedOELValue = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "OELBundlePosition", "", True)
             gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "OELBundlePosition", soptions.OELPosition)
@@ -487,9 +488,10 @@ Module modUSSortComponentStart
             End If
 
             ' Puts back the values StartUSPreSort saved. The OEL value is written back only when a
-            ' non-blank value was saved.
-            If Not String.IsNullOrWhiteSpace(savedOELValue) Then
+            ' value was saved by this run, blank included.
+            If savedOELValue IsNot Nothing Then
                 gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "OELBundlePosition", savedOELValue)
+                savedOELValue = Nothing
             End If
 
             If savedBarcodeEncodingValue Then
