@@ -161,7 +161,7 @@ RetryMenu:
                     .mnuMoveUpdateExportAudit.Text = Lt("&Audit Table")
                     .mnuMoveUpdateExportDatabase.Text = Lt("&Export Database")
                     .mnuMoveUpdateview.Text = Lt("&View Move Update")
-                    .mnuMoveUpdateundo.Text = Lt("&Undo Move Update Update")
+                    .mnuMoveUpdateundo.Text = Lt("&Undo Move Update")
                     .mnuMoveUpdateReportsCountsbykey.Visible = False
                     .mnuMoveUpdateReportsEffectivemovedatedistribution.Visible = False
                     .mnuMoveUpdateReportsFootnote.Visible = False
