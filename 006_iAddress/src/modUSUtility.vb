@@ -97,7 +97,7 @@ Module modUSUtility
                 ' Each branch left-pads so the separator lands just after leadingDec digits. Ten
                 ' zeros are appended so the cut to totalDec never runs short. "12" with leadingDec
                 ' 3 and trailingDec 2 gives "01200".
-                str_Renamed = New String("0", leadingDec - Len(str_Renamed)) & str_Renamed & New String("0", 10)
+                str_Renamed = New String("0", Math.Max(0, leadingDec - Len(str_Renamed))) & str_Renamed & New String("0", 10)
             Case 1
                 str_Renamed = New String("0", leadingDec) & str_Renamed & New String("0", 10)
             Case 2
@@ -492,7 +492,7 @@ Module modUSUtility
                 ' values.
                 cmd.CommandText = "SELECT count(*) as total FROM L601 WHERE left(zip,3) = '" & Left(zip, 3) & "'"
                 Using dr As OleDbDataReader = cmd.ExecuteReader
-                    If Not (1 <= FVI(dr, "total")) Then
+                    If Not dr.Read OrElse Not (1 <= FVI(dr, "total")) Then
                         Return False
                     End If
                 End Using
@@ -500,7 +500,7 @@ Module modUSUtility
             If FacilityType = "SCF" Then
                 cmd.CommandText = "SELECT count(*) as total FROM L002C WHERE zip = '" & Left(zip, 3) & "'"
                 Using dr As OleDbDataReader = cmd.ExecuteReader
-                    If Not (1 <= FVI(dr, "total")) Then
+                    If Not dr.Read OrElse Not (1 <= FVI(dr, "total")) Then
                         Return False
                     End If
                 End Using
