@@ -145,7 +145,8 @@ Module modUpdaterUtils
         If lstrActualVersion.Length < 2 Or lstrExpectedVersion.Length < 2 Then _
         Return False
 
-        If lstrActualVersion.Length <> lstrExpectedVersion.Length Then Return True
+        If lstrActualVersion.Length < lstrExpectedVersion.Length Then ReDim Preserve lstrActualVersion(lstrExpectedVersion.Length - 1)
+        If lstrExpectedVersion.Length < lstrActualVersion.Length Then ReDim Preserve lstrExpectedVersion(lstrActualVersion.Length - 1)
 
         Dim i As Integer
 
