@@ -73,7 +73,7 @@ Module modUtility
         End If
 
         If InStr(errorNum, "19", CompareMethod.Text) <> 0 Then
-            MapToError = MapToError & Lt("Delivery Information")
+            MapToError = MapToError & Lt("Delivery Information") & ", "
         End If
 
         If InStr(errorNum, "22", CompareMethod.Text) <> 0 Then
@@ -393,7 +393,7 @@ Module modUtility
             fnd = InStr(s, param, searchString, CompareMethod.Text)
             If fnd > 0 Then
                 param = Mid(param, 1, fnd - 1) & replaceString & Mid(param, fnd + Len(searchString))
-                s = fnd + Len(searchString)
+                s = fnd + Len(replaceString)
             End If
         Loop While fnd > 0
 
@@ -413,7 +413,7 @@ Module modUtility
             fnd = InStr(s, param, " " & searchString & " ", CompareMethod.Text)
             If fnd > 0 Then
                 param = Mid(param, 1, fnd - 1) & " " & replaceString & " " & Mid(param, fnd + Len(" " & searchString & " "))
-                s = fnd + Len(" " & searchString & " ")
+                s = fnd + Len(" " & replaceString & " ")
             End If
         Loop While fnd > 0
 
@@ -742,7 +742,7 @@ Module modUtility
         mydate = Mid(mydate, ix + 1)
         ix = InStr(mydate, "-", CompareMethod.Text)
         If ix - 1 <> 2 Then GoTo L1
-        If Len(mydate) - ix + 1 <> 2 Then GoTo L1
+        If Len(mydate) - ix <> 2 Then GoTo L1
 
         'If all these conditions are met then this is a legacy date and needs to be
         'converted to a universal format for the current time DB.
@@ -1220,7 +1220,7 @@ L0:
             Case VB6ScaleModeConstants.vbTwips
                 ConvertTwipsTo = 1
             Case VB6ScaleModeConstants.vbPoints
-                ConvertTwipsTo = 1 / 72
+                ConvertTwipsTo = 1 / 20
             Case VB6ScaleModeConstants.vbInches
                 ConvertTwipsTo = 1 / 1440
             Case VB6ScaleModeConstants.vbMillimeters
@@ -1245,7 +1245,7 @@ L0:
             Case VB6ScaleModeConstants.vbTwips
                 ConvertToTwips = 1
             Case VB6ScaleModeConstants.vbPoints
-                ConvertToTwips = 72
+                ConvertToTwips = 20
             Case VB6ScaleModeConstants.vbInches
                 ConvertToTwips = 1440
             Case VB6ScaleModeConstants.vbMillimeters
@@ -1277,13 +1277,13 @@ L0:
             Case VB6ScaleModeConstants.vbTwips
                 InchesToScaleMode = value * 1440
             Case VB6ScaleModeConstants.vbPoints
-                InchesToScaleMode = value * 182.88
+                InchesToScaleMode = value * 72
             Case VB6ScaleModeConstants.vbInches
                 InchesToScaleMode = value
             Case VB6ScaleModeConstants.vbMillimeters
-                InchesToScaleMode = value / 25.4
+                InchesToScaleMode = value * 25.4
             Case VB6ScaleModeConstants.vbCentimeters
-                InchesToScaleMode = value / 2.54
+                InchesToScaleMode = value * 2.54
             Case Else
                 InchesToScaleMode = value
         End Select
@@ -1299,7 +1299,7 @@ L0:
             Case VB6ScaleModeConstants.vbTwips
                 CmToScaleMode = value * 567
             Case VB6ScaleModeConstants.vbPoints
-                CmToScaleMode = value * 464
+                CmToScaleMode = value * 72 / 2.54
             Case VB6ScaleModeConstants.vbInches
                 CmToScaleMode = value / 2.54
             Case VB6ScaleModeConstants.vbMillimeters
