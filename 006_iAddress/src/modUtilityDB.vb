@@ -83,62 +83,62 @@ Module modUtilityDB
         ImpFile.Rstemp.AddNew()
 
         'Add the address fields
-        maxLength = Convert.ToInt32((ImpFile.Rstemp.Fields("ADD").DefinedSize) - 1)
-        ' The limit is one less than the column's DefinedSize, so a 40-character ADD column holds
-        ' at most 39 characters. The ORIG copy gets the same shortened value.
+        maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ADD").DefinedSize)
+        ' The limit is the column's DefinedSize, so a 40-character ADD column holds at most 40
+        ' characters. The ORIG copy gets the same shortened value.
         ImpFile.Rstemp.Fields("ADD").Value = Microsoft.VisualBasic.Left$(fields.Add, maxLength)
 
         ImpFile.Rstemp.Fields("ORIGADD").Value = Microsoft.VisualBasic.Left$(fields.Add, maxLength)
-        maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ADD2").DefinedSize - 1)
+        maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ADD2").DefinedSize)
 
         ImpFile.Rstemp.Fields("ADD2").Value = Microsoft.VisualBasic.Left$(fields.Add2, maxLength)
         ImpFile.Rstemp.Fields("ORIGADD2").Value = Microsoft.VisualBasic.Left$(fields.Add2, maxLength)
 
 
         'Add the City
-        maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("CITY").DefinedSize - 1)
+        maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("CITY").DefinedSize)
         ImpFile.Rstemp.Fields("CITY").Value = Microsoft.VisualBasic.Left$(fields.City, maxLength)
         ImpFile.Rstemp.Fields("ORIGCITY").Value = Microsoft.VisualBasic.Left$(fields.City, maxLength)
 
         'Add the State
         If "US_DB" = ImpFile.currentCountryMode Then
 
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("STATE").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("STATE").DefinedSize)
             ImpFile.Rstemp.Fields("STATE").Value = Microsoft.VisualBasic.Left$(fields.Prov_State, maxLength)
             ImpFile.Rstemp.Fields("ORIGSTATE").Value = Microsoft.VisualBasic.Left$(fields.Prov_State, maxLength)
 
             'Add the ZIP
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ZIP").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ZIP").DefinedSize)
             ImpFile.Rstemp.Fields("ZIP").Value = Microsoft.VisualBasic.Left$(fields.pc_zip, maxLength)
             'Add the ZIP
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ORIGZIP").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ORIGZIP").DefinedSize)
             ' ORIGZIP is sized by its own DefinedSize, not by ZIP's, so the two copies can be cut
             ' at different lengths.
             ImpFile.Rstemp.Fields("ORIGZIP").Value = Microsoft.VisualBasic.Left$(fields.pc_zip, maxLength)
         Else
             'Add the Province or State
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("PROV").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("PROV").DefinedSize)
             ImpFile.Rstemp.Fields("PROV").Value = Microsoft.VisualBasic.Left$(fields.Prov_State, maxLength)
             ImpFile.Rstemp.Fields("ORIGPROV").Value = Microsoft.VisualBasic.Left$(fields.Prov_State, maxLength)
 
             'Add the Postal Code
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("PC").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("PC").DefinedSize)
             ImpFile.Rstemp.Fields("PC").Value = Microsoft.VisualBasic.Left$(fields.pc_zip, maxLength)
             ' ORIGPC is sized by its own DefinedSize, not by PC's, so the two copies can be cut at
             ' different lengths.
-            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ORIGPC").DefinedSize - 1)
+            maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("ORIGPC").DefinedSize)
             ImpFile.Rstemp.Fields("ORIGPC").Value = Microsoft.VisualBasic.Left$(fields.pc_zip, maxLength)
         End If
 
         'Add the first name
         If modSTDRecordSetUtilsADODB.DoesColumnExistInRecordset(ImpFile.Rstemp, "FNAM") Then
             ' Long Unicode text columns are stored without cutting. Other types are cut to
-            ' DefinedSize - 1.
+            ' DefinedSize.
             If ImpFile.Rstemp.Fields("FNAM").Type = ADODB.DataTypeEnum.adLongVarWChar Then
                 ImpFile.Rstemp.Fields("FNAM").Value = fields.Fnam
                 ImpFile.Rstemp.Fields("ORIGFNAM").Value = fields.Fnam
             Else
-                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("FNAM").DefinedSize - 1)
+                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("FNAM").DefinedSize)
                 ImpFile.Rstemp.Fields("FNAM").Value = Microsoft.VisualBasic.Left(fields.Fnam, maxLength)
                 ImpFile.Rstemp.Fields("ORIGFNAM").Value = Microsoft.VisualBasic.Left(fields.Fnam, maxLength)
             End If
@@ -150,7 +150,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("LNAM").Value = fields.Lnam
                 ImpFile.Rstemp.Fields("ORIGLNAM").Value = fields.Lnam
             Else
-                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("LNAM").DefinedSize - 1)
+                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("LNAM").DefinedSize)
                 ImpFile.Rstemp.Fields("LNAM").Value = Microsoft.VisualBasic.Left(fields.Lnam, maxLength)
                 ImpFile.Rstemp.Fields("ORIGLNAM").Value = Microsoft.VisualBasic.Left(fields.Lnam, maxLength)
             End If
@@ -162,7 +162,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME1").Value = fields.Name1
                 ImpFile.Rstemp.Fields("ORIGNAME1").Value = fields.Name1
             Else
-                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME1").DefinedSize - 1)
+                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME1").DefinedSize)
                 ImpFile.Rstemp.Fields("NAME1").Value = Microsoft.VisualBasic.Left(fields.Name1, maxLength)
                 ImpFile.Rstemp.Fields("ORIGNAME1").Value = Microsoft.VisualBasic.Left(fields.Name1, maxLength)
             End If
@@ -174,7 +174,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME2").Value = fields.Name2
                 ImpFile.Rstemp.Fields("ORIGNAME2").Value = fields.Name2
             Else
-                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME2").DefinedSize - 1)
+                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME2").DefinedSize)
                 ImpFile.Rstemp.Fields("NAME2").Value = Microsoft.VisualBasic.Left(fields.Name2, maxLength)
                 ImpFile.Rstemp.Fields("ORIGNAME2").Value = Microsoft.VisualBasic.Left(fields.Name2, maxLength)
             End If
@@ -186,7 +186,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME3").Value = fields.Name3
                 ImpFile.Rstemp.Fields("ORIGNAME3").Value = fields.Name3
             Else
-                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME3").DefinedSize - 1)
+                maxLength = Convert.ToInt32(ImpFile.Rstemp.Fields("NAME3").DefinedSize)
                 ImpFile.Rstemp.Fields("NAME3").Value = Microsoft.VisualBasic.Left(fields.Name3, maxLength)
                 ImpFile.Rstemp.Fields("ORIGNAME3").Value = Microsoft.VisualBasic.Left(fields.Name3, maxLength)
             End If
@@ -235,7 +235,7 @@ Module modUtilityDB
         ' list of field labels. ORIG columns are not checked.
         CheckNewRecordSizes = String.Empty
 
-        ' comment is not trimmed here, so its trailing spaces count toward its length check.
+        ' comment is trimmed here too, as in AddSingleRecord, before its length check.
         fields.Add = If(IsDBNull(fields.Add), "", Trim$(fields.Add))
         fields.Add2 = If(IsDBNull(fields.Add2), "", Trim$(fields.Add2))
         fields.City = If(IsDBNull(fields.City), "", Trim$(fields.City))
@@ -247,6 +247,7 @@ Module modUtilityDB
         fields.Name2 = If(IsDBNull(fields.Name2), "", Trim$(fields.Name2))
         fields.Name3 = If(IsDBNull(fields.Name3), "", Trim$(fields.Name3))
         fields.status = If(IsDBNull(fields.status), "", Trim$(fields.status))
+        fields.comment = If(IsDBNull(fields.comment), "", Trim$(fields.comment))
 
         'Add the address fields
         If Len(fields.Add) > ImpFile.Rstemp.Fields("ADD").DefinedSize Then
@@ -382,7 +383,7 @@ Module modUtilityDB
 
         i = rs.Fields.Count
         ' Conversion always starts at the first record, whatever the current position is.
-        rs.MoveFirst()
+        If Not (rs.BOF AndAlso rs.EOF) Then rs.MoveFirst()
         While rs.EOF = False
             For index = 0 To i - 1
                 If IsDBNull(rs.Fields(index).Value) = False Then
