@@ -23,10 +23,10 @@ Module modWebUtils
 
     Public Sub LaunchBrowserWithPost(ByVal website As String, ByVal parameters As Dictionary(Of String, String))
         Dim postForm As String = $"
-        <form id=""f"" method=""POST"" action=""{website}"">"
+        <form id=""f"" method=""POST"" action=""{System.Net.WebUtility.HtmlEncode(website)}"">"
 
         For Each parameter In parameters
-            postForm &= $"<input type=""hidden"" name=""{parameter.Key}"" value=""{parameter.Value}"" />"
+            postForm &= $"<input type=""hidden"" name=""{System.Net.WebUtility.HtmlEncode(parameter.Key)}"" value=""{System.Net.WebUtility.HtmlEncode(parameter.Value)}"" />"
         Next
 
         postForm &= "</form><script>document.getElementById('f').submit();</script>"
