@@ -115,7 +115,9 @@ Module modWindowsPrint
             ' offsets. The unit is set back to Display so later drawing on the same Graphics keeps
             ' its pixel units.
             gph.PageUnit = GraphicsUnit.Millimeter
-            gph.DrawImage(qrEncoder.Encode(val, System.Text.Encoding.UTF8), New PointF(x * zoom, y * zoom))
+            Using qrImage As Image = qrEncoder.Encode(val, System.Text.Encoding.UTF8)
+                gph.DrawImage(qrImage, New PointF(x * zoom, y * zoom))
+            End Using
             gph.PageUnit = GraphicsUnit.Display
         End If
     End Sub
@@ -283,9 +285,11 @@ Module modWindowsPrint
                             'Truncate the Text to fit the Label
                             TruncTextHeight(winPrint.measurementSystem, gph, picBoxOrPrinter, regFont, heightInPixels, strField,
                                             ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, .topCorner.Y), heightSoFar, zoom, currentIndex)
-                            gph.DrawString(TruncTextLength(winPrint.measurementSystem, gph, picBoxOrPrinter, regFont, lenInPixels, strField,
-                                                           ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter, .topCorner.X), zoom, currentIndex, i),
-                                           regFont, New SolidBrush(textBoxColor), x, y)
+                            Using textBrush As New SolidBrush(textBoxColor)
+                                gph.DrawString(TruncTextLength(winPrint.measurementSystem, gph, picBoxOrPrinter, regFont, lenInPixels, strField,
+                                                               ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter, .topCorner.X), zoom, currentIndex, i),
+                                               regFont, textBrush, x, y)
+                            End Using
                             ' Line spacing is the height of "|" in this font times the vertical
                             ' spacing factor.
                             y += CInt(gph.MeasureString("|", regFont).Height * GetPrintingVerticalSpacing)
@@ -309,8 +313,9 @@ Module modWindowsPrint
                                                         ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, .topCorner.Y), heightSoFar, zoom, currentIndex)
                                         gph.DrawString(TruncTextLength(winPrint.measurementSystem, gph, picBoxOrPrinter, imbFont, lenInPixels, strField,
                                                                        ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter, .topCorner.X), zoom, currentIndex, i),
-                                                       imbFont, New SolidBrush(Color.Black), x, y)
+                                                       imbFont, Brushes.Black, x, y)
                                     End If
+                                    imbFont.Dispose()
                                 End If
                             ElseIf ImpFile.currentCountryMode = "CA_DB" Then
                                 If i = TEXTBOX_BARCODE And strLine = 0 And Not barcodeBlank _
@@ -359,8 +364,8 @@ Module modWindowsPrint
                                     CSng(ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, GetAnyNumber(winPrint.txtIndiciaHeight.Text)) * zoom))
 
                             'this needs to be updated with real positioning info; handled in the indicia  form.
-                            fntStyle = If(.font.bold, FontStyle.Bold, FontStyle.Regular) _
-                                Or If(.font.italic, FontStyle.Italic, FontStyle.Regular)
+                            fntStyle = If(indiciaFont.bold, FontStyle.Bold, FontStyle.Regular) _
+                                Or If(indiciaFont.italic, FontStyle.Italic, FontStyle.Regular)
                             ' An empty font name falls back to Arial, and a size of 0 falls back
                             ' to 10, both scaled by zoom.
                             indFont = New Font(New FontFamily(CStr(IIf(indiciaFont.name = "", "Arial", indiciaFont.name))),
@@ -368,17 +373,17 @@ Module modWindowsPrint
                             textBoxColor = ColorTranslator.FromOle(indiciaFont.color)
 
                             indiciaWidthPixels = ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter, GetAnyNumber(winPrint.txtIndiciaWidth.Text))
-                            y = prtY + zoom * (ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, .topCornerZoom.Y) _
-                                + ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, GetAnyNumber(winPrint.txtIndiciaHeight.Text)) _
-                                - cpcPositionY _
-                                - gph.MeasureString(winPrint.txtCPCNumber.Text, indFont).Height)
+                            y = prtY + zoom * (ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter, GetAnyNumber(winPrint.txtIndiciaHeight.Text)) _
+                                - cpcPositionY) _
+                                - gph.MeasureString(winPrint.txtCPCNumber.Text, indFont).Height
                             ' Places the centre of the permit number at (1 + cpcPositionX) / 2 of
                             ' the indicia width. With a 100-pixel indicia at zoom 1, cpcPositionX
                             ' = 0 centres the number at 50 and 0.5 centres it at 75. The text
                             ' width is not multiplied by zoom because indFont is already scaled.
                             x = prtX + indiciaWidthPixels * zoom * (1 - cpcPositionX) / 2 + indiciaWidthPixels * zoom * cpcPositionX _
                                 - gph.MeasureString(winPrint.txtCPCNumber.Text, indFont).Width / 2
-                            gph.DrawString(winPrint.txtCPCNumber.Text, indFont, New SolidBrush(Color.Black), x, y)
+                            gph.DrawString(winPrint.txtCPCNumber.Text, indFont, Brushes.Black, x, y)
+                            indFont.Dispose()
 
                             ' textBoxColor is shared across uses, so the text box's own colour is
                             ' restored after the permit number is drawn.
@@ -395,8 +400,13 @@ Module modWindowsPrint
 
                         If i = TEXTBOX_QRCODE And strLine = 0 And ImpFile.QRCampaignID > 0 _
                             And winPrint.chkIncludeQRCode.CheckState = CheckState.Checked Then
-                            prtX = CurrX + GetAnyNumber(winPrint.txtQRCLeft.Text) * zoom
-                            prtY = CurrY + GetAnyNumber(winPrint.txtQRCTop.Text) * zoom
+                            If picBoxOrPrinter = PIC_BOX Then
+                                prtX = PixelsToMillimeters(CurrX, gph.DpiX) / zoom + GetAnyNumber(winPrint.txtQRCLeft.Text)
+                                prtY = PixelsToMillimeters(CurrY, gph.DpiY) / zoom + GetAnyNumber(winPrint.txtQRCTop.Text)
+                            Else
+                                prtX = DotsToMillimeters(CurrX) / zoom + GetAnyNumber(winPrint.txtQRCLeft.Text)
+                                prtY = DotsToMillimeters(CurrY) / zoom + GetAnyNumber(winPrint.txtQRCTop.Text)
+                            End If
                             ' The table must have a QR_Code column whenever a QR campaign is
                             ' active and the QR option is checked.
                             DisplayQRCode(prtX, prtY, dt.Rows(currentIndex)("QR_Code").ToString, gph, zoom)
@@ -406,7 +416,8 @@ Module modWindowsPrint
                         If currentIndex = currentSingleLabelIndex AndAlso picBoxOrPrinter = PIC_BOX Then
 
                             If i = TEXTBOX_PICTURE And strLine = 0 And Trim(winPrint.pictureLocation) <> "" Then
-                                gphOneLabel.DrawImage(Image.FromFile(winPrint.pictureLocation),
+                                Using pictureImage As Image = Image.FromFile(winPrint.pictureLocation)
+                                gphOneLabel.DrawImage(pictureImage,
                                                                 CSng(ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter,
                                                                     .topCorner.X) + oneLabelX),
                                                                 CSng(ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter,
@@ -415,6 +426,7 @@ Module modWindowsPrint
                                                                     GetAnyNumber(winPrint.txtPicWidth.Text))),
                                                                 CSng(ToPixels(winPrint.measurementSystem, gph.DpiY, picBoxOrPrinter,
                                                                     GetAnyNumber(winPrint.txtPicHeight.Text))))
+                                End Using
                             End If
 
                             If i = TEXTBOX_INDICIA AndAlso strLine = 0 AndAlso Not String.IsNullOrWhiteSpace(windowsPrintOptions.Indicia.PictureName) Then
@@ -445,15 +457,16 @@ Module modWindowsPrint
                                                      GetAnyNumber(winPrint.txtIndiciaWidth.Text) / 2) -
                                           gphOneLabel.MeasureString(winPrint.txtCPCNumber.Text, indFont).Width / 2
                                 gphOneLabel.DrawString(winPrint.txtCPCNumber.Text, indFont,
-                                                        New SolidBrush(Color.Black), xpl, ypl)
+                                                        Brushes.Black, xpl, ypl)
+                                indFont.Dispose()
                                 textBoxColor = ColorTranslator.FromOle(.font.color)
                             End If
 
                             xpl = CInt(ToPixels(winPrint.measurementSystem, gph.DpiX, picBoxOrPrinter, .topCornerZoom.X) + oneLabelX)
                             If WindowsLabelBuff(strLine).Trim.Length > 0 Then
 
-                                gphOneLabel.DrawString(currDisplayLabels(strLine).Replace(NewLine, ""), oneLabelFont,
-                                                         New SolidBrush(Color.Black), xpl, ypl)
+                                gphOneLabel.DrawString(WindowsLabelBuff(strLine).Replace(NewLine, ""), oneLabelFont,
+                                                         Brushes.Black, xpl, ypl)
                                 ypl += CInt(gphOneLabel.MeasureString("|", oneLabelFont).Height * GetPrintingVerticalSpacing)
                             End If
 
@@ -483,8 +496,9 @@ Module modWindowsPrint
 
                                     If winPrint.chkIncludeBarcode.CheckState = CheckState.Checked Then
                                         gphOneLabel.DrawString(EncodeOneBarcode(dt.Rows(currentSingleLabelIndex)("Barcode").ToString),
-                                                               indFont, New SolidBrush(Color.Black), xpl, ypl)
+                                                               indFont, Brushes.Black, xpl, ypl)
                                     End If
+                                    indFont.Dispose()
                                 End If
                             ElseIf ImpFile.currentCountryMode = "CA_DB" Then
                                 If i = TEXTBOX_BARCODE And strLine = 0 And Not barcodeBlank _
@@ -505,6 +519,8 @@ Module modWindowsPrint
                             End If
                         End If
                     Next strLine
+                    regFont.Dispose()
+                    oneLabelFont.Dispose()
                 End With
             Next i
         Catch ex As Exception
