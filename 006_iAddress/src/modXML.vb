@@ -8,10 +8,10 @@ Imports WebBrowser = System.Windows.Forms.WebBrowser
 Module modXML
 
     Public Function XMLEncode(ByVal value As String) As String
-        Return Replace(value, "&", "&amp;")
+        Return Replace(Replace(Replace(value, "&", "&amp;"), "<", "&lt;"), ">", "&gt;")
     End Function
     Public Function XMLDecode(ByRef value As String) As String
-        Return Replace(value, "&amp;", "&")
+        Return Replace(Replace(Replace(value, "&lt;", "<"), "&gt;", ">"), "&amp;", "&")
     End Function
     Public Function AddToXml(ByVal varname As String, ByVal value As String) As String
         Return Environment.NewLine & "<" & varname & ">" & XMLEncode(value) & "</" & varname & ">"
@@ -67,10 +67,12 @@ Module modXML
         Try
 
             ' load the RSS data
-            Dim objReader As Object = CType(HttpWebRequest.Create(url), HttpWebRequest).GetResponse().GetResponseStream()
             Dim xmlDoc As XmlDocument
             xmlDoc = New XmlDocument
-            xmlDoc.Load(objReader)
+            Using response As WebResponse = CType(HttpWebRequest.Create(url), HttpWebRequest).GetResponse()
+                Dim objReader As Object = response.GetResponseStream()
+                xmlDoc.Load(objReader)
+            End Using
 
             ' read in the RSS nodes
             Dim rssNodes As XmlNodeList
@@ -147,10 +149,12 @@ Module modXML
                     lbl.Text = Lt("Click here for more information")
                     .Add(lbl)
 
-                    Dim wbNewsDesc As WebBrowser
+                    Using wbNewsDesc As WebBrowser = New WebBrowser
 
-                    wbNewsDesc = New WebBrowser
                     wbNewsDesc.Navigate("about:blank")
+                    Do While wbNewsDesc.Document Is Nothing OrElse wbNewsDesc.ReadyState <> System.Windows.Forms.WebBrowserReadyState.Complete
+                        System.Windows.Forms.Application.DoEvents()
+                    Loop
                     wbNewsDesc.Document.OpenNew(True)
                     wbNewsDesc.Document.Write(feedItem.Description)
                     wbNewsDesc.Refresh()
@@ -161,6 +165,7 @@ Module modXML
                     lbl.Location = New Point(0, 90)
                     lbl.ForeColor = Color.Black
                     lbl.Text = wbNewsDesc.Document.Body.InnerText
+                    End Using
 
                     .Add(lbl)
 
