@@ -27,9 +27,9 @@ Module mod_LossyCompare
                 X1 = RTrim(Mid(X1 & Space(1), 2))
                 X2 = RTrim(Mid(X2 & Space(1), 2))
             Else
-                If Right(X1, 1) = Right(X2, 2) Then
-                    X1 = Right(X1, Len(X1) - 1)
-                    X2 = Right(X2, Len(X2) - 1)
+                If Right(X1, 1) = Right(X2, 1) Then
+                    X1 = Left(X1, Len(X1) - 1)
+                    X2 = Left(X2, Len(X2) - 1)
                 Else
                     ' An extra character in S1 is skipped at a cost of 1.
                     If Mid(X1 & Space(2), 2, 1) = Left(X2, 1) Then
@@ -79,9 +79,9 @@ Module mod_LossyCompare
             ' The arrays start with 21 slots and grow once count reaches the upper bound.
             If count1 > List1.Length - 1 Then ReDim Preserve List1(count1 + 1)
         End While
-        ' The final word is stored as it stands, without the stripping, title filtering or pipe
-        ' wrapping done by addToListTest.
-        List1(count1) = S1
+        ' The final word is stored without the stripping or title filtering done by addToListTest,
+        ' but with the same pipe wrapping.
+        List1(count1) = "|" & S1 & "|"
         inSpace = InStr(s2, " ", CompareMethod.Text)
         While (Len(s2) > 0 And inSpace > 0)
             val_Renamed = Trim(Left(s2, inSpace))
@@ -90,7 +90,7 @@ Module mod_LossyCompare
             inSpace = InStr(s2, " ", CompareMethod.Text)
             If count2 > List2.Length - 1 Then ReDim Preserve List2(count2 + 1)
         End While
-        List2(count2) = s2
+        List2(count2) = "|" & s2 & "|"
 
         For i = 0 To count1
             For j = 0 To count2
@@ -210,7 +210,7 @@ Module mod_LossyCompare
         Dim X As String = ""
         Dim best As Single
         Dim temp As String
-        Dim temp_best As Short
+        Dim temp_best As Single
         Dim i As Short
         Dim stemp As Single
 
@@ -222,13 +222,13 @@ Module mod_LossyCompare
             ' Empty words left by double spaces are skipped.
             If i <> 1 Then
                 temp_best = IsLossyCompare(Trim(Left(temp, i)), pVal)
-                If temp_best / i < best Then
+                If temp_best / (i - 1) < best Then
                     'found better word
                     sFind = Trim(Left(temp, i))
                     best = temp_best / (i - 1)
                 End If
                 temp_best = IsLossyCompare(Trim(Left(temp, i)), QuickMap(pVal))
-                If temp_best / i < best Then
+                If temp_best / (i - 1) < best Then
                     'found better word
                     sFind = Trim(Left(temp, i))
                     best = temp_best / (i - 1)
