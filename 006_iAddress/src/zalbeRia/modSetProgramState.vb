@@ -449,7 +449,6 @@ Module modSetProgramState
                 MoveUpdateEnables(GetFormMainMenu())
 
                 .mnuPresortFilter.Enabled = False
-                .mnuSort.Enabled = True
                 .mnuUnSort.Enabled = False
                 .mnuiEnvelope.Enabled = True
                 .mnuLetterLables.Enabled = False
@@ -991,7 +990,6 @@ Module modSetProgramState
                 .mnuViewDatabase.Enabled = True
                 .mnuExportDatabase.Enabled = True
                 .mnuFileExtendedExport.Enabled = (ImpFile.currentCountryMode = "CA_DB")
-                .mnuFileExtendedExport.Enabled = True
 
 
                 .mnuGeocoding.Enabled = VerifyGeocodeSub()
@@ -1119,7 +1117,7 @@ Module modSetProgramState
                 If percent > 100 Then percent = 100
                 ' The "###.00" pattern drops the leading zero below 1, so 0.5 shows as ".50". A
                 ' zero rate prints as an empty RPH field under the "#" pattern.
-                sTemp = Trim$(title) & " " & [percent].ToString("###.00") & "%  ETC: " & Format(Now(), "General date") & "  " & Lt("Left:") & " " & hours.ToString("00") & ":" & minutes.ToString("00") & ":" & etc.ToString("00") & "  " & Lt("RPH:") & " " & (rphDouble * 3600).ToString("###,###,###,###") & eInfo
+                sTemp = Trim$(title) & " " & [percent].ToString("###.00") & "%  ETC: " & Format(Now().AddSeconds(secondsLeft), "General date") & "  " & Lt("Left:") & " " & hours.ToString("00") & ":" & minutes.ToString("00") & ":" & etc.ToString("00") & "  " & Lt("RPH:") & " " & (rphDouble * 3600).ToString("###,###,###,###") & eInfo
             End If
             Call MovePBarCaption(percent, sTemp)
         End If
