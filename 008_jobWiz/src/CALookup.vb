@@ -156,7 +156,7 @@ nope:
 	'REMARKS: Better coded as a property and is; see below
     Private Function GetOptions(ByRef index As String) As Boolean
         ' "G" reads the named option back. It uses the same layout as "S" but with no value field.
-        EObj.DomUtilFunction("G" & Chr(1) & index & Chr(1))
+        GetOptions = CBool(EObj.DomUtilFunction("G" & Chr(1) & index & Chr(1)))
 
     End Function
 	
@@ -292,11 +292,11 @@ nope:
 	'REMARKS: language I.D can be used as the filename of the help file
     Public Property LanguageCode() As String
         Get
-            Return CStr(GetOptions("LanguageCode"))
+            Return CStr(EObj.DomUtilFunction("G" & Chr(1) & "LanguageCode" & Chr(1)))
 
         End Get
         Set(ByVal vData As String)
-            SetOption("LanguageCode", CBool(modStandardUtils.GetAnyBoolean(vData)))
+            EObj.DomUtilFunction("S" & Chr(1) & "LanguageCode" & Chr(1) & vData)
 
         End Set
     End Property
