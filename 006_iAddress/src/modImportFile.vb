@@ -1695,6 +1695,7 @@ restartInsert:
                     End If
                     If (MapFields(counter2) = "CITY" And (inFileOption.IsOneFieldCityProv Or inFileOption.IsOneFieldCityProvPC Or inFileOption.PC_List)) Then
                         Dim prov As String = String.Empty, city As String = String.Empty, pc As String = String.Empty
+                        service = String.Empty : service2 = String.Empty
                         Dim full As String = FVSADODB(ImpFile.Rstemp.Fields(counter2)).Trim()
                         If inFileOption.IsOneFieldCityProvPC Then
                             If inFileOption.country = "US_DB" Then
@@ -1810,6 +1811,7 @@ restartInsert:
             Next
         Catch ex As Exception
             GenericException(ex, Le("IADD:2359"))
+            Throw
         Finally
             If rs IsNot Nothing Then
                 Try
