@@ -609,7 +609,9 @@ Module modLabelListLookup
         ElseIf soptions.PieceType = "FLAT" Then
             If soptions.MailClass = 100 Then
                 If 2 = handling Then
-                    If "5DGS" = sortLevel Then
+                    If "CR" = sortLevel Then
+                        LabelList = ""
+                    ElseIf "5DGS" = sortLevel Then
                         LabelList = "--"
                     ElseIf "5DG" = sortLevel Then 'Condition MUST BE BEFORE 3DG since it's 3 digits
                         LabelList = ""
@@ -1177,9 +1179,9 @@ Module modLabelListLookup
             'instead labels for this situation will use destcityNames from the zipMappingFile (ZipMapingFile.LabelZip) tables. Card or letter tray
             If MAADCsort OrElse MNDCsort Then
                 ' A leading ADC, SCF or MXD and its space are replaced by "MXD ". "ADC ANYTOWN ST
-                ' 123" becomes "MXD ANYTOWN ST 123". The Substring calls need trayLine to be at
+                ' 123" becomes "MXD ANYTOWN ST 123". The Substring call needs trayLine to be at
                 ' least four characters long.
-                If trayLine.Substring(0, 3) = "ADC" OrElse trayLine.Substring(0, 3) = "SCF" OrElse trayLine.Substring(0, 3) = "MXD" Then
+                If Left(trayLine, 3) = "ADC" OrElse Left(trayLine, 3) = "SCF" OrElse Left(trayLine, 3) = "MXD" Then
                     trayLine = trayLine.Substring(4, trayLine.Length - 4)
                 End If
                 trayLine = "MXD " & trayLine
