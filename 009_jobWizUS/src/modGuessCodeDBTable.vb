@@ -341,8 +341,8 @@ Module modGuessCodeDBTable
             For i As Integer = 0 To dataTable.Rows.Count - 1
                 If i > 10 Then Exit For
 
-                If Not (dataTable.Columns.Count < ADD + 1) Then Continue For
-                Dim value As String = dataTable.Columns(ADD + 1).ColumnName.Trim
+                If Not (dataTable.Columns.Count > ADD + 1) Then Continue For
+                Dim value As String = dataTable.Rows(i)(ADD + 1).ToString.Trim
                 If Not String.IsNullOrWhiteSpace(value) Then
                     i += 1
                     Dim words As String() = Split(value, Space(1))
@@ -683,7 +683,7 @@ Module modGuessCodeDBTable
                 Return True
             Case "P_A"
                 Return True
-            Case "PURETO RICO"
+            Case "PUERTO RICO", "PURETO RICO"
                 Return True
             Case "PR"
                 Return True
@@ -769,7 +769,7 @@ Module modGuessCodeDBTable
                 Return True
             Case "V_ISLANDS"
                 Return True
-            Case "VIRGINA"
+            Case "VIRGINIA", "VIRGINA"
                 Return True
             Case "VA"
                 Return True
@@ -1176,7 +1176,7 @@ Module modGuessCodeDBTable
                 i = 0
                 While i < Rows
                     For j As Integer = 0 To dataTable.Columns.Count - 1
-                        If DBTable.IsColumnNumeric(dataTable.Columns(j)) = True Then
+                        If DBTable.IsColumnString(dataTable.Columns(j)) = True Then
                             DataBool = dataTable.Rows(i)(j).ToString
                             If Len(DataBool) > 5 AndAlso Len(DataBool) < 27 Then
                                 If IsNumeric(Left(DataBool, 1)) = False Then
@@ -1184,7 +1184,7 @@ Module modGuessCodeDBTable
                                         If Disregard_Cities_that_Sound_like_Names(DataBool) = False Then
                                             ' Doubling single quotes keeps a city such as O'Fallon
                                             ' from breaking the DataTable filter expression.
-                                            If cities.Select("ucase(Prefered_City)='" & DataBool.Replace("'", "''").ToUpper & "'").Length > 0 Then
+                                            If cities.Select("Prefered_City='" & DataBool.Replace("'", "''").ToUpper & "'").Length > 0 Then
                                                 Return j
                                             End If
                                         End If
