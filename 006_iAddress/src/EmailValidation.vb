@@ -78,7 +78,9 @@ Public Class EmailValidation
                         IAddressMessage(Lt("The email validation subscription does not have the required records to complete this request.") + vbNewLine +
                                         Lt("Records remaining") + " = " + CStr(recordsRemaining) + vbNewLine +
                                         Lt("Emails to validate") + " = " + CStr(dt.Rows.Count), MessageType.mtInformation)
-                        Return False
+                        ' Leaving the Try closes the file first; the block below then returns False with
+                        ' nothing collected, and its Finally reopens the connection and clears the bar.
+                        Exit Try
                     End If
                     Dim cnt As Integer = 0
                     Dim loop_cnt As Integer = 0
@@ -116,8 +118,9 @@ Public Class EmailValidation
                         If Not String.IsNullOrWhiteSpace(sJSON) Then
                             If sJSON.Contains("""status"":400") Then
                                 Application.DoEvents()
+                            Else
+                                JSON.Add(UTF8toAnsi(sJSON))
                             End If
-                            JSON.Add(UTF8toAnsi(sJSON))
                         End If
                         loop_cnt = loop_cnt + 1
                         ' Sending fills the first half of the bar, 0 to 50.
@@ -152,8 +155,9 @@ Public Class EmailValidation
                     End Using
                     If sJSON.Contains("""status"":400") Then
                         Application.DoEvents()
+                    Else
+                        JSON.Add(UTF8toAnsi(sJSON))
                     End If
-                    JSON.Add(UTF8toAnsi(sJSON))
                     MovePBar(CDbl(cnt) / CDbl(failed.Count) * 50)
                 Catch ex As Exception
                     'Nothing to do. Failed items will be populated as blank.
