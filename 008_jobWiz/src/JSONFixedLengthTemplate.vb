@@ -34,9 +34,9 @@ Imports System.Text
             Next
 
             Dim EncodedString As String = Encoding.UTF8.GetString(hah)
-            ' The separator is LF followed by CR, in that order. Values is replaced only after
-            ' every element has parsed.
-            Dim yeah As String() = Split(EncodedString, vbLf & vbCr)
+            ' The separator is CR followed by LF. Values is replaced only after every element has
+            ' parsed.
+            Dim yeah As String() = Split(EncodedString, vbCrLf)
             Values.Clear()
             For z As Integer = 0 To yeah.Length - 1
                 Values.Add(yeah(z))
