@@ -39,8 +39,7 @@ Imports System.Web.Script.Serialization
     ''' <summary>
     ''' The reader must already be on this template's first row. Rows are consumed while TemplateID
     ''' matches. The reader is left on the next template's first row, so the next instance can be
-    ''' built from it without calling Read. Any exception is swallowed and leaves a partly filled
-    ''' object.
+    ''' built from it without calling Read. Any exception is passed on to the caller.
     ''' </summary>
     Public Sub New(ByRef reader As System.Data.OleDb.OleDbDataReader)
         Me.New()
@@ -59,15 +58,15 @@ Imports System.Web.Script.Serialization
                 AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
             End While
         Catch ex As Exception
-            'do nothing
+            Throw
         End Try
     End Sub
 
     Private Function IsInternalTemplate() As Boolean
-        ' Unlike the shared overload, this one compares TemplateName without upper-casing it.
+        ' TemplateName matches the list entries in any letter case.
         If TemplateName = Le("DO NOTHING") OrElse TemplateName = ToFrench("DO NOTHING", False) Then Return True
-        If FormName = Le("frmLabelOptions") OrElse FormName = Le("FormLabelOptions") Then Return INTERNAL_LABELS.Contains(TemplateName)
-        If FormName = Le("frmReportOptions") OrElse FormName = Le("FormReportOptions") Then Return INTERNAL_REPORTS.Contains(TemplateName)
+        If FormName = Le("frmLabelOptions") OrElse FormName = Le("FormLabelOptions") Then Return INTERNAL_LABELS.Contains(TemplateName, StringComparer.OrdinalIgnoreCase)
+        If FormName = Le("frmReportOptions") OrElse FormName = Le("FormReportOptions") Then Return INTERNAL_REPORTS.Contains(TemplateName, StringComparer.OrdinalIgnoreCase)
         Return False
     End Function
 
