@@ -51,11 +51,11 @@ Partial Module ModConfigFile
                 ' For an unknown exportType, currentExport is left untouched.
                 Return ExportIterator
         End Select
-        ' The size check always uses ExportIterator, but dupe and common exports read element 0.
+        ' The size check and the copy both use ExportIterator as the position in the list.
         ' For example, a common list of one entry with legacyValue "2" gets a new ExportOptions,
         ' because 1 > 2 is false.
         If exportStructure.Count > ExportIterator Then
-            currentExport = exportStructure(If(exportType = 0, ExportIterator, 0)).Clone  ' Fix for common export index
+            currentExport = exportStructure(ExportIterator).Clone
         Else
             currentExport = New ExportOptions
         End If
