@@ -926,7 +926,7 @@ Module modSettings
             Case CStr(CompareMethod.Binary)
                 Return CompareMethod.Binary
             Case Else
-                SetDupesPrioritySequentialCompareType(CompareMethod.Text.ToString)
+                SetDupesPrioritySequentialCompareType(CStr(CompareMethod.Text))
                 Return CompareMethod.Text
 
         End Select
