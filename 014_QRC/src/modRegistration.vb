@@ -118,12 +118,12 @@ Module modRegistration
         a = DecryptCipher(a.ToCharArray)
 
         ' The decrypted key holds the user name and password separated by a NUL character. If
-        ' there is no NUL, indexing element 1 throws IndexOutOfRangeException.
+        ' there is no NUL, the password is empty.
         userPassword = a.Split(CChar(vbNullChar))
 
         ' The password is sent twice, under passwd and under password. The scode is the same "WL"
         ' returned by GetSoftwareCodeString.
-        Return "user=" & userPassword(0) & "&passwd=" & userPassword(1) & "&password=" & userPassword(1) & "&scode=WL"
+        Return "user=" & userPassword(0) & "&passwd=" & If(userPassword.Length > 1, userPassword(1), String.Empty) & "&password=" & If(userPassword.Length > 1, userPassword(1), String.Empty) & "&scode=WL"
     End Function
     Public Function GetUserPasswordScodeArray() As String()
         ' returns the hws login string to generate token string for the end point call
@@ -136,7 +136,7 @@ Module modRegistration
         userPassword = a.Split(CChar(vbNullChar))
 
 
-        Return {"user=" & userPassword(0), "passwd=" & userPassword(1), "password=" & userPassword(1), "scode=WL"}
+        Return {"user=" & userPassword(0), "passwd=" & If(userPassword.Length > 1, userPassword(1), String.Empty), "password=" & If(userPassword.Length > 1, userPassword(1), String.Empty), "scode=WL"}
 
     End Function
     Public Function GetUserPasswordV5String() As String
@@ -149,7 +149,7 @@ Module modRegistration
         userPassword = a.Split(CChar(vbNullChar))
 
 
-        Return "user=" & userPassword(0) & "&passwd=" & userPassword(1)
+        Return "user=" & userPassword(0) & "&passwd=" & If(userPassword.Length > 1, userPassword(1), String.Empty)
 
     End Function
     ''' <summary>
@@ -166,8 +166,8 @@ Module modRegistration
         userPassword = a.Split(CChar(vbNullChar))
 
         result.Add("user", userPassword(0))
-        result.Add("passwd", userPassword(1))
-        result.Add("password", userPassword(1))
+        result.Add("passwd", If(userPassword.Length > 1, userPassword(1), String.Empty))
+        result.Add("password", If(userPassword.Length > 1, userPassword(1), String.Empty))
 
         Return result
 
@@ -195,8 +195,7 @@ Module modRegistration
 
         userPassword = a.Split(CChar(vbNullChar))
 
-        ' This is the only reader that tolerates a key with no NUL separator; it returns an empty
-        ' password.
+        ' A key with no NUL separator gives an empty password.
         If userPassword.Length > 1 Then
             Return userPassword(1)
         Else
