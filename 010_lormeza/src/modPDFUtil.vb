@@ -36,9 +36,10 @@ Module modPDFUtil
                 If String.IsNullOrWhiteSpace(filename) Then
                     Return String.Empty
                 End If
-                ' The dialog has already confirmed overwriting, so the old file is removed now and
-                ' the caller gets a path with nothing on it.
-                If File.Exists(filename) Then
+                ' The dialog has already confirmed overwriting, so an old .pdf file is removed now and
+                ' the caller gets a path with nothing on it. A file of another extension stays, as the
+                ' caller gets that name with .pdf appended.
+                If File.Exists(filename) AndAlso StripButExtension(filename) = ".pdf" Then
                     File.Delete(filename)
                 End If
             End Using
@@ -128,10 +129,9 @@ Module modPDFUtil
 
     Public Sub PrintPDFFile(ByVal PDFFileName As String)
         Try
-            Dim Print As System.Windows.Forms.PrintDialog
+            Using Print As New System.Windows.Forms.PrintDialog
             Dim pd As System.Drawing.Printing.PrintDocument
             Dim DefaultPageSettings As System.Drawing.Printing.PageSettings
-            Print = New PrintDialog
             pd = New System.Drawing.Printing.PrintDocument
             DefaultPageSettings = New System.Drawing.Printing.PageSettings
 
@@ -155,6 +155,7 @@ Module modPDFUtil
                 ' selection above.
                 PrintPDFFile(Print.PrinterSettings, DefaultPageSettings, PDFFileName)
             End If
+            End Using
         Catch ex As Exception
             GenericException(ex, "IADD:2375")
         End Try
