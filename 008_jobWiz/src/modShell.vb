@@ -6,11 +6,7 @@ Imports System.IO
 
 Module modShell
 	Public Const SYNCHRONIZE As Integer = &H100000
-	''' <summary>
-	''' &amp;HFFFF is 65535, so a wait passed this value ends after at most 65535 ms (about 65.5
-	''' seconds).
-	''' </summary>
-	Public Const INFINITE As Integer = &HFFFF
+	Public Const INFINITE As Integer = &HFFFFFFFF
 
     'Open process
     Public Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessID As Integer) As Integer
