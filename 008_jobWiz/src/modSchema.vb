@@ -253,6 +253,7 @@ Module modSchema
 				End If
 			End If
 			FileClose(ffSchema)
+			CloseSchema()
 		Catch ex As Exception
 			Call CloseSchema()
 			GenericException(ex, "IADD:2010", Lt("Unable to Create Tab Schema file."))
@@ -409,6 +410,7 @@ Module modSchema
 				FileClose(ffSchema)
 				ffSchema = -1
 			End If
+			CloseSchema()
 		End Try
 		Return True
 	End Function
@@ -448,6 +450,9 @@ Module modSchema
 				numFields = GetNumberOfColumns(filename, filepath, delimiter)
 				ReDim lafdata(numFields - 1)
 				lookAheadDataTypes(filename, filepath, delimiter, lafdata)
+				For i = 0 To numFields - 1
+					If lafdata(i) Is Nothing Then lafdata(i) = New TextFieldData
+				Next
 				If header Then
 					headerArray = GetHeaderRow(filename, filepath, delimiter, characterSet, textDelimiter)
 
@@ -457,7 +462,7 @@ Module modSchema
 				End If
 
 				For i = 1 To numFields
-					If Len(headerArray(i - 1)) = 0 Then
+					If i > headerArray.Length OrElse Len(headerArray(i - 1)) = 0 Then
 						headerName = "F" & i.ToString
 					Else
 						headerName = headerArray(i - 1)
@@ -604,12 +609,12 @@ Module modSchema
 		textReader.Close()
 
 		' Only the first line goes to the temp file, so an unbalanced quote in the header cannot
-		' make the parser read on into data rows. Characters outside ASCII are written as "?".
+		' make the parser read on into data rows.
 		Dim tmpFilePath As String = GenerateUniqueFileName(AddDirSep(IO.Path.GetTempPath), "tmpCSVHeader", ".csv")
 
 		If IO.File.Exists(tmpFilePath) Then IO.File.Delete(tmpFilePath)
 
-		textWriter = My.Computer.FileSystem.OpenTextFileWriter(tmpFilePath, False, System.Text.Encoding.ASCII)
+		textWriter = My.Computer.FileSystem.OpenTextFileWriter(tmpFilePath, False, System.Text.Encoding.UTF8)
 		textWriter.Write(headerText)
 		textWriter.Close()
 
