@@ -240,13 +240,14 @@ Module modCompact
 
                     For i As Integer = 0 To sourceDB.connection.GetSchema("Tables").Rows.Count - 1
                         tableName = sourceDB.connection.GetSchema("Tables").Rows(i)("TABLE_NAME").ToString.ToUpper
-                        ' Index copying skips the same tables as the data copy, and ADDLIST too.
+                        ' Index copying skips the same tables as the data copy. ADDLIST gets its
+                        ' indexes and the VALID default, as in the manual compact.
                         If Not tableName.StartsWith("MSYS") And
-                            tableName <> "ADDLIST" And
                             tableName <> "BUNDLE" And
                             tableName <> "BAG" And
                             tableName <> "PALLET" Then
                             targetDB.CopyIndexes(sourceDB, tableName)
+                            If tableName = "ADDLIST" Then targetDB.Execute("ALTER TABLE addlist ALTER COLUMN VALID SET DEFAULT 'U'")
                         End If
                     Next
                 End Using
