@@ -187,7 +187,7 @@ Partial Module ModConfigFile
         Dim result As String = ""
         'now check the type parameter. We do that in here since we don't want to verify the new config file parsing.
         With typeAutomate.JobFlow(index).USSortOptions
-            If .MailClass.ToString.Equals("100") AndAlso .PieceType = "PARCEL" AndAlso .MailingDate < #07/09/2023# Then
+            If .MailClass.ToString.Equals("100") AndAlso .PieceType = "PARCEL" AndAlso .MailingDate >= #07/09/2023# Then
                 IAddressMessage(Nothing, MessageType.mtLogInfo, Lt("USPS has discontinued First Class Parcels on July 9 2023."), Le("iAddress"), False)
                 result &= Lt("USPS has discontinued First Class Parcels on July 9 2023.")
             End If
