@@ -18,8 +18,8 @@ Module modCopy
 			pBar.Update()
 		End If
 		
-		Dim totalLength As Integer = 0
-		Dim copiedLength As Integer = 0
+		Dim totalLength As Long = 0
+		Dim copiedLength As Long = 0
 		' get total bytes to copy
 		Dim f As IO.FileInfo
 		' Sizes are summed before any move so the percentage is based on the whole folder; for
