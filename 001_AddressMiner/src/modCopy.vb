@@ -131,7 +131,7 @@ ErrorHandler:
         toDir = AddDirSep(toDir)
 
         Dim strTempName As String
-        Dim longTotal As Integer, longCopied As Integer
+        Dim longTotal As Long, longCopied As Long
         Dim tmpMsg As String, tmpMsg2 As String
         INDICATORS(True, True, True, Lt("Copying Files"), "", 0)
         pBar.value = 0
