@@ -971,7 +971,7 @@ Public Class Template
             Next
 
             Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
-                If db.DoesTableExist("TemplateTable") = False Then
+                If db.DoesTableExist("GenericTemplate") = False Then
                     Return Lt("Address template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
                 End If
 
