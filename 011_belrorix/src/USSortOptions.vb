@@ -774,7 +774,7 @@ Public Class USSortOptions
 		xml = xml & "<" & prefix & "suppressOptional3DGPallet>" & BooleanToYesNo(SuppressOptional3DGPallet) & "</" & prefix & "suppressOptional3DGPallet>" & Environment.NewLine
 		xml = xml & "<" & prefix & "flatDoesntQualifyMachinable>" & BooleanToYesNo(FlatDoesntQualifyMachinable) & "</" & prefix & "flatDoesntQualifyMachinable>" & Environment.NewLine
 		xml = xml & "<" & prefix & "DMMRef>" & DMMRef & "</" & prefix & "DMMRef>" & Environment.NewLine
-		xml = xml & "<" & prefix & "simpleCarrierRoute>N</" & prefix & "simpleCarrierRoute>" & Environment.NewLine
+		xml = xml & "<" & prefix & "simpleCarrierRoute>" & BooleanToYesNo(SimpleCarrierRoute) & "</" & prefix & "simpleCarrierRoute>" & Environment.NewLine
 		xml = xml & "<" & prefix & "simpleCarrierRouteAutomation>" & BooleanToYesNo(SimpleCarrierRouteAutomation) & "</" & prefix & "simpleCarrierRouteAutomation>" & Environment.NewLine
 		xml = xml & "<" & prefix & "simpleCarrierRouteMachinable>" & BooleanToYesNo(SimpleCarrierRouteMachinable) & "</" & prefix & "simpleCarrierRouteMachinable>" & Environment.NewLine
 		xml = xml & "<" & prefix & "simpleCarrierRouteNonMachinable>" & BooleanToYesNo(SimpleCarrierRouteNonMachinable) & "</" & prefix & "simpleCarrierRouteNonMachinable>" & Environment.NewLine
@@ -1172,7 +1172,7 @@ Public Class USSortOptions
 				Case "USEIMB"
 					UseIMB = YesToBoolean(URLDecode(node.InnerText))
 				Case "USEWHICHIMB"
-					UseWhichIMB = YesToBoolean(URLDecode(node.InnerText))
+					UseWhichIMB = URLDecode(node.InnerText)
 				Case "DOMAILDAT"
 					DoMailDat = YesToBoolean(URLDecode(node.InnerText))
 				Case "DOSHIPPINGSERVICESFILE"
