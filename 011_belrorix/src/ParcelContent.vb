@@ -88,8 +88,8 @@ Imports System.Xml
       ' text exactly.
       If node.ParentNode.Attributes(0).InnerText = index Then
         Select Case UCase(node.Name)
-          Case "MVARCUSTOMSCATEGORYARTICLE" : _CustomsCategoryArticle = URLDecode((node.InnerText))
-          Case "MVARCUSTOMSDESCRIPTION" : _CustomsDescription = URLDecode((node.InnerText))
+          Case "MVARCUSTOMSCATEGORYARTICLE" : _CustomsCategoryArticle = node.InnerText
+          Case "MVARCUSTOMSDESCRIPTION" : _CustomsDescription = node.InnerText
           Case "MVARVALUE" : _Value = GetAnyNumber(node.InnerText)
           Case "MVAROUNCES" : _Ounces = GetAnyNumber(node.InnerText)
         End Select
