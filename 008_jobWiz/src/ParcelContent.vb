@@ -98,10 +98,10 @@ Public Class ParcelContent
             If node.ParentNode.Attributes.Item(0).InnerText = index Then
                 Select Case UCase(node.Name)
                     Case "MVARCUSTOMSCATEGORYARTICLE"
-                        _CustomsCategoryArticle = URLDecode(node.InnerText)
+                        _CustomsCategoryArticle = node.InnerText
 
                     Case "MVARCUSTOMSDESCRIPTION"
-                        _CustomsDescription = URLDecode(node.InnerText)
+                        _CustomsDescription = node.InnerText
 
                     Case "MVARVALUE"
                         _Value = GetAnyNumber(node.InnerText)
