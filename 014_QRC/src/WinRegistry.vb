@@ -131,10 +131,13 @@ Public Class WinRegistry
         Call ReadInKeys(keyLocalMachine)
         Dim keyCurrentUser As RegistryKey = Registry.CurrentUser.OpenSubKey(SECTION_APP)
         Call ReadInKeys(keyCurrentUser)
+        Call CloseKey(keyCurrentUser)
         If keyLocalMachine IsNot Nothing Then
             keyCurrentUser = FindVirtualRegistry()
             Call ReadInKeys(keyCurrentUser, keyLocalMachine.Name)
+            Call CloseKey(keyCurrentUser)
         End If
+        Call CloseKey(keyLocalMachine)
     End Sub
 
     Private Sub ReadInKeys(ByRef objSubKey As RegistryKey, Optional ByVal cacheKeyName As String = "")
@@ -150,6 +153,7 @@ Public Class WinRegistry
         For Each SubKeyName In objSubKey.GetSubKeyNames
             objCurrentSubKey = objSubKey.OpenSubKey(SubKeyName)
             ReadInKeys(objCurrentSubKey, cacheKeyName & pathSep & SubKeyName)
+            Call CloseKey(objCurrentSubKey)
         Next SubKeyName
         For Each sName As String In objSubKey.GetValueNames()
             If Not cacheKeyName.EndsWith("Data") Then
@@ -164,10 +168,9 @@ Public Class WinRegistry
     Private Sub ReadFileIntoCache(ByRef filePath As String)
         Dim pollTimes As Integer = 10
         Dim sLine As String
-        Try
-            While (0 < pollTimes)
-                pollTimes -= 1
-
+        While (0 < pollTimes)
+            pollTimes -= 1
+            Try
                 Using fileStream As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read)
                     Using reader = New StreamReader(fileStream)
                         pollTimes = 0
@@ -183,15 +186,14 @@ Public Class WinRegistry
                         End While
                     End Using
                 End Using
-                'There was a problem reading the file. Wait one second and try again.
-                If 0 < pollTimes Then
-                    Thread.Sleep(1000)
-                End If
-            End While
-        Catch ex As Exception
-            D.FileLog(LOG_FILE_REG, Le("In ReadFileIntoCache ") & ex.Message)
-
-        End Try
+            Catch ex As Exception
+                D.FileLog(LOG_FILE_REG, Le("In ReadFileIntoCache ") & ex.Message)
+            End Try
+            'There was a problem reading the file. Wait one second and try again.
+            If 0 < pollTimes Then
+                Thread.Sleep(1000)
+            End If
+        End While
     End Sub
 
     Private Sub WriteCacheToFile(ByRef regCacheFile As String)
@@ -227,6 +229,10 @@ Public Class WinRegistry
         End Try
     End Function
 
+    Private Shared Sub CloseKey(ByVal key As RegistryKey)
+        If key IsNot Nothing Then key.Close()
+    End Sub
+
     Private Function FindVirtualRegistry() As RegistryKey
         Dim key32Root As RegistryKey = Registry.LocalMachine
         Dim userName As String = Environment.UserName
@@ -239,12 +245,15 @@ Public Class WinRegistry
         For Each SubKeyName As String In subKeyProfileList.GetSubKeyNames
             userKey = subKeyProfileList.OpenSubKey(SubKeyName)
             Dim ProfilePath As String = userKey.GetValue("ProfileImagePath").ToString
+            userKey.Close()
             ProfilePath = Mid(ProfilePath, InStrRev(ProfilePath, "\") + 1)
             If ProfilePath = userName Then
+                subKeyProfileList.Close()
                 Return OpenOrCreateKey(Registry.Users, SubKeyName & "_Classes\VirtualStore\MACHINE\SOFTWARE\WOW6432Node\Flagship\iAddress")
             End If
         Next
 
+        subKeyProfileList.Close()
         Return Nothing
     End Function
 
@@ -338,10 +347,13 @@ Public Class WinRegistry
             If path.ToUpper.StartsWith(HKEY_LOCAL_MACHINE_STR) Then
                 path = path.Replace(HKEY_LOCAL_MACHINE_STR, "")
                 Dim subKey As RegistryKey
-                subKey = Microsoft.Win32.RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
-                subKey = subKey.OpenSubKey(path)
+                Using baseKey As RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                    subKey = baseKey.OpenSubKey(path)
+                End Using
                 If subKey IsNot Nothing Then
-                    Return subKey.GetValue(key).ToString()
+                    Using subKey
+                        Return subKey.GetValue(key).ToString()
+                    End Using
                 End If
                 Return defaultResult
             End If
@@ -362,31 +374,34 @@ Public Class WinRegistry
             Dim keyRoot As RegistryKey
             Dim subKey As RegistryKey
             If hKey = HKEY_CLASSES_ROOT Then
-                Registry.ClassesRoot.CreateSubKey(strPath)
+                Call CloseKey(Registry.ClassesRoot.CreateSubKey(strPath))
                 keyRoot = Registry.ClassesRoot
                 subKey = keyRoot.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_CURRENT_CONFIG Then
-                Registry.CurrentConfig.CreateSubKey(strPath)
+                Call CloseKey(Registry.CurrentConfig.CreateSubKey(strPath))
                 keyRoot = Registry.CurrentConfig
                 subKey = keyRoot.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_CURRENT_USER Then
-                Registry.CurrentUser.CreateSubKey(strPath)
+                Call CloseKey(Registry.CurrentUser.CreateSubKey(strPath))
                 keyRoot = Registry.CurrentUser
                 subKey = keyRoot.OpenSubKey(strPath, True)
             ElseIf hKey = HKEY_LOCAL_MACHINE Then
-                Dim sValue As String = ReadWindowsRegistryKey("HKEY_LOCAL_MACHINE\", strPath)
-                If sValue = strValue Then
+                Dim sValue As String = ReadWindowsRegistryKey("HKEY_LOCAL_MACHINE\" & strPath, strValue)
+                If sValue = strdata Then
                     Return REGISTRY_UPDATE_SUCCESSFULL
                 End If
-                Registry.LocalMachine.CreateSubKey(strPath)
+                Call CloseKey(Registry.LocalMachine.CreateSubKey(strPath))
                 keyRoot = Registry.LocalMachine
                 subKey = keyRoot.OpenSubKey(strPath, True)
             Else
                 Return INVALID_HKEY_INTERGER_PASSED
             End If
             If subKey Is Nothing = False Then
-                subKey.SetValue(strValue, strdata)
-                subKey.Close()
+                Try
+                    subKey.SetValue(strValue, strdata)
+                Finally
+                    subKey.Close()
+                End Try
             Else
                 Return INVALID_PATH_PASSED
             End If
