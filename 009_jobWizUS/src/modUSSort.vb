@@ -637,7 +637,7 @@ Module modUSSort
                         If values.Length - 1 = 2 Then
                             ' Field order in a record is zip area, facility, pieces, while the
                             ' columns show facility before zip area.
-                            html &= "<tr style='background-color:#" & IIf(i Mod 2 = 0, "FFFFFF", "DDDDDD").ToString & "'>" & _
+                            html &= "<tr style='background-color:#" & IIf((i \ 2) Mod 2 = 0, "FFFFFF", "DDDDDD").ToString & "'>" & _
                                 "<td style='border:1px solid black;padding:5px;'>" & outterData(i) & "</td>" & _
                                 "<td style='border:1px solid black;padding:5px;'>" & values(1) & "</td>" & _
                                 "<td style='border:1px solid black;padding:5px;'>" & values(0) & "</td>" & _
