@@ -327,7 +327,7 @@ EndSub:
                         levelFields = Split(fields(fieldsNum), ",")
                         ' Records without exactly three comma parts are dropped.
                         If levelFields.Length - 1 = 2 Then
-                            strReturn = strReturn & "<tr style='background-color:#" & IIf((levelNum Mod 2 = 0), "FFFFFF", "DDDDDD") & "'>" & _
+                            strReturn = strReturn & "<tr style='background-color:#" & IIf(((levelNum \ 2) Mod 2 = 0), "FFFFFF", "DDDDDD") & "'>" & _
                                "<td style='border:1px solid black;padding:5px;'>" & levels(levelNum) & "</td>" & _
                                "<td style='border:1px solid black;padding:5px;'>" & levelFields(1) & "</td>" & _
                                "<td style='border:1px solid black;padding:5px;'>" & levelFields(0) & "</td>" & _
