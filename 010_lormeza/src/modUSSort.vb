@@ -632,7 +632,7 @@ Module modUSSort
                         If arrayDDU.Length - 1 = 2 Then
                             ' The cells are written as facility, zip area and count, which differs
                             ' from the order the fields arrive in.
-                            sHTML += "<tr style='background-color:#" + IIf(i Mod 2 = 0, "FFFFFF", "DDDDDD").ToString +
+                            sHTML += "<tr style='background-color:#" + IIf((i \ 2) Mod 2 = 0, "FFFFFF", "DDDDDD").ToString +
                                 "'><td style='border:1px solid black;padding:5px;'>" & arrayRoot(i) & "</td>" +
                                 "<td style='border:1px solid black;padding:5px;'>" & arrayDDU(1) & "</td>" +
                                 "<td style='border:1px solid black;padding:5px;'>" & arrayDDU(0) & "</td>" +
