@@ -98,7 +98,7 @@ Module modUSUtility
                 ' Pads the integer part to leadingDec digits and appends ten zeros so the Left
                 ' call can always take trailingDec digits. "7" with 3 and 2 gives "007" plus
                 ' zeros, then "00700".
-                str_Renamed = New String("0", leadingDec - Len(str_Renamed)) & str_Renamed & New String("0", 10)
+                str_Renamed = New String("0", Math.Max(0, leadingDec - Len(str_Renamed))) & str_Renamed & New String("0", 10)
             Case 1
                 str_Renamed = New String("0", leadingDec) & str_Renamed & New String("0", 10)
             Case 2
@@ -508,7 +508,7 @@ Module modUSUtility
             If FacilityType = "DBMC" Or FacilityType = "DNDC" Then
                 cmd.CommandText = "SELECT count(*) as total FROM L601 WHERE left(zip,3) = '" & Microsoft.VisualBasic.Left(zip, 3) & "'"
                 Using rs As OleDb.OleDbDataReader = cmd.ExecuteReader
-                    If 1 > modSTDRecordSetUtils.FVI(rs, "total") Then
+                    If Not rs.Read OrElse 1 > modSTDRecordSetUtils.FVI(rs, "total") Then
                         Return False
                     End If
                 End Using
@@ -520,7 +520,7 @@ Module modUSUtility
                 cmd.CommandText = "SELECT count(*) as total FROM L002C WHERE zip = '" & Microsoft.VisualBasic.Left(zip, 3) & "'"
 
                 Using rs As OleDb.OleDbDataReader = cmd.ExecuteReader
-                    If 1 > modSTDRecordSetUtils.FVI(rs, "total") Then
+                    If Not rs.Read OrElse 1 > modSTDRecordSetUtils.FVI(rs, "total") Then
                         Return False
                     End If
                 End Using
