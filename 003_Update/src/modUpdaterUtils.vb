@@ -23,10 +23,8 @@ Module modUpdaterUtils
                 Return False
             End If
 
-            If Not (currentParts.Length = expectedParts.Length) Then
-                'this was first in the process and never took to hyphen in middle
-                Return True
-            End If
+            If currentParts.Length < expectedParts.Length Then ReDim Preserve currentParts(expectedParts.Length - 1)
+            If expectedParts.Length < currentParts.Length Then ReDim Preserve expectedParts(currentParts.Length - 1)
             Dim i As Integer
             ' 0.0.0.0 or 0.00
             For i = 0 To currentParts.Length - 1
