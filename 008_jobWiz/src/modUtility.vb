@@ -324,11 +324,11 @@ Module modUtility
         start = 1
         Do
             ' param is ByVal, so the caller's copy is unchanged. Searching resumes at i +
-            ' Len(searchString), so "a-b-c" with "-" and "+" gives "a+b+c".
+            ' Len(replaceString), so "a-b-c" with "-" and "+" gives "a+b+c".
             i = InStr(start, param, searchString)
             If i <= 0 Then Exit Do
             param = Mid(param, 1, i - 1) & replaceString & Mid(param, i + Len(searchString))
-            start = i + Len(searchString)
+            start = i + Len(replaceString)
         Loop
         StringReplace = param
     End Function
@@ -351,7 +351,7 @@ Module modUtility
 			i = InStr(start, param, " " & searchString & " ")
 			If i <= 0 Then Exit Do
 			param = Mid(param, 1, i - 1) & " " & replaceString & " " & Mid(param, i + Len(" " & searchString & " "))
-			start = i + Len(" " & searchString & " ")
+			start = i + Len(" " & replaceString & " ")
 		Loop 
 		StringReplaceWholeWord = param
 	End Function
@@ -557,7 +557,7 @@ Module modUtility
 		If InStr(errorNum, "15") <> 0 Then temp = temp & modInternationalization.Lt("Street direction, ")
 		If InStr(errorNum, "16") <> 0 Then temp = temp & modInternationalization.Lt("Suite keyword, ")
 		If InStr(errorNum, "17") <> 0 Then temp = temp & modInternationalization.Lt("Suite identifier, ")
-		If InStr(errorNum, "19") <> 0 Then temp = temp & modInternationalization.Lt("Delivery Information")
+		If InStr(errorNum, "19") <> 0 Then temp = temp & modInternationalization.Lt("Delivery Information") & ", "
 		If InStr(errorNum, "22") <> 0 Then temp = temp & modInternationalization.Lt("Route Service Keyword, ")
 		If InStr(errorNum, "24") <> 0 Then temp = temp & modInternationalization.Lt("Route Service identifier, ")
 		If InStr(errorNum, "32") <> 0 Then temp = temp & modInternationalization.Lt("PO Box/Bag keyword, ")
@@ -661,7 +661,7 @@ Module modUtility
 			d = Mid(d, p + 1)
 			p = InStr(d, "-")
 			If p - 1 = 2 Then
-				If Len(d) - p + 1 = 2 Then
+				If Len(d) - p = 2 Then
 					Return ConvertFROMstandard(thedate)
 				End If
 			End If
@@ -1173,14 +1173,14 @@ L0:
     ' [ FUNCTION      ]---------------------------------------------------------------------
     '      NAME       :  ConvertTwipsTo
     '      PARAMETERS :  scaleMode -> scale mode to convert to
-    '                    1 twip = vbTwips, 72 = vbPoints, 1440 twips = vbInches
+    '                    1 twip = vbTwips, 20 = vbPoints, 1440 twips = vbInches
     '      PURPOSE    :  Returns the number of twips in the given scale mode
     '------------------------------------------------------------------------------------------
     Public Function ConvertTwipsTo(ByVal scaleMode As modPrinting.VB6ScaleModeConstants) As Single
         Const TWIPS_PER_CM As Single = 567
         Const TWIPS_PER_INCH As Single = 1440
         Const TWIPS_PER_MM As Single = 56.7
-        Const TWIPS_PER_POINT As Single = 72
+        Const TWIPS_PER_POINT As Single = 20
         ' Returns the reciprocal of ConvertToTwips for each mode, so a twip value times this
         ' factor is in the target unit: 2880 × 1/567 ≈ 5.079 cm. Unknown modes return 1, which
         ' leaves values in twips.
@@ -1203,14 +1203,14 @@ L0:
     ' [ FUNCTION      ]---------------------------------------------------------------------
     '      NAME       :  ConvertToTwips
     '      PARAMETERS :  scaleMode -> scale mode to convert to
-    '                    1 twip = vbTwips, 72 = vbPoints, 1440 twips = vbInches
+    '                    1 twip = vbTwips, 20 = vbPoints, 1440 twips = vbInches
     '      PURPOSE    :  Returns the number of twips in the given scale mode
     '------------------------------------------------------------------------------------------
     Public Function ConvertToTwips(ByVal scaleMode As modPrinting.VB6ScaleModeConstants) As Single
         Const TWIPS_PER_CM As Single = 567
         Const TWIPS_PER_INCH As Single = 1440
         Const TWIPS_PER_MM As Single = 56.7
-        Const TWIPS_PER_POINT As Single = 72
+        Const TWIPS_PER_POINT As Single = 20
         ' This is the factor that turns a value in scaleMode into twips, e.g. 2 inches × 1440 =
         ' 2880 twips. Unknown modes return 1.
         Select Case scaleMode
@@ -1241,13 +1241,13 @@ L0:
             Case modPrinting.VB6ScaleModeConstants.vbTwips
                 Return value * TWIPS_PER_INCH
             Case modPrinting.VB6ScaleModeConstants.vbPoints
-                Return value * 182.88
+                Return value * 72
             Case modPrinting.VB6ScaleModeConstants.vbInches
                 Return value
             Case modPrinting.VB6ScaleModeConstants.vbMillimeters
-                Return value / 25.4
+                Return value * 25.4
             Case modPrinting.VB6ScaleModeConstants.vbCentimeters
-                Return value / 2.54
+                Return value * 2.54
             Case Else
                 Return value
         End Select
@@ -1268,7 +1268,7 @@ L0:
             Case modPrinting.VB6ScaleModeConstants.vbTwips
                 Return value * TWIPS_PER_CM
             Case modPrinting.VB6ScaleModeConstants.vbPoints
-                Return value * 464
+                Return value * 72 / CM_PER_INCH
             Case modPrinting.VB6ScaleModeConstants.vbInches
                 Return value / CM_PER_INCH
             Case modPrinting.VB6ScaleModeConstants.vbMillimeters
