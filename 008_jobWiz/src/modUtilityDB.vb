@@ -62,38 +62,38 @@ Module modUtilityDB
         ' trim fields to fit
         ImpFile.Rstemp.AddNew()
         '... add address
-        fieldLen = CType(ImpFile.Rstemp.Fields("ADD").DefinedSize() - 1, Integer)
+        fieldLen = CType(ImpFile.Rstemp.Fields("ADD").DefinedSize(), Integer)
         ' The address, city and state/province columns are written without an existence check, so
         ' Rstemp must have them. The ORIG copy is cut to the main column's size, not its own.
         ImpFile.Rstemp.Fields("ADD").Value = Left(fields.ADD, fieldLen)
         ImpFile.Rstemp.Fields("ORIGADD").Value = Left(fields.ADD, fieldLen)
 
-        fieldLen = CType(ImpFile.Rstemp.Fields("ADD2").DefinedSize() - 1, Integer)
+        fieldLen = CType(ImpFile.Rstemp.Fields("ADD2").DefinedSize(), Integer)
         ImpFile.Rstemp.Fields("ADD2").Value = Left(fields.add2, fieldLen)
         ImpFile.Rstemp.Fields("ORIGADD2").Value = Left(fields.add2, fieldLen)
 
-        fieldLen = CType(ImpFile.Rstemp.Fields("CITY").DefinedSize() - 1, Integer)
+        fieldLen = CType(ImpFile.Rstemp.Fields("CITY").DefinedSize(), Integer)
         ImpFile.Rstemp.Fields("CITY").Value = Left(fields.city, fieldLen)
         ImpFile.Rstemp.Fields("ORIGCITY").Value = Left(fields.city, fieldLen)
 
         ' The country mode picks STATE/ZIP or PROV/PC; only that pair must exist in the table.
         If "US_DB" = ImpFile.currentCountryMode Then
-            fieldLen = CType(ImpFile.Rstemp.Fields("STATE").DefinedSize() - 1, Integer)
+            fieldLen = CType(ImpFile.Rstemp.Fields("STATE").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("STATE").Value = Left(fields.PROV_STATE, fieldLen)
             ImpFile.Rstemp.Fields("ORIGSTATE").Value = Left(fields.PROV_STATE, fieldLen)
             ' Unlike ORIGADD and the rest, ORIGZIP and ORIGPC are cut to their own defined size.
-            ' For example, ZIP size 10 and ORIGZIP size 12 keep 9 and 11 characters.
-            fieldLen = CType(ImpFile.Rstemp.Fields("ZIP").DefinedSize() - 1, Integer)
+            ' For example, ZIP size 10 and ORIGZIP size 12 keep 10 and 12 characters.
+            fieldLen = CType(ImpFile.Rstemp.Fields("ZIP").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("ZIP").Value = Left(fields.PC_ZIP, fieldLen)
-            fieldLen = CType(ImpFile.Rstemp.Fields("ORIGZIP").DefinedSize() - 1, Integer)
+            fieldLen = CType(ImpFile.Rstemp.Fields("ORIGZIP").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("ORIGZIP").Value = Left(fields.PC_ZIP, fieldLen)
         Else
-            fieldLen = CType(ImpFile.Rstemp.Fields("PROV").DefinedSize() - 1, Integer)
+            fieldLen = CType(ImpFile.Rstemp.Fields("PROV").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("PROV").Value = Left(fields.PROV_STATE, fieldLen)
             ImpFile.Rstemp.Fields("ORIGPROV").Value = Left(fields.PROV_STATE, fieldLen)
-            fieldLen = CType(ImpFile.Rstemp.Fields("PC").DefinedSize() - 1, Integer)
+            fieldLen = CType(ImpFile.Rstemp.Fields("PC").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("PC").Value = Left(fields.PC_ZIP, fieldLen)
-            fieldLen = CType(ImpFile.Rstemp.Fields("ORIGPC").DefinedSize() - 1, Integer)
+            fieldLen = CType(ImpFile.Rstemp.Fields("ORIGPC").DefinedSize(), Integer)
             ImpFile.Rstemp.Fields("ORIGPC").Value = Left(fields.PC_ZIP, fieldLen)
         End If
 
@@ -105,9 +105,9 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("FNAM").Value = fields.FNAM
                 ImpFile.Rstemp.Fields("ORIGFNAM").Value = fields.FNAM
             Else
-                ' Keeps one character under the defined size. For example, DefinedSize 40 stores
-                ' at most 39 characters.
-                fieldLen = CType(ImpFile.Rstemp.Fields("FNAM").DefinedSize() - 1, Integer)
+                ' Keeps to the defined size. For example, DefinedSize 40 stores at most 40
+                ' characters.
+                fieldLen = CType(ImpFile.Rstemp.Fields("FNAM").DefinedSize(), Integer)
                 ImpFile.Rstemp.Fields("FNAM").Value = Left(fields.FNAM, fieldLen)
                 ImpFile.Rstemp.Fields("ORIGFNAM").Value = Left(fields.FNAM, fieldLen)
             End If
@@ -118,7 +118,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("LNAM").Value = fields.LNAM
                 ImpFile.Rstemp.Fields("ORIGLNAM").Value = fields.LNAM
             Else
-                fieldLen = CType(ImpFile.Rstemp.Fields("LNAM").DefinedSize() - 1, Integer)
+                fieldLen = CType(ImpFile.Rstemp.Fields("LNAM").DefinedSize(), Integer)
                 ImpFile.Rstemp.Fields("LNAM").Value = Left(fields.LNAM, fieldLen)
                 ImpFile.Rstemp.Fields("ORIGLNAM").Value = Left(fields.LNAM, fieldLen)
             End If
@@ -129,7 +129,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME1").Value = fields.NAME1
                 ImpFile.Rstemp.Fields("ORIGNAME1").Value = fields.NAME1
             Else
-                fieldLen = CType(ImpFile.Rstemp.Fields("NAME1").DefinedSize() - 1, Integer)
+                fieldLen = CType(ImpFile.Rstemp.Fields("NAME1").DefinedSize(), Integer)
                 ImpFile.Rstemp.Fields("NAME1").Value = Left(fields.NAME1, fieldLen)
                 ImpFile.Rstemp.Fields("ORIGNAME1").Value = Left(fields.NAME1, fieldLen)
             End If
@@ -140,7 +140,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME2").Value = fields.name2
                 ImpFile.Rstemp.Fields("ORIGNAME2").Value = fields.name2
             Else
-                fieldLen = CType(ImpFile.Rstemp.Fields("NAME2").DefinedSize() - 1, Integer)
+                fieldLen = CType(ImpFile.Rstemp.Fields("NAME2").DefinedSize(), Integer)
                 ImpFile.Rstemp.Fields("NAME2").Value = Left(fields.name2, fieldLen)
                 ImpFile.Rstemp.Fields("ORIGNAME2").Value = Left(fields.name2, fieldLen)
             End If
@@ -151,7 +151,7 @@ Module modUtilityDB
                 ImpFile.Rstemp.Fields("NAME3").Value = fields.name3
                 ImpFile.Rstemp.Fields("ORIGNAME3").Value = fields.name3
             Else
-                fieldLen = CType(ImpFile.Rstemp.Fields("NAME3").DefinedSize() - 1, Integer)
+                fieldLen = CType(ImpFile.Rstemp.Fields("NAME3").DefinedSize(), Integer)
                 ImpFile.Rstemp.Fields("NAME3").Value = Left(fields.name3, fieldLen)
                 ImpFile.Rstemp.Fields("ORIGNAME3").Value = Left(fields.name3, fieldLen)
             End If
@@ -205,6 +205,7 @@ Module modUtilityDB
         fields.name3 = If(IsDBNull(fields.name3), "", Trim(fields.name3))
 
         fields.Status = If(IsDBNull(fields.Status), "", Trim(fields.Status))
+        fields.Comment = If(IsDBNull(fields.Comment), "", Trim(fields.Comment))
 
         If Len(fields.ADD) > ImpFile.Rstemp.Fields("ADD").DefinedSize() Then
             tempStr = tempStr & Le("Address1, ")
@@ -307,7 +308,7 @@ Module modUtilityDB
         Dim numfields As Integer
 
         numfields = rs.Fields.Count()
-        rs.MoveFirst()
+        If Not (rs.BOF AndAlso rs.EOF) Then rs.MoveFirst()
         Dim tempStr As String
 
         While Not rs.EOF
