@@ -59,28 +59,27 @@ Module modUtilityDB
             'the maximum size it is truncated.
 
             'checks done for each field assigned
-            j = .Fields("ADD").DefinedSize - 1
-            ' Keeps one character less than the defined size. With DefinedSize 40, at most 39
-            ' characters are stored.
+            j = .Fields("ADD").DefinedSize
+            ' Keeps to the defined size. With DefinedSize 40, at most 40 characters are stored.
             .Fields("ADD").Value = Left(fields.ADD, j)
             ' The ORIG copy is cut to the ADD width, so ORIGADD must be at least as wide as ADD.
             ' The same holds for ADD2, CITY and PROV.
             .Fields("ORIGADD").Value = Left(fields.ADD, j)
 
-            j = .Fields("ADD2").DefinedSize - 1
+            j = .Fields("ADD2").DefinedSize
             .Fields("ADD2").Value = Left(fields.add2, j)
             .Fields("ORIGADD2").Value = Left(fields.add2, j)
 
-            j = .Fields("CITY").DefinedSize - 1
+            j = .Fields("CITY").DefinedSize
             .Fields("CITY").Value = Left(fields.city, j)
             .Fields("ORIGCITY").Value = Left(fields.city, j)
-            j = .Fields("PROV").DefinedSize - 1
+            j = .Fields("PROV").DefinedSize
             .Fields("PROV").Value = Left(fields.PROV_STATE, j)
             .Fields("ORIGPROV").Value = Left(fields.PROV_STATE, j)
-            j = .Fields("PC").DefinedSize - 1
+            j = .Fields("PC").DefinedSize
             .Fields("PC").Value = Left(fields.PC_ZIP, j)
             ' PC and ORIGPC are sized separately, so their widths may differ.
-            j = .Fields("ORIGPC").DefinedSize - 1
+            j = .Fields("ORIGPC").DefinedSize
             .Fields("ORIGPC").Value = Left(fields.PC_ZIP, j)
 
             If modStandardDBUtils.DoesColumnExistInRecordset(impfile.rstemp, "FNAM") Then
@@ -91,7 +90,7 @@ Module modUtilityDB
                     .Fields("FNAM").Value = fields.FNAM
                     .Fields("ORIGFNAM").Value = fields.FNAM
                 Else
-                    j = .Fields("FNAM").DefinedSize - 1
+                    j = .Fields("FNAM").DefinedSize
                     .Fields("FNAM").Value = Left(fields.FNAM, j)
                     .Fields("ORIGFNAM").Value = Left(fields.FNAM, j)
                 End If
@@ -101,7 +100,7 @@ Module modUtilityDB
                     .Fields("LNAM").Value = fields.LNAM
                     .Fields("ORIGLNAM").Value = fields.LNAM
                 Else
-                    j = .Fields("LNAM").DefinedSize - 1
+                    j = .Fields("LNAM").DefinedSize
                     .Fields("LNAM").Value = Left(fields.LNAM, j)
                     .Fields("ORIGLNAM").Value = Left(fields.LNAM, j)
                 End If
@@ -111,7 +110,7 @@ Module modUtilityDB
                     .Fields("NAME1").Value = fields.NAME1
                     .Fields("ORIGNAME1").Value = fields.NAME1
                 Else
-                    j = .Fields("NAME1").DefinedSize - 1
+                    j = .Fields("NAME1").DefinedSize
                     .Fields("NAME1").Value = Left(fields.NAME1, j)
                     .Fields("ORIGNAME1").Value = Left(fields.NAME1, j)
                 End If
@@ -121,7 +120,7 @@ Module modUtilityDB
                     .Fields("NAME2").Value = fields.name2
                     .Fields("ORIGNAME2").Value = fields.name2
                 Else
-                    j = .Fields("NAME2").DefinedSize - 1
+                    j = .Fields("NAME2").DefinedSize
                     .Fields("NAME2").Value = Left(fields.name2, j)
                     .Fields("ORIGNAME2").Value = Left(fields.name2, j)
                 End If
@@ -131,7 +130,7 @@ Module modUtilityDB
                     .Fields("NAME3").Value = fields.name3
                     .Fields("ORIGNAME3").Value = fields.name3
                 Else
-                    j = .Fields("NAME3").DefinedSize - 1
+                    j = .Fields("NAME3").DefinedSize
                     .Fields("NAME3").Value = Left(fields.name3, j)
                     .Fields("ORIGNAME3").Value = Left(fields.name3, j)
                 End If
@@ -191,6 +190,7 @@ Module modUtilityDB
         fields.name2 = IIf(IsDBNull(fields.name2) = True, "", Trim(fields.name2))
         fields.name3 = IIf(IsDBNull(fields.name3) = True, "", Trim(fields.name3))
         fields.Status = IIf(IsDBNull(fields.Status) = True, "", Trim(fields.Status))
+        fields.Comment = IIf(IsDBNull(fields.Comment) = True, "", Trim(fields.Comment))
 
         With impfile.rstemp
             'checks done for each field that exceeds its maximum size
@@ -287,7 +287,7 @@ Module modUtilityDB
         Dim i As Short
         Dim newField As String
         j = rs.Fields.Count
-        rs.MoveFirst()
+        If Not (rs.BOF AndAlso rs.EOF) Then rs.MoveFirst()
         While rs.EOF = False
             For i = 0 To j - 1
                 If IsDBNull(rs.Fields(i).Value) = False Then
