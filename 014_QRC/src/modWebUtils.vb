@@ -31,12 +31,12 @@ Module modWebUtils
 	Sub LaunchBrowserWithPost(ByVal website As String, ByVal parameters As Dictionary(Of String, String))
 
 		' Create a temporary HTML file that contains a form with the required fields filled in with the parameters.
-		Dim htmlFileContent As String = vbCrLf & "        <form id=""f"" method=""POST"" action=""" & website & """>"
+		Dim htmlFileContent As String = vbCrLf & "        <form id=""f"" method=""POST"" action=""" & System.Net.WebUtility.HtmlEncode(website) & """>"
 
 		' Fill in the fields
 		For Each field In parameters
 
-			htmlFileContent += "<input type=""hidden"" name=""" & field.Key & """ value=""" & field.Value & """ />"
+			htmlFileContent += "<input type=""hidden"" name=""" & System.Net.WebUtility.HtmlEncode(field.Key) & """ value=""" & System.Net.WebUtility.HtmlEncode(field.Value) & """ />"
 
 		Next
 
