@@ -5,15 +5,15 @@ Imports ADODB
 Module modXML
 
     ''' <summary>
-    ''' Escapes ampersands only, so XMLDecode reverses it exactly: "A&amp;B" becomes "A&amp;amp;B"
-    ''' and back.
+    ''' Escapes ampersands and angle brackets, and XMLDecode reverses it exactly: "A&amp;B" becomes
+    ''' "A&amp;amp;B" and back.
     ''' </summary>
     Function XMLEncode(ByVal value As String) As String
-        Return Replace(value, "&", "&amp;")
+        Return Replace(Replace(Replace(value, "&", "&amp;"), "<", "&lt;"), ">", "&gt;")
     End Function
 
     Function XMLDecode(ByRef value As String) As String
-        Return Replace(value, "&amp;", "&")
+        Return Replace(Replace(Replace(value, "&lt;", "<"), "&gt;", ">"), "&amp;", "&")
     End Function
 
     ''' <summary>
@@ -108,10 +108,11 @@ Module modXML
     Sub LoadRSSFeed(ByRef newsPanel As FlowLayoutPanel, ByRef url As String)
         Try
             Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(url)
-            Dim response = request.GetResponse()
-            Dim resStream = response.GetResponseStream
             Dim xmlDoc = New Xml.XmlDocument
-            xmlDoc.Load(resStream)
+            Using response = request.GetResponse()
+                Dim resStream = response.GetResponseStream
+                xmlDoc.Load(resStream)
+            End Using
             Dim nodeList As Xml.XmlNodeList
             Dim singleNode As Xml.XmlNode
 
