@@ -55,9 +55,8 @@ Module mod_LossyCompare
                 S1 = Trim(Mid(S1, i + 1))
                 i = InStr(S1, " ")
             Loop
-            ' Entries from addToListTest are wrapped in pipes and this last word is not, so it can
-            ' only equal the other string's last word.
-            list1(count1) = S1
+            ' The last word gets the same pipe wrapping as the entries from addToListTest.
+            list1(count1) = "|" & S1 & "|"
             j = InStr(S2, " ")
             Do While Len(S2) > 0 And j > 0
                 temp = Trim(Left(S2, j))
@@ -65,7 +64,7 @@ Module mod_LossyCompare
                 S2 = Trim(Mid(S2, j + 1))
                 j = InStr(S2, " ")
             Loop
-            list2(count2) = S2
+            list2(count2) = "|" & S2 & "|"
             For i = 0 To count1
                 For j = 0 To count2
                     If list1(i) = list2(j) Then
@@ -145,10 +144,9 @@ Module mod_LossyCompare
     ''' <summary>
     ''' If the best word scores at most 0.5 per character, it is removed from pAddress (ByRef) and
     ''' the scaled score is returned. Otherwise pAddress is unchanged and Len(pVal) is returned.
-    ''' pDiffTemp is Short, so fractional scores are rounded.
     ''' </summary>
     Function LossyFind(ByRef pAddress As String, ByRef pVal As String)
-        Dim pFound As String = "", pRest As String = Trim(pAddress), pMatch As String, pDiff As Short, pDiffTemp As Short, pDiffSmallest As Single = 1
+        Dim pFound As String = "", pRest As String = Trim(pAddress), pMatch As String, pDiff As Short, pDiffTemp As Single, pDiffSmallest As Single = 1
         Do While Len(pRest) > 0
             ' pDiff is the word length plus 1, and 1 means a run of spaces, which is skipped.
             pDiff = InStr(pRest & " ", " ")
