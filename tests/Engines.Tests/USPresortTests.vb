@@ -82,6 +82,32 @@ Public Class USPresortTests
     End Sub
 
     <Fact>
+    Public Sub TheBreakMarksOfTheSettingsMarkTheFirstPieceOfEachBundleAndOfEachTrayInTheBreaksColumn()
+        Dim work = NewUSJob({"12345", "54321", "12345", "12345", "54321", "12399", "54321"})
+        Rows(work, "alter table addlist add column BREAKS text")
+        Dim soptions As New USSortOptions With {.MailClass = 100, .PieceType = "LETTER", .SerialStart = 100, .Presorted = True, .SimplePresort = True,
+            .PieceWeight = 1, .OrigZip = "12345", .OrigCity = "TOWN", .OrigState = "NY", .MailingDate = Today, .PostageType = "PERMIT IMPRINT"}
+        soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "12345")
+        soptions.Groups(0).Min = 3
+        soptions.Groups(0).Max = 2
+        ' The settings window's break marks, put on the first piece of each bundle and of each tray (container).
+        Dim options As String = "SOFTWARE\Flagship\iAddress\Options"
+        gReg.WriteRegistryKey(options, "BREAK_MARK_BUNDLE", "B")
+        gReg.WriteRegistryKey(options, "BREAK_MARK_CONTAINER", "C")
+        gReg.WriteRegistryKey(options, "StarsFirstUS", "1")
+        Try
+            Assert.Equal("V", Sort(work, soptions, New EFileOptions With {.Path = Path.Combine(Path.GetDirectoryName(work), "job.zip")}))
+        Finally
+            For Each key As String In {"BREAK_MARK_BUNDLE", "BREAK_MARK_CONTAINER", "StarsFirstUS"}
+                gReg.RemoveRegistryKey(options, key)
+            Next
+        End Try
+
+        ' Trays 1/2/3 hold the bundles 1-2, 3-4 and 5 (as the sort above lays them out).
+        Assert.Equal({"1|CB", "2|", "3|B", "4|CB", "5|", "6|B", "7|CB"}, Rows(work, "select ListOrder, BREAKS from addlist order by ListOrder"))
+    End Sub
+
+    <Fact>
     Public Sub ADropPointTakesItsAreasPiecesOnItsOwnPalletAndTheDropShipReportShowsThem()
         ' Four pieces in the SCF area 123 of the drop point, three entered at the origin.
         Dim work = NewUSJob({"12345", "54321", "12345", "12345", "54321", "12399", "54321"})
@@ -133,6 +159,26 @@ Public Class USPresortTests
         Dim lines As String() = File.ReadAllLines(Directory.GetFiles(Path.GetDirectoryName(work), "*_job.manifest").Single)
         Assert.StartsWith("H1", lines(0))
         Assert.Equal(3, lines.Count(Function(l) l.StartsWith("D1")))
+    End Sub
+
+    <Fact>
+    Public Sub GroundAdvantageParcelsFromAMilitaryOriginTakeTheZoneOfTheInboundMilitaryException()
+        Dim work = NewUSJob({"12208", "12207"})
+        Dim us As String = Path.Combine(Path.GetDirectoryName(work), "us")
+        ' The exception file holds one inbound military record (sort type 99): from the APO ZIP 96201 to 12207-12208, zone 5;
+        ' the full matrix gives zone 1.
+        File.WriteAllLines(Path.Combine(us, "ZMException.txt"), {"20260101", "96201962011220712208" & "05" & "99"})
+        File.WriteAllLines(Path.Combine(us, "ZMFull.txt"), {"20260101", "122" & String.Concat(Enumerable.Repeat("1 ", 999))})
+        File.Move(NewJob("create table Distinct_Zipcodes(zip text)", {"insert into Distinct_Zipcodes values ('12207')", "insert into Distinct_Zipcodes values ('12208')"}), Path.Combine(us, "CityState.mdb"))
+        Dim soptions As New USSortOptions With {.MailClass = 111, .PieceType = "PARCEL", .ParcelType = "RECTANGULAR", .SerialStart = 100, .Presorted = True,
+            .PieceWeight = 8, .PieceLength = 10, .PieceHeight = 6, .PieceThickness = 1, .OrigZip = "96201", .OrigCity = "APO", .OrigState = "AP",
+            .MailingDate = Today, .PostageType = "PERMIT IMPRINT"}
+        soptions.PermitHolder.USPermit = New Customer.USPermitInfo("123", "96201")
+        soptions.SetCubicType()
+
+        Assert.Equal("V", Sort(work, soptions, New EFileOptions With {.Path = Path.Combine(Path.GetDirectoryName(work), "job.manifest")}))
+
+        Assert.Equal({"1|5", "2|5"}, Rows(work, "select ListOrder, Zone from addlist order by ListOrder"))
     End Sub
 
     ''' <summary>The sort's delivery statistics (delstats.txt, 21-byte records) load when the file ends in a part record.</summary>

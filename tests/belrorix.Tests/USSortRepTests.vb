@@ -89,4 +89,19 @@ Public Class USSortRepTests
         Assert.Equal(USSortJob.Pieces.GetLength(0), lines.Count(Function(l) l.StartsWith("D1")))
     End Sub
 
+    <Fact>
+    Public Sub DoShippingServicesOnlyPutsTheMailerIDOfTheChosenIMBCustomerInTheManifest()
+        Dim s As USSortOptions = job.Options("PARCEL")
+        s.MailClass = 111 : s.DoShippingServicesFile = True
+        ' The IMB choice of the sort options form: the mailing agent's mailer ID, not the permit holder's.
+        s.MailingAgent.USMailerID = New Customer.USMailerIDInfo("", "987654321")
+        s.UseWhichIMB = "MAILING_AGENT"
+        Dim e As New EFileOptions With {.Path = Path.Combine(job.MailDatFolder, "agent.ssf")}
+
+        Assert.True(USSortJob.Within(Function() New USSortRep().DoShippingServicesOnly(job.Xml(s, e))))
+
+        Dim header As String = File.ReadAllLines(Directory.GetFiles(job.MailDatFolder, "20260601_*_agent.manifest").Single)(0)
+        Assert.Contains("987654321", header)
+    End Sub
+
 End Class

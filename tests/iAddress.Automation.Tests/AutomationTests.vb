@@ -96,6 +96,32 @@ Public Class AutomationTests
         Assert.Equal({"Bob Ray", "9 Main St", "Troy", "NY", "12180"}, {"NAME1", "ADD", "CITY", "STATE", "ZIP"}.Select(Function(c) bob(head.IndexOf(c))))
     End Sub
 
+    ''' <summary>
+    ''' The same wizard's US job sorted as First-Class parcels (US_MAIL_CLASS 100) mailed a week from now,
+    ''' after USPS discontinued them on July 9 2023: the runner refuses the job's sort options.
+    ''' </summary>
+    <Fact>
+    Public Sub WizardsUSJobOfFirstClassParcelsMailedAfterTheirEndIsRefused()
+        Using c As New SqliteConnection("Data Source=" & Path.Combine(root, "job.mdb"))
+            c.Open()
+            Using cmd As New SqliteCommand("CREATE TABLE addresses (NAME TEXT, ADDRESS TEXT, CITY TEXT, STATE TEXT, ZIP TEXT)", c)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim cfg As String = Path.Combine(root, "job.cfg")
+        File.WriteAllText(cfg, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "USJob.cfg")).Replace("$ROOT", root) _
+                          .Replace("$DATE", CStr(Now.AddDays(7))).Replace("US_PIECE_TYPE = LETTER", "US_PIECE_TYPE = PARCEL"))
+        Automation_ON = True
+        Try
+            Assert.True(OpenConfigFile(cfg))
+            Assert.False(Run_automation_US(0))
+        Finally
+            Automation_ON = False
+        End Try
+
+        Assert.Contains("USPS has discontinued First Class Parcels on July 9 2023.", File.ReadAllText(iAddSettings.logfile))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ImpFile.CloseADO()
         Try

@@ -153,6 +153,35 @@ Public Class AddressJobTests
     End Sub
 
     <Fact>
+    Public Sub FilterMailingReplaceDeletesEveryControlCharacterOfARun()
+        Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1")
+        ' Two tabs in a row, as pasted from a spreadsheet.
+        Using db As New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            db.Execute("UPDATE addlist SET [ADD] = '150" & vbTab & vbTab & "Main St'")
+        End Using
+        ' The address column picked, nonvisible control characters replaced, then Done once the count is shown.
+        Dim replaced As Boolean = False
+        Script = Function(f)
+                     Dim filter = TryCast(f, FormFilterMailing2)
+                     If filter Is Nothing Then Return False
+                     If Not replaced Then
+                         replaced = True
+                         filter.SSTab1.SelectedTab = filter._SSTab1_TabPage4
+                         filter.lstColumns.SetSelected(filter.lstColumns.FindStringExact("ADD"), True)
+                         filter.chkNonvisibleControlCharacters.Checked = True
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdExtraCharReplace.PerformClick))
+                     ElseIf Messages.Any(Function(m) m.Contains("values were updated")) Then
+                         filter.BeginInvoke(New Action(AddressOf filter.cmdDone.PerformClick))
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuFilterMailing)
+
+        Assert.Equal("150Main St", Rows("SELECT [ADD] FROM addlist").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Contains(Messages, Function(m) m.StartsWith("1 values were updated."))
+    End Sub
+
+    <Fact>
     Public Sub PresortFilterAfterASortExcludesTheUncodedPiece()
         ' A US job as its sort leaves it: the piece without a ZIP has no ListOrder.
         Dim main = OpenJob("US_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [ListOrder] integer, [MERGEFILE] integer, [NAME1] varchar(60), [CITY] varchar(60), [STATE] varchar(2), [ZIP] varchar(10), [addType] varchar(1))",

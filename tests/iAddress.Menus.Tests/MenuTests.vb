@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' One job of each menu group, started by a click on its item of the main window, with the job's
-''' result read back: the job saved and opened again, the exported list, the undone correction, the stored NCOAlink report, the
+''' result read back: the job saved and opened again, an older job file brought up to date, the exported list, the undone correction, the stored NCOAlink report, the
 ''' exported labels database, the pallet labels and the manifest PDFs, the help menu's items; and
 ''' the address-mapping screen's sample grid.
 ''' </summary>
@@ -41,6 +41,29 @@ Public Class MenuTests
         Assert.Equal(2, ImpFile.recordcount)
         Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
         Assert.Single(Messages, Function(m) m.StartsWith("Do you want to abandon your open job?"))
+    End Sub
+
+    <Fact>
+    Public Sub FileOpenJobBringsAnOlderJobFileUpToTheCurrentVersion()
+        ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1")
+        ImpFile.currentCountryMode = String.Empty
+        Dim main As FormMainMenu2 = GetFormMainMenu()
+        Dim saved As String = Path.Combine(Root, "saved.pjf64")
+        Paths.Enqueue(saved)
+        Click(main.mnuSaveJob)
+        ' The job file as a version before 1 saved it: no VERSION table, no Status or Comment column.
+        Using db As New DBOLE(saved, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+            db.Execute("DROP TABLE [VERSION]")
+            db.Execute("ALTER TABLE [addlist] DROP COLUMN [Status]")
+            db.Execute("ALTER TABLE [addlist] DROP COLUMN [Comment]")
+        End Using
+        Paths.Enqueue(saved)
+        Click(main.mnuOpenJob)
+
+        Assert.True(ImpFile.jobLoaded)
+        Dim columns As DataColumnCollection = Rows("SELECT * FROM addlist").Columns
+        Assert.True(columns.Contains("Status") AndAlso columns.Contains("Comment"), String.Join(" | ", Messages))
+        Assert.Equal("10", Rows("SELECT version FROM [VERSION]").Rows(0)(0).ToString())
     End Sub
 
     <Fact>

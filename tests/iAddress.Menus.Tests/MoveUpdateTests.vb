@@ -118,4 +118,60 @@ Public Class MoveUpdateTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>
+    ''' The CA run (AutoSetupNcoaProcessing) against a service that opens the job and then fails the
+    ''' records' page: the page is sent once more, and when that fails too the run stops with the
+    ''' failure in its message instead of resending the page without end.
+    ''' </summary>
+    <Fact>
+    Public Sub APageThatFailsAgainEndsTheRunWithItsError()
+        OpenJob("CA_DB", AddList, "CREATE TABLE Save ([Idx] varchar(60), [Value] varchar(255))",
+                "INSERT INTO addlist ([NAME1], [ADD], [CITY], [PROV], [PC]) VALUES ('ANN LEE', '150 MAIN ST', 'OTTAWA', 'ON', 'K1A 0B1')")
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim pages As Integer = 0
+        Dim shown As String = ""
+        Using service As New HttpListener()
+            service.Prefixes.Add("http://127.0.0.1:" & port & "/NCOA/")
+            service.Start()
+            ' The job opens (its number), each page request fails, the third one would be the last page.
+            Dim serve = Threading.Tasks.Task.Run(Sub()
+                                                     Try
+                                                         Do
+                                                             Dim ctx = service.GetContext()
+                                                             Dim reply As String = "7"
+                                                             If ctx.Request.Url.AbsolutePath.EndsWith("/NCOA") Then
+                                                                 pages += 1
+                                                                 reply = "-1" & vbLf & "1" & vbTab & "NM"
+                                                                 If pages <= 2 Then ctx.Response.StatusCode = 500
+                                                             End If
+                                                             Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
+                                                             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                                                             ctx.Response.Close()
+                                                         Loop
+                                                     Catch ex As HttpListenerException
+                                                     Catch ex As ObjectDisposedException
+                                                     End Try
+                                                 End Sub)
+            ncoaServerOverride = "127.0.0.1:" & port
+            ' The run's message is read; any other window that the run opens is closed.
+            Script = Function(f)
+                         Dim info = TryCast(f, FormNCOAinformation)
+                         If info IsNot Nothing Then shown = info.rtbMessage.Text
+                         f.Close()
+                         Return True
+                     End Function
+            Try
+                Answering(Sub() AutoSetupNcoaProcessing(New NcoaNameInfo, True, False, False, 0, "menujob", "", "", "", "N", "", ""))
+            Finally
+                ncoaServerOverride = ""
+                service.Stop()
+            End Try
+        End Using
+        Assert.Equal(2, pages)
+        Assert.Contains("FAILED", shown)
+    End Sub
+
 End Class

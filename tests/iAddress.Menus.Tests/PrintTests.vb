@@ -73,6 +73,81 @@ Public Class PrintTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>A start box that the user cleared prints from the first record.</summary>
+    <Fact>
+    Public Sub WindowsLabelsWithTheStartBoxClearedPrintFromTheFirstRecord()
+        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
+        Dim started As Boolean = False
+        Dim clicked As New HashSet(Of Form)
+        Dim seen As New HashSet(Of Form)
+        Script = Function(f)
+                     Dim labels = TryCast(f, FormWindowsLabels2)
+                     If labels IsNot Nothing Then
+                         If seen.Add(labels) OrElse CBool(GetType(FormWindowsLabels2).GetField("formLoading", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(labels)) Then
+                         ElseIf Not started Then
+                             started = True
+                             labels.BeginInvoke(New Action(AddressOf labels.cmdPrint.PerformClick))
+                         ElseIf clicked.Count > 0 AndAlso Not clicked.First.Visible Then
+                             labels.Close()
+                         End If
+                         Return True
+                     End If
+                     Dim print = TryCast(f, FormWindowsPrint2)
+                     If print Is Nothing OrElse Not clicked.Add(print) Then Return print IsNot Nothing
+                     print.txtStart.Text = ""
+                     ' A click that throws is noted and closes the printing form.
+                     print.BeginInvoke(New Action(Sub()
+                                                      Try
+                                                          print.cmdPrint.PerformClick()
+                                                      Catch ex As Exception
+                                                          Messages.Add(ex.Message)
+                                                          print.Close()
+                                                      End Try
+                                                  End Sub))
+                     Return True
+                 End Function
+        Dim texts As List(Of String) = Printed(1, Sub() Click(main.mnuWindowsPrint))
+
+        Assert.Empty(Messages)
+        Assert.Matches("ELLA FOX +GUY ROY", texts.Single())
+    End Sub
+
+    ''' <summary>
+    ''' Printing the validation report while the company has no name asks for it and waits on the
+    ''' company's form until the user closes it.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidationReportPrintWithoutACompanyNameWaitsOnTheCompanyForm()
+        Dim main = OpenJob("CA_DB", AddList, Ella)
+        Dim clicked As Boolean = False
+        Dim done As Boolean = False
+        Dim company As Form = Nothing
+        Script = Function(f)
+                     Dim customers = TryCast(f, FormCustomerData2)
+                     If customers IsNot Nothing Then
+                         company = customers
+                         customers.BeginInvoke(New Action(AddressOf customers.Close))
+                         Return True
+                     End If
+                     Dim report = TryCast(f, FormValidationReport2)
+                     If report Is Nothing Then Return False
+                     If Not clicked Then
+                         clicked = True
+                         report.BeginInvoke(New Action(Sub()
+                                                           report.cmdPrint.PerformClick()
+                                                           done = True
+                                                       End Sub))
+                     ElseIf done Then
+                         report.Close()
+                     End If
+                     Return True
+                 End Function
+        Click(main.mnuValidationReport)
+
+        Assert.Equal("Please enter a customer name", Messages.First())
+        Assert.NotNull(company)
+    End Sub
+
     ''' <summary>The character set chosen on the printer's form, ANSI (code page 1252) or OEM (437), is the file's.</summary>
     <Theory>
     <InlineData(False, 1252)>

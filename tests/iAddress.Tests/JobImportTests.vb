@@ -41,4 +41,83 @@ Public Class JobImportTests
         Assert.Equal({2, "Doe, Jane", "4 Elm Rd", "Regina", "SK", "S4P 3Y2", "S4P 3Y2", "U"}, rows.Rows(1).ItemArray)
     End Sub
 
+    ''' <summary>
+    ''' Imports the csv lines as the test above does, for a job of the options' country, with the program's
+    ''' messages logged only (a failed import shows no window).
+    ''' </summary>
+    Private Shared Function ImportList(lines As String(), options As InputFileOptions) As DataTable
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "importtest" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim input As String = Path.Combine(folder, "list.csv")
+        File.WriteAllLines(input, lines)
+        options.InputFile = input
+        Using env As New Envset(modSettings.GetSettingsFile())
+            env.CheckForUpdates()
+        End Using
+        Dim mode As String = ImpFile.currentCountryMode
+        ImpFile.currentCountryMode = options.country
+        iAddSettings.quietMode = True
+        Automation_ON = True
+        Try
+            CreateSpecifySchema(Path.GetFileName(input), folder, True, ",", True, "1252", Chr(34))
+            Assert.True(DoCreateJobFile(options))
+            Assert.True(SetImportDBRS(Nothing, options, Path.Combine(folder, "schema.ini")))
+            Assert.True(CreateDBV5(options))
+        Finally
+            Automation_ON = False
+            iAddSettings.quietMode = False
+            ImpFile.currentCountryMode = mode
+        End Try
+        Return DBOLE.GetDataTable(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "", "SELECT * FROM addlist ORDER BY iAddressID")
+    End Function
+
+    <Fact>
+    Public Sub CombinedCityProvinceListWithAProvinceColumnImports()
+        ' The combined city and province column is split; the mapped province column adds no second PROV.
+        Dim rows As DataTable = ImportList({"Name,Address,CityProv,Prov,Postal", "John Smith,12 Main St,Halifax NS,NS,B3H 1A1"},
+                                           New InputFileOptions With {.csvDelimited = True, .isHeaderRow = True, .allFieldsAsText = True, .characterSet = "1252",
+                                                                      .name1Column = "[Name]", .add1Column = "[Address]", .cityColumn = "[CityProv]",
+                                                                      .cityProvinceColumn = "[CityProv]", .provinceColumn = "[Prov]", .postalCodeColumn = "[Postal]"})
+        Assert.Equal("Halifax|NS|B3H 1A1", String.Join("|", rows.Rows(0)("CITY"), rows.Rows(0)("PROV"), rows.Rows(0)("PC")))
+    End Sub
+
+    <Fact>
+    Public Sub CombinedCityStateListKeepsABlankRowsStateBlank()
+        Dim rows As DataTable = ImportList({"Name,Address,CityState,Zip", "Ann Lee,1 Main St,Albany NY,12207", "Bob Ray,2 Elm St,,12208"},
+                                           New InputFileOptions With {.country = "US_DB", .csvDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
+                                                                      .characterSet = "1252", .name1Column = "[Name]", .add1Column = "[Address]",
+                                                                      .cityColumn = "[CityState]", .cityProvinceColumn = "[CityState]", .postalCodeColumn = "[Zip]"})
+        Assert.Equal("Albany|NY ; |", String.Join(" ; ", rows.Rows.Cast(Of DataRow).Select(Function(r) r("CITY").ToString() & "|" & r("STATE").ToString())))
+    End Sub
+
+    <Fact>
+    Public Sub TabListWithAccentedHeadersImportsIntoTheJobDatabase()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "importtest" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim input As String = Path.Combine(folder, "liste.txt")
+        File.WriteAllLines(input, {String.Join(vbTab, "Nom", "Adresse", "Ville", "Région", "Code"),
+                                   String.Join(vbTab, "René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5")})
+        Dim options As New InputFileOptions With {.InputFile = input, .tabDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
+                                                  .characterSet = "65001", .name1Column = "[Nom]", .add1Column = "[Adresse]",
+                                                  .cityColumn = "[Ville]", .provinceColumn = "[Région]", .postalCodeColumn = "[Code]"}
+        Using env As New Envset(modSettings.GetSettingsFile())
+            env.CheckForUpdates()
+        End Using
+        Automation_ON = True
+        Try
+            CreateTabSchema(Path.GetFileName(input), folder, True, True, "65001", Chr(34))
+            ' The folder's flag file, which holds off every other writer of a schema there, is let go.
+            Assert.False(File.Exists(Path.Combine(folder, "flagship.flg")))
+            Assert.True(DoCreateJobFile(options))
+            Assert.True(SetImportDBRS(Nothing, options, Path.Combine(folder, "schema.ini")))
+            Assert.True(CreateDBV5(options))
+        Finally
+            Automation_ON = False
+        End Try
+
+        Dim rows As DataTable = DBOLE.GetDataTable(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "",
+                                                   "SELECT NAME1, ADD, CITY, PROV, PC FROM addlist")
+        Assert.Equal({"René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5"}, rows.Rows.Cast(Of DataRow).Single().ItemArray)
+    End Sub
+
 End Class

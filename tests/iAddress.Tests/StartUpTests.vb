@@ -60,4 +60,18 @@ Public Class StartUpTests
         Assert.Equal(44, Convert.ToInt32(version.Rows(0)("Version")))
     End Sub
 
+    ''' <summary>The settings cache as Main loads it (modSettings.gReg, a WinRegistry): a cache file that another
+    ''' instance holds for a moment while this one starts is read once it is free, so the saved settings stay.</summary>
+    <Fact>
+    Public Sub ASettingsCacheHeldForAMomentByAnotherInstanceIsStillRead()
+        Dim saved As New iAddress.WinRegistry()
+        saved.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StartUpCheck", "kept")
+        Dim starting As Threading.Tasks.Task(Of String)
+        Using held As New IO.FileStream(saved.GetRegistryFilePath(), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+            starting = Threading.Tasks.Task.Run(Function() New iAddress.WinRegistry().ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StartUpCheck", "", False))
+            Threading.Thread.Sleep(1500)
+        End Using
+        Assert.Equal("kept", starting.Result)
+    End Sub
+
 End Class
