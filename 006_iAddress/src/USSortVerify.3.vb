@@ -241,23 +241,7 @@ Partial Module USSortVerify
             If ErrString <> bunDest Then 'New Dest
                 ' Zero only before the first bundle, so nothing is checked until a destination has
                 ' been accumulated.
-                If destPresortPieces > 0 Then
-                    If lastbundleType = "FSS" Then
-                        If destPresortPieces < lastUsMinIn10 Then
-                            msgFinal.AppendLine(String.Format("Destination FSS pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMinIn10, ErrString, lastbundleType))
-                        End If
-                    Else
-                        If lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
-                            If destPresortPieces < lastUsMin Then
-                                msgFinal.AppendLine(String.Format("Destination pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMin, ErrString, lastbundleType))
-                            End If
-                        Else
-                            If destPresortPieces < lastUsAveIn Then
-                                msgFinal.AppendLine(String.Format("Destination pallet pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsAveIn, ErrString, lastbundleType))
-                            End If
-                        End If
-                    End If
-                End If
+                CheckDestinationMinimum(msgFinal, destPresortPieces, lastbundleType, lastCourtesy, soptions.BundlesOnPallets, lastUsMinIn10, lastUsMin, lastUsAveIn, ErrString)
 
                 ' Restart the running total and type for the new destination.
                 destPresortPieces = bunPresort
@@ -274,23 +258,7 @@ Partial Module USSortVerify
         Next
 
         ' Close the last destination.
-        If destPresortPieces > 0 Then
-            If lastbundleType = "FSS" Then
-                If destPresortPieces < lastUsMinIn10 Then
-                    msgFinal.AppendLine(String.Format("Destination FSS pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMinIn10, ErrString, lastbundleType))
-                End If
-            Else
-                If lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
-                    If destPresortPieces < lastUsMin Then
-                        msgFinal.AppendLine(String.Format("Destination pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsMin, ErrString, lastbundleType))
-                    End If
-                Else
-                    If destPresortPieces < lastUsAveIn Then
-                        msgFinal.AppendLine(String.Format("Destination pallet pieces are less than the minimum of {0}. [Dest: {1}] [Type: {2}]", lastUsAveIn, ErrString, lastbundleType))
-                    End If
-                End If
-            End If
-        End If
+        CheckDestinationMinimum(msgFinal, destPresortPieces, lastbundleType, lastCourtesy, soptions.BundlesOnPallets, lastUsMinIn10, lastUsMin, lastUsAveIn, ErrString)
 
         ' Returns an empty string when no bundle or destination breaks a limit.
         Return msgFinal.ToString

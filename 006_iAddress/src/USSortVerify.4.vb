@@ -262,28 +262,7 @@ assignMin:
             ' checked. That check uses the minimum saved from the previous destination's first
             ' bundle.
             If lastPkgDest <> pkgDest Then
-                If firmOpen > 0 Then
-                    If lastBunType = "FSS" Then
-                        If firmOpen < fssMin Then
-                            results.AppendLine(
-                                $"Destination FSS pieces are less than the minimum of {fssMin}. " &
-                                $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                        End If
-
-                    ElseIf lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
-                        If firmOpen < palMinVar Then
-                            results.AppendLine(
-                                $"Destination pieces are less than the minimum of {palMinVar}. " &
-                                $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                        End If
-                    Else
-                        If firmOpen < bunMin Then
-                            results.AppendLine(
-                                $"Destination pallet pieces are less than the minimum of {bunMin}. " &
-                                $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                        End If
-                    End If
-                End If
+                CheckDestinationMinimum(results, firmOpen, lastBunType, lastCourtesy, soptions.BundlesOnPallets, fssMin, palMinVar, bunMin, lastPkgDest)
 
                 ' The new destination's running total starts from the tray sum when one exists,
                 ' otherwise from this bundle's pieces.
@@ -302,31 +281,31 @@ assignMin:
 
         Next
 
-        If firmOpen > 0 Then
-            If lastBunType = "FSS" Then
-                If firmOpen < fssMin Then
-                    results.AppendLine(
-                        $"Destination FSS pieces are less than the minimum of {fssMin}. " &
-                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                End If
-
-            ElseIf lastCourtesy = "Y" OrElse soptions.BundlesOnPallets = False Then
-                If firmOpen < palMinVar Then
-                    results.AppendLine(
-                        $"Destination pieces are less than the minimum of {palMinVar}. " &
-                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                End If
-            Else
-                If firmOpen < bunMin Then
-                    results.AppendLine(
-                        $"Destination pallet pieces are less than the minimum of {bunMin}. " &
-                        $"[Dest: {lastPkgDest}] [Type: {lastBunType}]")
-                End If
-            End If
-        End If
+        CheckDestinationMinimum(results, firmOpen, lastBunType, lastCourtesy, soptions.BundlesOnPallets, fssMin, palMinVar, bunMin, lastPkgDest)
 
         Return results.ToString
     End Function
+
+    ''' <summary>
+    ''' Checks the pieces gathered for destination dest against its minimum: fssMin for FSS bundles,
+    ''' courtesyMin for courtesy bundles or bundles not on pallets, else palletMin. Nothing is checked
+    ''' before a destination has pieces.
+    ''' </summary>
+    Private Sub CheckDestinationMinimum(results As StringBuilder, pieces As Long, bunType As String, courtesy As String, bundlesOnPallets As Boolean,
+                                        fssMin As Integer, courtesyMin As Integer, palletMin As Integer, dest As String)
+        If pieces <= 0 Then Return
+        If bunType = "FSS" Then
+            If pieces < fssMin Then
+                results.AppendLine($"Destination FSS pieces are less than the minimum of {fssMin}. [Dest: {dest}] [Type: {bunType}]")
+            End If
+        ElseIf courtesy = "Y" OrElse bundlesOnPallets = False Then
+            If pieces < courtesyMin Then
+                results.AppendLine($"Destination pieces are less than the minimum of {courtesyMin}. [Dest: {dest}] [Type: {bunType}]")
+            End If
+        ElseIf pieces < palletMin Then
+            results.AppendLine($"Destination pallet pieces are less than the minimum of {palletMin}. [Dest: {dest}] [Type: {bunType}]")
+        End If
+    End Sub
 
 
 End Module
