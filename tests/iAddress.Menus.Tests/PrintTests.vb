@@ -41,11 +41,11 @@ Public Class PrintTests
         Return texts
     End Function
 
-    <Fact>
-    Public Sub WindowsLabelsPrintTheRecordsNamesAndAddresses()
-        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
-        ' The labels' form prints once its Load has drawn the first page, the printing form prints
-        ' all records; the labels' form is closed when that is done.
+    ''' <summary>
+    ''' Prints the job's Windows labels: the labels' form prints once its Load has drawn the first page, the
+    ''' printing form is clicked by clickPrint; the labels' form is closed when that is done.
+    ''' </summary>
+    Private Function PrintWindowsLabels(main As FormMainMenu2, clickPrint As Action(Of FormWindowsPrint2)) As List(Of String)
         Dim started As Boolean = False
         Dim clicked As New HashSet(Of Form)
         Dim seen As New HashSet(Of Form)
@@ -63,10 +63,17 @@ Public Class PrintTests
                      End If
                      Dim print = TryCast(f, FormWindowsPrint2)
                      If print Is Nothing OrElse Not clicked.Add(print) Then Return print IsNot Nothing
-                     print.BeginInvoke(New Action(AddressOf print.cmdPrint.PerformClick))
+                     print.BeginInvoke(New Action(Sub() clickPrint(print)))
                      Return True
                  End Function
-        Dim text As String = Printed(1, Sub() Click(main.mnuWindowsPrint)).Single()
+        Return Printed(1, Sub() Click(main.mnuWindowsPrint))
+    End Function
+
+    <Fact>
+    Public Sub WindowsLabelsPrintTheRecordsNamesAndAddresses()
+        Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
+        ' The printing form prints all records.
+        Dim text As String = PrintWindowsLabels(main, Sub(print) print.cmdPrint.PerformClick()).Single()
 
         ' Both records on the first sheet, each on its lines.
         Assert.Matches("ELLA FOX +GUY ROY\s+500 BANK ST +31 RUE KING\s+OTTAWA ON K2P 1Y6 +APP 4\s+SHERBROOKE QC J1H 1N9", text)
@@ -77,36 +84,16 @@ Public Class PrintTests
     <Fact>
     Public Sub WindowsLabelsWithTheStartBoxClearedPrintFromTheFirstRecord()
         Dim main = OpenJob("CA_DB", AddList, Ella, Guy)
-        Dim started As Boolean = False
-        Dim clicked As New HashSet(Of Form)
-        Dim seen As New HashSet(Of Form)
-        Script = Function(f)
-                     Dim labels = TryCast(f, FormWindowsLabels2)
-                     If labels IsNot Nothing Then
-                         If seen.Add(labels) OrElse CBool(GetType(FormWindowsLabels2).GetField("formLoading", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(labels)) Then
-                         ElseIf Not started Then
-                             started = True
-                             labels.BeginInvoke(New Action(AddressOf labels.cmdPrint.PerformClick))
-                         ElseIf clicked.Count > 0 AndAlso Not clicked.First.Visible Then
-                             labels.Close()
-                         End If
-                         Return True
-                     End If
-                     Dim print = TryCast(f, FormWindowsPrint2)
-                     If print Is Nothing OrElse Not clicked.Add(print) Then Return print IsNot Nothing
-                     print.txtStart.Text = ""
-                     ' A click that throws is noted and closes the printing form.
-                     print.BeginInvoke(New Action(Sub()
-                                                      Try
-                                                          print.cmdPrint.PerformClick()
-                                                      Catch ex As Exception
-                                                          Messages.Add(ex.Message)
-                                                          print.Close()
-                                                      End Try
-                                                  End Sub))
-                     Return True
-                 End Function
-        Dim texts As List(Of String) = Printed(1, Sub() Click(main.mnuWindowsPrint))
+        ' A click that throws is noted and closes the printing form.
+        Dim texts As List(Of String) = PrintWindowsLabels(main, Sub(print)
+                                                                    print.txtStart.Text = ""
+                                                                    Try
+                                                                        print.cmdPrint.PerformClick()
+                                                                    Catch ex As Exception
+                                                                        Messages.Add(ex.Message)
+                                                                        print.Close()
+                                                                    End Try
+                                                                End Sub)
 
         Assert.Empty(Messages)
         Assert.Matches("ELLA FOX +GUY ROY", texts.Single())
