@@ -43,12 +43,14 @@ Public Class JobImportTests
 
     ''' <summary>
     ''' Imports the csv lines as the test above does, for a job of the options' country, with the program's
-    ''' messages logged only (a failed import shows no window).
+    ''' messages logged only (a failed import shows no window). A list of another kind is written as fileName,
+    ''' and writeSchema (the file's name, its folder) writes its schema.
     ''' </summary>
-    Private Shared Function ImportList(lines As String(), options As InputFileOptions) As DataTable
+    Private Shared Function ImportList(lines As String(), options As InputFileOptions, Optional fileName As String = "list.csv",
+                                       Optional writeSchema As Action(Of String, String) = Nothing) As DataTable
         Dim folder As String = Path.Combine(Path.GetTempPath(), "importtest" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
-        Dim input As String = Path.Combine(folder, "list.csv")
+        Dim input As String = Path.Combine(folder, fileName)
         File.WriteAllLines(input, lines)
         options.InputFile = input
         Using env As New Envset(modSettings.GetSettingsFile())
@@ -59,7 +61,11 @@ Public Class JobImportTests
         iAddSettings.quietMode = True
         Automation_ON = True
         Try
-            CreateSpecifySchema(Path.GetFileName(input), folder, True, ",", True, "1252", Chr(34))
+            If writeSchema Is Nothing Then
+                CreateSpecifySchema(Path.GetFileName(input), folder, True, ",", True, "1252", Chr(34))
+            Else
+                writeSchema(Path.GetFileName(input), folder)
+            End If
             Assert.True(DoCreateJobFile(options))
             Assert.True(SetImportDBRS(Nothing, options, Path.Combine(folder, "schema.ini")))
             Assert.True(CreateDBV5(options))
@@ -92,32 +98,20 @@ Public Class JobImportTests
 
     <Fact>
     Public Sub TabListWithAccentedHeadersImportsIntoTheJobDatabase()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "importtest" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim input As String = Path.Combine(folder, "liste.txt")
-        File.WriteAllLines(input, {String.Join(vbTab, "Nom", "Adresse", "Ville", "Région", "Code"),
-                                   String.Join(vbTab, "René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5")})
-        Dim options As New InputFileOptions With {.InputFile = input, .tabDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
-                                                  .characterSet = "65001", .name1Column = "[Nom]", .add1Column = "[Adresse]",
-                                                  .cityColumn = "[Ville]", .provinceColumn = "[Région]", .postalCodeColumn = "[Code]"}
-        Using env As New Envset(modSettings.GetSettingsFile())
-            env.CheckForUpdates()
-        End Using
-        Automation_ON = True
-        Try
-            CreateTabSchema(Path.GetFileName(input), folder, True, True, "65001", Chr(34))
-            ' The folder's flag file, which holds off every other writer of a schema there, is let go.
-            Assert.False(File.Exists(Path.Combine(folder, "flagship.flg")))
-            Assert.True(DoCreateJobFile(options))
-            Assert.True(SetImportDBRS(Nothing, options, Path.Combine(folder, "schema.ini")))
-            Assert.True(CreateDBV5(options))
-        Finally
-            Automation_ON = False
-        End Try
+        Dim rows As DataTable = ImportList({String.Join(vbTab, "Nom", "Adresse", "Ville", "Région", "Code"),
+                                            String.Join(vbTab, "René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5")},
+                                           New InputFileOptions With {.tabDelimited = True, .isHeaderRow = True, .allFieldsAsText = True,
+                                                                      .characterSet = "65001", .name1Column = "[Nom]", .add1Column = "[Adresse]",
+                                                                      .cityColumn = "[Ville]", .provinceColumn = "[Région]", .postalCodeColumn = "[Code]"},
+                                           "liste.txt",
+                                           Sub(name, folder)
+                                               CreateTabSchema(name, folder, True, True, "65001", Chr(34))
+                                               ' The folder's flag file, which holds off every other writer of a schema there, is let go.
+                                               Assert.False(File.Exists(Path.Combine(folder, "flagship.flg")))
+                                           End Sub)
 
-        Dim rows As DataTable = DBOLE.GetDataTable(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "",
-                                                   "SELECT NAME1, ADD, CITY, PROV, PC FROM addlist")
-        Assert.Equal({"René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5"}, rows.Rows.Cast(Of DataRow).Single().ItemArray)
+        Dim row As DataRow = rows.Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5"}, {row("NAME1"), row("ADD"), row("CITY"), row("PROV"), row("PC")})
     End Sub
 
 End Class
