@@ -1170,6 +1170,7 @@ Friend Class CASortDetails
         sb.Append("<CITYOFDEPOSIT>" & URLEncode(mvarCityOfDeposit) & "</CITYOFDEPOSIT>")
         sb.Append("<PROVINCEOFDEPOSIT>" & URLEncode(mvarProvinceOfDeposit) & "</PROVINCEOFDEPOSIT>")
         sb.Append("<PCOFDEPOSIT>" & URLEncode(mvarPCOfDeposit) & "</PCOFDEPOSIT>")
+        sb.Append("<USEUNVERIFIEDOFFICEOFDEPOSIT>" & BooleanToInteger(mvarUseUnverifiedOfficeOfDeposit) & "</USEUNVERIFIEDOFFICEOFDEPOSIT>")
         sb.Append("<SPACEINPC>" & BooleanToInteger(mvarSpaceInPC) & "</SPACEINPC>")
         sb.Append("<STARS>" & mvarStars & "</STARS>")
         sb.Append("<RESTRUCTURE>" & BooleanToInteger(mvarRestructure) & "</RESTRUCTURE>")
@@ -1227,6 +1228,7 @@ Friend Class CASortDetails
         sb.Append("<CONTRACTNUM>" & URLEncode(mvarContractNumber) & "</CONTRACTNUM>")
         sb.Append("<CPCCUSTOMERNUMBER>" & URLEncode(mvarCPCCustomerNumber) & "</CPCCUSTOMERNUMBER>")
         sb.Append("<CUSTOMTEXT>" & URLEncode(mvarCustomText) & "</CUSTOMTEXT>")
+        sb.Append("<CUSTOMERREFERENCE>" & URLEncode(mvarCustomerReference) & "</CUSTOMERREFERENCE>")
 
         sb.Append("<CONTAINERTOPMARGINOFFSET>" & mvarContainerTopMarginOffset & "</CONTAINERTOPMARGINOFFSET>")
         sb.Append("<CONTAINERLEFTMARGINOFFSET>" & mvarContainerLeftMarginOffset & "</CONTAINERLEFTMARGINOFFSET>")
@@ -1493,6 +1495,8 @@ Friend Class CASortDetails
                 mvarCityOfDeposit = value
             Case "PROVINCEOFDEPOSIT"
                 mvarProvinceOfDeposit = value
+            Case "USEUNVERIFIEDOFFICEOFDEPOSIT"
+                mvarUseUnverifiedOfficeOfDeposit = GetAnyBoolean(node.InnerText, False)
             Case "OELNUMSTARS"
                 ' The value is read as a Short and widened into the Integer field.
                 mvarOELNumberOfStars = GetAnyShort(node.InnerText, -1)
@@ -1626,8 +1630,7 @@ Friend Class CASortDetails
                 mvarCPCCustomerNumber = value
             Case "CUSTOMTEXT"
                 mvarCustomText = value
-            ' This element is read when present, but ToXml does not write it. A customer reference
-            ' set in memory does not survive a ToXml and LoadXML round trip.
+            ' This element is written by ToXml and read back here when present.
             Case "CUSTOMERREFERENCE"
                 mvarCustomerReference = value
 
