@@ -206,15 +206,17 @@ Public Class Envset
                     cmd.ExecuteNonQuery()
                 End If
 
-                ' Deleting every row keeps Version to a single row, but it also discards
-                ' TemplateSyncDate once update 42 has added that column, since only Version is
-                ' inserted back.
-                cmd.CommandText = "DELETE * FROM Version"
-                cmd.ExecuteNonQuery()
-                ' ver is an Int16, so the concatenation gives a plain integer literal such as
-                ' "VALUES (40)".
-                cmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
-                cmd.ExecuteNonQuery()
+                ' Updating the existing row in place keeps TemplateSyncDate once update 42 has
+                ' added that column; a row is inserted only when Version has none.
+                cmd.CommandText = "UPDATE Version SET Version=?"
+                cmd.Parameters.AddWithValue("@Version", ver)
+                If cmd.ExecuteNonQuery() = 0 Then
+                    cmd.Parameters.Clear()
+                    ' ver is an Int16, so the concatenation gives a plain integer literal such as
+                    ' "VALUES (40)".
+                    cmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
+                    cmd.ExecuteNonQuery()
+                End If
 
             End Using
         Finally
@@ -1197,6 +1199,7 @@ Public Class Envset
                     db.Execute("ALTER TABLE wlseedrecords ALTER COLUMN groupid integer")
                 End If
             End If
+            SetEnvsetVersion(db, 44)
         Catch ex As Exception
         End Try
 
