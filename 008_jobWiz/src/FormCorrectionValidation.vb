@@ -103,8 +103,10 @@ Friend Class FormCorrectionValidation
 
 			chkUpdateValids.CheckState = System.Windows.Forms.CheckState.Checked
 			
+			chkMixedCaseStreetComponents.CheckState = System.Windows.Forms.CheckState.Unchecked
 			chkWesternStyle.Enabled = False
 			chkUseAccents.Enabled = False
+			chkMixedCaseStreetComponents.Enabled = False
 			chkUpdateValids.Enabled = False
 			Frame1.Enabled = False
 			Frame2.Enabled = False
@@ -554,7 +556,7 @@ Friend Class FormCorrectionValidation
         cmbShortenCityName.SelectedIndex = 0
         For Each kvp As KeyValuePair(Of String, String) In shortenCityDictionary
             If kvp.Value = FilesMenuString Then
-                cmbShortenCityName.SelectedIndex = cmbShortenCityName.Items.IndexOf(kvp.Key)
+                cmbShortenCityName.SelectedIndex = cmbShortenCityName.FindStringExact(kvp.Key)
                 Exit For
             End If
         Next
@@ -642,6 +644,7 @@ Friend Class FormCorrectionValidation
 
     Private Sub FormCorrectionValidation_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         UpdateCaptions(Me)
+        Dim cityIndex As Integer = cmbShortenCityName.SelectedIndex
         ' The list is rebuilt after UpdateCaptions with the same values in the same order as the
         ' field initializer. Index 0 to 3 must stay imported, 13, 18 and 30, because
         ' SetJobOptionsToForm selects by index.
@@ -653,6 +656,7 @@ Friend Class FormCorrectionValidation
             {Lt("Use 30 character city name"), "30"}
         }
         cmbShortenCityName.DataSource = New BindingSource(shortenCityDictionary, Nothing)
+        cmbShortenCityName.SelectedIndex = cityIndex
 
     End Sub
 End Class
