@@ -73,9 +73,9 @@ Friend Class FormDemographic
                 Kill(.FileName)
             End If
 
-            ' Only an extension of exactly ".txt" is kept. For example, "summary" becomes
+            ' Only an extension of ".txt", in any case, is kept. For example, "summary" becomes
             ' "summary.txt".
-            If Strings.Right(.FileName, 4) <> ".txt" Then
+            If Not .FileName.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
                 .FileName = .FileName & ".txt"
             End If
 
@@ -145,6 +145,7 @@ uiErrorHandler:
 
             ' The stored entries are the displayed text, and IsInReport later matches them by
             ' exact string.
+            JobFlow(JobNumber).demographicOption.demoFieldsIncluded.Clear()
             For i = 0 To lstInReport.Items.Count - 1
                 JobFlow(JobNumber).demographicOption.demoFieldsIncluded.Add(CStr(lstInReport.Items.Item(i)))
             Next i
