@@ -288,6 +288,10 @@ Friend Class FormDupesPriority
             lstFieldLengthRemoved.Items.Add("ADD2")
         End If
 
+        If Not StringInObjectListBox(lstFieldLength, "CITY") And Not StringInObjectListBox(lstFieldLengthRemoved, "CITY") Then
+            lstFieldLengthRemoved.Items.Add("CITY")
+        End If
+
         If Not StringInObjectListBox(lstFieldLength, "PROV") And Not StringInObjectListBox(lstFieldLengthRemoved, "PROV") Then
             lstFieldLengthRemoved.Items.Add("PROV")
         End If
@@ -578,7 +582,7 @@ Friend Class FormDupesPriority
         FrameFieldLength.Visible = False
 
         FrameFilesMerged.Top = bottomTop
-        FrameFilesMerged.Left = bottomTop
+        FrameFilesMerged.Left = bottomLeft
         FrameFilesMerged.Visible = False
 
         FrameLanguage.Top = bottomTop
@@ -594,7 +598,7 @@ Friend Class FormDupesPriority
     ''' <summary>
     ''' Maps a displayed file name back to a position. Blank or unmatched text gives 0. The first
     ''' job input file's name gives 1 before the merged list is searched. Otherwise the result is
-    ''' the zero-based index in ImpFile.mergedFiles.
+    ''' the one-based position in ImpFile.mergedFiles.
     ''' </summary>
     Private Function GetMergePosition(ByVal text As String) As Integer
 
@@ -606,7 +610,7 @@ Friend Class FormDupesPriority
 
         For Each file As MergedFileDetails In ImpFile.mergedFiles.getList()
             If text.Equals(StripPathName(file.FileName)) Then
-                Return index
+                Return index + 1
             End If
             index += 1
         Next
