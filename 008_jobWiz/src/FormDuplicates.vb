@@ -43,7 +43,7 @@ Friend Class FormDuplicates
 	Public Sub Setfromjob()
 		With typeAutomate.JobFlow(JobNumber).dupeOption
 			chkAdd1.Checked = .checkAddress1
-			chkAdd2.Checked = .checkAddress2
+			chkAdd2.Checked = .checkAddress2 AndAlso chkAdd2.Enabled
 			chkCity.Checked = .checkCity
 			chkProvince.Checked = .checkProv
 			chkPostalCode.Checked = .checkPC
@@ -120,6 +120,8 @@ Friend Class FormDuplicates
             Finally
                 If Not duplicateFileDialog Is Nothing Then duplicateFileDialog.Dispose()
             End Try
+        Else
+            typeAutomate.JobFlow(JobNumber).dupeOption.dupeReportFileName = ""
         End If
         If chkSaveCommonReport.CheckState = CheckState.Checked Then
             commonSaveDialog = New System.Windows.Forms.SaveFileDialog()
@@ -131,7 +133,8 @@ Friend Class FormDuplicates
                 commonSaveDialog.ShowDialog(Me)
                 typeAutomate.JobFlow(JobNumber).dupeOption.commonReportFileName = commonSaveDialog.FileName
             End Using
-
+        Else
+            typeAutomate.JobFlow(JobNumber).dupeOption.commonReportFileName = ""
         End If
         ' Read before any export form opens, so the common export choice reflects this page, not
         ' later edits.
@@ -214,8 +217,8 @@ Friend Class FormDuplicates
 			.checkCity = chkCity.Checked
 			.deleteDupes = chkDelete.Checked
 			
-			' When Export Duplicates is unchecked, exportDuplicate and both export modes keep
-			' their previous values.
+			' When Export Duplicates is unchecked, exportDuplicate is cleared and both export
+			' modes keep their previous values.
 			If chkExportDuplicates.Checked Then
 				.exportDuplicate = True
 				If optDupes.Checked Then
@@ -225,6 +228,8 @@ Friend Class FormDuplicates
 					.exportDupes = False
 					.exportDupesPlusOriginal = True
 				End If
+			Else
+				.exportDuplicate = False
 			End If
 			
 			.exportCommon = chkExportCommon.Checked
@@ -293,8 +298,8 @@ Friend Class FormDuplicates
             chkAdd2.CheckState = CheckState.Unchecked
         Else
             chkAdd2.Enabled = True
-            ' Setfromjob runs after this and overwrites the checked state from the saved job, even
-            ' when the box is disabled.
+            ' Setfromjob runs after this and overwrites the checked state from the saved job while
+            ' the box is enabled.
             chkAdd2.CheckState = CheckState.Checked
         End If
         If typeAutomate.JobFlow(JobNumber).jfi(typeAutomate.JobFlow(JobNumber).numFiles - 1).fNameColumn = "" Then
