@@ -4,6 +4,7 @@ Imports System.IO
 Partial Friend Class FormEmailValidation
 
 	Dim wizProceed As Boolean
+	Dim overwriteConfirmedPath As String = ""
 
 	Public Function DoPart() As Boolean
 
@@ -82,10 +83,10 @@ Partial Friend Class FormEmailValidation
 	Private Sub CmdProcess_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdProcess.Click
 
 		If GrabInfo() Then
-            ' A blank column leaves DoEmailValidation as it was. It is only ever turned on here,
-            ' never off.
-            If Not String.IsNullOrWhiteSpace(typeAutomate.JobFlow(JobNumber).emailOption.EmailColumnName) Then
-                typeAutomate.JobFlow(JobNumber).emailOption.DoEmailValidation = True
+            ' A blank column turns DoEmailValidation off, and a selected column turns it on.
+            typeAutomate.JobFlow(JobNumber).emailOption.DoEmailValidation = Not String.IsNullOrWhiteSpace(typeAutomate.JobFlow(JobNumber).emailOption.EmailColumnName)
+            If overwriteConfirmedPath <> "" AndAlso overwriteConfirmedPath = txtReportFile.Text AndAlso File.Exists(txtReportFile.Text) Then
+                File.Delete(txtReportFile.Text)
             End If
             wizProceed = True
             GotoNextScreenWiz("EMAIL_VALIDATION")
@@ -134,7 +135,7 @@ Partial Friend Class FormEmailValidation
             If File.Exists(txtReportFile.Text) Then
                 Dim S As String = Lt("File already exists.") & Environment.NewLine & Lt("Overwrite?")
                 ' 35 is vbYesNoCancel plus vbQuestion. No clears the path, Cancel keeps it, and
-                ' Yes falls through to delete the file.
+                ' Yes falls through to mark the file for overwrite.
                 Dim DR As DialogResult = MsgBox(S, 35, Lt("Overwrite"))
                 If DR = DialogResult.No Then
                     txtReportFile.Text = ""
@@ -142,9 +143,8 @@ Partial Friend Class FormEmailValidation
                 ElseIf DR = DialogResult.Cancel Then
                     Exit Sub
                 End If
-                ' The old report is deleted as soon as overwrite is confirmed, before anything is
-                ' processed.
-                File.Delete(txtReportFile.Text)
+                ' The old report is deleted only when Process is clicked with this same path.
+                overwriteConfirmedPath = txtReportFile.Text
             End If
         End If
 
