@@ -357,8 +357,6 @@ Friend Class FormExport
         If Dbtype.Text = "Comma Delimited" Or Dbtype.Text = "Tab Delimited" Or Dbtype.Text = "Specify Delimiter" Then
             chkSurroundQuotes.Visible = True
             chkExportColumnHeaders.Visible = True
-            ' This overrides a saved exportColumnHeader of False for delimited types.
-            chkExportColumnHeaders.CheckState = CheckState.Checked
         Else
             chkSurroundQuotes.Visible = False
             chkExportColumnHeaders.Visible = False
