@@ -113,7 +113,7 @@ Friend Class FormExtendedExport
             End If
             ofd.CheckPathExists = True
             ofd.OverwritePrompt = True
-            ofd.DefaultExt = ".zip"
+            ofd.DefaultExt = Path.GetExtension(filter.Substring(filter.LastIndexOf("|") + 1))
 
             ' Cancel leaves txtFilename unchanged.
             If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
@@ -734,32 +734,32 @@ done:
                 ' These fields go to the selected list only when a sort was run. Otherwise they
                 ' are offered as available.
                 Case "BAGBUN", "DMC", "ListOrder", "BREAKS", "OEL" ' FIELD ONLY VALID IF SORT DONE
-                    If hasSort Then
+                    If hasSort AndAlso populateSelectedFields Then
                         If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "BARCODE" ' FIELD ONLY VALID IF FIELD IS HAS SORT AND IS MACHINEABLE
                     If hasSort And
-                                isMachineable Then
+                                isMachineable AndAlso populateSelectedFields Then
                         If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "NCOA" ' FIELDS ONLY VALID IF MOVE UPDATE HAS BEEN DONE
-                    If hasNCOA Then
+                    If hasNCOA AndAlso populateSelectedFields Then
                         If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "DNM_CODES" 'ONLY VALID IF CANADIAN ADDRESSES MANAGEMENT HAS BEE DONE
-                    If hasCMA Then
+                    If hasCMA AndAlso populateSelectedFields Then
                         If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "MVUP_CODES" 'CDL
-                    If hasCDL Then
+                    If hasCDL AndAlso populateSelectedFields Then
                         If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
@@ -846,6 +846,7 @@ done:
             ' unchanged.
             If Not String.IsNullOrWhiteSpace(newSelectedTemplate) Then LoadExtExportTemplates(newSelectedTemplate)
         Catch ex As Exception
+            IAddressMessage(Nothing, MessageType.Error_Renamed, ex.Message, Lt("Save Template"), False)
 
         Finally
             Me.Cursor = Cursors.Default
@@ -864,6 +865,7 @@ done:
             Call LoadExtExportTemplates("")
 
         Catch ex As Exception
+            IAddressMessage(Nothing, MessageType.Error_Renamed, ex.Message, Lt("Delete Template"), False)
 
         Finally
             Me.Cursor = Cursors.Default
