@@ -266,7 +266,11 @@ Friend Class FormLabelOptions
 
     Private Sub CmdOK_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdOk.Click
         SetLoadedTemplate()
-        TxtLabelPath_Validating(txtLabelPath, New CancelEventArgs(False))
+        Dim pathArgs As New CancelEventArgs(False)
+        TxtLabelPath_Validating(txtLabelPath, pathArgs)
+        If pathArgs.Cancel Then
+            Exit Sub
+        End If
         ' Settings that match a saved template return that template. Any other combination is
         ' named user-specified, so the next SetActivetemplate call inserts it at the top of the
         ' list.
@@ -282,9 +286,11 @@ Friend Class FormLabelOptions
 
 
     Private Sub FormLabelOptions_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
-        loadedTemplate = New LabelTemplate
-        ClearForm()
-        LoadComboTemplates(String.Empty)
+        If loadedTemplate Is Nothing Then
+            loadedTemplate = New LabelTemplate
+            ClearForm()
+            LoadComboTemplates(String.Empty)
+        End If
     End Sub
 
 
