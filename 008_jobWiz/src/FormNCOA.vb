@@ -14,6 +14,7 @@ Friend Class FormNCOA
 		If fromNext Then GoTo DoMoveUpdate
 Reshow: 
 		fromNext = False
+		wizProceed = False
 		FormHandler()
 DoMoveUpdate: 
 		If wizProceed Then
@@ -224,6 +225,7 @@ DoMoveUpdate:
 				Next
 			End Using
 		Catch ex As Exception
+			MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
 		End Try
 	End Sub
 
@@ -319,6 +321,7 @@ DoMoveUpdate:
 		Else
 			Do While Len(workName) > 0
 				intPosition = InStr(workName, "]")
+				If intPosition = 0 Then Exit Do
 				fieldFound = Mid(workName, 1, intPosition)
 				If fieldFound = "[" & fieldname & "]" Then
 					intPosition = InStr(txtNames.Text, "[" & fieldname & "]")
