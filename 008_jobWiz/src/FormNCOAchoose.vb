@@ -84,8 +84,8 @@ backout:
 		Exit Sub
 		
 err_Renamed: 
+		Me.Visible = True
 		CmdCancel_Click(cmdCancel, New System.EventArgs())
-		Me.Close()
 		
 	End Sub
 	
