@@ -39,9 +39,15 @@ Friend Class FormNCOAexport
 
     End Sub
     Private Sub CmdNext_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdNext.Click
-        If Trim(txtFilename.Text = "") Then
+        If Trim(txtFilename.Text) = "" Then
             Dim tmpString As String = "A filename must be specified for export."
             MsgBox(Lt(tmpString), vbInformation, Me.Text)
+            Exit Sub
+        End If
+        If (DBType.Text = "Specify Delimiter" And txtDelimiter.Text = "") Then
+            Dim tmpString As String = "Please specify a delimiter."
+            MsgBox(Lt(tmpString), vbInformation, Me.Text)
+            txtDelimiter.Focus()
             Exit Sub
         End If
         GrabInfo()
