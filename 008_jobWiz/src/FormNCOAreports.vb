@@ -107,6 +107,7 @@ Friend Class FormNCOAreports
 	Public Sub SetupForm()
         With JobFlow(JobNumber).moveUpdateOption
             chkPrintTransaction.CheckState = VB.IIf((.NcoaPrintTransactionReport And 1) = 1, CheckState.Checked, CheckState.Unchecked)
+            txtTransactionFilename.Enabled = ((.NcoaPrintTransactionReport And 2) = 2)
             chkSaveTransaction.CheckState = VB.IIf((.NcoaPrintTransactionReport And 2) = 2, CheckState.Checked, CheckState.Unchecked)
             cmbPrinters.Text = .NcoaPrintPrinterName
             cmbBin.SelectedIndex = .NcoaPrintBinNumber
