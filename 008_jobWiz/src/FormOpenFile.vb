@@ -77,7 +77,7 @@ _Retry:
             Case Else
                 globalFilter = SigToInt(getFileSignature(actualFilename))
         End Select
-        Dim WasLongName As Boolean = True
+        Dim WasLongName As Boolean = False
         ' A dot in the base name is replaced with an underscore and the file copied to the work
         ' folder, e.g. "a.b.csv" becomes "a_b.csv". The job then reads the copy.
         If InStr(1, StripPathAndExtension(actualFilename), ".") > 0 Then
@@ -92,6 +92,7 @@ _Retry:
             FileCopy(actualFilename, workFileName)
             JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).InputFile = workFileName
             actualFilename = workFileName
+            WasLongName = True
         End If
         bIsTextFile = False
         Select Case globalFilter
@@ -150,7 +151,7 @@ _ErrorHandler2:
                 globalJWizCancel = False
                 Me.Close()
             Else
-                WasLongName = True
+                WasLongName = False
                 GoTo _Retry
             End If
         Else
@@ -292,7 +293,7 @@ errHand:
     ''' </summary>
     Private Sub FormOpenFile_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         UpdateCaptions(Me)
-        If JobFlow(JobNumber).numFiles > -1 Then
+        If JobFlow(JobNumber).numFiles - 1 > -1 Then
             If JobFlow(JobNumber).jfi.Count > JobFlow(JobNumber).numFiles - 1 Then
                 txtFileName.Text = JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).originalInputFile
                 If JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).originalInputFile <> "" Then
