@@ -20,7 +20,11 @@ Friend Class FormPhoneValidation
 
     Private Function GrabInfo() As Boolean
         With typeAutomate.JobFlow(JobNumber).phoneOption
-            .PhoneColumnName = cmbColumnName.Items(cmbColumnName.SelectedIndex).ToString
+            If cmbColumnName.SelectedIndex >= 0 Then
+                .PhoneColumnName = cmbColumnName.Items(cmbColumnName.SelectedIndex).ToString
+            Else
+                .PhoneColumnName = ""
+            End If
             If cmbCountry.SelectedIndex >= 0 Then
                 .CountryColumnName = cmbCountry.Items(cmbCountry.SelectedIndex).ToString
             Else
