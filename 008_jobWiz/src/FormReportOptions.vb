@@ -59,8 +59,9 @@ Friend Class FormReportOptions
         enableSort = modeSort
         ApplyMode()
 
+        canceled = True
         Me.ShowDialog(parent)
-        ' canceled starts True and only CmdOK_Click sets it False. Closing the dialog any other
+        ' canceled is True at each showing and only CmdOK_Click sets it False. Closing the dialog any other
         ' way hands the caller back its own tpl.
         If canceled Then
             Return tpl
