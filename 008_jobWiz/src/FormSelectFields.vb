@@ -32,8 +32,8 @@ Friend Class FormSelectFields
     Dim LoopedOnce As Boolean
     ''' <summary>
     ''' Set in LoadFile from the last listed table name that contained doubled single quotes, with
-    ''' each pair collapsed to one. When it is not empty, SetupFileForDisplay reopens that table
-    ''' instead of the stored tableName.
+    ''' each pair collapsed to one. The table list shows that form, and it is stored as the chosen
+    ''' table name when picked.
     ''' </summary>
     Dim quoteString As String
     Public numberOfTabs As Short
@@ -1099,7 +1099,7 @@ ssError:
         For i = 0 To JobFlow.Length - 1
             For j = 0 To JobFlow(i).jfi.Count - 1
                 If Not IO.File.Exists(JobFlow(i).jfi(j).InputFile) Then
-                    Return True
+                    Exit For
                 End If
             Next
         Next
@@ -1128,18 +1128,14 @@ ssError:
 
 
         ' Reopens using the same table rule as LoadFile: the file name for text, a sorted query
-        ' for DBF, and otherwise the collapsed-quote name when one was found.
+        ' for DBF, and otherwise the table chosen in LoadFile.
         Select Case JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).inputFileType
             Case "TXT"
                 rs = dbJobWiz.OpenTable(tableName, True, True)
             Case "DBF"
                 rs = dbJobWiz.OpenRecordSet("SELECT * FROM [" & tableName & "]" & " ORDER BY " & dbJobWiz.GetColumnNames(tableName)(0) & " ASC;")
             Case Else
-                If quoteString = "" Then
-                    rs = dbJobWiz.OpenTable(JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).tableName, True, True)
-                Else
-                    rs = dbJobWiz.OpenTable(quoteString, True, True)
-                End If
+                rs = dbJobWiz.OpenTable(JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).tableName, True, True)
         End Select
 
         ' FieldNames is overwritten from index 0, so slots past the new field count keep older
@@ -1174,6 +1170,11 @@ ssError:
                     Case "xls"
                         atDatabase = DBADO.DatabaseTypeEnum.ExcelOld
                         JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).inputFileType = "XLS"
+                    Case "lsx"
+                        If LCase(Microsoft.VisualBasic.Right(fileName, 4)) = "xlsx" Then
+                            atDatabase = DBADO.DatabaseTypeEnum.ExcelXLSX
+                            JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).inputFileType = "XLSX"
+                        End If
                     Case "cdb"
                         If LCase(Microsoft.VisualBasic.Right(fileName, 5)) = "accdb" Then
                             atDatabase = DBADO.DatabaseTypeEnum.Accdb
@@ -1418,7 +1419,7 @@ Handle_Error:
                     FieldNames(i) <> _
                     .jfi(.numFiles - 1).cityProvinceColumn And _
                     FieldNames(i) <> _
-                    .jfi(.numFiles - 1).cityProvPCFormat And _
+                    .jfi(.numFiles - 1).cityProvincePcColumn And _
                     FieldNames(i) <> _
                     .jfi(.numFiles - 1).countryColumn And _
                     FieldNames(i) <> _
@@ -1536,7 +1537,7 @@ Handle_Error:
 
         End While
 
-        If (low < upper And strArray(low) = strSearch) Then
+        If (low <= upper AndAlso strArray(low) = strSearch) Then
             BinarySearch = low
         Else
             BinarySearch = -1
@@ -1575,8 +1576,8 @@ Handle_Error:
         CheckHeadersForTrailingSpace = False
         For j As Short = 0 To rs.Fields.Count - 1
             If RTrim(rs.Fields.Item(j).Name) <> rs.Fields.Item(j).Name Then
-                CheckHeadersForTrailingSpace = False
-                Exit For
+                CheckHeadersForTrailingSpace = True
+                Exit Function
             End If
         Next
         CheckHeadersForTrailingSpace = False
@@ -1602,7 +1603,7 @@ Handle_Error:
                     MsgBox(Lt("Your header row contains duplicate field names.") & _
                             System.Environment.NewLine & Lt("In order to continue you will need to perform one of the following:") & _
                             System.Environment.NewLine & vbTab & Lt("Rename the duplicate header fields") & _
-                            System.Environment.NewLine & vbTab & Lt("Deselect the header row. This will give you default headers, and the first row will be included as a record."), 10, Lt("Warning"))
+                            System.Environment.NewLine & vbTab & Lt("Deselect the header row. This will give you default headers, and the first row will be included as a record."), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Lt("Warning"))
                     Return False
                 Else
                     If String.IsNullOrWhiteSpace(name.HeaderText) = False Then
@@ -1632,6 +1633,7 @@ Handle_Error:
 
             dataGrid.Columns.Clear()
             dataGrid.Rows.Clear()
+            currentFieldList = New List(Of String)()
 
             For i = 0 To rs.Fields.Count - 1
                 Dim column As New DataGridViewTextBoxColumn With _
