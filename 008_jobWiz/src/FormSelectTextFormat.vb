@@ -47,8 +47,8 @@ Friend Class FormSelectTextFormat
         Else
             JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).allFieldsAsText = False
         End If
-        ' Clears every layout flag so only the chosen option's flag stays set. characterSet is
-        ' changed only when UTF-8 is ticked; otherwise it keeps its earlier value.
+        ' Clears every layout flag so only the chosen option's flag stays set. characterSet
+        ' follows the UTF-8 tick, matching the code page used by the preview.
         With JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1)
             .tabDelimited = False
             .csvDelimited = False
@@ -57,6 +57,8 @@ Friend Class FormSelectTextFormat
             .textDelimiter = cmbTextDelimiter.Text
             If chkUTF8.Checked Then
                 .characterSet = "65001"
+            Else
+                .characterSet = "1252"
             End If
         End With
 
