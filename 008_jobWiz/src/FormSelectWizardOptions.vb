@@ -170,7 +170,7 @@ Public Class FormSelectWizardOptions
 
             .dupeOption.doDupe = chkDuplicates.Checked
 
-            If chkFilterMailing.Checked Then .filterOptionsList(0).doFilterMailing = True
+            If .filterOptionsList.Count > 0 Then .filterOptionsList(0).doFilterMailing = chkFilterMailing.Checked
 
             ' Enabled is checked as well as Checked, because a box can keep a loaded check while
             ' disabled for lack of subscription.
@@ -187,7 +187,7 @@ Public Class FormSelectWizardOptions
                 End If
             End If
             .geocodingOption.geoDoGeocode = chkGeocoding.Checked And chkGeocoding.Enabled And chkCorrection.Checked And chkCorrection.Enabled
-            .caSortOptions.doSortation = chkSort.Checked
+            .caSortOptions.doSortation = chkSort.Checked And chkSort.Enabled
             If chkSort.Checked And chkSort.Enabled Then
                 If chkSortIf95.CheckState = CheckState.Checked And chkSortIf95.Enabled Then
                     .caSortOptions.sortOnlyIf95Percent = True
