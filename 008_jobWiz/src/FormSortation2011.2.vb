@@ -235,10 +235,10 @@ Partial Friend Class FormSortation2011
 		Dim filter As String
 		If IsMachineable(typeAutomate.JobFlow(JobNumber).caSortOptions.sortType) Then
 			ext = ".txt"
-			filter = Lt("Machineable Mailing Plan (*.txt)|.txt")
+			filter = Lt("Machineable Mailing Plan (*.txt)|*.txt")
 		Else
 			ext = ".zip"
-			filter = Lt("Mailing Plan (*.zip)|.zip")
+			filter = Lt("Mailing Plan (*.zip)|*.zip")
 		End If
 		With dg
 			.Title = Lt("Mailing Plan")
