@@ -118,6 +118,8 @@ Friend Class FormUpperLower
             MsgBox(Lt("No fields have been selected."), MsgBoxStyle.Exclamation, "iAddress™")
         Else
             With JobFlow(JobNumber).fieldFormattingOption
+                .fieldsSelected.Clear()
+                .numFieldsSelected = 0
                 For count = 0 To DBFields.Items.Count - 1
                     If DBFields.GetSelected(count) = True Then
                         ' Items matching the address column names of the last file in jfi are
@@ -142,6 +144,16 @@ Friend Class FormUpperLower
 
                 ' Fixed upper or lower casing turns postal-code spacing off; the other two modes
                 ' turn it on only when the box is checked.
+                .allLowerCase = False
+                .allUpperCase = False
+                .capitalizeFirst = False
+                .spacePostalCodes = False
+                .addressCasingRules = False
+                .caseAcronyms = False
+                .shortenAcronyms = False
+                .lengthenAcronyms = False
+                .upperLower_FrenchCaps = False
+                .removeAccents = False
                 If AllLowerCase.Checked Then
                     .allLowerCase = True
                     .spacePostalCodes = False
@@ -279,11 +291,12 @@ Friend Class FormUpperLower
                 For count As Integer = 0 To DBFields.Items.Count - 1
                     If DBFields.Items(count).ToString() = item Then
                         ' Each SetSelected raises SelectedIndexChanged. That handler re-checks
-                        ' spaceInPostalCode, which can replace the value restored above.
+                        ' spaceInPostalCode, so the saved value is restored again after the loop.
                         DBFields.SetSelected(count, True)
                     End If
                 Next
             Next
+            spaceInPostalCode.Checked = .spacePostalCodes
         End With
     End Sub
 
