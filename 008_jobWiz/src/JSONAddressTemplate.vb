@@ -64,8 +64,8 @@ Imports System.Data.OleDb
     ''' advanced or closed either.
     ''' </summary>
     Sub New(ByRef reader As OleDbDataReader)
-        ' Reads run top to bottom. If one throws, the later ones are skipped and keep Nothing or
-        ' 0, and the caller receives no exception.
+        ' Reads run top to bottom. If one throws, the later ones are skipped and the exception is
+        ' passed on to the caller.
         Try
             TemplateID = FVI(reader, "TemplateID")
             TemplateName = FVS(reader, "TemplateName")
@@ -115,7 +115,7 @@ Imports System.Data.OleDb
             Me.WlloginID = FVI(reader, "wlloginID")
             Me.Modified = FVDate(reader, "modified")
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
