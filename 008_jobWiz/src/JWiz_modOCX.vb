@@ -205,14 +205,14 @@ EVENT_MANAGER:
                 If thisJob.moveUpdateOption.NcoaDoNcoa Or thisJob.moveUpdateOption.NcoaOnlyCMA Then StackPush(LoadStack, "NCOA")
                 If thisJob.geocodingOption.geoDoGeocode Then StackPush(LoadStack, "GEOCODE")
                 If thisJob.filterOptionsList.Count > 0 Then
-                    If thisJob.filterOptionsList(0).doFilterMailing Then StackPush(LoadStack, "FILTER")
+                    If thisJob.filterOptionsList(0).doFilterMailing Then StackPush(LoadStack, "FILTER_1")
                 End If
 
                 If thisJob.caSortOptions.doSortation Then StackPush(LoadStack, "SORT")
                 If thisJob.genderOption.genderize Then StackPush(LoadStack, "GENDERIZE")
 
                 If thisJob.emailOption.DoEmailValidation Then StackPush(LoadStack, "EMAIL_VALIDATION")
-                If thisJob.phoneOption.DoPhoneValidation Then StackPush(LoadStack, "PHONE_VALIDATIOIN")
+                If thisJob.phoneOption.DoPhoneValidation Then StackPush(LoadStack, "PHONE_VALIDATION")
 
                 If thisJob.automationExportOption.DoExport Or thisJob.automationExportOption.DoNormalExport Then StackPush(LoadStack, "EXPORTS")
                 ' SAVE_JOB is only stacked when at least one processing or export option is on.
@@ -284,7 +284,7 @@ EVENT_MANAGER:
                     GoTo UPPER_LOWER
                 Case "EMAIL_VALIDATION"
                     GoTo EMAIL_VALIDATION
-                Case "PHONE_VALIDATAION"
+                Case "PHONE_VALIDATION"
                     GoTo PHONE_VALIDATAION
                 Case "EXPORTS"
                     GoTo EXPORTS
