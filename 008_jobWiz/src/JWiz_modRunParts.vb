@@ -270,6 +270,7 @@ Module JWiz_modRunParts
         Return True
         '-------------------------------------------------------------------------------
 L0:
+        CloseDatabaseStuff()
         Return False
     End Function
 
@@ -353,13 +354,13 @@ L0:
                         If JobFlow(j).jfi(f).tabDelimited Then
                             sb.AppendLine("TAB_DELIMITED=Y")
                         ElseIf JobFlow(j).jfi(f).fixedLengthTemplate <> "" Then
-                            sb.AppendLine("FIXED_LENGTH_TEMPLATE=" & JobFlow(j).jfi(JobFlow(j).numFiles - 1).fixedLengthTemplate)
+                            sb.AppendLine("FIXED_LENGTH_TEMPLATE=" & JobFlow(j).jfi(f).fixedLengthTemplate)
                         ElseIf JobFlow(j).jfi(f).specifyDelimiter <> "" Then
-                            sb.AppendLine("SPECIFY_DELIMITED=" & JobFlow(j).jfi(JobFlow(j).numFiles - 1).specifyDelimiter)
+                            sb.AppendLine("SPECIFY_DELIMITED=" & JobFlow(j).jfi(f).specifyDelimiter)
                         Else
                             sb.AppendLine("SPECIFY_DELIMITED=,")
                         End If
-                        sb.AppendLine("TEXT_DELIMITER=" & JobFlow(j).jfi(JobFlow(j).numFiles - 1).textDelimiter)
+                        sb.AppendLine("TEXT_DELIMITER=" & JobFlow(j).jfi(f).textDelimiter)
                     End If
                     sb.AppendLine("ALL_FIELDS_AS_TEXT=" & BooleanToYesNo(JobFlow(j).jfi(f).allFieldsAsText))
                     sb.AppendLine()
@@ -711,8 +712,8 @@ L0:
 
                 sb.AppendLine()
                 sb.AppendLine("#Customer Options")
-                sb.AppendLine(JobFlow(JobNumber).company.WriteConfigFileString(False))
-                sb.AppendLine(JobFlow(JobNumber).mailOnBeHalf.WriteConfigFileString(True))
+                sb.AppendLine(JobFlow(j).company.WriteConfigFileString(False))
+                sb.AppendLine(JobFlow(j).mailOnBeHalf.WriteConfigFileString(True))
                 sb.AppendLine()
                 sb.AppendLine()
 
