@@ -269,11 +269,12 @@ Public Class MergedFiles
     Sub Remove(ByVal inMergFileID As Integer)
         For Each item In list
             If item.MergeId = inMergFileID Then
-                ' Exit For is needed right after this. Going on with the For Each after
-                ' List.Remove throws InvalidOperationException. The entry is deleted, not just
-                ' marked, so the positions of later entries shift down.
-                list.Remove(item)
-                activeCount -= 1
+                ' Exit For stops the search once the entry is found. The entry is marked, not
+                ' deleted, so the positions of later entries stay the same.
+                If Not item.Removed Then
+                    item.remove()
+                    activeCount -= 1
+                End If
                 Exit For
             End If
         Next
@@ -284,6 +285,7 @@ Public Class MergedFiles
     ''' </summary>
     ''' <remarks>Throws an exception if no file to remove (list empty)</remarks>
     Public Sub removeLast()
+        If Not list.Last().Removed Then activeCount -= 1
         list.Last().remove() ' Will raise an exception if List empty or if Last is nothing
     End Sub
 
@@ -335,6 +337,7 @@ Public Class MergedFiles
     Friend Sub clear()
         list.Clear()
         lastMergeID = 0
+        activeCount = 0
     End Sub
 
     ''' <summary>
