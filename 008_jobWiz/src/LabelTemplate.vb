@@ -248,7 +248,7 @@ Public Class LabelTemplate
 
     ''' <summary>
     ''' Writes the backing fields directly, so the read-only IsSavedTemplate can be copied too.
-    ''' LabelTrayName is not copied.
+    ''' LabelTrayName is copied too.
     ''' </summary>
     Public Sub CopyFrom(ByRef tpl As LabelTemplate)
         With Me
@@ -270,6 +270,7 @@ Public Class LabelTemplate
             ._LabelPath = AddDirSep(tpl.LabelPath)
             ._LabelPrinter = tpl.LabelPrinter
             ._LabelTray = tpl.LabelTray
+            ._LabelTrayName = tpl.LabelTrayName
             ._Name = tpl.Name
             ._IsSavedTemplate = tpl.IsSavedTemplate
         End With
