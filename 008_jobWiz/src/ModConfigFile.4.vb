@@ -50,7 +50,7 @@ Partial Module ModConfigFile
 
         If String.IsNullOrWhiteSpace(totalError) = False Then
             ' The header shows the job number one-based, so index 0 reads as "Job 1".
-            message = Environment.NewLine & Environment.NewLine & Lt("Invalid Sort Options In Job") & " " & CStr(index + 1) & " : " & ImpFile.WorkName & Environment.NewLine & "----------------------" & Environment.NewLine & totalError
+            message &= Environment.NewLine & Environment.NewLine & Lt("Invalid Sort Options In Job") & " " & CStr(index + 1) & " : " & ImpFile.WorkName & Environment.NewLine & "----------------------" & Environment.NewLine & totalError
 
 
             flag = False
@@ -62,7 +62,7 @@ Partial Module ModConfigFile
 
             If Len(totalError) > 0 Then
                 flag = False
-                message = Environment.NewLine & Environment.NewLine & Lt("Invalid Sort Options in Job") & " " & CStr(index + 1) & " : " & ImpFile.WorkName & Environment.NewLine & "----------------------" & Environment.NewLine & totalError & Environment.NewLine
+                message &= Environment.NewLine & Environment.NewLine & Lt("Invalid Sort Options in Job") & " " & CStr(index + 1) & " : " & ImpFile.WorkName & Environment.NewLine & "----------------------" & Environment.NewLine & totalError & Environment.NewLine
             End If
         End If
         With JobFlow(index).automationExportOption
