@@ -38,7 +38,7 @@ Partial Module ModConfigFile
             End If
 
             'sort type
-            If InStr(",PERSONALIZED_SPECIAL_HANDLING,PUBLICATION_SPECIAL_HANDLING,PUBLICATION_DFP,PERSONALIZED_MACHINEABLE,PUBMAIL_MACHINEABLE,LETTERMAIL_MACHINEABLE,,PCT_SPECIAL_HANDLING,PCT_MACHINEABLE," _
+            If InStr(",PERSONALIZED_SPECIAL_HANDLING,PUBLICATION_SPECIAL_HANDLING,PUBLICATION_DFP,PERSONALIZED_MACHINEABLE,PUBMAIL_MACHINEABLE,LETTERMAIL_MACHINEABLE,PCT_SPECIAL_HANDLING,PCT_MACHINEABLE," _
                     , "," & sortOpts.sortType & "," _
                     , CompareMethod.Binary) = 0 Then
                 ' Retired and unknown values reach this point only when they are not in the list
