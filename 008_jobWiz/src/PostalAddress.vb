@@ -237,9 +237,9 @@ Public Class PostalAddress
             End If
             addSaveRS.Fields("Country").Value = Country
             addSaveRS.Fields("lang").Value = Lang
-            ' Counted before UpdateBatch runs.
-            updatedRecords += 1
+            ' Counted after UpdateBatch succeeds.
             addSaveRs.UpdateBatch(AffectEnum.adAffectAll)
+            updatedRecords += 1
         Catch ex as Exception
             D.FileLog(D.LOG_FILE_CORRECTION,Le("Add of iAddressid=") & Id & le(" failed.") & ex.Message)
         End Try
@@ -348,8 +348,17 @@ Public Class PostalAddress
         ' Blank input leaves every property except DoesntFit at Nothing.
         If String.IsNullOrWhiteSpace(correctionReturnValue) Then Return
         fromCorrection = correctionReturnValue.Split("+")
-        ' The length checks run before the count check below, so a string with fewer than seven
-        ' parts throws from this constructor.
+        ' Any part count other than 28 marks the record "F" and keeps the raw string as
+        ' CorrectText. If the first part is not a number, Id stays 0.
+        If fromCorrection.Length <> 28 Then
+            Long.TryParse(fromCorrection(0), Id)
+            Valid = "F"
+            Correct = "00F"
+            CorrectText = correctionReturnValue
+            Return
+        End If
+        ' The count check runs before the length checks, so a string with fewer than seven
+        ' parts is marked "F" instead of reaching them.
         If fromCorrection(2).Length > add1len OrElse fromCorrection(3).Length> add2len Then
             blank= "10F"
             allBlank="Complete Street Info"
@@ -370,19 +379,11 @@ Public Class PostalAddress
             
         If fromCorrection(6).Length > pclen Then
             blank += "64F"
-            CorrectText += " Postal Code"
+            allBlank += " Postal Code"
+            DoesntFit = True
         End If
         
         
-        ' Any part count other than 28 marks the record "F" and keeps the raw string as
-        ' CorrectText. If the first part is not a number, Id stays 0.
-        If fromCorrection.Length <> 28 Then
-            Long.TryParse(fromCorrection(0), Id)
-            Valid = "F"
-            Correct = "00F"
-            CorrectText = correctionReturnValue
-            Return
-        End If
         AddressType = ""
         ' When a part is too long, nothing is truncated and the address parts stay Nothing.
         ' Correct holds the joined codes. For example, a long street and city give "10F60F" with
