@@ -9,7 +9,7 @@ Public Class Properties
     End Sub
 
     Private Sub Add(ByVal key As String, ByVal value As String)
-        m_Properties.Add(key, value)
+        m_Properties(key) = value
     End Sub
 
     Public Sub load(ByRef sr As StreamReader)
@@ -24,7 +24,7 @@ Public Class Properties
             If line = Nothing OrElse line.Length = 0 Then
             ElseIf line.StartsWith("#") Then
             Else
-                fields = line.Split(New Char() {"="c})
+                fields = line.Split(New Char() {"="c}, 2)
                 If fields.Length = 2 Then
                     config = fields(0)
                     value = fields(1)
