@@ -59,7 +59,7 @@ Friend Class FormGeoCode
                     .geoPCCompareList = ""
                     ' lstHold holds the bare codes in the same order as the rows of lstPCs, so the
                     ' loop bound can come from either list.
-                    If lstHold.Items.Count = 0 Then
+                    If lstHold.Items.Count = 0 Or chkDistance.Checked = False Then
                         .geoPCCompareList = ""
                     Else
                         For index As Integer = 0 To lstPCs.Items.Count - 1
@@ -228,7 +228,12 @@ Friend Class FormGeoCode
 
 
     Private Sub CmdProcess_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdProcess.Click
-        GrabInfo()
+        Try
+            GrabInfo()
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Information, Lt("Geocoding Error"))
+            Exit Sub
+        End Try
         ' Case-insensitive caption compare. "Process" finishes from page 0, "Next >" moves to the
         ' filter page.
         If position = 0 And UCase(cmdProcess.Text) <> UCase(Lt("PROCESS")) Then
