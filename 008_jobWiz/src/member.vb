@@ -26,7 +26,7 @@ Option Explicit On
         If (Not Input_From_Xml(inputOptions, tempInputOptions)) Then
             Dim hFile As Short = FreeFile()
             FileOpen(hFile, GetWorkPath("xxx.out"), OpenMode.Output)
-            PrintLine(1, inputOptions)
+            PrintLine(hFile, inputOptions)
             FileClose(hFile)
             MsgBox(Lt("Failed to load input options."), MsgBoxStyle.Critical, Lt("iAddress Job Wizard"))
             Return ""
