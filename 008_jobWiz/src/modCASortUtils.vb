@@ -381,8 +381,8 @@ Module modCASortUtils
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetCAPrice(mailType As String, mailDate As DateTime, mailSize As String, pieceWeight As Decimal, sortLevel As String, ByRef db As DBOLE) As Decimal
-        ' Both locals start at zero, so an unmatched or failed lookup gives a price of 0, and a
-        ' piece with no surcharge gives just the base price.
+        ' Both locals start at zero, so an unmatched lookup gives a price of 0, and a
+        ' piece with no surcharge gives just the base price. A failed lookup raises an exception.
         Dim basePrice As Decimal
         Dim weightChargePrice As Decimal
         GetCAPriceBrokenDown(mailType, mailDate, mailSize, pieceWeight, sortLevel, db, basePrice, weightChargePrice)
@@ -405,7 +405,7 @@ Module modCASortUtils
     Public Sub GetCAPriceBrokenDown(mailType As String, maildate As DateTime, mailSize As String, pieceWeight As Decimal, sortLevel As String, ByRef db As DBOLE,
                                     ByRef basePrice As Decimal, ByRef weightChargePrice As Decimal)
         ' weightChargePrice is only assigned when a surcharge applies. Neither output is assigned
-        ' when no row matches or the query throws, so both keep the values passed in.
+        ' when no row matches, so both keep the values passed in. A failed query is logged and rethrown.
         Dim thresholdG As Integer
         ' The format yyyy,MM,dd yields the three DateSerial arguments in year, month, day order.
         ' The price row's ValidFrom and ValidTo are both inclusive around this date.
@@ -455,6 +455,8 @@ Module modCASortUtils
                 End If
             End Using
         Catch ex As Exception
+            D.FileLog(D.LOG_FILE_GENERIC, "price query failed: " + ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -708,7 +710,7 @@ Module modCASortUtils
         ' Machineable takes priority and ignores mailingPlanID. Its name comes from the current
         ' time only.
         If Machineable Then
-            Return "EST_" & Now.ToString("yyMMddhhmmss") & "_mech"
+            Return "EST_" & Now.ToString("yyMMddHHmmss") & "_mech"
         ElseIf mailingPlanID <> "" Then
             Return "EST_" & C.MAILING_PLAN_ID_ALPHA_VENDOR_NUMBER & mailingPlanID
 
