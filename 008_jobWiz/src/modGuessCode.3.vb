@@ -32,6 +32,7 @@ Partial Module modGuessCode
                 Return True
                 ' Newfoundland and Labrador
             Case Le("NEWFOUNDLAND"), Le("TERRE NEUVE"), Le("TERRE-NEUVE"), _
+                Le("NEWFOUNDLAND AND LABRADOR"), Le("TERRE-NEUVE-ET-LABRADOR"), Le("TERRE NEUVE ET LABRADOR"), _
                 Le("TERRENEUVE"), "NF", "NFL", "NL", "TN"
                 Return True
                 ' Nova Scotia
