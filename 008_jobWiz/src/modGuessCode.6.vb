@@ -158,9 +158,9 @@ Partial Module modGuessCode
                         End If
                     End If
 
-                    rstemp.MoveFirst()
-                    For skipdex = 0 To record_skip
+                    For skipdex = 1 To record_skip
                         rstemp.MoveNext()
+                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                 Next
 
@@ -198,9 +198,9 @@ Partial Module modGuessCode
                                 End If
                             End If
                         End If
-                        rstemp.MoveFirst()
-                        For skipdex = 0 To record_skip
+                        For skipdex = 1 To record_skip
                             rstemp.MoveNext()
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
                     Next
 
@@ -221,6 +221,9 @@ Partial Module modGuessCode
 
             ' Look at State only an guess.
             If state = prov And state > -1 Then
+                'reset counts
+                uscount = 0
+                cacount = 0
                 rstemp.MoveFirst()
                 For x = 1 To total_records
                     Dim stateCode As String = FVSADODB(rstemp.Fields(state)).Trim
@@ -231,9 +234,9 @@ Partial Module modGuessCode
                         cacount += 1
                     End If
 
-                    rstemp.MoveFirst()
-                    For skipdex = 0 To record_skip
+                    For skipdex = 1 To record_skip
                         rstemp.MoveNext()
+                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                 Next
 
@@ -268,9 +271,9 @@ Partial Module modGuessCode
                             cacount += 1
                         End If
 
-                        rstemp.MoveFirst()
-                        For skipdex = 0 To record_skip
+                        For skipdex = 1 To record_skip
                             rstemp.MoveNext()
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
                     Next
 
