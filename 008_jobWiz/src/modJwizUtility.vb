@@ -336,6 +336,7 @@ Module modJwizUtility
             truncated = True
         Loop
         If truncated Then shortPath &= "..."
+        labelGraphics.Dispose()
         Return shortPath
     End Function
 
@@ -454,14 +455,15 @@ Module modJwizUtility
 
         Dim jobPointer As JobFlowClass = Nothing
 
-        For Each job As JobFlowClass In JobFlow
+        For index As Short = 0 To 32
+            Dim job As JobFlowClass = JobFlow(index)
             ' The registry and settings reads in LoadSortOptions run once, for the first job in
             ' JobFlow.
             If jobPointer Is Nothing Then
                 LoadSortOptions(job, envDB)
                 jobPointer = job
             Else
-                job = CType(jobPointer.Clone, JobFlowClass)
+                JobFlow(index) = CType(jobPointer.Clone, JobFlowClass)
             End If
         Next
     End Sub
