@@ -38,7 +38,7 @@ Module modMailSpecifications
     ''' </summary>
     Public Function IsValidWeight(ByRef weight As Double, ByRef sortType As Short, ByRef mailSize As String) As String
         IsValidWeight = ""
-        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and (mailsize='" & Replace(mailSize, "'", "''") & "' or mailsize='ALL') and " & weight & " >= weightmin And " & weight & " <= weightmax "
+        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and (mailsize='" & Replace(mailSize, "'", "''") & "' or mailsize='ALL') and " & modStandardUtils.DecToSql(weight) & " >= weightmin And " & modStandardUtils.DecToSql(weight) & " <= weightmax "
         Try
             Dim sdb As String = modResources.GetResourceFile(My.Resources.SizeSpecs, "mdb")
 
@@ -66,7 +66,7 @@ Module modMailSpecifications
     ''' </summary>
     Public Function IsValidLength(ByRef Length As Double, ByRef sortType As Short, ByRef mailSize As String) As String
         IsValidLength = ""
-        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and mailsize='" & Replace(mailSize, "'", "''") & "' and " & Length & " >= LengthMin And " & Length & " <= LengthMax "
+        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and mailsize='" & Replace(mailSize, "'", "''") & "' and " & modStandardUtils.DecToSql(Length) & " >= LengthMin And " & modStandardUtils.DecToSql(Length) & " <= LengthMax "
         Try
             Dim sdb As String = modResources.GetResourceFile(My.Resources.SizeSpecs, "mdb")
 
@@ -92,7 +92,7 @@ Module modMailSpecifications
     ''' </summary>
     Public Function IsValidWidth(ByRef width As Double, ByRef sortType As Short, ByRef mailSize As String) As String
         IsValidWidth = ""
-        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and (mailsize='" & Replace(mailSize, "'", "''") & "' or mailsize='ALL') and " & width & " >= widthmin And " & width & " <= widthmax "
+        Dim ssql As String = "SELECT SortType FROM CDNSizeSpecs WHERE SortTypeCode='" & sortType & "' and (mailsize='" & Replace(mailSize, "'", "''") & "' or mailsize='ALL') and " & modStandardUtils.DecToSql(width) & " >= widthmin And " & modStandardUtils.DecToSql(width) & " <= widthmax "
         Try
             Dim sdb As String = modResources.GetResourceFile(My.Resources.SizeSpecs, "mdb")
 
