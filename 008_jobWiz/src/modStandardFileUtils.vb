@@ -16,8 +16,7 @@ Module modStandardFileUtils
 
     Public Function ReadBytesFromTextFile(filename As String, bytesToLoad As Int32, CharacterSet As String) As String
 
-        ' If the file is shorter than bytesToLoad, the unread tail stays zero and is decoded along
-        ' with the rest.
+        ' If the file is shorter than bytesToLoad, only the bytes actually read are decoded.
         Dim tempArray(0 To bytesToLoad - 1) As Byte
         Dim Encoder As System.Text.Encoding
         Dim retString As String = ""
@@ -42,7 +41,8 @@ Module modStandardFileUtils
 
         'Load bytes from text file
         Using testStream As New FileStream(filename, FileMode.Open, FileAccess.Read, FileShare.None)
-            testStream.Read(tempArray, 0, tempArray.Length)
+            Dim bytesRead As Integer = testStream.Read(tempArray, 0, tempArray.Length)
+            ReDim Preserve tempArray(bytesRead - 1)
             ' Only a mark belonging to Encoder is stripped, so a UTF-8 mark is kept and decoded
             ' when reading as 1252 or 437.
             tempArray = RemoveByteOrderMark(tempArray, Encoder)
@@ -81,7 +81,7 @@ Module modStandardFileUtils
 
         'Load bytes from text file
         Using copyOrigStream As New FileStream(originalFilename, FileMode.Open, FileAccess.Read, FileShare.None)
-            Using copyNewStream As New FileStream(newFilename, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Using copyNewStream As New FileStream(newFilename, FileMode.Create, FileAccess.ReadWrite, FileShare.None)
 
                 ' Example: a 2500-byte file gives Ceiling(2.5) = 3 chunks of 1000, 1000 and 500
                 ' bytes; an empty file gives 0 chunks and an empty output.
@@ -306,6 +306,20 @@ Module modStandardFileUtils
             If byteLine(0) = 43 AndAlso byteLine(1) = 47 AndAlso byteLine(2) = 118 Then
                 If encoding Is Nothing OrElse encoding Is Text.Encoding.UTF7 Then
                     Return ClipByteArrayStart(byteLine, 3)
+                End If
+            End If
+        End If
+
+        ' Check 2 byte marks
+        If byteLine.Length > 2 Then
+            If byteLine(0) = 254 AndAlso byteLine(1) = 255 Then
+                If encoding Is Nothing OrElse encoding Is Text.Encoding.BigEndianUnicode Then
+                    Return ClipByteArrayStart(byteLine, 2)
+                End If
+            End If
+            If byteLine(0) = 255 AndAlso byteLine(1) = 254 Then
+                If encoding Is Nothing OrElse encoding Is Text.Encoding.Unicode Then
+                    Return ClipByteArrayStart(byteLine, 2)
                 End If
             End If
         End If
