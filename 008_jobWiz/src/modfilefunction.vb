@@ -35,6 +35,9 @@ Module modfilefunction
     Private Declare Function FileTimeToSystemTime Lib "kernel32.dll" (ByRef lpFileTime As FILETIME, ByRef lpSystemTime As SYSTEMTIME) As Integer
     Private Declare Function SystemTimeToVariantTime Lib "oleaut32.dll" (ByRef lpSystemTime As SYSTEMTIME, ByRef pvTime As Date) As Integer
 
+    ' Character code of the break that ended the last line returned by GetLine, or 0.
+    Private lastBreak As Integer = 0
+
     ''' <summary>
     ''' fi must be a file number already opened for reading by the caller. At EOF this returns
     ''' whatever text was read, or "".
@@ -50,12 +53,21 @@ Module modfilefunction
             ' Either CR or LF ends a line; only the break that ends the text is consumed, so the
             ' LF of a CRLF pair is left for the next call.
             If Asc(temp) = 10 Or Asc(temp) = 13 Then
-                If Len(ans) > 0 Then Exit Do
-                ' blanks absorbs that leftover LF; a second break before any text means an empty
-                ' line. E.g. "abc" CRLF CRLF "d" gives "abc", then "", then "d".
-                If blanks Then Exit Do
-                blanks = True
+                If Len(ans) > 0 Then
+                    lastBreak = Asc(temp)
+                    Exit Do
+                End If
+                ' blanks absorbs that leftover LF when a CR ended the previous line; any other break
+                ' before text means an empty line. E.g. "abc" CRLF CRLF "d" gives "abc", then "", then "d".
+                If Asc(temp) = 10 And lastBreak = 13 And Not blanks Then
+                    blanks = True
+                    lastBreak = 0
+                Else
+                    lastBreak = Asc(temp)
+                    Exit Do
+                End If
             Else
+                lastBreak = 0
                 ans = ans & temp
             End If
         Loop
@@ -111,6 +123,7 @@ Module modfilefunction
         Loop
 
         'finish up (correct for length 0 and -1)
+        If start = 0 Then fin = 0
         If start = 0 Then start = 1
         If fin = -1 Then fin = 0
         Return Mid(temp, start, fin)
