@@ -284,9 +284,9 @@ errHandler:
             prevPath = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\UserPath", "testing_path", "", True)
             If prevPath = "" Then
                 prevPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.UserProfile)
-                ' Lets write the default value to the registry for future runs.
+                ' Lets write the default value to the job for future runs.
                 If prevPath <> "" Then
-                    SaveUserOutputPath(prevPath)
+                    SaveUserTestingPath(prevPath)
                 End If
             End If
         End If
@@ -509,8 +509,8 @@ errHandler:
         If Not System.IO.File.Exists(oldFile) Then Return String.Empty
         ' A blank newFileExt means the extension is taken from newFilename.
         If String.IsNullOrWhiteSpace(newFileExt) Then
-            newFileExt = StripExtension(newFilename)
-            newFilename = StripButExtension(newFilename)
+            newFileExt = StripButExtension(newFilename)
+            newFilename = StripExtension(newFilename)
         End If
 
         Dim newFile As String
