@@ -606,6 +606,7 @@ Public Class DropShip
         Dim lz As String = String.Empty
 
         For Each dr As DataRow In r
+            If String.IsNullOrWhiteSpace(FVS(dr, "label_zip")) Then Continue For
             If String.IsNullOrWhiteSpace(lz) Then lz = FVS(dr, "label_zip")
             If lz <> FVS(dr, "label_zip") Then Return String.Empty
         Next
@@ -699,9 +700,9 @@ Public Class DropShip
                         ' Each prefix count is added to the facility its label ZIP maps to. Two
                         ' prefixes with 30 and 25 records under the same label ZIP total 55 and
                         ' pass the threshold.
-                        If asf IsNot Nothing Then CountString(FindLabelListZipMapping(asfTable, pc3), mapOfZipsASF, cnt)
-                        If adc IsNot Nothing Then CountString(FindLabelListZipMapping(adcTable, pc3), mapOfZipsADC, cnt)
-                        If scf IsNot Nothing Then CountString(FindLabelListZipMapping(scfTable, pc3), mapOfZipsSCF, cnt)
+                        If asfTable IsNot Nothing Then CountString(FindLabelListZipMapping(asfTable, pc3), mapOfZipsASF, cnt)
+                        If adcTable IsNot Nothing Then CountString(FindLabelListZipMapping(adcTable, pc3), mapOfZipsADC, cnt)
+                        If scfTable IsNot Nothing Then CountString(FindLabelListZipMapping(scfTable, pc3), mapOfZipsSCF, cnt)
                     End While
                 End Using
             End Using
