@@ -39,8 +39,9 @@ Friend Class FormComplete
             wizFileName = GetWorkPath("JobWizard.cfg")
         End If
         WriteConfigFile()
-        ' WriteConfigFile reports its own errors and does not rethrow, so the run flag is set even
-        ' when the write failed.
+        ' WriteConfigFile reports its own errors and does not rethrow, so the result is checked
+        ' before the run flag is set.
+        If Not configWritten Then Exit Sub
         shouldRunAutomation = True
 
         MoveNextForm()
@@ -51,12 +52,16 @@ Friend Class FormComplete
 	'* This procedure takes all the settings from the the wizard and puts them
 	'* into a config file, so that the job can be run later from the saved file.
 	'*******************************************************************************
+    Private configWritten As Boolean
+
     Private Sub WriteConfigFile()
+        configWritten = False
         Try
             Dim configFile As String = wizFileName
             File.WriteAllText(configFile, GetAutomationInformation(False))
+            configWritten = True
         Catch ex As Exception
-            ' Errors are shown here and swallowed, so callers carry on to the next form.
+            ' Errors are shown here and swallowed; callers check configWritten before moving on.
             GenericException(ex, Le("IADD:2020"), Lt("Failed to summarize settings"))
         End Try
     End Sub
@@ -81,6 +86,7 @@ Friend Class FormComplete
             End Using
 
             WriteConfigFile()
+            If Not configWritten Then Exit Sub
 			shouldRunAutomation = (MsgBox(Lt("Would you like to run your job now?"), MsgBoxStyle.YesNo, Lt("Job Wizard")) = MsgBoxResult.Yes)
             MoveNextForm()
             Me.Close()
