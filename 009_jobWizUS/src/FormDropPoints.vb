@@ -50,7 +50,7 @@ Friend Class FormDropPoints
 				' The grid ZIP area matches the leading digits of the incoming value, so area
 				' "123" matches "12345". Entries with no matching row are still listed, with
 				' "Destination" in place of a facility name.
-				If row.Cells(0).Value.ToString = dpkey And row.Cells(2).Value.ToString = dpValue.Substring(0, row.Cells(2).Value.ToString.Length) Then
+				If row.Cells(0).Value.ToString = dpkey AndAlso dpValue.StartsWith(row.Cells(2).Value.ToString, StringComparison.Ordinal) Then
 					lstDropPoints.Items.Add("(" & row.Cells(0).Value.ToString & ") " & row.Cells(1).Value.ToString & " " & dpValue)
 					match = True
 					Exit For
