@@ -102,9 +102,10 @@ Friend Class FormDuplicates
             .checkAddress2 = Me.chkAdd2.Checked
             .checkCity = Me.chkCity.Checked
             .deleteDupes = Me.chkDelete.Checked
-            ' When unchecked, the duplicate export flags keep whatever values they already held.
+            ' When unchecked, the duplicate export is turned off and its option flags keep whatever
+            ' values they already held.
+            .exportDuplicate = Me.chkExportDuplicates.Checked
             If Me.chkExportDuplicates.Checked Then
-                .exportDuplicate = True
                 .exportDupes = optDupes.Checked
                 .exportDupesPlusOriginal = optDupesAndOriginal.Checked
             End If
