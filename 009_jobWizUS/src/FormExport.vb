@@ -126,7 +126,7 @@ Friend Class FormExport
     End Sub
 
     Private Sub CmdBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBrowse.Click
-        Dim dlg As New SaveFileDialog
+        Using dlg As New SaveFileDialog
         If ((Dbtype.Text = "DBase III") Or (Dbtype.Text = "DBase V") Or (Dbtype.Text = "DBase IV")) Then
             dlg.Filter = "dBase/Foxpro (*.dbf)|*.dbf"
         ElseIf Dbtype.Text = "Excel 4.0" Or Dbtype.Text = "Excel 97" Or Dbtype.Text = "Excel 5.0" Then
@@ -147,6 +147,7 @@ Friend Class FormExport
         If Not (Windows.Forms.DialogResult.Cancel = dlg.ShowDialog(Me)) Then
             txtFilename.Text = dlg.FileName
         End If
+        End Using
         If Not txtFilename.Text = "" Then
             cmdNext.Enabled = True
         End If
