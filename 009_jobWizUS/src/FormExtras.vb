@@ -25,7 +25,6 @@ Friend Class FormExtras
 		chkExport.Checked = False
 		chkPrintAllLAbels.Checked = False
 		chkPrintReports.Checked = False
-		SetFalse()
 	End Sub
 
 
