@@ -172,7 +172,9 @@ Friend Class FormFilterMailing
 	
 	Private Sub LstFilterStates_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstFilterStates.DoubleClick
 		
-		lstFilterStates.Items.RemoveAt(lstFilterStates.SelectedIndex)
+		If lstFilterStates.SelectedIndex <> -1 Then
+			lstFilterStates.Items.RemoveAt(lstFilterStates.SelectedIndex)
+		End If
 		
 	End Sub
 	
@@ -290,7 +292,7 @@ Friend Class FormFilterMailing
 			ExpertCheck = False
 		End If
 		
-		If ExpertCheck Then
+		If ExpertCheck And txtExpertValue.Text <> "" Then
 			'make sure there are quotations for strings
 			If Microsoft.VisualBasic.Left(txtExpertValue.Text, 1) <> "'" Then
 				txtExpertValue.Text = "'" & txtExpertValue.Text
@@ -413,6 +415,7 @@ Friend Class FormFilterMailing
 		
 		With JobFlow(JobNumber).filterOptionsList(filterIndex)
 			
+			.stateFields = String.Empty
 			loopSize = lstFilterStates.Items.Count - 1
 			For i As Integer = 0 To loopSize
 				' Each state is quoted and followed by a comma; the trim below removes the last
