@@ -6,7 +6,7 @@ Friend Class FormGetFixedLength
 
     Function GetFixedLength(ByRef filename As String) As String
 
-        rtbPreview.LoadFile(filename)
+        rtbPreview.LoadFile(filename, System.Windows.Forms.RichTextBoxStreamType.PlainText)
         ' The preview keeps only the first 1000 characters.
         rtbPreview.Text = Mid(rtbPreview.Text, 1, 1000)
         Me.ShowDialog()
