@@ -194,6 +194,7 @@ Friend Class FormMakeIntegrationConfig
 
 			End Using
 
+			Answer = DialogResult.Yes
 			If File.Exists(ConfigPath) Then
 				Answer = MessageBox.Show(Me, Lt("File already exists, overwrite?"), "iAddress™", MessageBoxButtons.YesNoCancel)
 				If Answer = DialogResult.Cancel Then
