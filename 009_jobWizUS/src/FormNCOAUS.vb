@@ -99,6 +99,7 @@ Friend Class FormNCOAUS
                 Dim ifo As InputFileOptions
                 For fNum As Integer = 0 To JobFlow(JobNumber).numFiles - 1
                     ifo = JobFlow(JobNumber).jfi(fNum)
+                    If colCurrent.Table Is Nothing Then Exit For
 
                     If Not String.IsNullOrWhiteSpace(ifo.fNameColumn) Then
                         ' Input columns mapped as name fields are renamed to fixed names (FNAM,
@@ -210,6 +211,7 @@ Friend Class FormNCOAUS
         ' The settings file is opened read-only and closed once the list is built.
         Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
             cmbPafID.Items.Clear()
+            cmbPafID.Enabled = False
             ' The list is enabled only when the customer has at least one PAF ID. The first one is
             ' preselected.
             For Each paf In cust.GetUSPSPAFIDList(db)
@@ -469,7 +471,7 @@ Friend Class FormNCOAUS
         ElseIf position = 3 Then
 
             If chkExportNCOA.Checked Then
-                If Trim(txtFilename.Text = "") Then
+                If Trim(txtFilename.Text) = "" Then
                     Return Lt("A filename must be specified for export.")
                 End If
             End If
