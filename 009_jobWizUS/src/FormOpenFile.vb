@@ -153,6 +153,8 @@ Friend Class FormOpenFile
             AddNextForm(f)
 
 
+        Else
+            typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).InputFile = filename
         End If
 
     End Sub
