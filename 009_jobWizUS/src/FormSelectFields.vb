@@ -70,7 +70,7 @@ Friend Class FormSelectFields
 		' previous form.
 		If screenNum < 1 And Not AskForHeader Or screenNum < 0 And AskForHeader Then
 			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).add1Column = String.Empty
-			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).add1Column = String.Empty
+			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).add2Column = String.Empty
 			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).cityColumn = String.Empty
 			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).stateColumn = String.Empty
 			jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).zipCodeColumn = String.Empty
@@ -449,13 +449,13 @@ Friend Class FormSelectFields
 						lblName2.Text = Lt("Firm Name (optional)")
 					Else
 						With jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1)
-							If .US_AddressUrbanizationColumn = "" And addcol >= 0 And addcol < cmbField1.Items.Count Then
-								.US_AddressUrbanizationColumn = cmbField1.Items(addcol + 1).ToString      'recommend field on Combo Box
+							If .add1Column = "" And addcol >= 0 And addcol < cmbField1.Items.Count Then
+								.add1Column = cmbField1.Items(addcol + 1).ToString      'recommend field on Combo Box
 							End If
 							If .add2Column = "" And add2col >= 0 And add2col < cmbField2.Items.Count Then
 								.add2Column = cmbField2.Items(add2col + 1).ToString      'recommend field on Combo Box
 							End If
-							cmbField1.Text = .US_AddressUrbanizationColumn
+							cmbField1.Text = .add1Column
 							cmbField2.Text = .add2Column
 							cmbField3.Text = .US_FirmName
 						End With
@@ -603,6 +603,7 @@ Friend Class FormSelectFields
 						cmbField1.Text = .US_ZipPlus4
 						cmbField2.Text = .US_DeliveryPoint
 						cmbField3.Text = .US_CarrierRoute
+						cmbName2.Text = .US_FirmCount
 					End With
 
 					lblField1.Visible = True
@@ -662,21 +663,30 @@ Friend Class FormSelectFields
 		Dim maxWidth As Integer = 0
 
 		If Not String.IsNullOrWhiteSpace(optCityProvPC0.Text) AndAlso optCityProvPC0.Visible Then
-			Dim stringSize As Single = optCityProvPC0.CreateGraphics().MeasureString(optCityProvPC0.Text, optCityProvPC0.Font).Width
+			Dim stringSize As Single
+			Using g As System.Drawing.Graphics = optCityProvPC0.CreateGraphics()
+				stringSize = g.MeasureString(optCityProvPC0.Text, optCityProvPC0.Font).Width
+			End Using
 			If maxWidth < stringSize Then
 				maxWidth = Ceiling(stringSize)
 			End If
 		End If
 
 		If Not String.IsNullOrWhiteSpace(optCityProvPC1.Text) AndAlso optCityProvPC1.Visible Then
-			Dim stringSize As Single = optCityProvPC1.CreateGraphics().MeasureString(optCityProvPC1.Text, optCityProvPC1.Font).Width
+			Dim stringSize As Single
+			Using g As System.Drawing.Graphics = optCityProvPC1.CreateGraphics()
+				stringSize = g.MeasureString(optCityProvPC1.Text, optCityProvPC1.Font).Width
+			End Using
 			If maxWidth < stringSize Then
 				maxWidth = Ceiling(stringSize)
 			End If
 		End If
 
 		If Not String.IsNullOrWhiteSpace(optCityProvPC2.Text) AndAlso optCityProvPC2.Visible Then
-			Dim stringSize As Single = optCityProvPC2.CreateGraphics().MeasureString(optCityProvPC2.Text, optCityProvPC2.Font).Width
+			Dim stringSize As Single
+			Using g As System.Drawing.Graphics = optCityProvPC2.CreateGraphics()
+				stringSize = g.MeasureString(optCityProvPC2.Text, optCityProvPC2.Font).Width
+			End Using
 			If maxWidth < stringSize Then
 				maxWidth = Ceiling(stringSize)
 			End If
@@ -1025,7 +1035,7 @@ Friend Class FormSelectFields
 
 			Select Case jobWizUS.modJWiz_GlobalsUS.globalFilter
 				Case 1
-					Select Case LCase(Microsoft.VisualBasic.Right(filename, 3))
+					Select Case LCase(Path.GetExtension(filename).TrimStart("."c))
 						Case "xls"
 							If jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).isHeaderRow = True Then
 								strConstring = "Excel 5.0;HDR=yes;IMEX=1;"
@@ -1033,6 +1043,13 @@ Friend Class FormSelectFields
 								strConstring = "Excel 5.0;HDR=no;IMEX=1;"
 							End If
 							jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).inputFileType = "XLS"
+						Case "xlsx"
+							If jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).isHeaderRow = True Then
+								strConstring = "Excel 12.0;HDR=yes;IMEX=1;"
+							Else
+								strConstring = "Excel 12.0;HDR=no;IMEX=1;"
+							End If
+							jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).inputFileType = "XLSX"
 						Case "mdb"
 							strConstring = String.Empty
 							jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).inputFileType = "MDB"
@@ -1256,7 +1273,7 @@ Friend Class FormSelectFields
 					itm <> .add2Column AndAlso
 					itm <> .cityColumn AndAlso
 					itm <> .cityStateColumn AndAlso
-					itm <> .cityStateZipFormat AndAlso
+					itm <> .cityStateZipColumn AndAlso
 					itm <> .countryColumn AndAlso
 					itm <> .fNameColumn AndAlso
 					itm <> .lNameColumn AndAlso
