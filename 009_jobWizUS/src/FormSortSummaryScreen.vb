@@ -129,7 +129,6 @@ Friend Class FormSortSummaryScreen
                 If result = DialogResult.Cancel Then
                     Exit Sub
                 ElseIf result = DialogResult.Yes Then
-                    Kill(filename)
                 End If
             Else
                 result = DialogResult.Yes
@@ -149,6 +148,7 @@ Friend Class FormSortSummaryScreen
 
         CfgOutputt = GetAutomationInformation(True)
 
+        If IO.File.Exists(filename) Then Kill(filename)
         My.Computer.FileSystem.WriteAllText(filename, CfgOutputt, False)
 
     End Sub
@@ -171,7 +171,6 @@ Friend Class FormSortSummaryScreen
                 If result = DialogResult.Cancel Then
                     Exit Sub
                 ElseIf result = DialogResult.Yes Then
-                    IO.File.Delete(filename)
                 End If
             Else
                 result = DialogResult.Yes
@@ -190,6 +189,7 @@ Friend Class FormSortSummaryScreen
 
         ' This is the only difference from the plain test CFG output.
         CfgOutputt = ReformatConfig(CfgOutputt)
+        IO.File.Delete(filename)
 
         My.Computer.FileSystem.WriteAllText(filename, CfgOutputt, False)
 
