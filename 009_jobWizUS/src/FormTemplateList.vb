@@ -77,7 +77,7 @@ Public Class FormTemplateList
             Dim eFileOptions As New EFileOptions
             JWiz_modSortControls.LoadTemplate(sortoptions, eFileOptions, template)
             ' For a template named A, this gives "**** A ****".
-            summary.Append(New String("*"c, 4) + Space(1) + template + Space(1) + New String("*"c, 4))
+            summary.Append(New String("*"c, 4) + Space(1) + template.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") + Space(1) + New String("*"c, 4))
             ' The summary is RTF, so line breaks use the RTF control word.
             summary.Append("\line ")
             summary.Append(JWiz_modSortControls.LoadSummaryText(sortoptions, eFileOptions))
