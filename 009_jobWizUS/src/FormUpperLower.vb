@@ -118,6 +118,7 @@ Friend Class FormUpperLower
 
             ' Items that match the mapped city, address, state or ZIP column of the last input
             ' file are stored under fixed tokens. Any other item is stored under its own text.
+            JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Clear()
             For Each item In DBFields.SelectedItems
                 Select Case item
                     Case JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1).cityColumn
@@ -135,7 +136,12 @@ Friend Class FormUpperLower
                         JobFlow(JobNumber).fieldFormattingOption.numFieldsSelected = JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Count
                 End Select
             Next
+            JobFlow(JobNumber).fieldFormattingOption.numFieldsSelected = JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Count
 
+            JobFlow(JobNumber).fieldFormattingOption.allLowerCase = False
+            JobFlow(JobNumber).fieldFormattingOption.allUpperCase = False
+            JobFlow(JobNumber).fieldFormattingOption.capitalizeFirst = False
+            JobFlow(JobNumber).fieldFormattingOption.ruleCapitalization = False
             If optAllLowerCase.Checked Then
                 JobFlow(JobNumber).fieldFormattingOption.allLowerCase = True
                 JobFlow(JobNumber).fieldFormattingOption.spacePostalCodes = False 'ensures no space if a zip4 = false is selected
@@ -162,16 +168,18 @@ Friend Class FormUpperLower
             JobFlow(JobNumber).fieldFormattingOption.addressCasingRules = chkAddressCase.Checked
             JobFlow(JobNumber).fieldFormattingOption.caseAcronyms = chkCaseAcronyms.Checked
             ' The three acronym options share one group box, so at most one of them is checked.
-            ' Ignore clears both flags, while the other two set only their own flag.
+            ' Ignore clears both flags, while each of the other two sets its own flag and clears the other.
             If optIgnoreAcronyms.Checked Then
                 JobFlow(JobNumber).fieldFormattingOption.shortenAcronyms = False
                 JobFlow(JobNumber).fieldFormattingOption.lengthenAcronyms = False
             End If
             If optShortenAcronyms.Checked Then
                 JobFlow(JobNumber).fieldFormattingOption.shortenAcronyms = True
+                JobFlow(JobNumber).fieldFormattingOption.lengthenAcronyms = False
             End If
             If optLengthenAcronyms.Checked Then
                 JobFlow(JobNumber).fieldFormattingOption.lengthenAcronyms = True
+                JobFlow(JobNumber).fieldFormattingOption.shortenAcronyms = False
             End If
             JobFlow(JobNumber).fieldFormattingOption.upperLower_FrenchCaps = chkFrenchMode.Checked
 
