@@ -43,7 +43,7 @@ Friend Class FormUserDropPoint
 		txtZipcode.Text = Replace(txtZipcode.Text, "-", "")
 		If Len(txtZipcode.Text) <> 9 Then
                MsgBox(Lt("A 9-digit Zipcode is required."), MsgBoxStyle.OkOnly, Lt("Error"))
-           ElseIf Not (IsNumeric(txtZipcode.Text)) Then
+           ElseIf Not (System.Text.RegularExpressions.Regex.IsMatch(txtZipcode.Text, "^[0-9]+$")) Then
                MsgBox(Lt("The Zipcode entered is not a valid Zipcode."), MsgBoxStyle.OkOnly, Lt("Error"))
            Else
                ' Warns when the entry does not start with the original code, e.g. "12345" against
