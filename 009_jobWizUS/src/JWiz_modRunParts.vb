@@ -36,13 +36,16 @@ Module JWiz_modRunParts
     ' A failed load returns before NcoaDoNcoa is touched, so any earlier value stays in place.
     If Not LoadDatabaseStuff(ioptions) Then Return "E2"
 
-    globalRunningPart = True
-    Using NCOA As New FormNCOAUS(False)
-      NCOA.DoPart(True, parentCentreLocation)
-    End Using
-
-    '  Close Databases objects
-    CloseDatabaseStuff()
+    Try
+      globalRunningPart = True
+      Using NCOA As New FormNCOAUS(False)
+        NCOA.DoPart(True, parentCentreLocation)
+      End Using
+    Finally
+      '  Close Databases objects
+      CloseDatabaseStuff()
+      globalRunningPart = False
+    End Try
 
     ' NcoaDoNcoa follows how the form ended, so the NCOA section of the config is written only
     ' when the part was not cancelled.
