@@ -45,20 +45,20 @@ Partial Module JWiz_modSortControls
                         Max = Floor(6 / itemThickness)
                         Min = If(Max < 6, Max, 6)
                     ElseIf (.PieceType = "FLAT") Then
-                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Ceiling(6 / itemThickness) Else Max = Floor(20 / itemWeight)
+                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Floor(6 / itemThickness) Else Max = Floor(20 / itemWeight)
                         Min = If(Max < 6, Max, 6)
                     End If
                 ElseIf (.USContainerTypeCode = "T") Then
-                    If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Ceiling(6 / itemThickness) Else Max = Floor(20 / itemWeight)
+                    If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Floor(6 / itemThickness) Else Max = Floor(20 / itemWeight)
                     Min = If(Max < 6, Max, 6)
                 ElseIf (.USContainerTypeCode = "R") Or (.USContainerTypeCode = "S") Then
                     If (.PieceType = "FLAT") Then
-                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Ceiling(6 / itemThickness) Else Max = Floor(20 / itemWeight)
+                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Floor(6 / itemThickness) Else Max = Floor(20 / itemWeight)
                         Min = If(Max < 6, Max, 6)
                     End If
                 ElseIf (.USContainerTypeCode = "P") Then
                     If (.PieceType = "FLAT") Then
-                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Ceiling(6 / itemThickness) Else Max = Floor(20 / itemWeight)
+                        If Floor(6 / itemThickness) < Floor(20 / itemWeight) Then Max = Floor(6 / itemThickness) Else Max = Floor(20 / itemWeight)
                         Min = If(Max < 6, Max, 6)
                     End If
                 End If
