@@ -182,7 +182,7 @@ Partial Module JWiz_modSortControls
             ElseIf .SimpleCotrayed Then
                 mailingText = mailingText & "\tab " & Lt("Co-Trayed/Co-Sacked") & "\line "
             ElseIf .Merged Then
-                mailingText = mailingText & "\tab \cf2 " & Lt("Critical: Invalid Handling") & "\cf1 "
+                mailingText = mailingText & "\tab \cf2 " & Lt("Critical: Invalid Handling") & "\cf1 \line "
             End If
             '## ends
             If .SimpleAutomation Then mailingText = mailingText & "\tab " & Lt("Automation/Barcoded") & "\line "
