@@ -774,8 +774,8 @@ Partial Module JWiz_modSortControls
                             ElseIf t1fm = 0 Then
                                 Return Lt("One foot tray fill is zero.")
                             Else
-                                If frm.IsValidPieceDimension("THICKNESS", 21.75 / t2fm) Then
-                                    .PieceThickness = 21.75 / t2fm
+                                If frm.IsValidPieceDimension("THICKNESS", 21.75 / t1fm) Then
+                                    .PieceThickness = 21.75 / t1fm
                                 Else
                                     Return Lt("Tray fill creates a thickness that is invalid for the piece.")
                                 End If
@@ -845,28 +845,28 @@ Partial Module JWiz_modSortControls
                     'If the user is claiming their publications piece as a ride-along we must run certain checks
                     If frm.optRideAlong.Checked Then
                         'check that ride-along pub pieces weight doesnt exceed certain amounts
-                        If CDbl(frm.txtPubWeight.Text) > .PieceWeight Or CDbl(frm.txtPubWeight.Text) > 3.3 Then
+                        If GetAnyNumber(frm.txtPubWeight.Text) > .PieceWeight Or GetAnyNumber(frm.txtPubWeight.Text) > 3.3 Then
                             ' A ride-along may weigh no more than 3.3 oz and no more than the host
                             ' piece weight saved on page 3.
                             Return Lt("Ride-along pieces cannot weigh more than 3.3 oz. or the host piece weight.")
                         End If
                         ' Each ride-along dimension is compared with the matching host piece value
                         ' saved on page 3.
-                        If CDbl(frm.txtPubThickness.Text) > .PieceThickness Or CDbl(frm.txtPubLength.Text) > .PieceLength Or CDbl(frm.txtPubHeight.Text) > .PieceHeight Then
+                        If GetAnyNumber(frm.txtPubThickness.Text) > .PieceThickness Or GetAnyNumber(frm.txtPubLength.Text) > .PieceLength Or GetAnyNumber(frm.txtPubHeight.Text) > .PieceHeight Then
                             Return Lt("Ride-along pieces cannot exceed the dimensions of the host piece.")
                         End If
                         ' The zero checks run after the size checks, so a zero weight passes the
                         ' checks above and is caught here.
-                        If CDbl(frm.txtPubWeight.Text) = 0 Then
+                        If GetAnyNumber(frm.txtPubWeight.Text) = 0 Then
                             Return Lt("Ride-along weight must be greater than 0.")
                         End If
-                        If CDbl(frm.txtPubThickness.Text) = 0 Then
+                        If GetAnyNumber(frm.txtPubThickness.Text) = 0 Then
                             Return Lt("Ride-along thickness must be greater than 0.")
                         End If
-                        If CDbl(frm.txtPubLength.Text) = 0 Then
+                        If GetAnyNumber(frm.txtPubLength.Text) = 0 Then
                             Return Lt("Ride-along length must be greater than 0.")
                         End If
-                        If CDbl(frm.txtPubHeight.Text) = 0 Then
+                        If GetAnyNumber(frm.txtPubHeight.Text) = 0 Then
                             Return Lt("Ride-along height must be greater than 0.")
                         End If
                     End If
