@@ -9,7 +9,7 @@ Partial Module JWiz_modSortControls
     Private Function CheckFormSortElectronicFilesStuff(ByRef frm As FormSortElectronicFiles, ByRef currentlyShowing As Int16) As String
 
         Dim count As Int32 'Used as local variable by some Case blocks below
-        Dim totWeight As Double, totValue As Double 'Used only by Case block 11
+        Dim totWeight As Double, totValue As Decimal 'Used only by Case block 11
         Dim LocalMailerUS = typeAutomate.JobFlow(JobNumber).USSortOptions
 
         Select Case currentlyShowing
@@ -70,12 +70,12 @@ Partial Module JWiz_modSortControls
                 If frm.cmbImportersReferenceType.SelectedIndex > 0 And "" = frm.txtImportersReference.Text Then Return Lt("If an importer is being used, their reference number must be supplied")
             Case 11
                 totWeight = 0.0#
-                totValue = 0.0#
+                totValue = 0D
                 ' Totals build up article by article, and the loop returns on the first article
                 ' that fails a check.
                 For Each article As ParcelContent In frm.PackageContents
                     totWeight += article.Ounces
-                    totValue += article.Value
+                    totValue += CDec(article.Value)
                     If "" = article.CustomsCategoryArticle Then Return Lt("Each article requires a Harmonization Schedule (HS) tariff number.")
                     If "" = article.CustomsDescription Then Return Lt("A short description of the article is required.")
                     If 0.0# = article.Value Then Return Lt("Each article must have an associated value.")
@@ -96,8 +96,8 @@ Partial Module JWiz_modSortControls
 
                 ' The article values must add up exactly to the package value, so both the over
                 ' and the under case are rejected.
-                If totValue > CType(typeAutomate.JobFlow(JobNumber).mdo.TotalPackageValue, Double) Then Return Lt("The total value of the articles is more than the total value of the package.")
-                If totValue < CType(typeAutomate.JobFlow(JobNumber).mdo.TotalPackageValue, Double) Then Return Lt("The total value of the articles is less than the total value of the package.")
+                If totValue > CType(typeAutomate.JobFlow(JobNumber).mdo.TotalPackageValue, Decimal) Then Return Lt("The total value of the articles is more than the total value of the package.")
+                If totValue < CType(typeAutomate.JobFlow(JobNumber).mdo.TotalPackageValue, Decimal) Then Return Lt("The total value of the articles is less than the total value of the package.")
 
             ' Any page number outside 6 to 11 is reported as invalid page information.
             Case Else
