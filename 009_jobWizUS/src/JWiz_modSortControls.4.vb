@@ -71,7 +71,7 @@ Partial Module JWiz_modSortControls
                             Else
                                 .PreparedFor.USMailerID = New Customer.USMailerIDInfo(frm.cmbMailingAgentMailerID.SelectedItem.ToString)
                             End If
-                        Else
+                        ElseIf frm.cmbPermitHolder.SelectedIndex <> -1 Then
                             .PreparedFor = New Customer(frm.cmbPermitHolder.SelectedItem.ToString)
                             If frm.cmbPermitHolderMailerID.SelectedIndex = -1 Then
                             Else
@@ -180,6 +180,7 @@ Partial Module JWiz_modSortControls
                     .SimpleCarrierRoute = False
                     .SimpleCarrierRouteNonMachinable = False
                     .SimpleCarrierRouteMachinable = False
+                    .SimpleCarrierRouteAutomation = False
                     .SimpleCotrayed = False
                     .SimpleMachinable = False
                     .SimpleNonMachinable = False
@@ -501,9 +502,9 @@ Partial Module JWiz_modSortControls
                             If .Groups(1).Min >= .Groups(1).Max Then .Groups(1).Min = Floor(.Groups(1).Max * 0.85)
                         Case "S", "R"
                             .Groups(1).Max = _
-                                Floor(CDbl(frm.txtMaxBagWeight.Text) * 16 / (.PieceWeight + .PubRAWeight))
+                                Floor(GetAnyNumber(frm.txtMaxBagWeight.Text) * 16 / (.PieceWeight + .PubRAWeight))
                             .Groups(2).Max = _
-                                Floor(CDbl(frm.txtMaxBagWeight.Text) * 16 / (.PieceWeight + .PubRAWeight))
+                                Floor(GetAnyNumber(frm.txtMaxBagWeight.Text) * 16 / (.PieceWeight + .PubRAWeight))
 
 
                             .Groups(2).Min = jobWizUS.GetContainerMaxMin("MIN", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, False)
