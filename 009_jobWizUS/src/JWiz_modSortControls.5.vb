@@ -90,9 +90,9 @@ Partial Module JWiz_modSortControls
                 typeAutomate.JobFlow(JobNumber).mdo.InvoiceNumber = frm.txtInvoiceNumber.Text
                 ' With nothing selected, the combo is stored as an empty string.
                 typeAutomate.JobFlow(JobNumber).mdo.PFC = If(frm.cmbPFC.SelectedIndex <> -1, frm.cmbPFC.SelectedItem.ToString, String.Empty)
-                typeAutomate.JobFlow(JobNumber).mdo.DescriptionOfPackage = frm.cmbDescriptionOfPackage.SelectedItem.ToString
+                typeAutomate.JobFlow(JobNumber).mdo.DescriptionOfPackage = If(frm.cmbDescriptionOfPackage.SelectedIndex <> -1, frm.cmbDescriptionOfPackage.SelectedItem.ToString, String.Empty)
                 typeAutomate.JobFlow(JobNumber).mdo.ContentComments = frm.txtContentComments.Text
-                typeAutomate.JobFlow(JobNumber).mdo.PackageRestrictions = frm.cmbPackageRestrictions.SelectedItem.ToString
+                typeAutomate.JobFlow(JobNumber).mdo.PackageRestrictions = If(frm.cmbPackageRestrictions.SelectedIndex <> -1, frm.cmbPackageRestrictions.SelectedItem.ToString, String.Empty)
                 typeAutomate.JobFlow(JobNumber).mdo.PackageRestrictionComments = frm.txtPackageRestrictionComments.Text
             Case 10
                 typeAutomate.JobFlow(JobNumber).mdo.ExportLicense = frm.txtExportLicense.Text
