@@ -112,7 +112,7 @@ Partial Module JWiz_modSortControls
                 Else
                     ' With no saved prepared-for party, the permit holder's name is used instead.
                     ' A name not in the list clears the selection.
-                    If sortChoices.PermitHolder.CustomerName <> "" Then
+                    If sortChoices.PermitHolder IsNot Nothing AndAlso sortChoices.PermitHolder.CustomerName <> "" Then
                         frm.cmbPreparedFor.SelectedIndex = frm.cmbPreparedFor.Items.IndexOf(sortChoices.PermitHolder.CustomerName)
                     End If
                 End If
@@ -122,7 +122,7 @@ Partial Module JWiz_modSortControls
                     ' The IMB mailer ID combo is set by position: 1 for the mailing agent, 2 for
                     ' the prepared-for choice, and 0 when the conditions for neither hold.
                     frm.cmbIMBMailerID.SelectedIndex = 1
-                ElseIf sortChoices.UseWhichIMB = "PERPARED_FOR" AndAlso frm.cmbPreparedFor.SelectedIndex <> -1 AndAlso frm.cmbPermitHolderMailerID.SelectedIndex <> -1 Then
+                ElseIf sortChoices.UseWhichIMB = "PERPARED_FOR" AndAlso frm.cmbPreparedFor.SelectedIndex <> -1 AndAlso frm.cmbPreparedForMailerID.SelectedIndex <> -1 Then
                     frm.cmbIMBMailerID.SelectedIndex = 2
                 Else
                     frm.cmbIMBMailerID.SelectedIndex = 0
