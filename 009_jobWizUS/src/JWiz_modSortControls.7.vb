@@ -106,7 +106,7 @@ Partial Module JWiz_modSortControls
                 If String.IsNullOrWhiteSpace(typeAutomate.JobFlow(JobNumber).mdo.Path) Then
                     setSSFsToDefault = True
                 Else
-                    setSSFsToDefault = ("zip" = StripButExtension(typeAutomate.JobFlow(JobNumber).mdo.Path))
+                    setSSFsToDefault = (".zip" = StripButExtension(typeAutomate.JobFlow(JobNumber).mdo.Path))
                 End If
                 If setSSFsToDefault Then
                     frm.txtBrowseSSF.Text = GenerateUniqueFileName(GetUserOutputPath(), "SSF_" & typeAutomate.JobFlow(JobNumber).USSortOptions.IMBMailerID & Now().ToString("yyyyMMddHHmmss"), ".manifest", True)
@@ -273,6 +273,6 @@ Partial Module JWiz_modSortControls
             frm.cmbTemplate.SelectedIndex = 0
         End If
 
-        frm.cmdTemplateDelete.Enabled = 0 < frm.cmbTemplate.Items.Count
+        frm.cmdTemplateDelete.Enabled = 1 < frm.cmbTemplate.Items.Count
     End Sub
 End Module
