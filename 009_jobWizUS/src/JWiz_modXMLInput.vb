@@ -23,8 +23,10 @@ Module JWiz_modXMLInput
     ''' child, usually just text, are read as values.
     ''' </summary>
     Private Sub Examine_Node(ByRef parentNode As XmlElement, ByRef iOptions As Input_Options)
-		Dim subNode As XmlElement
-		For Each subNode In parentNode.ChildNodes
+		Dim childNode As XmlNode
+		For Each childNode In parentNode.ChildNodes
+			Dim subNode As XmlElement = TryCast(childNode, XmlElement)
+			If subNode Is Nothing Then Continue For
 			If subNode.ChildNodes.Count > 1 Then
 				Examine_Node(subNode, iOptions)
 			Else
