@@ -42,6 +42,12 @@ Partial Module JWiz_modSortControls
                 Next
 
             Next
+
+            ' Index 0 stays blank, the "no citation chosen" entry that the page check expects.
+            cmb.Items.Add("")
+            For Each c As DataColumn In columnList.Columns
+                cmb.Items.Add(c.ColumnName)
+            Next
             Return True
 
         Catch ex As Exception
