@@ -146,8 +146,8 @@ Friend Class FormPrintReports
 
         With JobFlow(JobNumber).printReportsOptionUS
 
-            ' Only checked reports are written to the job. An unchecked report keeps whatever copy
-            ' count and flag the job already had.
+            ' Only checked reports are written to the job. An unchecked qualification report is
+            ' cleared; the other unchecked reports keep whatever copy count and flag the job already had.
             If chkQualificationReport.Checked Then
 
                 ' A blank count is stored as 0, but the report is still marked to run.
@@ -159,6 +159,10 @@ Friend Class FormPrintReports
 
                 End If
                 .DoQualificationReport = True
+
+            Else
+                .QualificationReportCopies = 0
+                .DoQualificationReport = False
 
             End If
 
@@ -221,13 +225,13 @@ Friend Class FormPrintReports
             ' from the chosen printer.
             pDoc.PrinterSettings.PrinterName = lstPrinters.Text
 
-			' All four tray fields get the same value: the chosen printer's default paper source,
+			' All four tray fields get the same value: the tray chosen in the tray list,
 			' looked up by its name.
-			.ManifestReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, pDoc.PrinterSettings.DefaultPageSettings.PaperSource.SourceName)
-			.PostageStatementPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, pDoc.PrinterSettings.DefaultPageSettings.PaperSource.SourceName)
+			.ManifestReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, cmbTray.Text)
+			.PostageStatementPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, cmbTray.Text)
 
-			.QualificationReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, pDoc.PrinterSettings.DefaultPageSettings.PaperSource.SourceName)
-			.StatementOfMailingReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, pDoc.PrinterSettings.DefaultPageSettings.PaperSource.SourceName)
+			.QualificationReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, cmbTray.Text)
+			.StatementOfMailingReportPrinterTray = GetPaperBinRawKindByName(pDoc.PrinterSettings, cmbTray.Text)
 
         End With
         ' The form closes before the wizard moves on, so the next screen opens after this one is
