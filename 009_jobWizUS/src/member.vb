@@ -48,6 +48,7 @@ Public Class member
 			printLocation = New Drawing.Point(parentCentreLocation.X - CurrentFormSize().Width \ 2, _
 																				parentCentreLocation.Y - CurrentFormSize().Height \ 2)
 			StartJobWiz(printLocation)
+			Execute = True
 		Finally
 			FinishJobWizard()
             CloseInternationalization()
