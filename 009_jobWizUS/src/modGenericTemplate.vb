@@ -69,6 +69,10 @@ Module modGenericTemplate
 
             If envSetDB.DoesFieldExist(GENERIC_TEMPLATE, "type") Then 'Do not delete internal templates
                 RS = envSetDB.OpenRecordSet("SELECT type FROM GenericTemplate WHERE Templatename = '" & Replace(theComboBox.Text, "'", "''") & "' AND Formname = '" & Replace(theForm.Name, "'", "''") & "'")
+                If Not RS.EOF AndAlso FVIADODB(RS.Fields("type")) = TEMPLATE_TYPE_INTERNAL Then
+                    MessageBox.Show(Lt("Internal templates cannot be deleted."), theForm.Text)
+                    Return False
+                End If
             End If
 
             dr = MessageBox.Show(Lt("Are you sure you want to delete this template?"), theForm.Text, MessageBoxButtons.YesNo)
@@ -83,7 +87,8 @@ Module modGenericTemplate
             Return True
 
         Catch ex As Exception
-            ' Any failure, including one during the delete, returns False without a message.
+            ' Any failure, including one during the delete, is reported and returns False.
+            MessageBox.Show(ex.Message, theForm.Text)
             Return False
         Finally
             If RS IsNot Nothing Then RS.Close()
@@ -112,13 +117,14 @@ Module modGenericTemplate
             ' values on different forms.
             RS = envSetDB.OpenRecordSet("SELECT Fieldname, theValue FROM GenericTemplate WHERE Templatename = '" & Replace(selectedTemplate, "'", "''") & "' AND Formname = '" & Replace(theForm.Name, "'", "''") & "'")
             While Not RS.EOF
-                ' Add throws on a repeated Fieldname. The exception is swallowed, so only the
+                ' Add throws on a repeated Fieldname. The exception is reported, and only the
                 ' fields read before it are applied.
                 hashMap.Add(FVSADODB(RS.Fields("Fieldname")), FVSADODB(RS.Fields("theValue")))
                 RS.MoveNext()
             End While
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, theForm.Text)
         Finally
             If RS IsNot Nothing Then
                 RS.Close()
