@@ -514,9 +514,9 @@ Module modGuessCode
         Dim i As Short
         Dim pcx As String = ""
         If Len(pc) = 7 Then
-            ' Unlike IsPC, the separator taken here is a space or "=". Any other 7-character value
+            ' The separator taken here is a space, "-" or "=". Any other 7-character value
             ' leaves pcx empty and is returned unchanged.
-            If Mid(pc, 4, 1) = " " Or Mid(pc, 4, 1) = "=" Then
+            If Mid(pc, 4, 1) = " " Or Mid(pc, 4, 1) = "-" Or Mid(pc, 4, 1) = "=" Then
                 pcx = Mid(pc, 1, 3) & Mid(pc, 5, 3)
             End If
         Else
@@ -591,8 +591,8 @@ Module modGuessCode
             Next j
             rstemp.MoveNext()
         Next i
-        ' The loose pass goes on from the row where the strict pass stopped, with no MoveFirst in
-        ' between.
+        ' The loose pass starts again from the first row.
+        rstemp.MoveFirst()
         For i = 1 To maxrow - 1 'for speed lets try just 100 records
             For j = 0 To maxField
                 If IsDBNull(rstemp.Fields(j).Value) Then
@@ -656,6 +656,10 @@ Module modGuessCode
                 impfile.rstemp.Fields("NameGender").Value = FVADODB(rst.Fields("Sex"))
                 impfile.rstemp.Update()
             End If
+            If rst IsNot Nothing Then
+                rst.Close()
+                rst = Nothing
+            End If
             ' Clearing here keeps an error on one row from marking the rows after it.
             Err.Clear()
             setProgressBar(CInt(DBADO.PercentPosition(impfile.rstemp, impfile.dbTemp)))
@@ -697,6 +701,7 @@ Module modGuessCode
         Else
             ' else hunt for spaces
             str1 = Trim(Name)
+            pos = InStr(str1, " ")
             cnt = 0
             Do While pos > 0
                 cnt = cnt + 1
@@ -1177,10 +1182,10 @@ Module modGuessCode
                     randomVal = ((recordCount - 1) * Rnd())
                     rstemp.Move(randomVal, System.Reflection.Missing.Value) 'a random record to start with
                 Next
-                ' Counts are taken as a share of 100 samples. For example, 37 US and 55 Canadian
-                ' hits give 37, 55 and 8 other.
-                usPercentage = (Math.Round(CDbl(CombinedDB / 100), 2) * 100)
-                caPercentage = (Math.Round(CDbl(CadaDB / 100), 2) * 100)
+                ' Counts are taken as a share of the samples checked. For example, 37 US and 55
+                ' Canadian hits out of 100 give 37, 55 and 8 other.
+                usPercentage = (Math.Round(CDbl(CombinedDB / CheckUpto), 2) * 100)
+                caPercentage = (Math.Round(CDbl(CadaDB / CheckUpto), 2) * 100)
                 otherPercentage = Math.Round(100 - (usPercentage + caPercentage), 2)
 
                 If CombinedDB > CadaDB Then Return "US_DB"
@@ -1205,8 +1210,8 @@ Module modGuessCode
                     randomVal = ((recordCount - 1) * Rnd())
                     rstemp.Move(randomVal, System.Reflection.Missing.Value) 'a random record to start with
                 Next
-                usPercentage = (Math.Round(CDbl(CombinedDB / 100), 2) * 100)
-                caPercentage = (Math.Round(CDbl(CadaDB / 100), 2) * 100)
+                usPercentage = (Math.Round(CDbl(CombinedDB / CheckUpto), 2) * 100)
+                caPercentage = (Math.Round(CDbl(CadaDB / CheckUpto), 2) * 100)
                 otherPercentage = Math.Round(100 - (usPercentage + caPercentage), 2)
                 If CombinedDB > CadaDB Then Return "US_DB"
                 If CombinedDB < CadaDB Then Return "CA_DB"
@@ -1227,8 +1232,8 @@ Module modGuessCode
                     randomVal = ((recordCount - 1) * Rnd())
                     rstemp.Move(randomVal, System.Reflection.Missing.Value) 'a random record to start with
                 Next
-                usPercentage = (Math.Round(CDbl(CombinedDB / 100), 2) * 100)
-                caPercentage = (Math.Round(CDbl(CadaDB / 100), 2) * 100)
+                usPercentage = (Math.Round(CDbl(CombinedDB / CheckUpto), 2) * 100)
+                caPercentage = (Math.Round(CDbl(CadaDB / CheckUpto), 2) * 100)
                 otherPercentage = Math.Round(100 - (usPercentage + caPercentage), 2)
                 If CombinedDB > CadaDB Then Return "US_DB"
                 If CombinedDB < CadaDB Then Return "CA_DB"
@@ -1252,8 +1257,8 @@ Module modGuessCode
                     randomVal = ((recordCount - 1) * Rnd())
                     rstemp.Move(randomVal, System.Reflection.Missing.Value) 'a random record to start with
                 Next
-                usPercentage = (Math.Round(CDbl(CombinedDB / 100), 2) * 100)
-                caPercentage = (Math.Round(CDbl(CadaDB / 100), 2) * 100)
+                usPercentage = (Math.Round(CDbl(CombinedDB / CheckUpto), 2) * 100)
+                caPercentage = (Math.Round(CDbl(CadaDB / CheckUpto), 2) * 100)
                 otherPercentage = Math.Round(100 - (usPercentage + caPercentage), 2)
                 If CombinedDB > CadaDB Then Return "US_DB"
                 If CombinedDB < CadaDB Then Return "CA_DB"
