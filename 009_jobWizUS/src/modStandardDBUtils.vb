@@ -34,7 +34,7 @@ EndSub:
         ' return with size inofrmation
         If FieldExistsGeneric(fieldName, myrs) Then
             ' DefinedSize is narrowed to Short, so callers get at most 32767 back.
-            Return CShort(myrs.Fields(fieldName).DefinedSize)
+            Return CShort(Math.Min(myrs.Fields(fieldName).DefinedSize, CInt(Short.MaxValue)))
         End If
         ' 254 is the width used when the field is not found or the recordset is Nothing.
         Return 254
