@@ -754,7 +754,7 @@ Module modUSMins
         Else 'anything other than a letter or card.
 
             If dimension = "ASPECT" Then
-
+                Return 0
             ElseIf (strMailClass = "PERIODICALS MAIL") Then 'For eDDM+ Flats
 
                 qry = "SELECT * FROM minMaxSize WHERE " &
