@@ -204,7 +204,7 @@ Friend Class FormLabelSetup
                 rsCmd.Parameters.AddWithValue("@Templatename", If(Replace(templateName, ";", ""), String.Empty))
                 Using rs = rsCmd.ExecuteReader()
                     If rs.Read() Then
-                        Return 1 = FVI(rs, "cnt")
+                        Return 0 < FVI(rs, "cnt")
                     End If
                 End Using
             End Using
