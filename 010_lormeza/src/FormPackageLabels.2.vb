@@ -559,9 +559,9 @@ Partial Friend Class FormPackageLabels
             Exit Sub
 
         Catch ex As Exception
-            ' Any rendering exception ends the call with no message, so the caller cannot tell
-            ' that this label did not render.
-            Return
+            ' Any rendering exception is passed on to the caller, so it can tell that this label
+            ' did not render.
+            Throw
         End Try
     End Sub
 
