@@ -149,7 +149,7 @@ Partial Friend Class FormPackageLabels
             ' Shifted right by one line of text height, measured with an accented capital and a
             ' descender, plus NUDGE. The last argument is the length left between the icon block
             ' and the customs strip.
-            MakeReturnAddress(obj, t + label.LabelHeight - label.CUSTOMS_WIDTH - label.CUSTOMS_FROM_WIDTH, l + label.RETURN_ADDRESS_MARGIN_TOP + obj.TEXTHEIGHT("ÉQ") + label.NUDGE, label.LabelHeight - label.POSTAGE_PAYMENT_MARGIN_RIGHT - tempPoint.X - label.SERVICE_ICON_BLOCK_WIDTH - label.RETURN_ADDRESS_MARGIN_LEFT, scribbleWidth)
+            MakeReturnAddress(obj, t + label.LabelHeight - label.CUSTOMS_WIDTH - label.CUSTOMS_FROM_WIDTH, l + label.RETURN_ADDRESS_MARGIN_TOP + obj.TEXTHEIGHT("ÉQ") + label.NUDGE, label.LabelHeight - label.POSTAGE_PAYMENT_MARGIN_RIGHT - tempPoint.X - label.SERVICE_ICON_BLOCK_WIDTH - label.CUSTOMS_WIDTH - label.CUSTOMS_FROM_WIDTH - label.RETURN_ADDRESS_MARGIN_LEFT, scribbleWidth)
         End If
 
 
