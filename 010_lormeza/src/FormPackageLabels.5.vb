@@ -17,7 +17,7 @@ Partial Friend Class FormPackageLabels
 
         Dim start As Integer = InStr(line, "<<")
         While start > 0
-            Dim ends As Integer = InStr(line, ">>")
+            Dim ends As Integer = InStr(start + 2, line, ">>")
             If ends <> 0 Then
                 ' InStr is 1-based. For "Dear <<first_name>>!" start is 6 and ends is 18, so the
                 ' field name is Mid(line, 8, 10), which is "first_name".
