@@ -151,9 +151,12 @@ Partial Friend Class FormPackageLabels
             s = s & "^FN7^FD>;>8420" & FVS(dataRow, "ZIP") & ">8" & FVS(dataRow, "BARCODE") & "^FS" & Environment.NewLine
             s = s & "^FN8^FD" & ParseHumanReadable(FVS(dataRow, "BARCODE")) & "^FS" & Environment.NewLine
             s = s & "^XZ"
-            RawPrinterHelper.SendStringToPrinter(printerName, s)
-            ' Only an exception counts as failure here. The send result is not checked.
-            Return String.Empty
+            ' An exception or a false send result counts as failure here.
+            If RawPrinterHelper.SendStringToPrinter(printerName, s) Then
+                Return String.Empty
+            Else
+                Return Lt("Failed to print to zebra printer")
+            End If
         Catch ex As Exception
             Return Lt("Failed to print to zebra printer")
         End Try
@@ -333,7 +336,7 @@ Partial Friend Class FormPackageLabels
         Next
 
         s = s & Le("^FO595,927^A0B,") & Zf(18) & Le(",0^FB49,1,,C^FD") & TotalNumberParts & Le("^FS") & Environment.NewLine
-        s = s & Le("^FO595,882^A0B,") & Zf(18) & Le(",0^FB44,1,,C^FD0^FS") & Environment.NewLine
+        s = s & Le("^FO595,882^A0B,") & Zf(18) & Le(",0^FB44,1,,C^FD") & TotalWeight & Le("^FS") & Environment.NewLine
         s = s & Le("^FO595,837^A0B,") & Zf(18) & Le(",0^FB44,1,,C^FD0^FS") & Environment.NewLine
         s = s & Le("^FO595,773^A0B,") & Zf(18) & Le(",0^FB63,1,,C^FD") & TotalValue & Le("^FS") & Environment.NewLine
         s = s & Environment.NewLine
