@@ -17,7 +17,7 @@ Partial Class FormPackageLabels
         s &= Le("^FX Service icon block ^FS") & Environment.NewLine
         s &= Le("^FO0,0") & Environment.NewLine
         s &= Le("^GB203,206,3^FS") & Environment.NewLine
-        s &= Le("^FO30 a s,25") & Environment.NewLine
+        s &= Le("^FO30,25") & Environment.NewLine
         s &= Le("^A0N,178,0") & Environment.NewLine
         s &= Le("^FB160,1,,C") & Environment.NewLine
         s &= Le("^FN1^FS") & Environment.NewLine
