@@ -276,7 +276,9 @@ Friend Class FormTrayLabelSize
 
         ' Drawing through CreateGraphics is not kept by the control and is lost on repaint, so
         ' every refresh clears and redraws. A click on the box also redraws.
-        picMargGuide.CreateGraphics().Clear(Color.White)
+        Using gClear As Graphics = picMargGuide.CreateGraphics()
+            gClear.Clear(Color.White)
+        End Using
         Using objCurPrinter = New OBJPrinter()
             objCurPrinter.Constructor(New OBJPrinterParam() With {.objType = OBJPrinterType.graphic})
             objCurPrinter.SetRealObject(CObj(picMargGuide))
