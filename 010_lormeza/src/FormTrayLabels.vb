@@ -88,12 +88,12 @@ Partial Friend Class FormTrayLabels
                     SACKSIZE = 2
                 End If
                 If PRINTERPAPERORIENTATION = 0 Then PRINTERPAPERORIENTATION = 1
-                ' Margins are read from li on every load, so spacing set by the sack size toggle
-                ' lasts only until the next load. The per-page counts below are kept unless they
-                ' are zero.
-                TopSpacing = (li.PageTopMargin)
+                ' Margins are read from li on every load except a reload of 1-inch sacks, which
+                ' keeps the spacing set by the sack size toggle. The per-page counts below are kept
+                ' unless they are zero.
+                If SACKSIZE <> 1 OrElse TopSpacing = 0 Then TopSpacing = (li.PageTopMargin)
                 If TopSpacing = 0 Then TopSpacing = 0.5625
-                LeftSpacing = (li.PageLeftMargin)
+                If SACKSIZE <> 1 OrElse LeftSpacing = 0 Then LeftSpacing = (li.PageLeftMargin)
                 If LeftSpacing = 0 Then LeftSpacing = 0.875
                 If XPERPAGE = 0 Then XPERPAGE = 2
                 If YPERPAGE = 0 Then YPERPAGE = 5
@@ -159,12 +159,12 @@ Partial Friend Class FormTrayLabels
             End If
             ' is there a key error?
             If li.InformationLine = "error" Then
-                Return errorInfo
+                Return "The information line could not be created because of a key error."
             End If
             ' set the form
             Dim r As String = Setform()
             If Not String.IsNullOrWhiteSpace(r) Then
-                Return errorInfo
+                Return r
             End If
             ' bring the form up
             ShowDialog()
@@ -319,7 +319,8 @@ Partial Friend Class FormTrayLabels
         Using frm As New FormTrayLabelSize
             frm.SetFormSize(Me, SACKSIZE, li.Labelheight, li.Labelwidth, li)
         End Using
-        ' The reload resets the preview to record 1 and reapplies the margins from li. The new
+        ' The reload resets the preview to record 1 and reapplies the margins from li, except
+        ' for 1-inch sacks. The new
         ' size then reaches both the form and the preview.
         LoadDatabaseTray(li)
         Setform()
@@ -364,8 +365,12 @@ Partial Friend Class FormTrayLabels
     End Sub
     Public Sub MnuFileSaveToPDFStackable_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuFileSavetopdfStackable.Click
         Dim fName As String = GetPDFFileName(Le("TrayLabels.pdf"), Lt("Save Tray Labels"))
-        DoSaveTrayLabelsToPDF(fName, False, True)
-        ShowPDF(fName)
+        Dim r As String = DoSaveTrayLabelsToPDF(fName, False, True)
+        If String.IsNullOrWhiteSpace(r) Then
+            ShowPDF(fName)
+        Else
+            MsgBox(r, MsgBoxStyle.Exclamation, Lt("iAddress"))
+        End If
         ' DoSaveTrayLabelsToPDF unloads the table in its Finally, so the rows are reloaded before
         ' previewing. The preview goes back to record 1.
         LoadDatabaseTray(li)
@@ -373,8 +378,12 @@ Partial Friend Class FormTrayLabels
     End Sub
     Public Sub MnuFileSaveToPDFStandard_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuFileSavetopdfStandard.Click
         Dim fName As String = GetPDFFileName(Le("TrayLabels.pdf"), Lt("Save Tray Labels"))
-        DoSaveTrayLabelsToPDF(fName, False, False)
-        ShowPDF(fName)
+        Dim r As String = DoSaveTrayLabelsToPDF(fName, False, False)
+        If String.IsNullOrWhiteSpace(r) Then
+            ShowPDF(fName)
+        Else
+            MsgBox(r, MsgBoxStyle.Exclamation, Lt("iAddress"))
+        End If
         ' This reload works like the one in the stackable save. Without it RowTray would be
         ' Nothing when the preview draws.
         LoadDatabaseTray(li)
@@ -448,6 +457,8 @@ Partial Friend Class FormTrayLabels
             If Not Integer.TryParse(txtRecords.Text, currentRowTray) Then
                 txtRecords.Text = "0"
                 currentRowTray = 0
+            Else
+                currentRowTray -= 1
             End If
             If currentRowTray >= TableTray.Rows.Count Then
                 currentRowTray = TableTray.Rows.Count - 1
