@@ -351,7 +351,12 @@ Public Class OBJPrinter
         Dim image_pathname As String = GenerateUniqueFileName(Path.GetTempPath, (If(ext.StartsWith("."), "", ".")) & ext)
         ' The resource must be an object with a save method taking a path, such as an image.
         ' Calling it on a missing resource fails at run time.
-        My.Resources.ResourceManager.GetObject(imageName).save(image_pathname)
+        Dim resourceImage As Object = My.Resources.ResourceManager.GetObject(imageName)
+        Try
+            resourceImage.save(image_pathname)
+        Finally
+            If TypeOf resourceImage Is IDisposable Then DirectCast(resourceImage, IDisposable).Dispose()
+        End Try
 
         If objType = PICTURE_PRINTER Then
             obj.AddImage(image_pathname, startx, starty, lenX, LenY)
@@ -476,10 +481,10 @@ Public Class OBJPrinter
         allocatedWidth = maxX - minX
         stringWidth = allocatedWidth + 1
         stringWidth2 = allocatedWidth + 1
-        ' Shrinking continues only while both lines are too wide. Once either line fits, the loop
-        ' stops and the other line may still overflow. Both lines are printed in the same font
+        ' Shrinking continues while either line is too wide, so the loop stops only once both
+        ' lines fit or the minimum size is reached. Both lines are printed in the same font
         ' size.
-        Do While (stringWidth > allocatedWidth And stringWidth2 > allocatedWidth And inFontSize > 5)
+        Do While ((stringWidth > allocatedWidth Or stringWidth2 > allocatedWidth) And inFontSize > 5)
             Setfont(inFontName, inFontSize, inFontBold, inFontItalic)
             stringWidth = TEXTWIDTH(printableText)
             ' val2 is not checked for Nothing. PrintText below skips it if it is Nothing, but it
@@ -510,8 +515,8 @@ Public Class OBJPrinter
             printableText = Left(printableText, printableText.Length - 1)
             stringWidth = TEXTWIDTH(printableText)
         Loop
-        ' The text starts at minX, not aligned to maxX.
-        newX = minX
+        ' The text ends at maxX.
+        newX = maxX - stringWidth
         PrintTextH(printableText, newX, y, heightMM)
     End Sub
 
