@@ -696,8 +696,8 @@ Friend Class PDFLabelDialog
             MyPrinter.SetScaleMode(5)
             MyPrinter.NewPage()
             ' Rows and columns come from the text boxes, so an edit shows before it reaches label.
-            For Row As Integer = 0 To CShort(txtRows.Text) - 1
-                For Col As Integer = 0 To CShort(txtColumns.Text) - 1
+            For Row As Integer = 0 To CShort(Val(txtRows.Text)) - 1
+                For Col As Integer = 0 To CShort(Val(txtColumns.Text)) - 1
                     ' For example, left margin 0.3, width 4 and gap 0.1 put column 1 at (0.3 +
                     ' 4.1) / 3 ≈ 1.467.
                     MyPrinter.LineBox((label.PageLeftMargin + (label.LabelWidth + label.SpaceBetweenColumns) * Col) * scalingFactor,
