@@ -38,7 +38,7 @@ Friend Class PicPrinter
     'Creates a new pen from the specified color
     Private Function CreatePen(c As Color) As Pen
         Dim p As Pen
-        p = New Pen(New SolidBrush(c))
+        p = New Pen(c)
         p.Width = 1
         Return p
     End Function
@@ -51,7 +51,9 @@ Friend Class PicPrinter
         'Draw the string
         Using g = entryBox.CreateGraphics()
             ' Only x and y are clamped. Example in inches at 96 dpi: x = 1.5 draws at pixel 144.
-            g.DrawString(textValue, picBoxFont, New SolidBrush(picBoxColor), CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            Using br As New SolidBrush(picBoxColor)
+                g.DrawString(textValue, picBoxFont, br, CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            End Using
         End Using
     End Sub
     'Prints rotated text with height scaling
@@ -84,14 +86,19 @@ Friend Class PicPrinter
             g.RotateTransform(CSng(angle))
             ' RotateTransform turns the whole Graphics about the control's top-left corner, so x
             ' and y are measured along the rotated axes, not from the unrotated point.
-            g.DrawString(txt, f, New SolidBrush(picBoxColor), CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            Using br As New SolidBrush(picBoxColor)
+                g.DrawString(txt, f, br, CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            End Using
+            If f IsNot picBoxFont Then f.Dispose()
         End Using
     End Sub
     Public Function GetCurrentPageNum() As Short
         Return 0
     End Function
     Public Function GetDpiX() As Double
-        Return entryBox.CreateGraphics.DpiX
+        Using g = entryBox.CreateGraphics()
+            Return g.DpiX
+        End Using
     End Function
     Public Function GetFontSize() As Single
         Return picBoxFont.Size
@@ -117,13 +124,17 @@ Friend Class PicPrinter
         Using g = entryBox.CreateGraphics()
             ' color is an OLE colour integer. The box uses a 1-pixel pen, and lenX and LenY are
             ' the width and height, not the far corner.
-            g.DrawRectangle(CreatePen(ColorTranslator.FromOle(color)), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using p = CreatePen(ColorTranslator.FromOle(color))
+                g.DrawRectangle(p, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
         End Using
     End Sub
     'Creates a filled rectangle from (startX,startY) to (startX+lenX,startY+lenY) 
     Public Sub LineBoxFill(ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef color As Integer)
         Using g = entryBox.CreateGraphics()
-            g.FillRectangle(New SolidBrush(ColorTranslator.FromOle(color)), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using br As New SolidBrush(ColorTranslator.FromOle(color))
+                g.FillRectangle(br, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
         End Using
     End Sub
     'Starts a new page
@@ -188,7 +199,9 @@ Friend Class PicPrinter
     Public Sub AddImage(ByRef image_pathname As String, ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double)
         Using g = entryBox.CreateGraphics()
             ' The image is stretched to fill lenX by LenY whatever its own aspect ratio.
-            g.DrawImage(Image.FromFile(image_pathname), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using img = Image.FromFile(image_pathname)
+                g.DrawImage(img, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
         End Using
     End Sub
 
@@ -283,11 +296,12 @@ Friend Class PicPrinter
     Public Sub PenWidth(ByRef startX As Double, ByRef starty As Double, ByRef endX As Double, ByRef endY As Double, ByRef penWidth As Double, ByRef color As Integer)
         Using g = entryBox.CreateGraphics()
             Dim p As Pen
-            p = New Pen(New SolidBrush(ColorTranslator.FromOle(color)))
+            p = New Pen(ColorTranslator.FromOle(color))
             ' The pen width is used as given in pixels, unlike the end points, which go through
             ' FromScale.
             p.Width = CSng(penWidth)
             g.DrawLine(p, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, endX, True)), CSng(FromScale(g, endY, False)))
+            p.Dispose()
         End Using
     End Sub
 
