@@ -5,9 +5,8 @@
 Public Class Properties
 	Dim m_Properties As Hashtable = New Hashtable()
     Private Sub Add(ByVal key As String, ByVal value As String)
-        ' Hashtable.Add throws on a duplicate key, which stops load partway, keeping only the
-        ' entries read before it.
-        m_Properties.Add(key, value)
+        ' A duplicate key replaces the earlier value, so the last entry read wins.
+        m_Properties(key) = value
     End Sub
 
 	Public Sub load(ByRef sr As System.IO.StreamReader)
