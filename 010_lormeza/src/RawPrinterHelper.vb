@@ -111,7 +111,7 @@ Public Class RawPrinterHelper
         pDi.pOutputFile = Nothing
         ' XPS drivers get XPS_PASS so the spooler passes the data through unchanged; other drivers
         ' get RAW.
-        pDi.pDataType = GetPrinterDataType(hPrinter)
+        pDi.pDataType = If(bOpen <> 0, GetPrinterDataType(hPrinter), "RAW")
 
         ' OpenPrinter returns nonzero on success; ClosePrinter is called only in that case.
         If bOpen <> 0 Then ' Open the printer.
@@ -196,17 +196,16 @@ Public Class RawPrinterHelper
     Public Shared Function SendStringToPrinter(ByVal szPrinterName As String, ByVal szString As String) As Boolean
         Dim hUnmanagedBytes As IntPtr ' direct the output with unmanaged bytes.
         Dim nLength As Int32
-        ' This is a character count. It equals the number of ANSI bytes only when every character
-        ' converts to a single byte.
-        nLength = szString.Length()
+        ' This is the number of bytes the string takes in the system ANSI code page.
+        nLength = Encoding.Default.GetByteCount(szString)
         ' Allocate some unmanaged memory for those bytes.
         hUnmanagedBytes = Marshal.StringToCoTaskMemAnsi(szString)
         ' Send the unmanaged bytes to the printer.
-        SendBytesToPrinter(szPrinterName, hUnmanagedBytes, nLength)
+        Dim bSuccess As Boolean = SendBytesToPrinter(szPrinterName, hUnmanagedBytes, nLength)
         ' Free the unmanaged memory that you allocated earlier.
         Marshal.FreeCoTaskMem(hUnmanagedBytes)
-        ' Always returns True, whatever SendBytesToPrinter reports.
-        Return True
+        ' Returns what SendBytesToPrinter reports.
+        Return bSuccess
     End Function ' SendStringToPrinter()
 
     ''' <summary>
