@@ -65,6 +65,7 @@ Class FilePrinter
         ff = FreeFile()
         FileOpen(ff, inFileName, OpenMode.Output)
 		currentPageNum = 1
+		StartDoc = True
 	End Function
 	
     Public Sub SetCopies(ByRef copies As Short)
