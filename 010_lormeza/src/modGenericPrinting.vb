@@ -212,9 +212,9 @@ Module modGenericPrinting
                     End If
 
                     'this puts the page number on each page after the first
-                    If li.PrintNumberPages = True Then
-                        ' This runs after every slot, not once per page. After a NewPage above, it
-                        ' writes on the new page.
+                    If li.PrintNumberPages = True AndAlso leftCol = 0 AndAlso topRow = 0 Then
+                        ' This runs once per page, right after a NewPage above, and writes on the
+                        ' new page.
                         Dim lastFontSize As Short = objPrint.GetFontSize()
                         objPrint.Setfont(String.Empty, 10, False, False)
                         objPrint.PrintText(Lt("Page:") + Space(1) + CStr(objPrint.GetCurrentPageNum + (li.PrintStartPage - 1)), -1, -1)
