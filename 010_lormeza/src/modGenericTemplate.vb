@@ -202,7 +202,7 @@ Module modGenericTemplate
                     CType(controlObject, ListBox).Items.Clear()
                     ' Items were joined with "|" when saved, so an item that itself contains "|"
                     ' comes back as several items.
-                    CType(controlObject, ListBox).Items.AddRange(stringValue.Split("|"c))
+                    If stringValue <> "" Then CType(controlObject, ListBox).Items.AddRange(stringValue.Split("|"c))
                 End If
             End If
         Next
