@@ -191,9 +191,9 @@ Module modIMpb
         End If
 
         'Get the full width
-        barcodeWidth = ((UBound(encodedBarcode) - 1) * 11 * xwidth) + (13 * xwidth)
-        ' The width is ((UBound - 1) * 11 + 13) modules. For example, 10 entries at 20 twips give
-        ' (8 * 11 + 13) * 20 = 2020.
+        barcodeWidth = (UBound(encodedBarcode) * 11 * xwidth) + (13 * xwidth)
+        ' The width is (UBound * 11 + 13) modules. For example, 10 entries at 20 twips give
+        ' (9 * 11 + 13) * 20 = 2240.
         xwidthoffs = 0
 
         'Draw each section
@@ -259,7 +259,7 @@ Module modIMpb
         sa = 1
 
         'Get the full width
-        barcodeWidth = ((UBound(encodedBarcode) - 1) * 11 * inchesPerBarX) + (13 * inchesPerBarX)
+        barcodeWidth = (UBound(encodedBarcode) * 11 * inchesPerBarX) + (13 * inchesPerBarX)
         xwidthoffs = 0
 
         'Draw each section
