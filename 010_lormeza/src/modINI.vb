@@ -8,11 +8,11 @@ Module modINI
 
         Dim workStringList As New List(Of String)
 
-        ' An existing key with a non-blank value is rewritten in place on every matching line. A
-        ' missing or blank key is appended as a new line.
-        workString = ReadFromINI(NAME)
+        ' An existing key is rewritten in place on every matching line. A
+        ' missing key is appended as a new line.
+        workString = ReadFromINI(NAME, Nothing)
 
-        If Not String.IsNullOrWhiteSpace(workString) Then
+        If workString IsNot Nothing Then
             'Load in the strings
             Using srdr = New IO.StreamReader(GetWorkPath(SETTINGS))
                 While (srdr.Peek <> -1)
@@ -42,8 +42,8 @@ Module modINI
 
     Public Function ReadFromINI(ByRef NAME As String, Optional ByRef defaultValue As String = "") As String
 
-        ' With no settings file the result is empty, not defaultValue.
-        If Not IO.File.Exists(GetWorkPath(SETTINGS)) Then Return String.Empty
+        ' With no settings file the result is defaultValue.
+        If Not IO.File.Exists(GetWorkPath(SETTINGS)) Then Return defaultValue
 
         Dim iniString As String
 
