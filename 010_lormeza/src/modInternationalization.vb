@@ -343,7 +343,7 @@ Module modInternationalization
 
     Private Function ExcludeFromLanguageReport(ByVal englishString As String) As Boolean
         For Each c As Char In englishString.ToCharArray
-            If (c > "a"c AndAlso c < "z"c OrElse c > "A"c AndAlso c < "Z"c) Then
+            If (c >= "a"c AndAlso c <= "z"c OrElse c >= "A"c AndAlso c <= "Z"c) Then
                 Return False
             End If
         Next
