@@ -59,7 +59,7 @@ Module modLabelUtilities
 
   Public Function CheckNull(ByRef text As String) As String
     If String.IsNullOrWhiteSpace(text) Then Return Le("NULL")
-    Return "'" & text & "'"
+    Return "'" & text.Replace("'", "''") & "'"
   End Function
   Public Function RemoveNull(ByRef text As String) As String
     If "NULL" = text Then Return String.Empty
@@ -78,7 +78,7 @@ Module modLabelUtilities
 
     textw = obj.TEXTWIDTH(text)
     If textw > (endX - startX) Then
-      GetCentreStart = textw
+      GetCentreStart = startX
     Else
       ' For example, startX 0, endX 200 and a text width of 50 give 100 - 25 + 0 = 75.
       GetCentreStart = (((endX - startX) / 2) - (textw / 2)) + startX
