@@ -187,14 +187,17 @@ Module modLabels
         ' Matches the printer name without regard to case. The port is only refreshed when the
         ' name did not already match.
         If Not (printer.PrinterName.ToUpper = ZebraName.ToUpper) Then
-            For Each prt As ManagementObject In wmiClass.GetInstances()
-                If (prt("name").ToString.ToUpper = ZebraName.ToUpper) Then
-                    printer.PrinterName = prt("name").ToString
-                    printer.Port = prt("PortName").ToString
-                    Exit For
-                End If
-            Next
+            Using instances As ManagementObjectCollection = wmiClass.GetInstances()
+                For Each prt As ManagementObject In instances
+                    If (prt("name").ToString.ToUpper = ZebraName.ToUpper) Then
+                        printer.PrinterName = prt("name").ToString
+                        printer.Port = prt("PortName").ToString
+                        Exit For
+                    End If
+                Next
+            End Using
         End If
+        wmiClass.Dispose()
         ' Returns Nothing when no printer matching ZebraName exists, so callers must handle a
         ' missing label.
         If Not (printer.PrinterName.ToUpper = ZebraName.ToUpper) Then
@@ -957,8 +960,9 @@ Module modLabels
     Public Function GetPostNetBarcode(ByVal BarcodeText As String, ByRef doCheck As Boolean) As String
 
         'IF IT ALREADY HAS A CHECK DIGIT, STRIP THE FRAME CHARACTERS.
-        If ((11 = BarcodeText.Length) Or (13 = BarcodeText.Length)) And (doCheck = True) Or
-                                ((12 = BarcodeText.Length) Or (14 = BarcodeText.Length)) And (doCheck = False) Then
+        If (((11 = BarcodeText.Length) Or (13 = BarcodeText.Length)) And (doCheck = True) Or
+                                ((12 = BarcodeText.Length) Or (14 = BarcodeText.Length)) And (doCheck = False)) AndAlso
+                                Not Char.IsDigit(BarcodeText, 0) AndAlso Not Char.IsDigit(BarcodeText, BarcodeText.Length - 1) Then
             BarcodeText = Mid(BarcodeText, 2, Len(BarcodeText) - 2)
         End If
         'GET CHECK DIGIT
