@@ -51,7 +51,7 @@ Module modPDFUtil
                 Return filename
             End If
         Catch ex As Exception
-            Return String.Empty
+            Throw
         End Try
 
 
@@ -102,7 +102,7 @@ Module modPDFUtil
             If File.Exists(fullyQualifierFileName) Then
                 File.Delete(fullyQualifierFileName)
             End If
-
+            Throw
         End Try
     End Sub
 
