@@ -20,9 +20,9 @@ Module modPrintInfo
 						ElseIf reader.FVS("MailClass") = "102" Then
 							If lLongestBarcode < CheckValue(sBarcode) Then lLongestBarcode = CheckValue(sBarcode)
 						ElseIf reader.FVS("MailClass") = "103" Then
-							' Class 103 sets the result to 1 outright rather than taking the
-							' maximum. The result therefore depends on row order.
-							lLongestBarcode = 1
+							' Class 103 counts as level 1 and never lowers a higher level
+							' already found.
+							If lLongestBarcode < 1 Then lLongestBarcode = 1
 						End If
 					Loop
 				End Using
