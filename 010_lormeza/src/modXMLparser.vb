@@ -29,9 +29,9 @@ Module modXMLparser
         'examine all children of a given node
         Dim subNode As Xml.XmlElement
         For Each subNode In parentNode.ChildNodes
-            ' Elements with more than one child node are treated as groups and walked; any other
-            ' element is read as a value.
-            If subNode.ChildNodes.Count > 1 Then
+            ' Elements with more than one child node, or whose first child is an element, are
+            ' treated as groups and walked; any other element is read as a value.
+            If subNode.ChildNodes.Count > 1 OrElse (subNode.HasChildNodes AndAlso subNode.FirstChild.NodeType = Xml.XmlNodeType.Element) Then
                 Examine_Node(subNode, info)
             Else
                 Load_Node(subNode, info)
