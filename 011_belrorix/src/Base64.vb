@@ -103,7 +103,7 @@ Class Base64
             sString = sString & New String(ControlChars.NullChar, intExtraPaddingChars)
         End If
 
-        baBuffer = System.Text.Encoding.Unicode.GetBytes(StrConv(sString, VbStrConv.None))
+        baBuffer = System.Text.Encoding.GetEncoding(28591).GetBytes(StrConv(sString, VbStrConv.None))
 
         ' 12 bytes give 16 characters, no breaks, so the upper bound is 15.
         lOutputBufferLen = (((UBound(baBuffer) + 1) \ 3) * 4)
@@ -147,7 +147,7 @@ Class Base64
         Next
 
         ' When the output ends on a CRLF, the padding index steps back over it.
-        If baRtnVal(lOutputBufferLen) = 10 Then lOutputBufferLen = lOutputBufferLen - 2
+        If lOutputBufferLen >= 0 AndAlso baRtnVal(lOutputBufferLen) = 10 Then lOutputBufferLen = lOutputBufferLen - 2
 
         ' The last one or two encoded characters, which came from the appended nulls, become "=".
         If intExtraPaddingChars = 1 Then
@@ -156,7 +156,7 @@ Class Base64
             baRtnVal(lOutputBufferLen) = CByte(Asc("="))
             baRtnVal(lOutputBufferLen - 1) = CByte(Asc("="))
         End If
-        Return StrConv(System.Text.Encoding.Unicode.GetString(baRtnVal), VbStrConv.None)
+        Return StrConv(System.Text.Encoding.GetEncoding(28591).GetString(baRtnVal), VbStrConv.None)
     End Function
 
     ''' <summary>
@@ -182,7 +182,7 @@ Class Base64
         End If
 
         'String -> Byte array
-        baInput = System.Text.Encoding.Unicode.GetBytes(StrConv(sString, VbStrConv.None))
+        baInput = System.Text.Encoding.GetEncoding(28591).GetBytes(StrConv(sString, VbStrConv.None))
         ' Every 4 input bytes yield 3 output bytes. Example: 32 bytes give indexes 0 to 23.
         ReDim baOutput(0 To (((UBound(baInput) + 1) \ 4) * 3 - 1))
 
@@ -200,7 +200,7 @@ Class Base64
             lOutsideCount = lOutsideCount + 3
         Next
 
-        Decode = StrConv(System.Text.Encoding.Unicode.GetString(baOutput), VbStrConv.None)
+        Decode = StrConv(System.Text.Encoding.GetEncoding(28591).GetString(baOutput), VbStrConv.None)
         ' Drops as many trailing characters as "=" padding was found.
         If intPadChars Then Decode = Left(Decode, Len(Decode) - intPadChars)
     End Function
