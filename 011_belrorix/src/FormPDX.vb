@@ -125,7 +125,7 @@ Partial Friend Class FormPDX
             Case ".manifest"
                 Return "SSF manifest (*.manifest)|*.manifest|All Files (*.*)|*.*"
             Case Else
-                Return String.Format("File Type (*{0})|{1}|All Files (*.*)|*.*", extension, extension)
+                Return String.Format("File Type (*{0})|*{1}|All Files (*.*)|*.*", extension, extension)
         End Select
     End Function
 
@@ -201,6 +201,7 @@ Partial Friend Class FormPDX
             ' Recomputed from the grid, so Start and Clear are enabled only while some row still
             ' reads "Not Uploaded".
             cmdStartUpload.Enabled = IsManifestsToUpload()
+            cmdUploadManifest.Enabled = True
             cmdCancelUpload.Enabled = False
             cmdClearUploadList.Enabled = IsManifestsToUpload()
             processing = False
@@ -265,8 +266,8 @@ Partial Friend Class FormPDX
             flxUploadManifest.Invalidate()
             flxUploadManifest.Update()
         Catch ex As Exception
-            ' Any failure empties the whole list, including rows added earlier.
-            flxUploadManifest.Rows.Clear()
+            ' Any failure is reported, and rows added earlier are kept.
+            MsgBox(Lt("Failed to add manifest files.") & vbNewLine & ex.Message, MsgBoxStyle.OkOnly, "iAddress™")
         Finally
             Dim b As Boolean = IsManifestsToUpload()
             cmdStartUpload.Enabled = b
@@ -405,7 +406,7 @@ Partial Friend Class FormPDX
             End If
             My.Computer.FileSystem.WriteAllText(saveFilePath, saveText, False)
         Catch ex As Exception
-
+            MsgBox(Lt("Failed to save file.") & vbNewLine & ex.Message, MsgBoxStyle.OkOnly, "iAddress™")
         End Try
     End Sub
 
