@@ -26,8 +26,8 @@ Friend Module modIAddressSaveCompatible
         If Not IO.File.Exists(oldFile) Then Return String.Empty
         'set up default values if necessary
         If String.IsNullOrWhiteSpace(newFileExt) Then
-            newFileExt = StripExtension(newFilename)
-            newFilename = StripButExtension(newFilename)
+            newFileExt = StripButExtension(newFilename)
+            newFilename = StripExtension(newFilename)
         End If
         If Not IO.Directory.Exists(newFileDir) Then
             Return Lt("ERROR") & Le(": ") & Lt("The directory") & Space(1) & newFileDir & Space(1) & Lt("does not exist")
