@@ -79,7 +79,7 @@ Module modIMB
 
             ElseIf soptions.MailClass = 101 Then
 
-                If soptions.PieceType = "Letter" Then
+                If String.Equals(soptions.PieceType, "Letter", StringComparison.OrdinalIgnoreCase) Then
 
                     If RateCode = "5B" OrElse RateCode = "AB" OrElse RateCode = "MB" Then
                         serialLevel = "F"
@@ -89,7 +89,7 @@ Module modIMB
 
                     End If
 
-                ElseIf soptions.PieceType = "Flat" Then
+                ElseIf String.Equals(soptions.PieceType, "Flat", StringComparison.OrdinalIgnoreCase) Then
 
                     If RateCode = "5B" OrElse RateCode = "3B" OrElse RateCode = "AB" OrElse RateCode = "MB" Then
                         serialLevel = "F"
@@ -108,7 +108,7 @@ Module modIMB
                 End If
 
             ElseIf soptions.MailClass = 102 Then
-                If soptions.PieceType = "Letter" OrElse soptions.PieceType = "Flat" Then
+                If String.Equals(soptions.PieceType, "Letter", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(soptions.PieceType, "Flat", StringComparison.OrdinalIgnoreCase) Then
                     If RateCode = "5B" OrElse RateCode = "3B" OrElse RateCode = "AB" OrElse RateCode = "MB" OrElse _
                         RateCode = "WS" OrElse RateCode = "HDP" OrElse RateCode = "HD" OrElse RateCode = "CR" Then
                         serialLevel = "F"
