@@ -227,7 +227,7 @@ Module modPackageServices
 				' 2 header/trailer rows are required for each container. Fix for SA-1178.
 				destinationCount += 2
 				If IsUSInternationalDomestic(FVS(addressRow, "STATE")) Then
-					destinationCount = 2 + mdo.PackageContentSize
+					destinationCount += 2 + mdo.PackageContentSize
 				End If
 			Next
 
