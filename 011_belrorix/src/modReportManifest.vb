@@ -92,6 +92,8 @@ Module modReportManifest
         Dim bunNum As Integer
         Dim trayCount As Integer
         Dim lastTray As Integer = 0
+        Dim lastTrayKey As String = String.Empty
+        Dim rowPending As Boolean = False
         Dim bundleCount As Integer = 0
         Dim pageBundleCount As Integer
         Dim bunNumInt As Integer
@@ -232,12 +234,13 @@ Module modReportManifest
                         ' example "1001-" & "1050" gives "1001-1050".
                         bundleNotation = bundleNotation & lastPiece
 
-                        ' A page piece count of zero means no row is pending. Either this is the
-                        ' first row, or the previous row was already written at a container break,
-                        ' and writing it here would print it twice.
-                        If totalPagePieces > 0 Then
+                        ' No row is pending when this is the first row, or when the previous row
+                        ' was already written at a container break, and writing it here would
+                        ' print it twice.
+                        If rowPending Then
                             Call WriteManifestToTable(db, soptions, desttable, pageNum, pageLines, currentHeader, ratesInOrder, trayInfo, bundleInfo, bundleNotation, rates, ratesTotals, subtotalpriceSum, grouppriceSum)
                         End If
+                        rowPending = True
 
 
                         'this is the header part of the data block
@@ -257,9 +260,10 @@ Module modReportManifest
                         grouppriceSum = grouppriceSum + FVD(rdr, "PRICE_SUM")
 
                         'counter info part of data block.
-                        If bunNum <> trayCount And FVI(rdr, "Tray_Num") = 0 Or lastTray <> FVI(rdr, "tray_num") Then
+                        If bunNum <> trayCount And FVI(rdr, "Tray_Num") = 0 Or lastTray <> FVI(rdr, "tray_num") Or lastTrayKey <> containerSortNumber & "|" & FVS(rdr, "Pallet_ID") Then
                             trayCount = bunNum
                             lastTray = FVI(rdr, "tray_num")
+                            lastTrayKey = containerSortNumber & "|" & FVS(rdr, "Pallet_ID")
                             trayNumDone = True
 
                             ' Resetting the bundle number makes the first bundle of each tray show
@@ -333,7 +337,7 @@ Module modReportManifest
                                 bundleInfo = Space(7) & LeftJustify(destOverflowRateSizeLevel, 8)
                             End If
                         Else
-                            bundleInfo = LeftJustify(bunType, 5) & LeftJustify(destOverflowRateSizeLevel, 7)
+                            bundleInfo = LeftJustify(bunType, 7) & LeftJustify(destOverflowRateSizeLevel, 8)
                         End If
 
 
@@ -403,6 +407,7 @@ Module modReportManifest
                                 subtotalpriceSum = 0
 
                                 totalPagePieces = 0
+                                rowPending = False
                                 pageBundleCount = 0
                                 pageRateTotals = 0
                                 ' Keeps the one-extra-slot sizing used when the arrays were first
