@@ -68,6 +68,7 @@ Module modReportProduction
                                                        LeftJustify(FVS(rs, "Pallet_Level"), 5) & " " &
                                                        RightJustify(FVS(rs, "pp"), 6) & Space(3)
                             lastpallet = Short.Parse(FVS(rs, "Pallet_ID"))
+                            lasttray = -1
                         Else
                             recordHeader = recordHeader & Space(30)
                         End If
