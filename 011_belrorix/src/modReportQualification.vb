@@ -755,7 +755,7 @@ Module modReportQualification
                                         bpdzip = zipcodeWholeNbr & "A" & otherPieceDest
                                     ElseIf (bunType = "MADC" Or bunType = "MAADC" Or bunType = "MAAD") And Len(otherPieceDest) = 3 Then
                                         bpdzip = zipcodeWholeNbr & "M" & otherPieceDest
-                                    ElseIf bunType = "OMX" And Len(bundle_dest) = 3 Then
+                                    ElseIf bunType = "OMX" And Len(otherPieceDest) = 3 Then
                                         bpdzip = zipcodeWholeNbr & "O" & otherPieceDest
                                     Else
                                         bpdzip = zipcodeWholeNbr & otherPieceDest
@@ -793,7 +793,7 @@ Module modReportQualification
                                         ' Writing displaying bundle number if only bunNumWhole is new
                                     ElseIf bundlePiece_dest <> FVS(rs, "Piece_Dest") And newBundle And (groupPackageIndicator <> "C") Then
 
-                                        bunNumWhole = Integer.Parse(FVS(rs, "bundleNum"))
+                                        bunNumWhole = curBunNum
 
                                         line_bundleInfo = LeftJustify(displayBundleNum, 8) & IIf(bndzip <> "", LeftJustify(bunType, 5), LeftJustify("", 5)) &
                                                          SpacePad(bndzip, 10) & SpacePad(displayPieceDest(bpdzip, FVS(rs, "bunType"), trayLevel, bundles, groupPackageIndicator), 10)
@@ -2352,8 +2352,10 @@ Module modReportQualification
                     NonAutoFlagRates_index(1) = NonAutoFlagRates_index(1) + palletCount(i)
                 ElseIf rates(i) = "AD" Or rates(i) = "NDC" Then
                     NonAutoFlagRates_index(2) = NonAutoFlagRates_index(2) + palletCount(i)
+                    If rates(i) = "AD" AndAlso palletCount(i) > 0 Then AdcNdc = "ADC"
                 ElseIf rates(i) = "MD" Or rates(i) = "MNDC" Or rates(i) = "PRESORT" Then
                     NonAutoFlagRates_index(3) = NonAutoFlagRates_index(3) + palletCount(i)
+                    If rates(i) = "MD" AndAlso palletCount(i) > 0 Then AdcNdc = "ADC"
                 ElseIf rates(i) = "FB" Then
                     NonAutoFlagRates_index(4) = NonAutoFlagRates_index(4) + palletCount(i)
                 ElseIf rates(i) = "SD" Then
@@ -2369,7 +2371,7 @@ Module modReportQualification
             ' Groups that are present take positions 0, 1 and 2 from the left. Example: with
             ' no carrier route pieces but automation and non-automation present, the flags are
             ' -1, 0 and 1.
-            If (CRFlagRates_index(0) + CRFlagRates_index(1) + CRFlagRates_index(2)) <> 0 Then
+            If (CRFlagRates_index(0) + CRFlagRates_index(1) + CRFlagRates_index(2)) <> 0 Or (soptions.MailClass = 102 And NonAutoFlagRates_index(4) > 0) Then
                 CRFlagRates = 0
             End If
 
@@ -2466,6 +2468,7 @@ Module modReportQualification
             End If
             If (NonAutoFlagRates_index(5) > 0) Then
                 rateLines(c) = addToLine(rateLines(c), LeftJustify("FSS Non-Auto (SD)", 20) & RightJustify(NonAutoFlagRates_index(5), 8), NonAutoFlagNDCRates)
+                c = c + 1
             End If
             If PresortedWithPalletPiecesSoFar > 0 Then
                 rateLines(c) = addToLine(rateLines(c), LeftJustify("Single-Piece (SP)", 20) & RightJustify(PresortedWithPalletPiecesSoFar, 8), NonAutoFlagNDCRates)
@@ -2540,6 +2543,8 @@ Module modReportQualification
             If toColumn = 2 Then
                 ret = Space(28) & " " & Space(24) & " "
             End If
+        ElseIf toColumn = 2 And Len(ret) < 54 Then
+            ret = ret & Space(54 - Len(ret))
         End If
 
         Return ret & newValue & " "
