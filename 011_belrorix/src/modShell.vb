@@ -2,7 +2,8 @@ Option Strict Off
 Option Explicit On
 Module modShell
     Public Const SYNCHRONIZE As Integer = &H100000
-    Public Const INFINITE As Integer = &HFFFF&
+    Public Const PROCESS_QUERY_INFORMATION As Integer = &H400
+    Public Const INFINITE As Integer = &HFFFFFFFF
     Public Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessID As Integer) As Integer
     Public Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Integer, ByVal dwMilliseconds As Integer) As Integer
     Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
@@ -59,9 +60,9 @@ Module modShell
         ' Quotes the full path so spaces in folder or program names survive.
         RunCommand = """" & RunPathL & runProgram & """"
         If GetWindowsVersion = tWindowsVersion.OSVersionWindowsXP Then
-            ret = ShellExecute(0, "open", RunCommand, Trim(runParameters), 0, EShellShowConstants.SW_SHOWNORMAL)
+            ret = ShellExecute(0, "open", RunCommand, Trim(runParameters), vbNullString, EShellShowConstants.SW_SHOWNORMAL)
         Else
-            ret = ShellExecute(0, "runas", RunCommand, Trim(runParameters), 0, EShellShowConstants.SW_SHOWNORMAL)
+            ret = ShellExecute(0, "runas", RunCommand, Trim(runParameters), vbNullString, EShellShowConstants.SW_SHOWNORMAL)
         End If
     End Sub
     ''' <summary>
@@ -138,7 +139,7 @@ ShellAndWaitAdminError:
         proc = Shell(program_name, window_style)
         On Error GoTo 0
         System.Windows.Forms.Application.DoEvents()
-        proghandle = OpenProcess(SYNCHRONIZE, 0, proc)
+        proghandle = OpenProcess(SYNCHRONIZE Or PROCESS_QUERY_INFORMATION, 0, proc)
         If proghandle Then
             WaitForSingleObject(proghandle, INFINITE)
             GetExitCodeProcess(proghandle, Status)
