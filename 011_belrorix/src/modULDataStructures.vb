@@ -54,12 +54,12 @@ End Class
         Dim prefix As String = If(forCSort, "mvar", String.Empty)
         Dim xOut As String
         If "" <> objectName Then
-            xOut = "<USGROUP name='" & objectName & "'>" & System.Environment.NewLine
+            xOut = "<USGROUP name='" & System.Security.SecurityElement.Escape(objectName) & "'>" & System.Environment.NewLine
         Else
             xOut = "<USGROUP>" & System.Environment.NewLine
         End If
 
-        xOut = xOut & "<" & prefix & "GroupName>" & GroupName & "</" & prefix & "GroupName>" & System.Environment.NewLine
+        xOut = xOut & "<" & prefix & "GroupName>" & System.Security.SecurityElement.Escape(GroupName) & "</" & prefix & "GroupName>" & System.Environment.NewLine
         xOut = xOut & "<" & prefix & "Max>" & CStr(Max) & "</" & prefix & "Max>" & System.Environment.NewLine
         xOut = xOut & "<" & prefix & "Min>" & CStr(Min) & "</" & prefix & "Min>" & System.Environment.NewLine
         ' LinearFeet never takes the prefix, unlike the other three elements.
