@@ -102,7 +102,7 @@ Partial Module ussort_modMailDat24
         For m = 5 To 0 Step -1
             ' Each pass takes the digit for 35^m, from 35^5 down, always giving six characters;
             ' for example 36 gives "000011".
-            thisValue = Math.Round(lastvalue / (35 ^ m), 0)
+            thisValue = Math.Floor(lastvalue / (35 ^ m))
             lastvalue = lastvalue Mod (35 ^ m)
             If thisValue < 10 Then
                 s += thisValue.ToString
