@@ -67,8 +67,9 @@ Partial Module ussort_modMailDat24
         ' Dashes are removed from the standard date so it fits the 8-character field.
         filepieceData &= SpaceFix(Replace(SetStandardDate(soptions.MailingDate), "-", ""), 8)           ' (008bytes at 0215 ) 8
         ' Writes the current time in 24-hour HH:MM form. Right("0" & n, 2) pads single digits, so
-        ' 9 becomes "09" and 14 stays "14". Hour and minute come from two separate Now() calls.
-        filepieceData &= SpaceFix(Right("0" & Hour(Now()), 2) & ":" & Right("0" & Minute(Now()), 2), 5) ' (005bytes at 0223 ) 5
+        ' 9 becomes "09" and 14 stays "14". Hour and minute come from one Now() snapshot.
+        Dim headerTime As Date = Now()
+        filepieceData &= SpaceFix(Right("0" & Hour(headerTime), 2) & ":" & Right("0" & Minute(headerTime), 2), 5) ' (005bytes at 0223 ) 5
         filepieceData &= SpaceFix("0.0  ", 5)                                                           ' (005bytes at 0228 ) 5
 
         ' Each companion file contributes a zero-padded record count followed by a one-character
@@ -184,8 +185,8 @@ Partial Module ussort_modMailDat24
         Else
             filepieceData &= ZeroPad(0, 6)                                                               ' (06bytes at 0374 ) 6
         End If
-        ' This flag is taken from chl directly, whatever the piece type.
-        If chl = 0 Then
+        ' This flag is "N" whenever the count written above is zero.
+        If chl = 0 OrElse soptions.PieceType <> "PARCEL" Then
             filepieceData &= SpaceFix("N", 1)                                                           ' (01bytes at 0380 ) 1
         Else
             filepieceData &= SpaceFix("O", 1)                                                           ' (01bytes at 0380 ) 1
