@@ -118,6 +118,8 @@ Partial Module ussort_modMailDat24
                 x += SpaceFix("Ride along piece", 30)
             ElseIf i = 3 Then
                 x += SpaceFix("Repositionable piece", 30)
+            Else
+                x += SpaceFix("", 30)
             End If
             If i = 1 Then
                 ' Weight is held in ounces and written in pounds, rounded to four places; for
