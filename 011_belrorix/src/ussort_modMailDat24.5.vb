@@ -51,7 +51,7 @@ Partial Module ussort_modMailDat24
 								 & "t.[TRAY_LEVEL] as cLevel, s.[SortNumber], t.[CONTAINER_TYPE] as CType, t.[ORDER_REPORT] as listOrder, " _
 								 & "t.[TRAY_ZIP] as cZip, t.[TRAY_LINE1] as line1, t.[CIN_VERBIAGE] as cin, t.[CIN_CODE] as cinCode, " _
 								 & "t.[barcode], t.[DEntryCode], t.[Pallet_ID] as parentID, a.[FIRM], a.[firmPieces], s.[EntryLevel], " _
-								 & "s.[EntryZip], s.[DEntryDDU], s.[DEntrySCF], s.[DEntryADC], s.[DEntryASF], s.[DEntryNDC] "
+								 & "s.[EntryZip], s.[DEntryDDU], s.[DEntrySCF], s.[DEntryADC], s.[DEntryASF], s.[DEntryNDC], 0 as unionPart "
 
 		' Each column must line up by position and type with strTray, because UNION takes column
 		' names from the first select; pallets get size '3', their own ID as listOrder and an
@@ -61,7 +61,7 @@ Partial Module ussort_modMailDat24
 								& "p.[Pallet_Dest] as cZip, p.[Pallet_line1] as line1, p.[Pallet_line2] as cin, " _
 								& "0 as cinCode, p.[barcode], p.[DEntryCode], '' as parentID, a.[FIRM], a.[firmPieces], " _
 								& "s.[EntryLevel], s.[EntryZip], s.[DEntryDDU], s.[DEntrySCF], " _
-								& "s.[DEntryADC], s.[DEntryASF], s.[DEntryNDC] "
+								& "s.[DEntryADC], s.[DEntryASF], s.[DEntryNDC], 1 as unionPart "
 
 		' PalletList values are joined straight into both IN lists, so they must already be valid
 		' SQL literals; UNION also drops rows that are identical in every column.
@@ -69,11 +69,11 @@ Partial Module ussort_modMailDat24
 			& " FROM ([tray] AS t INNER JOIN [subsortdetails] AS s ON t.[sortNumber] = s.[sortNumber]) LEFT JOIN " & firmTray.ToString _
 			& " ON (t.[TRAY_NUM] = a.[tray_num]) AND (t.[Pallet_ID] = a.[pallet_ID]) " _
 			& "WHERE t.[Pallet_ID] in (" & String.Join(",", sgmt.PalletList) _
-			& ") ORDER BY t.[ORDER_REPORT] " _
+			& ") " _
 			& " UNION " _
 			& "select " & strPlt _
 			& " FROM ([Pallet] as p INNER JOIN [subsortdetails] AS s ON p.[sortNumber] = s.[sortNumber]) LEFT JOIN " & firmTray.ToString _
-			& " ON (p.[pallet_id] = a.[pallet_Id]) WHERE p.[pallet_id] in (" & String.Join(",", sgmt.PalletList) & ")"
+			& " ON (p.[pallet_id] = a.[pallet_Id]) WHERE p.[pallet_id] in (" & String.Join(",", sgmt.PalletList) & ") ORDER BY [unionPart], [listOrder]"
 
 		Using cmd As New OleDb.OleDbCommand(sQuery, db.connection)
 			Using rst = cmd.ExecuteReader
@@ -105,10 +105,9 @@ Partial Module ussort_modMailDat24
 							If String.IsNullOrWhiteSpace(soptions.OrigLocale) Then
 								locale = "ORIGIN"
 							Else
-								' This needs at least six characters in OrigLocale, because
-								' Substring(0, 9) throws on a shorter string; longer values are
-								' cut to 9.
-								locale = ("LOC" & soptions.OrigLocale).Substring(0, 9)
+								' Values longer than 9 characters are cut to 9; shorter
+								' values are kept whole.
+								locale = Left("LOC" & soptions.OrigLocale, 9)
 							End If
 						End If
 					End If
