@@ -320,7 +320,7 @@ Partial Module ussort_modMailDat24
                                             cqdata = cqdata & SpaceFix("L6", 2)
                                     End Select
                                 ElseIf (FVI(rst, "sortType") = 1) Then
-                                    If (isSortType2Or5Or6 AndAlso soptions.PieceWeight <= 3.5) Then
+                                    If (soptions.PieceWeight <= 3.5) Then
                                         Select Case containerType
                                             Case "WS", "WSS"
                                                 cqdata = cqdata & SpaceFix("A", 2)  'FCLM
