@@ -182,7 +182,7 @@ Partial Module ussort_modMailDat24
                         pbc.RecordCount += 1
 
                         Dim s As String = ""
-                        s &= modStandardUtils.SpaceFix(mdo.HDR_JobId, 5)
+                        s &= modStandardUtils.SpaceFix(mdo.HDR_JobId, 8)
                         s &= modStandardUtils.DoubleFix(FVD(rdr, "listorder"), 9)
 
                         Dim CQTID As String = FVS(rdr, "CQTID")
