@@ -32,11 +32,10 @@ Partial Module ussort_modMailDat24
         currentSection = Lt(workingThrough)
         'creates the origin list
         If Not GenerateOriginList(soptions) Then
-            ' This check runs outside the Try. A failure shows a fatal message and returns
-            ' String.Empty, the same value as a clean run, so the return value alone does not show
-            ' the failure.
+            ' This check runs outside the Try. A failure shows a fatal message and returns a
+            ' non-empty message, so the caller can tell the run failed.
             IAddressMessage(Nothing, MessageType.FatalError, Lt("Failed to create Mail.Dat"), Le("Mail.dat"), False)
-            Return String.Empty
+            Return Lt("Failed to create Mail.Dat")
         End If
         Try
             'Map out list of reports and dimension Hashtable for each report
