@@ -56,7 +56,7 @@ Partial Module ussort_modUSReportsV2
                         Select Case fullEntryLevel
                             Case "NONE", "DSCF", "DNDC"
                             Case Else
-                                Return Le("Invalid entry for automation letters: ") & FVS(sqlRdr, "Entry_Level")
+                                Return Le("Invalid entry for automation letters: ") & FVS(sqlRdr, "EntryCode")
                         End Select
 
                         ' For example, "AUTO_LETTERS_" is used for NONE and "AUTO_LETTERS_DSCF_"
