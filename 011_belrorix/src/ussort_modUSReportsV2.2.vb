@@ -389,6 +389,7 @@ Partial Module ussort_modUSReportsV2
                             If lngBundleNum = 0 Then
                                 If iLastPallet <> FVI(rstX, "Pallet_ID") Then
                                     iLastPallet = FVI(rstX, "Pallet_ID")
+                                    ilastTray = 0
 
                                     'Print pallet id, pallet type, and pallet level
                                     sPrint = sPrint & LeftJustify(FVS(rstX, "Pallet_ID"), 8) & Space(3) &
