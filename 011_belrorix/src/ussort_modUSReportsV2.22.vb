@@ -33,8 +33,9 @@ Partial Module ussort_modUSReportsV2
                 End If
             End If
         Catch ex As Exception
+            Throw
         End Try
-        ' Also reached when the option is off or a query error was swallowed.
+        ' Also reached when the option is off.
         Return False
     End Function
 
