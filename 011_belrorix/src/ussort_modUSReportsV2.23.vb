@@ -70,7 +70,7 @@ Partial Module ussort_modUSReportsV2
                         ' Every entry level other than DDU is priced and reported under NONE, so
                         ' only two pound-rate prefixes are ever built. DDUCount comes from this
                         ' pound query and is used later for the piece-level DDU discount.
-                        If entryLevel = "DDU" Then DDUCount = CurrentCount Else entryLevel = "NONE"
+                        If entryLevel = "DDU" Then DDUCount += CurrentCount Else entryLevel = "NONE"
 
                         TotalCount += CurrentCount
                         ' Pounds are rounded to whole pounds per group. For example, 250 copies at
