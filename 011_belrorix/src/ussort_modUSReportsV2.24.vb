@@ -47,6 +47,11 @@ Partial Module ussort_modUSReportsV2
         Dim other_nonpaid_pounds As Double = 0
         Dim other_paid_pounds As Double = 0
 
+        Dim ddu_copies As Integer = 0
+        Dim dsch_copies As Integer = 0
+        Dim dadc_copies As Integer = 0
+        Dim other_copies As Integer = 0
+
         Dim entry_level_code As String
 
         ' Get the ad distribution number.
@@ -144,6 +149,7 @@ Partial Module ussort_modUSReportsV2
                         If pref = "DDU" Then
                             ddu_nonpaid_pounds += pounds
                             ddu_paid_pounds += adv_pounds
+                            ddu_copies += total_copies
 
                             If hasSubscriberCol Then
                                 ' A subscriber value matching neither SubscriberYes nor
@@ -175,6 +181,7 @@ Partial Module ussort_modUSReportsV2
                         ElseIf (pref = "DSCF") Then
                             dsch_nonpaid_pounds += pounds
                             dsch_paid_pounds += adv_pounds
+                            dsch_copies += total_copies
 
                             If hasSubscriberCol Then
                                 If (FVS(reader, "subs") = soptions.SubscriberYes) Then
@@ -198,6 +205,7 @@ Partial Module ussort_modUSReportsV2
 
                             dadc_nonpaid_pounds += pounds
                             dadc_paid_pounds += adv_pounds
+                            dadc_copies += total_copies
 
                             If hasSubscriberCol Then
                                 If (FVS(reader, "subs") = soptions.SubscriberYes) Then
@@ -220,6 +228,7 @@ Partial Module ussort_modUSReportsV2
                         Else
                             other_nonpaid_pounds += pounds
                             other_paid_pounds += adv_pounds
+                            other_copies += total_copies
 
                             If hasSubscriberCol Then
                                 If (FVS(reader, "subs") = soptions.SubscriberYes) Then
@@ -301,13 +310,13 @@ Partial Module ussort_modUSReportsV2
                             ' both summed by the first pass, so that pass must finish before this
                             ' one runs. Example: 250 pounds with 50 ad pounds leaves 200 pounds at
                             ' the non-ad rate.
-                            postage = SciRound((ddu_nonpaid_pounds - ddu_paid_pounds) * at_rate, 4)
+                            postage = SciRound((ddu_nonpaid_pounds - ddu_paid_pounds) * total_copies / ddu_copies * at_rate, 4)
                         ElseIf (pref = "DSCF") Then
-                            postage = SciRound((dsch_nonpaid_pounds - dsch_paid_pounds) * at_rate, 4)
+                            postage = SciRound((dsch_nonpaid_pounds - dsch_paid_pounds) * total_copies / dsch_copies * at_rate, 4)
                         ElseIf (pref = "DADC") Then
-                            postage = SciRound((dadc_nonpaid_pounds - dadc_paid_pounds) * at_rate, 4)
+                            postage = SciRound((dadc_nonpaid_pounds - dadc_paid_pounds) * total_copies / dadc_copies * at_rate, 4)
                         Else
-                            postage = SciRound((other_nonpaid_pounds - other_paid_pounds) * at_rate, 4)
+                            postage = SciRound((other_nonpaid_pounds - other_paid_pounds) * total_copies / other_copies * at_rate, 4)
                         End If
 
                         subtotal_postage += postage
@@ -319,19 +328,19 @@ Partial Module ussort_modUSReportsV2
 
                             If pref = "DDU" Then
                                 report.InsertValue(db, "NON_AD_POUND_RATE_DDU_NONAD_POUNDS", SciRound(ddu_nonpaid_pounds - ddu_paid_pounds, 4), False)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_DDU_POSTAGE", SciRound(postage, 4), False)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_DDU_POSTAGE", SciRound(postage, 4), True)
 
                             ElseIf (pref = "DSCF") Then
                                 report.InsertValue(db, "NON_AD_POUND_RATE_DSCF_NONAD_POUNDS", SciRound(dsch_nonpaid_pounds - dsch_paid_pounds, 4), False)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_DSCF_POSTAGE", SciRound(postage, 4), False)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_DSCF_POSTAGE", SciRound(postage, 4), True)
 
                             ElseIf (pref = "DADC") Then
                                 report.InsertValue(db, "NON_AD_POUND_RATE_DADC_NONAD_POUNDS", SciRound(dadc_nonpaid_pounds - dadc_paid_pounds, 4), False)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_DADC_POSTAGE", SciRound(postage, 4), False)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_DADC_POSTAGE", SciRound(postage, 4), True)
 
                             Else
                                 report.InsertValue(db, "NON_AD_POUND_RATE_OTHER_NONAD_POUNDS", SciRound(other_nonpaid_pounds - other_paid_pounds, 4), False)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_OTHER_POSTAGE", SciRound(postage, 4), False)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_OTHER_POSTAGE", SciRound(postage, 4), True)
                             End If
 
                         ElseIf postage > 0 Then
@@ -352,7 +361,7 @@ Partial Module ussort_modUSReportsV2
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DDU_TOTAL_COPIES", CStr(total_copies), True)
                                 ' On this branch ad pounds are always zero, so the level's full
                                 ' pounds equal its non-ad pounds.
-                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DDU_TOTAL_POUNDS", SciRound(ddu_nonpaid_pounds, 4), True)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DDU_TOTAL_POUNDS", SciRound(ddu_nonpaid_pounds * total_copies / ddu_copies, 4), True)
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DDU_POSTAGE", SciRound(postage, 4), True)
 
                             ElseIf (pref = "DSCF") Then
@@ -370,7 +379,7 @@ Partial Module ussort_modUSReportsV2
                                 End If
 
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DSCF_TOTAL_COPIES", CStr(total_copies), True)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DSCF_TOTAL_POUNDS", SciRound(dsch_nonpaid_pounds, 4), True)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DSCF_TOTAL_POUNDS", SciRound(dsch_nonpaid_pounds * total_copies / dsch_copies, 4), True)
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DSCF_POSTAGE", SciRound(postage, 4), True)
 
                             ElseIf (pref = "DADC") Then
@@ -389,7 +398,7 @@ Partial Module ussort_modUSReportsV2
                                 End If
 
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DADC_TOTAL_COPIES", CStr(total_copies), True)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DADC_TOTAL_POUNDS", SciRound(dadc_nonpaid_pounds, 4), True)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DADC_TOTAL_POUNDS", SciRound(dadc_nonpaid_pounds * total_copies / dadc_copies, 4), True)
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_DADC_POSTAGE", SciRound(postage, 4), True)
 
                             Else
@@ -407,7 +416,7 @@ Partial Module ussort_modUSReportsV2
                                 End If
 
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_OTHER_TOTAL_COPIES", CStr(total_copies), True)
-                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_OTHER_TOTAL_POUNDS", SciRound(other_nonpaid_pounds, 4), True)
+                                report.InsertValue(db, "NON_AD_POUND_RATE_ALT_OTHER_TOTAL_POUNDS", SciRound(other_nonpaid_pounds * total_copies / other_copies, 4), True)
                                 report.InsertValue(db, "NON_AD_POUND_RATE_ALT_OTHER_POSTAGE", SciRound(postage, 4), True)
 
                             End If
