@@ -208,7 +208,7 @@ Partial Module ussort_modUSReportsV2
                                                     & "' AND " & " PieceType='" & pieceType _
                                                     & "' AND " & " PieceDimension='" & MACHINABLE _
                                                     & "' AND " & " Profit_or_NonProfit='" & Profit_nonProfit _
-                                                     & "' AND " & " Weight = " & inWeight _
+                                                     & "' AND " & " Weight = " & DecToSql(CDec(inWeight)) _
                                                      & " AND " & " EntryDiscount = '" & entryPoint _
                                                      & "' AND " & " validFrom <='" & mailingDate.ToString("yyyy-MM-dd") _
                                                      & "' AND " & " validTo >='" & mailingDate.ToString("yyyy-MM-dd") _
