@@ -82,6 +82,7 @@ Partial Module ussort_modUSReportsV2
 				End Using
 
 				'Ship this page to file as a memo.
+				If strReport <> "" Then
 				strReport = header & strReport
 				strReport = strReport & New String("-", 53) & Environment.NewLine
 				strReport = strReport & footer
@@ -89,6 +90,7 @@ Partial Module ussort_modUSReportsV2
 				insCommand.Parameters.AddWithValue("@Data", strReport)
 				insCommand.Parameters.AddWithValue("@PortraitOrLandscape", vbPRCMMonochrome)
 				insCommand.ExecuteNonQuery()
+				End If
 
 			End Using
 
