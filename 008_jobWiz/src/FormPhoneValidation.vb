@@ -5,6 +5,7 @@ Friend Class FormPhoneValidation
     Inherits System.Windows.Forms.Form
 
     Private wizProceed As Boolean
+    Private overwriteConfirmedPath As String = ""
     Function DoPart() As Boolean
         UpdateCaptions(Me)
         Me.ShowDialog()
@@ -87,10 +88,10 @@ Friend Class FormPhoneValidation
     Private Sub CmdProcess_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdProcess.Click
         If GrabInfo() Then
 
-            ' A blank phone column leaves DoPhoneValidation unchanged. This handler never sets it
-            ' to False.
-            If Not String.IsNullOrWhiteSpace(JobFlow(JobNumber).phoneOption.PhoneColumnName) Then
-                JobFlow(JobNumber).phoneOption.DoPhoneValidation = True
+            ' A blank phone column turns DoPhoneValidation off, and a selected column turns it on.
+            JobFlow(JobNumber).phoneOption.DoPhoneValidation = Not String.IsNullOrWhiteSpace(JobFlow(JobNumber).phoneOption.PhoneColumnName)
+            If overwriteConfirmedPath <> "" AndAlso overwriteConfirmedPath = txtReportFile.Text AndAlso IO.File.Exists(txtReportFile.Text) Then
+                IO.File.Delete(txtReportFile.Text)
             End If
 
             wizProceed = True
@@ -147,10 +148,9 @@ Friend Class FormPhoneValidation
                     Exit Sub
                 End If
 
-                ' The existing file is deleted as soon as the user answers Yes, before any
-                ' processing runs. e.Cancel is never set, so focus can leave the box after any
-                ' answer.
-                IO.File.Delete(txtReportFile.Text)
+                ' The existing file is deleted only when Process is clicked with this same path.
+                ' e.Cancel is never set, so focus can leave the box after any answer.
+                overwriteConfirmedPath = txtReportFile.Text
             End If
         End If
 
