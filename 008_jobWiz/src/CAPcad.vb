@@ -61,6 +61,7 @@ L0: ' An Error Has Popped !
 
         If Not isOpen Then
             openPCADData(CACorrectionOptions, RootDBPath, DBPath)
+            If Not isOpen Then Return ""
         End If
         Dim toReturn As String = "<CAPOCAD><ACTION>PCLOOKUP</ACTION><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><POSTAL>" + URLEncode(pc) + "</POSTAL></CAPOCAD>"
 
@@ -112,7 +113,7 @@ L0: ' An Error Has Popped !
         If (resultList.Length > 7) Then
             unitType = resultList(7)
         Else
-            unitType = resultList(7).Trim
+            unitType = ""
             Return True
         End If
         Return False
@@ -177,7 +178,7 @@ L0: ' An Error Has Popped !
             ' The flag is cleared before the engine call, so an exception from the close still
             ' leaves the object marked closed.
             isOpen = False
-            Return canPcad.doExecute("<USZIP4><ACTION>CLOSE_DATA</ACTION></USZIP4>")
+            Return canPcad.doExecute("<CAPOCAD><ACTION>CLOSE_DATA</ACTION></CAPOCAD>")
         End If
 
     End Function
