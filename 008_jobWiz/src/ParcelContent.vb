@@ -33,16 +33,16 @@ Public Class ParcelContent
         Dim XMLstring As String
 
         If "" <> objectName Then
-            XMLstring = "<PARCELCONTENT name='" & objectName & "'>" &
+            XMLstring = "<PARCELCONTENT name='" & fixXml(objectName) & "'>" &
                     Environment.NewLine
         Else
             XMLstring = "<PARCELCONTENT>" &
                     Environment.NewLine
         End If
 
-        XMLstring &= "<mvarCustomsCategoryArticle>" & _CustomsCategoryArticle & "</mvarCustomsCategoryArticle>" &
+        XMLstring &= "<mvarCustomsCategoryArticle>" & fixXml(_CustomsCategoryArticle) & "</mvarCustomsCategoryArticle>" &
                     Environment.NewLine
-        XMLstring &= "<mvarCustomsDescription>" & _CustomsDescription & "</mvarCustomsDescription>" &
+        XMLstring &= "<mvarCustomsDescription>" & fixXml(_CustomsDescription) & "</mvarCustomsDescription>" &
                     Environment.NewLine
         XMLstring &= "<mvarValue>" & _Value & "</mvarValue>" &
                     Environment.NewLine
@@ -50,9 +50,9 @@ Public Class ParcelContent
                     Environment.NewLine
 
         XMLstring &= "</PARCELCONTENT>"
-        ' Escaping runs over the finished string, so & and " in the name and in every field are
-        ' covered. The tags themselves contain neither character.
-        Return fixXml(XMLstring)
+        ' Escaping runs over the name and each text field before they are joined, so the tags
+        ' themselves are left as written.
+        Return XMLstring
     End Function
 
     Private Function fixXml(ByRef xml As String) As String
@@ -60,6 +60,9 @@ Public Class ParcelContent
 
         rVal = Replace(xml, "&", "&amp;")
         rVal = Replace(rVal, """", "&quot;")
+        rVal = Replace(rVal, "<", "&lt;")
+        rVal = Replace(rVal, ">", "&gt;")
+        rVal = Replace(rVal, "'", "&apos;")
 
         Return rVal
     End Function
@@ -95,7 +98,7 @@ Public Class ParcelContent
             ' Only children of the PARCELCONTENT whose first attribute equals index are loaded, so
             ' one document can hold several parcels. Any child of that block counts as found,
             ' known tag or not.
-            If node.ParentNode.Attributes.Item(0).InnerText = index Then
+            If If(node.ParentNode.Attributes.Count > 0, node.ParentNode.Attributes.Item(0).InnerText, "") = index Then
                 Select Case UCase(node.Name)
                     Case "MVARCUSTOMSCATEGORYARTICLE"
                         _CustomsCategoryArticle = node.InnerText
