@@ -972,7 +972,7 @@ Public Class Template
 
             Using db As New DBOLE(GetSettingsFile(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
                 If db.DoesTableExist("GenericTemplate") = False Then
-                    Return Lt("Address template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
+                    Return Lt("Generic template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
                 End If
 
                 cacheID = "SELECT " & FIELDS_GENERICTEMPLATE &
