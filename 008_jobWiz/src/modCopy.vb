@@ -117,7 +117,7 @@ CheckLocalCD:
 					End If
 				Case 4
 					'The Last Chance, let the user specify a valid path
-					GoTo GetDrivePath
+					Drv = InputBox(Lt("Enter a valid path for your CD-Rom drive"), , Drv)
 				Case 5
 					GoTo CheckNetwork
 			End Select
@@ -134,6 +134,7 @@ CheckNetwork:
 			If IsValidDirectory(Drv) = True Then
 				Return Drv
 			End If
+			iState = 3
 		Else
 			' Setting the stage back to 3 means the next failed check asks for a new path again.
 			iState = 3
