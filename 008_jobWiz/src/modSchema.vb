@@ -515,7 +515,6 @@ Module modSchema
 		Return breakStringToFields(temp, delimiter)
 	End Function
 	Private Sub lookAheadDataTypes(ByRef filename As String, ByRef filepath As String, delimiter As String, ByRef fieldData() As TextFieldData)
-		If delimiter = vbTab Then delimiter = "\t"
 
 		Dim index As Integer
 		Dim lineFromFile As String = Nothing
