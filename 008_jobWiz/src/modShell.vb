@@ -87,7 +87,7 @@ Module modShell
 
         ' Only the ShellExecuteEx call is covered by the error handler.
         On Error GoTo ErrorHandler
-        ShellExecuteEx(shl)
+        If ShellExecuteEx(shl) = 0 Then Err.Raise(vbObjectError + Err.LastDllError, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
         On Error GoTo 0
         ' Lets the form process pending messages once; the UI thread is then blocked for the whole
         ' wait.
@@ -119,8 +119,11 @@ ErrorHandler:
         End With
         ' Process.Start throws if the program cannot be started; this method blocks the caller
         ' until the process exits.
-        Dim myProcess As Process = Process.Start(processStartInfo)
-        myProcess.WaitForExit()
+        Using myProcess As Process = Process.Start(processStartInfo)
+            myProcess.BeginOutputReadLine()
+            myProcess.BeginErrorReadLine()
+            myProcess.WaitForExit()
+        End Using
     End Sub
 
 End Module
