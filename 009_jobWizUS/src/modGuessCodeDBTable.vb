@@ -1449,7 +1449,7 @@ Module modGuessCodeDBTable
     ''' is skipped, or on any error.
     ''' </summary>
     Function Check_If_More_US_Or_CA_Records(ByVal prov As Integer, ByVal pc As Integer, ByVal state As Integer, ByVal zip As Integer, ByVal dataTable As DataTable) As String
-        Dim i, countUS, countCA, rows, increment As Integer
+        Dim i, countUS, countCA, rows, increment, samples As Integer
 
         Dim distinct_zips As New DataTable
         ' Above 100 rows, at most 100 indexes are walked in steps of floor(n * 0.007) + 1. For
@@ -1461,6 +1461,7 @@ Module modGuessCodeDBTable
             rows = dataTable.Rows.Count
             increment = 1
         End If
+        samples = (rows + increment - 1) \ increment
         ' This early return happens before the stopwatch starts, so nothing is logged for it.
         If Not File.Exists(AddDirSep(GetUSDataCurrentPath()) & "CityState.mdb") Then Return "CA_DB"
         D.FileLog(D.LOG_FILE_STOPWATCH, "Enter GuessCodeDBTable.Check_If_More_US_Or_CA_Records")
@@ -1490,8 +1491,8 @@ Module modGuessCodeDBTable
                 ' Rounds the ratio to 2 places and then scales it to a whole percent. For example,
                 ' 10 US hits in 40 rows gives 0.25 and then 25. otherPercentageDBT is whatever
                 ' remains of 100.
-                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(rows)), 2) * 100
-                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(rows)), 2) * 100
+                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(samples)), 2) * 100
+                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(samples)), 2) * 100
                 otherPercentageDBT = Math.Round((100 - (usPercentageDBT + caPercentageDBT)), 2)
                 If countUS > countCA Then Return "US_DB"
                 If countUS < countCA Then Return "CA_DB"
@@ -1511,8 +1512,8 @@ Module modGuessCodeDBTable
                     End If
                     i += increment
                 End While
-                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(rows)), 2) * 100
-                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(rows)), 2) * 100
+                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(samples)), 2) * 100
+                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(samples)), 2) * 100
                 otherPercentageDBT = Math.Round((100 - (usPercentageDBT + caPercentageDBT)), 2)
                 If countUS > countCA Then Return "US_DB"
                 If countUS < countCA Then Return "CA_DB"
@@ -1523,6 +1524,8 @@ Module modGuessCodeDBTable
             ' Values such as "NE" and "TN" appear in both the state list and the province list, so
             ' they add to both counts here.
             If state = prov And state > -1 Then
+                countUS = 0
+                countCA = 0
                 i = 0
                 While i < rows
                     Dim st As String = dataTable.Rows(i)(state).ToString.Trim
@@ -1530,8 +1533,8 @@ Module modGuessCodeDBTable
                     If IsProvinceDBT(st) Then countCA += 1
                     i += increment
                 End While
-                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(rows)), 2) * 100
-                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(rows)), 2) * 100
+                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(samples)), 2) * 100
+                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(samples)), 2) * 100
                 otherPercentageDBT = Math.Round((100 - (usPercentageDBT + caPercentageDBT)), 2)
                 If countUS > countCA Then Return "US_DB"
                 If countUS < countCA Then Return "CA_DB"
@@ -1548,8 +1551,8 @@ Module modGuessCodeDBTable
                     If IsProvinceDBT(pr) Then countCA += 1
                     i += increment
                 End While
-                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(rows)), 2) * 100
-                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(rows)), 2) * 100
+                usPercentageDBT = Math.Round((CDbl(countUS) / CDbl(samples)), 2) * 100
+                caPercentageDBT = Math.Round((CDbl(countCA) / CDbl(samples)), 2) * 100
                 otherPercentageDBT = Math.Round((100 - (usPercentageDBT + caPercentageDBT)), 2)
                 If countUS > countCA Then Return "US_DB"
                 If countUS < countCA Then Return "CA_DB"
