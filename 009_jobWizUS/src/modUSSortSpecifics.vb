@@ -193,7 +193,10 @@ EndSub:
         Dim flatTrayMailPieceLength As Single
         Dim numberOfStacks As Short
         Dim MinPiecesOneStack As Double
+        On Error GoTo EndSub
 
+        trs = Nothing
+        db = Nothing
         db = DBADO.OpenDatabase(GetUSDataCurrentPath() & "\pave.mdb")
         ' get flat tray information
         SQL = "SELECT * FROM Containers WHERE name='FLAT_TRAY'"
@@ -209,14 +212,18 @@ EndSub:
                                                 )
         ' Example: depth 12 with thickness 0.25 gives 48 pieces per stack.
         MinPiecesOneStack = Ceiling(flatTraySPI / soptions.PieceThickness)
-        ' With Option Strict Off, the Double result converts implicitly to Short and overflows
-        ' above 32767.
+        ' With Option Strict Off, the Double result converts implicitly to Short; an overflow
+        ' above 32767, or a zero thickness, goes to EndSub and returns 0.
         tray_min = MinPiecesOneStack * numberOfStacks
 EndSub:
-        trs.Close()
-        trs = Nothing
-        db.Close()
-        db = Nothing
+        If Not trs Is Nothing Then
+            trs.Close()
+            trs = Nothing
+        End If
+        If Not db Is Nothing Then
+            db.Close()
+            db = Nothing
+        End If
         GetFlatTrayMin = tray_min
     End Function
 
@@ -338,8 +345,8 @@ EndSub:
 
                 Next
             Next
-            strReturn = strReturn & "</table></body></html>"
         End If
+        strReturn = strReturn & "</table></body></html>"
         Return strReturn
     End Function
 
