@@ -151,7 +151,15 @@ Module modXML
 
             ' The panel is cleared only after the feed is fetched and parsed, so a failed download
             ' or bad date keeps the earlier items on screen.
+            Dim oldPanels(newsPanel.Controls.Count - 1) As Control
+            newsPanel.Controls.CopyTo(oldPanels, 0)
             newsPanel.Controls.Clear()
+            For Each oldPanel As Control In oldPanels
+                Dim oldTitle As Control = oldPanel.Controls("lblTitle")
+                Dim oldFont As System.Drawing.Font = If(oldTitle IsNot Nothing AndAlso oldTitle.Font IsNot oldPanel.Font, oldTitle.Font, Nothing)
+                oldPanel.Dispose()
+                oldFont?.Dispose()
+            Next
 
             For Each item As NewsItem In feedItems
 
