@@ -620,8 +620,8 @@ Module modUSSort
             Dim arrayDscfDest() As String
             Dim arrayDDU() As String
             ' Items come in pairs, an entry level at i and its destinations at i + 1. An unpaired
-            ' last item, such as one left by a trailing "|", makes arrayRoot(i + 1) throw.
-            For i = 0 To arrayRoot.Length - 1 Step 2
+            ' last item, such as one left by a trailing "|", is skipped.
+            For i = 0 To arrayRoot.Length - 2 Step 2
                 arrayDscfDest = Split(arrayRoot(i + 1), "*")
                 For n = 0 To arrayDscfDest.Length - 1
                     ' Empty segments, such as those from a doubled or trailing "*", are skipped.
@@ -644,8 +644,8 @@ Module modUSSort
                 Next
 
             Next
-            sHTML += "</table></body></html>"
         End If
+        sHTML += "</table></body></html>"
         Return sHTML
     End Function
 
