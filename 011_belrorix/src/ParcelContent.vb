@@ -26,19 +26,19 @@ Imports System.Xml
     Dim returnString As String
 
     If "" <> objectName Then
-      returnString = "<PARCELCONTENT name='" & objectName & "'>" & Environment.NewLine
+      returnString = "<PARCELCONTENT name='" & fixXml(objectName) & "'>" & Environment.NewLine
     Else
       returnString = "<PARCELCONTENT>" & Environment.NewLine
     End If
 
-    returnString &= "<mvarCustomsCategoryArticle>" & Me._CustomsCategoryArticle & "</mvarCustomsCategoryArticle>" & Environment.NewLine
-    returnString &= "<mvarCustomsDescription>" & Me._CustomsDescription & "</mvarCustomsDescription>" & Environment.NewLine
+    returnString &= "<mvarCustomsCategoryArticle>" & escapeText(Me._CustomsCategoryArticle) & "</mvarCustomsCategoryArticle>" & Environment.NewLine
+    returnString &= "<mvarCustomsDescription>" & escapeText(Me._CustomsDescription) & "</mvarCustomsDescription>" & Environment.NewLine
     returnString &= "<mvarValue>" & Me._Value & "</mvarValue>" & Environment.NewLine
     returnString &= "<mvarOunces>" & Me._Ounces & "</mvarOunces>" & Environment.NewLine
 
     returnString &= "</PARCELCONTENT>"
 
-    Return fixXml(returnString)
+    Return returnString
   End Function
 
   ''' <summary>
@@ -47,6 +47,10 @@ Imports System.Xml
   ''' </summary>
   Private Function fixXml(ByRef xml As String) As String
     Return Replace(Replace(xml, "&", "&amp;"), """", "&quot;")
+  End Function
+
+  Private Function escapeText(ByVal text As String) As String
+    Return Replace(Replace(fixXml(text), "<", "&lt;"), ">", "&gt;")
   End Function
 
   ''' <summary>
@@ -86,7 +90,7 @@ Imports System.Xml
     If "PARCELCONTENT" = UCase(node.ParentNode.Name) Then
       ' Tag names are compared case-insensitively, but the index must equal the first attribute's
       ' text exactly.
-      If node.ParentNode.Attributes(0).InnerText = index Then
+      If If(node.ParentNode.Attributes.Count = 0, "", node.ParentNode.Attributes(0).InnerText) = index Then
         Select Case UCase(node.Name)
           Case "MVARCUSTOMSCATEGORYARTICLE" : _CustomsCategoryArticle = node.InnerText
           Case "MVARCUSTOMSDESCRIPTION" : _CustomsDescription = node.InnerText
