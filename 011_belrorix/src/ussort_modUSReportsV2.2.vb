@@ -450,8 +450,9 @@ Partial Module ussort_modUSReportsV2
                     End Using
                 End Using
 
-                ' The last page is always written, even when it holds no rows, e.g. when the row
-                ' count is an exact multiple of 70 or the query returns nothing.
+                ' The last page is written only when it holds rows, so a row count that is an
+                ' exact multiple of 70, or no rows at all, adds no empty page.
+                If sPrint <> "" Then
                 sPrint = sHeader & sPrint & New String("-", 80 + lngPacLevelLen) & Environment.NewLine &
                     Space(70 + lngPacLevelLen) & RightJustify(lngTotalAllCounts, 10) & Environment.NewLine & sFooter
 
@@ -459,6 +460,7 @@ Partial Module ussort_modUSReportsV2
                 cmdInsert.Parameters.AddWithValue("@Data", sPrint)
                 cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
                 cmdInsert.ExecuteNonQuery()
+                End If
             End Using
             DoOutsideCountyBundleReport = ""
         Catch ex As Exception
