@@ -689,13 +689,14 @@ Public Class DropShip
     ''' <summary>
     ''' Returns the label_zip shared by every row for this three-digit prefix. It returns empty when
     ''' no row exists or when rows disagree, and CountString then drops the prefix. A blank
-    ''' label_zip seen before any value is replaced by the next row's value, so it is not counted as
-    ''' a disagreement. The table must not be Nothing.
+    ''' label_zip row is skipped rather than counted as a disagreement: rows "", "X", "X" give
+    ''' "X". The table must not be Nothing.
     ''' </summary>
     Private Function FindLabelListZipMapping(ByRef LabelListTable As DataTable, ByVal zip As String) As String
         Dim foundRows() As DataRow = LabelListTable.Select("zip='" & zip & "'")
         Dim foundLabelZip As String = String.Empty
         For Each fRow In foundRows
+            If String.IsNullOrWhiteSpace(FVS(fRow, "label_zip")) Then Continue For
             If String.IsNullOrWhiteSpace(foundLabelZip) Then
                 foundLabelZip = FVS(fRow, "label_zip")
             End If
