@@ -31,9 +31,8 @@ Public Class Properties
     '''<param name="key">unique key</param>
     '''<param name="value">value</param>
     Private Sub Add(ByVal key As String, ByVal value As String)
-        ' Hashtable.Add throws on a duplicate key, so a repeated key aborts load. Pairs read
-        ' before it stay added.
-        m_Properties.Add(key, value)
+        ' A duplicate key replaces the earlier value, so the last pair read wins.
+        m_Properties(key) = value
     End Sub
 
     ''' <summary>
@@ -49,9 +48,9 @@ Public Class Properties
             str = sr.ReadLine
             ' ignore null lines, or lines preceded by a comment delimiter (#)
             If str <> Nothing AndAlso str.Length <> 0 AndAlso Not str.StartsWith("#") Then
-                ' Splitting on every '=' means "a=b=c" gives three parts and the line is dropped.
+                ' Only the first '=' splits, so "a=b=c" stores key "a" and value "b=c".
                 ' Key and value are not trimmed, so "k = v" stores "k " and " v".
-                keyValuePair = str.Split(New [Char]() {"="c})
+                keyValuePair = str.Split(New [Char]() {"="c}, 2)
                 If keyValuePair.Length = 2 Then
                     key = keyValuePair(0)
                     value = keyValuePair(1)
