@@ -37,27 +37,30 @@ Module modfilefunction
     Private Declare Function FileTimeToSystemTime Lib "kernel32.dll" (ByRef lpFileTime As FILETIME, ByRef lpSystemTime As SYSTEMTIME) As Integer
     Private Declare Function SystemTimeToVariantTime Lib "oleaut32.dll" (ByRef lpSystemTime As SYSTEMTIME, ByRef pvTime As Date) As Integer
 
+    ' Character code of the break that ended the last line returned by GetLine, or 0.
+    Private lastBreak As Integer = 0
+
     ''' <summary>
     ''' Reads one line from the file opened under number fi, one character at a time. CR and LF each
-    ''' end a line. A break met before any text is skipped once, so the LF left over from a CR LF
-    ''' pair is consumed at the start of the next call. Example: "ab" CR LF CR LF "cd" gives "ab",
-    ''' then "", then "cd". With LF-only endings an empty line is skipped. At end of file it returns
-    ''' whatever was gathered, or "" if nothing was.
+    ''' end a line. An LF met before any text is skipped when a CR ended the previous line, so the LF
+    ''' of a CR LF pair is consumed at the start of the next call. Example: "ab" CR LF CR LF "cd" gives
+    ''' "ab", then "", then "cd"; with LF-only endings "ab" LF LF "cd" gives the same. At end of
+    ''' file it returns whatever was gathered, or "" if nothing was.
     ''' </summary>
     Public Function GetLine(ByRef fi As Integer) As String
         Dim St As String = ""
         Dim Ch As String
-        Dim b As Boolean
-        b = False
         Do While Not (EOF(fi))
             Ch = InputString(fi, 1)
             If ((Asc(Ch) = 10) Or (Asc(Ch) = 13)) Then
-                If ((Len(St) > 0) Or (b = True)) Then
+                If ((Len(St) > 0) Or (Asc(Ch) = 13) Or (lastBreak <> 13)) Then
+                    lastBreak = Asc(Ch)
                     Exit Do
                 Else
-                    b = True
+                    lastBreak = 0
                 End If
             Else
+                lastBreak = 0
                 St = St & Ch
             End If
         Loop
