@@ -414,7 +414,7 @@ Module modGuessCode
                 Return True
             Case Le("NEW BRUNSWICK"), Le("NEW-BRUNSWICK"), Le("NEW_BRUNSWICK"), Le("NEWBRUNSWICK"), Le("NEW BRUNSWICH"), Le("NOUVEAU BRUNSWICK"), Le("NOUVEAU-BRUNSWICK"), Le("NOUVEAU_BRUNSWICK"), Le("NOUVEAUBRUNSWICK"), Le("NOUVEAUBRUNSWICH"), "NB", "N-B", "N_B"
                 Return True
-            Case Le("NEWFOUNDLAND"), Le("TERRE NEUVE"), Le("TERRE-NEUVE"), Le("TERRENEUVE"), "NF", "NFL", "NL", "TN"
+            Case Le("NEWFOUNDLAND"), Le("TERRE NEUVE"), Le("TERRE-NEUVE"), Le("NEWFOUNDLAND AND LABRADOR"), Le("TERRE-NEUVE-ET-LABRADOR"), Le("TERRE NEUVE ET LABRADOR"), Le("TERRENEUVE"), "NF", "NFL", "NL", "TN"
                 Return True
             Case Le("NOVA SCOTIA"), Le("NOVASCOTIA"), Le("NOVA-SCOTIA"), Le("NOVA_SCOTIA"), Le("NOUVELLE ECOSSE"), Le("NOUVELLEECOSSE"), Le("NOUVELLE-ECOSSE"), Le("NOUVELLE_ECOSSE"), Le("NOUVELLE ÉCOSSE"), Le("NOUVELLEÉCOSSE"), Le("NOUVELLE-ÉCOSSE"), Le("NOUVELLE_ÉCOSSE"), "NS", "NE"
                 Return True
@@ -1397,8 +1397,8 @@ Module modGuessCode
                 End Using
 
                 ' The four tests run in this order, and a tie falls through to the next. The first
-                ' three do not reset the counts, so a tied earlier test adds to a later one. Only
-                ' the fourth starts from zero.
+                ' two never both run, and the last two reset the counts, so a tied earlier test does
+                ' not add to a later one.
                 If pc = zip And zip <> -1 Then
                     For i As Long = 1 To haveMaxSampleSize
 
@@ -1470,6 +1470,8 @@ Module modGuessCode
                 End If
 
                 If state = prov And state > -1 Then
+                    us_records = 0
+                    ca_records = 0
                     rstemp.MoveFirst()
                     For i As Long = 1 To haveMaxSampleSize
                         Dim workingstate As String = rstemp.Fields(state).FVSADODB.Trim
