@@ -80,8 +80,8 @@ Module modShell
         SEI.fMask = SEE_MASK_INVOKEIDLIST Or SEE_MASK_NOCLOSEPROCESS Or SEE_MASK_FLAG_NO_UI
         SEI.HWND = HWND
 
-        ' The "runas" verb requests elevation. If the user declines, the call fails, hProcess
-        ' stays 0 and the sub returns without waiting.
+        ' The "runas" verb requests elevation. If the user declines, the call fails, the error is
+        ' shown and the sub returns without waiting.
         SEI.lpVerb = "runas"
 
         ' Set the file and any parameters.
@@ -100,10 +100,10 @@ Module modShell
 
         ' Invoke ShellExecuteEx.
         SEI.hProcess = 0
-        ' This handler catches only exceptions raised by the call itself. An API failure
-        ' returns zero without raising, and the hProcess check below handles it.
+        ' This handler covers only the call itself. An API failure returns zero, which is
+        ' raised here so that the handler reports it.
         On Error GoTo BADFILE
-        ShellExecuteEx(SEI)
+        If ShellExecuteEx(SEI) = 0 Then Err.Raise(vbObjectError + Err.LastDllError, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
         On Error GoTo 0
         ' Lets pending messages run before the wait, which freezes the UI until the child
         ' exits.
