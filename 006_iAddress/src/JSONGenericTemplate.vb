@@ -185,8 +185,8 @@ Public Class JSONGenericTemplate
     ''' <param name="formName">Name of the form, these tend to take the form of "frm*"</param>
     ''' <returns>Returns targeted template is one formerly known as an internal template.</returns>
     Public Shared Function IsInternalTemplate(ByVal templateName As String, ByVal formName As String) As Boolean
-        ' Upper-cased because Equals and List.Contains below compare case-sensitively against
-        ' upper-case names.
+        ' Upper-cased because Equals and INTERNAL_LABELS.Contains below compare case-sensitively
+        ' against upper-case names; INTERNAL_REPORTS holds "PRINT(x1)", so it ignores case.
         templateName = templateName.ToUpper
         If templateName.Equals(Le("DO NOTHING")) OrElse templateName.Equals(ToFrench("DO NOTHING", False).ToUpper) Then Return True
         ' Form names compare case-insensitively under Option Compare Text.
@@ -195,7 +195,7 @@ Public Class JSONGenericTemplate
             Return INTERNAL_LABELS.Contains(templateName)
         ElseIf formName = Le("frmReportOptions") OrElse formName = Le("FormReportOptions") Then
             'report templates
-            Return INTERNAL_REPORTS.Contains(templateName)
+            Return INTERNAL_REPORTS.Contains(templateName, StringComparer.OrdinalIgnoreCase)
         End If
         Return False
     End Function
