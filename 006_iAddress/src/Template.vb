@@ -956,7 +956,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
 
             Using db As New DBOLE(GetSettingsFile, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
                 If Not db.DoesTableExist("GenericTemplate") Then
-                    Return Lt("Address template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
+                    Return Lt("Generic template data synchronize failed.") & Environment.NewLine & Lt("Table does not exist.")
                 End If
 
                 ' Each template is stored as one row per field, and the ORDER BY groups those
