@@ -216,9 +216,8 @@ Public Class Envset
     End Sub
 
     ''' <summary>
-    ''' Keeps the Version table at exactly one row by deleting every row and inserting a new one.
-    ''' The table is created when missing. Because the new row sets only Version, replacing it also
-    ''' clears TemplateSyncDate once step 42 has added that column.
+    ''' Updates the Version row in place, so TemplateSyncDate is kept once step 42 has added that
+    ''' column; a row is inserted only when the table has none. The table is created when missing.
     ''' </summary>
     Private Sub SetEnvsetVersion(db As DBOLE, ver As Int16)
 
@@ -228,11 +227,14 @@ Public Class Envset
                 ocmd.CommandText = "CREATE TABLE Version (Version number)"
                 ocmd.ExecuteNonQuery()
             End If
-            ocmd.CommandText = "DELETE * FROM Version"
-            ocmd.ExecuteNonQuery()
-            ' The version is concatenated as a number. Example: ver 36 gives VALUES (36).
-            ocmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
-            ocmd.ExecuteNonQuery()
+            ocmd.CommandText = "UPDATE Version SET Version=@Version"
+            ocmd.Parameters.AddWithValue("@Version", ver)
+            If ocmd.ExecuteNonQuery() = 0 Then
+                ocmd.Parameters.Clear()
+                ' The version is concatenated as a number. Example: ver 36 gives VALUES (36).
+                ocmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
+                ocmd.ExecuteNonQuery()
+            End If
         End Using
 
     End Sub
