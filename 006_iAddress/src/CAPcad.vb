@@ -81,6 +81,7 @@ pBarError:
         ' the paths differ from the ones it was opened with.
         If Not isOpen Then
             openPCADData(CACorrectionOptions, RootDBPath, DBPath)
+            If Not isOpen Then Return ""
         End If
         Dim xmlString As String = "<CAPOCAD>" + "<ACTION>PCLOOKUP</ACTION>" +
                                   "<DBPATH>" + URLEncode(DBPath) + "</DBPATH>" +
@@ -231,7 +232,7 @@ pBarError:
         ' The flag is cleared before the engine call, so the object counts as closed whatever the
         ' engine replies.
         isOpen = False
-        Return canPcad.doExecute("<USZIP4>" + "<ACTION>CLOSE_DATA</ACTION>" + "</USZIP4>")
+        Return canPcad.doExecute("<CAPOCAD>" + "<ACTION>CLOSE_DATA</ACTION>" + "</CAPOCAD>")
     End Function
 
 End Class
