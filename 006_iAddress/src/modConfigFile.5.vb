@@ -37,9 +37,9 @@ Partial Module ModConfigFile
             End If
 
             ' The value is wrapped in commas so only a whole entry matches, not part of a longer
-            ' name. Option Compare Text makes it case-insensitive. The empty entry ",," means a
-            ' blank MAIL_TYPE is accepted here.
-            If InStr(",PERSONALIZED_SPECIAL_HANDLING,PUBLICATION_SPECIAL_HANDLING,PUBLICATION_DFP,PERSONALIZED_MACHINEABLE,PUBMAIL_MACHINEABLE,LETTERMAIL_MACHINEABLE,,PCT_SPECIAL_HANDLING,PCT_MACHINEABLE,", "," & .sortType & ",") = 0 Then
+            ' name. Option Compare Text makes it case-insensitive. A blank MAIL_TYPE matches no
+            ' entry, so it is reported below.
+            If InStr(",PERSONALIZED_SPECIAL_HANDLING,PUBLICATION_SPECIAL_HANDLING,PUBLICATION_DFP,PERSONALIZED_MACHINEABLE,PUBMAIL_MACHINEABLE,LETTERMAIL_MACHINEABLE,PCT_SPECIAL_HANDLING,PCT_MACHINEABLE,", "," & .sortType & ",") = 0 Then
                 If .sortType = "INCENTIVE_LCP" Then
                     ' This one is only added to the returned text, with no warning dialog.
                     messages = messages & Lt("Canada Post has discontinued Lettermail Presort on January 12 2017.") & Environment.NewLine
