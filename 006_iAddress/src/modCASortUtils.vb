@@ -450,7 +450,8 @@ Module modCASortUtils
 
         GetCAPriceBrokenDown(mailType, mailDate, mailSize, pieceWeight, sortLevel, db, basePrice:=base, weightChargePrice:=weightCharge)
 
-        ' Returns 0 when no price row matches or the lookup fails, because both parts start at 0.
+        ' Returns 0 when no price row matches, because both parts start at 0. A failed lookup
+        ' raises an exception.
         GetCAPrice = base + weightCharge
 
     End Function
@@ -519,6 +520,8 @@ Module modCASortUtils
             End Using
 
         Catch ex As Exception
+            D.FileLog(D.LOG_FILE_GENERIC, "price query failed: " + ex.Message)
+            Throw
         End Try
     End Sub
 
