@@ -129,7 +129,7 @@ Friend Class FormExport
 	
 	Private Sub CmdBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBrowse.Click
 		
-		Dim dlgo As New SaveFileDialog
+		Using dlgo As New SaveFileDialog
 		
 		Select Case Dbtype.Text
 
@@ -164,6 +164,7 @@ Friend Class FormExport
 			txtFilename.Text = dlgo.FileName
 			
 		End If
+		End Using
 		
 		If txtFilename.Text <> "" Then
 			cmdNext.Enabled = True
