@@ -20,9 +20,9 @@ Module JWiz_modXMLInput
         ' The FIELD_ cases write into jfi(0), so one entry must exist before any node is loaded.
         If JobFlow(JobNumber).jfi.Count = 0 Then JobFlow(JobNumber).jfi.Add(New InputFileOptions)
 
-        ' Each child is cast to XmlElement, so a comment or text node beside other children at a
-        ' container level throws here.
-        For Each foundNode As XmlElement In parentNode.ChildNodes
+        For Each childNode As XmlNode In parentNode.ChildNodes
+            Dim foundNode As XmlElement = TryCast(childNode, XmlElement)
+            If foundNode Is Nothing Then Continue For
             ' An element with more than one child is treated as a container and searched
             ' recursively. An element with one or no child is a leaf value, so a container holding
             ' a single child element is read as a leaf.
