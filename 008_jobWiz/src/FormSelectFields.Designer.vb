@@ -245,7 +245,7 @@ Partial Class FormSelectFields
         '
         Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(28, 104, 159)
         Me.cmdCancel.Cursor = System.Windows.Forms.Cursors.Default
-        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdCancel.ForeColor = System.Drawing.Color.White
         Me.cmdCancel.Location = New System.Drawing.Point(269, 4)
         Me.cmdCancel.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
