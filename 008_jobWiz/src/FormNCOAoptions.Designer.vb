@@ -390,7 +390,7 @@ Partial Class FormNCOAoptions
         Me.cmdCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(28, Byte), Integer), CType(CType(104, Byte), Integer), CType(CType(159, Byte), Integer))
         Me.cmdCancel.Cursor = System.Windows.Forms.Cursors.Default
-        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdCancel.ForeColor = System.Drawing.Color.White
         Me.cmdCancel.Location = New System.Drawing.Point(260, 4)
         Me.cmdCancel.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
