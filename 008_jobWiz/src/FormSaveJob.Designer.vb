@@ -203,7 +203,7 @@ Partial Class FormSaveJob
         '
         Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(28, Byte), Integer), CType(CType(104, Byte), Integer), CType(CType(159, Byte), Integer))
         Me.cmdCancel.Cursor = System.Windows.Forms.Cursors.Default
-        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdCancel.ForeColor = System.Drawing.Color.White
         Me.cmdCancel.Location = New System.Drawing.Point(269, 6)
         Me.cmdCancel.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
