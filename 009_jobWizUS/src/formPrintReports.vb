@@ -146,8 +146,8 @@ Friend Class FormPrintReports
 
         With JobFlow(JobNumber).printReportsOptionUS
 
-            ' Only checked reports are written to the job. An unchecked qualification report is
-            ' cleared; the other unchecked reports keep whatever copy count and flag the job already had.
+            ' Only checked reports are written to the job. An unchecked report is cleared, so it does
+            ' not keep the copy count and flag the job already had.
             If chkQualificationReport.Checked Then
 
                 ' A blank count is stored as 0, but the report is still marked to run.
@@ -176,6 +176,9 @@ Friend Class FormPrintReports
                     .StatementOfMailingReportCopiesPDF = CInt(GetAnyNumber(txtStatmentCopies.Text))
                 End If
                 .doStatementMailingReport = True
+            Else
+                .StatementOfMailingReportCopiesPDF = 0
+                .doStatementMailingReport = False
             End If
 
             .StatementOfMailingReportSavePDF = VB.Trim(txtStatementOfMailing.Text)
@@ -188,6 +191,9 @@ Friend Class FormPrintReports
                 End If
                 .doPostageStatements = True
 
+            Else
+                .PostageStatementCopies = 0
+                .doPostageStatements = False
             End If
             .PostageStatementSave = VB.Trim(txtPostage.Text)
 
@@ -202,6 +208,9 @@ Friend Class FormPrintReports
                 End If
                 .doValidationReport = True
 
+            Else
+                .ValidationReportCopies = 0
+                .doValidationReport = False
             End If
             .ValidationReportPDFSave = VB.Trim(txtValidation.Text)
 
@@ -215,6 +224,9 @@ Friend Class FormPrintReports
                 End If
                 .doCass3553Report = True
 
+            Else
+                .Cass3553ReportCopies = 0
+                .doCass3553Report = False
             End If
 
             .Cass3553ReportSave = VB.Trim(txtCASS.Text)
