@@ -125,11 +125,13 @@ Module modfilefunction
 #End Region
 
 #Region "Get Line"
+    ' Character code of the break that ended the last line returned by GetLine, or 0.
+    Private lastBreak As Integer = 0
     ''' <summary>
-    ''' Reads one character at a time. A single leading CR or LF is skipped, which swallows the LF
-    ''' of a CRLF left by the previous call; text then stops at the next break. For "abc" CR LF CR
-    ''' LF "def", successive calls return "abc", "" and "def". At end of file it returns whatever
-    ''' was read, possibly empty.
+    ''' Reads one character at a time. A leading LF is skipped when a CR ended the previous line,
+    ''' which swallows the LF of a CRLF; any other leading break gives an empty line. Text then stops
+    ''' at the next break. For "abc" CR LF CR LF "def", successive calls return "abc", "" and "def".
+    ''' At end of file it returns whatever was read, possibly empty.
     ''' </summary>
     Public Function GetLine(ByRef fi As Integer) As String
         Dim s, temp As String
@@ -142,13 +144,17 @@ Module modfilefunction
             s = InputString(fi, 1)
             If Asc(s) = 10 Or Asc(s) = 13 Then
                 If Len(temp) > 0 Then
+                    lastBreak = Asc(s)
                     Exit While
-                ElseIf foundone Then
-                    Exit While
-                Else
+                ElseIf Asc(s) = 10 And lastBreak = 13 And Not foundone Then
                     foundone = True
+                    lastBreak = 0
+                Else
+                    lastBreak = Asc(s)
+                    Exit While
                 End If
             Else
+                lastBreak = 0
                 temp = temp + s
             End If
         End While
