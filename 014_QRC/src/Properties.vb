@@ -12,8 +12,8 @@ Public Class Properties
     End Sub
 
     Private Sub Add(ByVal key As String, ByVal value As String)
-        ' Hashtable.Add throws on a duplicate key, so a key repeated in the file makes load fail.
-        m_Properties.Add(key, value)
+        ' A duplicate key replaces the earlier value, so the last entry read wins.
+        m_Properties(key) = value
     End Sub
 
 
@@ -31,10 +31,10 @@ Public Class Properties
             Dim value As String
 
             Dim tokens() As String
-            tokens = line.Split("="c)
+            tokens = line.Split(New Char() {"="c}, 2)
 
-            ' Lines with no = or with more than one are skipped. Spaces around = stay in the key
-            ' and value, so "a = b" stores key "a ".
+            ' Lines with no = are skipped; the first = ends the key, so the value may hold more.
+            ' Spaces around = stay in the key and value, so "a = b" stores key "a ".
             If tokens.Length = 2 Then
                 key = tokens(0)
                 value = tokens(1)
