@@ -271,7 +271,7 @@ Module modInternationalization
     Private Function ExcludeFromLanguageReport(englishString As String) As Boolean
         'Empty strings and untranslatable like numbers, signs and symbols
         For Each ch As Char In englishString.ToCharArray
-            If (ch > "a"c AndAlso ch < "z"c) OrElse (ch > "A"c AndAlso ch < "Z"c) Then
+            If (ch >= "a"c AndAlso ch <= "z"c) OrElse (ch >= "A"c AndAlso ch <= "Z"c) Then
                 Return False
             End If
         Next
