@@ -23,6 +23,21 @@ Public Class SortPartTests
         Next
     End Sub
 
+    ''' <summary>A comment in the options, beside the values, is passed over and the values after it still load.</summary>
+    <Fact>
+    Public Sub OptionsWithACommentStillRunThePart()
+        JobFixture.PrepareSettings()
+        Dim db As String = JobFixture.CreateJobDatabase(IO.Path.GetTempPath())
+        Dim driver As New WizardDriver
+        driver.OnForm("FormSortation2011", AddressOf SortPage.Answer)
+        Dim result As String = Nothing
+        driver.Run(Sub() result = New jobWiz.member().ExecutePart(3, 0, Options(db).Replace("<JOBNAME>", "<!-- saved job --><JOBNAME>")), 60)
+
+        Dim lines As List(Of String) = result.Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim).ToList
+        Assert.Contains("CA_CLIENT_INFORMATION=Spring", lines)
+        Assert.Contains("TAX_RATE=13", lines)
+    End Sub
+
     ''' <summary>
     ''' Brick piling needs short/long mail on a pallet or monotainer; its levels follow the brick
     ''' pile box, and leaving those conditions clears it.

@@ -279,6 +279,15 @@ Public Class JobWizUSTests
     End Sub
 
     <Fact>
+    Public Sub DropShipCountKeepsAPrefixWhoseLabelListHasABlankLabelZip()
+        ' A blank label ZIP row after the prefix's 12288 row: the 60 Albany pieces still count for the ASF.
+        Sql(Path.Combine(Root, "us", "pave.mdb"), "INSERT INTO L010 VALUES ('122', '', '', '')")
+        Using job As New DBOLE(JobDb, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ)
+            Assert.Contains("|ASF|12288,ALBANY NY,60*", New DropShip().CountDropShip(job, "ZIP", "addresses", New USSortOptions With {.SimpleAutomation = True}))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ScreenOrderSkipsTheScreensTheSortOptionsDoNotNeed()
         clearJobFlow()
         JobNumber = 0
@@ -299,5 +308,33 @@ Public Class JobWizUSTests
             ' Back from the pallet screen returns to the screen in progression.
             Assert.Equal(4S, GetScreenNum(-1, 4, 99))
         End With
+    End Sub
+
+    <Fact>
+    Public Sub PeriodicalFlatBundlesKeepUnderSixInches()
+        clearJobFlow()
+        JobNumber = 0
+        With JobFlow(0).USSortOptions
+            .MailClass = 102 : .USContainerTypeCode = "T" : .PieceType = "FLAT"
+            .PieceWeight = 1 : .PieceThickness = 0.35
+        End With
+        Dim min, max As Integer
+        GetBundleFills(min, max)
+        ' 17 pieces of 0.35 inch make 5.95 inches; an 18th would pass 6.
+        Assert.Equal(17, max)
+    End Sub
+
+    <Fact>
+    Public Sub GuessingReadsHyphenatedPostalCodesAndPaddedNames()
+        Assert.Equal("K1A0B1", CleanUpPC("K1A-0B1", False))
+        Assert.Equal("John", modGuessCode.FindFirstName(" John Smith"))
+    End Sub
+
+    <Fact>
+    Public Sub OptionsWithACommentStillLoad()
+        clearJobFlow()
+        Dim options As New Input_Options
+        Assert.True(Input_From_Xml("<MAIN><!-- from the program --><DATABASE>job.mdb</DATABASE><TABLE>addresses</TABLE></MAIN>", options))
+        Assert.Equal("addresses", options.TableName)
     End Sub
 End Class

@@ -92,6 +92,18 @@ Public Class USPrintTests
     End Sub
 
     <Fact>
+    Public Sub PackageLabelsStopAtTheLabelEndOfALabelInfoGroupWithOneChild()
+        Run(dbPath, "INSERT INTO ADDLIST VALUES (2, 2, 'BOB RAY', '2 OAK ST', '', 'DENVER', 'CO', '80203', '5678', 'C002', '9205590123456789012352', '', '1');")
+        Dim pdf = Path.Combine(dir, "first.pdf")
+        Dim w = Words(pdf)
+        w = w.Substring(0, w.IndexOf("<LABELINFO>")) & "<LABELINFO><LABELEND>1</LABELEND></LABELINFO>" & w.Substring(w.IndexOf("</LABELINFO>") + "</LABELINFO>".Length)
+        Assert.Equal("", New USPrint().PrintPackageLabel(w, True))
+        Dim text = PdfText(pdf)
+        Assert.Contains("ANN LEE", text)
+        Assert.DoesNotContain("BOB RAY", text)
+    End Sub
+
+    <Fact>
     Public Sub PalletLabelsNameThePdfAndHoldThePallet()
         Dim pdf = Path.Combine(dir, "pallets.pdf")
         Assert.Equal(pdf, New USPrint().PrintPalletLabel(Words(pdf), 5S, True))

@@ -1,0 +1,50 @@
+Imports Xunit
+
+''' <summary>What the wizard writes for a job flow, and the records and parcels that jobs save and read back.</summary>
+Public Class JobDataTests
+    <Fact>
+    Public Sub AutomationFileKeepsEachFilesDelimiterAndEachJobsCustomer()
+        JobFixture.PrepareSettings()
+        Dim wizard As Reflection.Assembly = GetType(jobWiz.member).Assembly
+        Dim flow() As jobWiz.JobFlowClass = CType(wizard.GetType("jobWiz.typeAutomate").GetField("JobFlow").GetValue(Nothing), jobWiz.JobFlowClass())
+        For j As Integer = 0 To 1
+            flow(j) = New jobWiz.JobFlowClass With {.numFiles = 2}
+            flow(j).company.CustomerName = {"Maple Mailers", "Birch Post"}(j)
+            For Each delimiter As String In {";", "|"}
+                flow(j).jfi.Add(New jobWiz.InputFileOptions With {.inputFileType = "TXT", .specifyDelimiter = delimiter, .textDelimiter = If(delimiter = ";", "'", """")})
+            Next
+        Next
+        Dim jobNumber As Reflection.FieldInfo = wizard.GetType("jobWiz.JWiz_modGlobals").GetField("JobNumber")
+        jobNumber.SetValue(Nothing, 1S)
+        Dim text As String
+        Try
+            text = CStr(wizard.GetType("jobWiz.JWiz_modRunParts").GetMethod("GetAutomationInformation").Invoke(Nothing, {0}))
+        Finally
+            jobNumber.SetValue(Nothing, 0S)
+            wizard.GetType("jobWiz.typeAutomate").GetMethod("clearJobFlow").Invoke(Nothing, Nothing)
+        End Try
+
+        Dim lines As String() = text.Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim).
+            Where(Function(l) l.StartsWith("SPECIFY_DELIMITED=") OrElse l.StartsWith("TEXT_DELIMITER=") OrElse l.StartsWith("CUSTOMERNAME=")).ToArray
+        Assert.Equal({"SPECIFY_DELIMITED=;", "TEXT_DELIMITER='", "SPECIFY_DELIMITED=|", "TEXT_DELIMITER=""", "CUSTOMERNAME=Maple Mailers",
+                      "SPECIFY_DELIMITED=;", "TEXT_DELIMITER='", "SPECIFY_DELIMITED=|", "TEXT_DELIMITER=""", "CUSTOMERNAME=Birch Post"}, lines)
+    End Sub
+
+    ''' <summary>The correction engine's reply for an address it could not handle is short; the record is marked failed.</summary>
+    <Fact>
+    Public Sub ShortCorrectionReplyMarksTheRecordFailed()
+        Dim pa As New jobWiz.PostalAddress("42+ERROR 12+", 255, 255, 255, 255, 255)
+        Assert.Equal(42L, pa.Id)
+        Assert.Equal("F", pa.Valid)
+        Assert.Equal("42+ERROR 12+", pa.CorrectText)
+    End Sub
+
+    <Fact>
+    Public Sub ParcelContentWithAngleBracketsReadsBack()
+        Dim parcel As New jobWiz.ParcelContent With {.CustomsDescription = "Toys <5 yrs> & games", .CustomsCategoryArticle = "Gift", .Value = 12.5, .Ounces = 3}
+        Dim copy As New jobWiz.ParcelContent
+        Assert.True(copy.fromXml(parcel.ToXml("0"), "0"))
+        Assert.Equal("Toys <5 yrs> & games", copy.CustomsDescription)
+        Assert.Equal(12.5, copy.Value)
+    End Sub
+End Class
