@@ -542,7 +542,7 @@ Partial Friend Class FormWindowsLabels2
 
 
     ''' <summary>
-    ''' Clears elements 0 to size_Renamed - 1; a size of 0 clears nothing.
+    ''' Clears elements 0 to size_Renamed, as far as the array reaches.
     ''' </summary>
     Public Sub WindowsClearLabel(ByRef inBuff() As String, ByRef size_Renamed As Integer)
 
@@ -550,7 +550,7 @@ Partial Friend Class FormWindowsLabels2
 
         Dim I As Integer
 
-        For I = 0 To size_Renamed - 1
+        For I = 0 To Math.Min(size_Renamed, UBound(inBuff))
             inBuff(I) = ""
         Next
 
@@ -698,7 +698,6 @@ Partial Friend Class FormWindowsLabels2
         ' CR LF too.
         oppositeText = Replace(Replace(windowsPrintOptions.TextBox(textBoxIndex).labelTemplate, vbCrLf, vbLf), vbLf, vbCrLf)
         WindowsClearLabel(labelArray, size_Renamed)
-        If UBound(labelArray) >= size_Renamed Then labelArray(size_Renamed) = ""
 
 
         ' A template that starts with a line break gets a line break in row 0, and filling moves
