@@ -87,7 +87,7 @@ Partial Module USSortVerify
 		' Joins each Addlist row to its tray and pallet by tray, sort number and pallet, and
 		' left-joins the firm-bundle counts so trays without firm bundles get 0. Thickness treats
 		' a missing value as 0. Min and max rate code are kept to find mixed rates.
-		Dim qGrouped = From ssd In dtm.SubSortDetails
+		Dim qGrouped = (From ssd In dtm.SubSortDetails
 					   Join a In dtm.Addlist
 					   On New With {Key .SortNumber = ssd.Field(Of Integer)("sortNumber")} Equals New With {Key .SortNumber = a.Field(Of Integer)("containerSortNumber")}
 					   Join t In dtm.Tray
@@ -146,7 +146,7 @@ Partial Module USSortVerify
 						   .PEntryCode = palletDEntryCode,
 						   .FirmBundleTotal = firmBundleTotal,
 						   .FirmTotal = firmTotal
-					   }
+					   }).ToList()
 		For rowIndex As Integer = 0 To qGrouped.Count - 1
 			Dim rr = qGrouped.ElementAtOrDefault(rowIndex)
 			Dim isTrayUnderfilled = False
