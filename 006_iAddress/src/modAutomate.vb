@@ -239,14 +239,17 @@ End Class
 Public Class MergedFiles
     Public ReadOnly list As New List(Of MergedFileDetails)
     Public lastMergeID As Integer = 0
-    Public activeCount As Integer = 0
+    Public ReadOnly Property activeCount As Integer
+        Get
+            Return list.Where(Function(md) Not md.Removed).Count()
+        End Get
+    End Property
 
     Public Sub New()
     End Sub
 
     Public Sub add(inFileName As String)
         lastMergeID += 1
-        activeCount += 1
         list.Add(New MergedFileDetails(inFileName, lastMergeID))
     End Sub
 
@@ -258,7 +261,6 @@ Public Class MergedFiles
     Public Sub add(mfd As MergedFileDetails)
         list.Add(mfd)
         If mfd.MergeId > lastMergeID Then lastMergeID = mfd.MergeId
-        If Not mfd.Removed Then activeCount += 1
     End Sub
 
     Public Function countIncludingRemoved() As Integer
@@ -289,7 +291,6 @@ Public Class MergedFiles
         For Each md As MergedFileDetails In list
             If md.MergeId = inMergFileID Then
                 list.Remove(md)
-                If Not md.Removed Then activeCount -= 1
                 Return
             End If
         Next
@@ -300,7 +301,6 @@ Public Class MergedFiles
     ''' when the list is empty.
     ''' </summary>
     Public Sub removeLast()
-        If Not list.Last.Removed Then activeCount -= 1
         list.Last.remove()
     End Sub
 
@@ -329,7 +329,6 @@ Public Class MergedFiles
         list.Clear()
         ' Resetting to 0 makes the next add(name) start again at id 1.
         lastMergeID = 0
-        activeCount = 0
     End Sub
 
     Friend Function getFileName(inMergFileID As Integer) As String
