@@ -1135,6 +1135,7 @@ ErrHandler:
     Public Sub JustcheckforUSAddress(ByVal zip As Integer, ByVal state As Integer, ByRef rstemp As ADODB.Recordset)
 
         Dim i, startRecord, count, advanceValue, maxFieldSize As Integer
+        Dim recordCount As Integer = DBADO.RecordCount(rstemp, ImpFile.DbTemp)
         Dim lookupZip As String
         Dim ZipCodeDT As New DataTable()
 
@@ -1142,11 +1143,11 @@ ErrHandler:
         If ImpFile.recordcount > 100 Then
             maxFieldSize = 100
         Else
-            maxFieldSize = DBADO.RecordCount(rstemp, ImpFile.DbTemp)
+            maxFieldSize = recordCount
         End If
 
         ' Step between samples, e.g. 1000 records with 100 samples gives 9.
-        advanceValue = Math.Max(1, Convert.ToInt32((DBADO.RecordCount(rstemp, ImpFile.DbTemp) / maxFieldSize) - 1))
+        advanceValue = Math.Max(1, Convert.ToInt32((recordCount / maxFieldSize) - 1))
 
         Using MyAccess As DBOLE = New DBOLE(AddDirSep(GetUSDataCurrentPath()) + "CityState.mdb", DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "")
             Using dataAdapter = New System.Data.OleDb.OleDbDataAdapter("SELECT zip FROM Distinct_Zipcodes GROUP BY zip", MyAccess.connection)
@@ -1174,7 +1175,7 @@ ErrHandler:
                 If IsNumeric(lookupZip) AndAlso IsZipcode(ZipCodeDT, lookupZip) Then
                     count = count + 1
                 End If
-                If startRecord + index * advanceValue > DBADO.RecordCount(rstemp, ImpFile.DbTemp) - 1 Then
+                If startRecord + index * advanceValue > recordCount - 1 Then
                     maxFieldSize = index
                     Exit For
                 End If
@@ -1212,7 +1213,7 @@ ErrHandler:
                 If IsState(FVSADODB(rstemp.Fields(state)).Trim()) = True Then
                     count = count + 1
                 End If
-                If startRecord + index * advanceValue > DBADO.RecordCount(rstemp, ImpFile.DbTemp) - 1 Then
+                If startRecord + index * advanceValue > recordCount - 1 Then
                     maxFieldSize = index
                     Exit For
                 End If
