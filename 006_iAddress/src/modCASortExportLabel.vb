@@ -54,24 +54,20 @@ Module modCASortExportLabel
         ImpFile.DbTemp.Close()
         ImpFile.DbTemp = Nothing
 
-        exportReopeningWorkDbOnError(filename)
-        'reopen
-
-        ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
-        ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
+        exportReopeningWorkDb(filename)
 
         Exit Sub
 Jump:
         Exit Sub
     End Sub
 
-    Private Sub exportReopeningWorkDbOnError(ByVal fileName As String)
+    Private Sub exportReopeningWorkDb(ByVal fileName As String)
         Try
             doExportAllLabelsToMDB(fileName)
-        Catch
+        Finally
+            'reopen
             ImpFile.DbTemp = DBADO.OpenDatabase(ImpFile.WorkName)
             ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
-            Throw
         End Try
     End Sub
 
