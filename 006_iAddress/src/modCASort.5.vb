@@ -103,6 +103,20 @@ Partial Module modCASort
             ' GetCAPrice call below reads from it.
             Using dbPrices As New DBOLE(GetDMDSMFullFilePath(), DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READ, False, "DB_PASSWORD_PLACEHOLDER")
 
+                Dim total As Long
+
+                'total count
+                If ImpFile.CASortOptions.phantomMail Then
+                    total = ImpFile.CASortResults.getTotalSortedCount()
+                    If total < ImpFile.CASortOptions.minVolumePerDeposit Then
+                        PhantomCnt = ImpFile.CASortOptions.minVolumePerDeposit - total
+                    Else
+                        PhantomCnt = 0
+                    End If
+                Else
+                    PhantomCnt = 0
+                End If
+
                 If ImpFile.CASortOptions.variableThickness Then
 
                     entry = New CASortDetails With {
@@ -126,7 +140,6 @@ Partial Module modCASort
 
                     totalCount = 0
                     totalCost = 0
-                    If ImpFile.CASortOptions.phantomMail AndAlso ImpFile.CASortResults.getTotalSortedCount() < ImpFile.CASortOptions.minVolumePerDeposit Then PhantomCnt = ImpFile.CASortOptions.minVolumePerDeposit - ImpFile.CASortResults.getTotalSortedCount()
 
                     ' SOMOptions is only built here and is appended after the header block
                     ' further down. The header needs totalWeightKG, which the service entries
@@ -298,21 +311,7 @@ Partial Module modCASort
                 If ImpFile.CASortResults.CurrentMonoPallet > 0 Then sb.AppendLine($"{LeftJustify(Lt("Total number of Monotainers/Pallets"), 40)}: {CStr(ImpFile.CASortResults.CurrentMonoPallet)}")
                 sb.AppendLine($"{LeftJustify(Lt("Total Weight"), 40)}: {totalWeightKG.ToString("#,###,##0.0000")}{Le(" KG / ")}{KgTOlbs(totalWeightKG).ToString("#,###,##0.0000")} lbs")
 
-                Dim total As Long
-
-
                 sb.AppendLine()
-                'total count
-                If ImpFile.CASortOptions.phantomMail Then
-                    total = ImpFile.CASortResults.getTotalSortedCount()
-                    If total < ImpFile.CASortOptions.minVolumePerDeposit Then
-                        PhantomCnt = ImpFile.CASortOptions.minVolumePerDeposit - total
-                    Else
-                        PhantomCnt = 0
-                    End If
-                Else
-                    PhantomCnt = 0
-                End If
 
                 ' The variable-thickness summary was composed before the header because its
                 ' service entries also supply the total weight that the header prints.
