@@ -426,7 +426,6 @@ Module modSchema
 
         Catch ex As Exception
             ModIAddressMessage.GenericError(Err(), "IADD:2012-3")
-            CloseSchema()
             Return False
 
         Finally
