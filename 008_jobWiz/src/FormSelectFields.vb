@@ -1095,14 +1095,7 @@ ssError:
             .CheckPathExists = True
         End With
 
-        Dim i, j, k As Short
-        For i = 0 To JobFlow.Length - 1
-            For j = 0 To JobFlow(i).jfi.Count - 1
-                If Not IO.File.Exists(JobFlow(i).jfi(j).InputFile) Then
-                    Exit For
-                End If
-            Next
-        Next
+        Dim k As Short
 
         With JobFlow(JobNumber).jfi(JobFlow(JobNumber).numFiles - 1)
             ' The file dialog only opens when the stored file fails to open. A picked file
