@@ -735,32 +735,32 @@ done:
                 ' are offered as available.
                 Case "BAGBUN", "DMC", "ListOrder", "BREAKS", "OEL" ' FIELD ONLY VALID IF SORT DONE
                     If hasSort AndAlso populateSelectedFields Then
-                        If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
+                        lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "BARCODE" ' FIELD ONLY VALID IF FIELD IS HAS SORT AND IS MACHINEABLE
                     If hasSort And
                                 isMachineable AndAlso populateSelectedFields Then
-                        If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
+                        lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "NCOA" ' FIELDS ONLY VALID IF MOVE UPDATE HAS BEEN DONE
                     If hasNCOA AndAlso populateSelectedFields Then
-                        If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
+                        lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "DNM_CODES" 'ONLY VALID IF CANADIAN ADDRESSES MANAGEMENT HAS BEE DONE
                     If hasCMA AndAlso populateSelectedFields Then
-                        If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
+                        lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
                 Case "MVUP_CODES" 'CDL
                     If hasCDL AndAlso populateSelectedFields Then
-                        If populateSelectedFields Then lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
+                        lstSelectedFields.Items.Add(rsTemp.Fields(i).Name) ' ADD
                     Else
                         If populateAvailableFields Then lstAvailableFields.Items.Add(rsTemp.Fields(i).Name)
                     End If
