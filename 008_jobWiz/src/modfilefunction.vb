@@ -45,7 +45,6 @@ Module modfilefunction
     Public Function GetLine(ByRef fi As Integer) As String
         Dim temp As String
         Dim ans As String = ""
-        Dim blanks As Boolean = False
 
         'loop until line ends
         Do Until EOF(fi)
@@ -57,10 +56,9 @@ Module modfilefunction
                     lastBreak = Asc(temp)
                     Exit Do
                 End If
-                ' blanks absorbs that leftover LF when a CR ended the previous line; any other break
+                ' That leftover LF is absorbed when a CR ended the previous line; any other break
                 ' before text means an empty line. E.g. "abc" CRLF CRLF "d" gives "abc", then "", then "d".
-                If Asc(temp) = 10 And lastBreak = 13 And Not blanks Then
-                    blanks = True
+                If Asc(temp) = 10 And lastBreak = 13 Then
                     lastBreak = 0
                 Else
                     lastBreak = Asc(temp)
