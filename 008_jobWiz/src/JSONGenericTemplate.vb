@@ -77,7 +77,7 @@ Imports System.Web.Script.Serialization
         templateName = templateName.ToUpper
         If templateName.Equals(Le("DO NOTHING")) OrElse templateName.Equals(ToFrench("DO NOTHING", False).ToUpper) Then Return True
         If formName = Le("frmLabelOptions") OrElse formName = Le("FormLabelOptions") Then Return INTERNAL_LABELS.Contains(templateName)
-        If formName = Le("frmReportOptions") OrElse formName = Le("FormReportOptions") Then Return INTERNAL_REPORTS.Exists(Function(s) s.ToUpper = templateName)
+        If formName = Le("frmReportOptions") OrElse formName = Le("FormReportOptions") Then Return INTERNAL_REPORTS.Contains(templateName, StringComparer.OrdinalIgnoreCase)
         Return False
     End Function
 
