@@ -38,10 +38,9 @@ Friend Class FormComplete
         If String.IsNullOrWhiteSpace(wizFileName) Then
             wizFileName = GetWorkPath("JobWizard.cfg")
         End If
-        WriteConfigFile()
         ' WriteConfigFile reports its own errors and does not rethrow, so the result is checked
         ' before the run flag is set.
-        If Not configWritten Then Exit Sub
+        If Not WriteConfigFile() Then Exit Sub
         shouldRunAutomation = True
 
         MoveNextForm()
@@ -52,19 +51,17 @@ Friend Class FormComplete
 	'* This procedure takes all the settings from the the wizard and puts them
 	'* into a config file, so that the job can be run later from the saved file.
 	'*******************************************************************************
-    Private configWritten As Boolean
-
-    Private Sub WriteConfigFile()
-        configWritten = False
+    Private Function WriteConfigFile() As Boolean
         Try
             Dim configFile As String = wizFileName
             File.WriteAllText(configFile, GetAutomationInformation(False))
-            configWritten = True
+            Return True
         Catch ex As Exception
-            ' Errors are shown here and swallowed; callers check configWritten before moving on.
+            ' Errors are shown here and swallowed; callers check the result before moving on.
             GenericException(ex, Le("IADD:2020"), Lt("Failed to summarize settings"))
+            Return False
         End Try
-    End Sub
+    End Function
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
 		Try
 			
@@ -85,8 +82,7 @@ Friend Class FormComplete
                 End With
             End Using
 
-            WriteConfigFile()
-            If Not configWritten Then Exit Sub
+            If Not WriteConfigFile() Then Exit Sub
 			shouldRunAutomation = (MsgBox(Lt("Would you like to run your job now?"), MsgBoxStyle.YesNo, Lt("Job Wizard")) = MsgBoxResult.Yes)
             MoveNextForm()
             Me.Close()
