@@ -133,7 +133,6 @@ Friend Class FormUpperLower
                         JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Add("ZIP")
                     Case Else
                         JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Add(item)
-                        JobFlow(JobNumber).fieldFormattingOption.numFieldsSelected = JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Count
                 End Select
             Next
             JobFlow(JobNumber).fieldFormattingOption.numFieldsSelected = JobFlow(JobNumber).fieldFormattingOption.fieldsSelected.Count
