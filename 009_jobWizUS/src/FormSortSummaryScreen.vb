@@ -128,7 +128,6 @@ Friend Class FormSortSummaryScreen
                 result = MsgBox("File already exists, overwrite?", MsgBoxStyle.YesNoCancel, "iAddress™")
                 If result = DialogResult.Cancel Then
                     Exit Sub
-                ElseIf result = DialogResult.Yes Then
                 End If
             Else
                 result = DialogResult.Yes
@@ -170,7 +169,6 @@ Friend Class FormSortSummaryScreen
                 result = MsgBox("File already exists, overwrite?", MsgBoxStyle.YesNoCancel, "iAddress™")
                 If result = DialogResult.Cancel Then
                     Exit Sub
-                ElseIf result = DialogResult.Yes Then
                 End If
             Else
                 result = DialogResult.Yes
