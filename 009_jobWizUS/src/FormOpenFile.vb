@@ -145,7 +145,6 @@ Friend Class FormOpenFile
 
             txtFileName.Text = filename
             typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).originalInputFile = typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).InputFile
-            typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).InputFile = filename
 
 
             ' Text files also get the text-format step queued.
@@ -153,9 +152,8 @@ Friend Class FormOpenFile
             AddNextForm(f)
 
 
-        Else
-            typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).InputFile = filename
         End If
+        typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).jfi(typeAutomate.JobFlow(modJWiz_GlobalsUS.JobNumber).numFiles - 1).InputFile = filename
 
     End Sub
     Private Sub CmdBrowse_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles cmdBrowse.Click
