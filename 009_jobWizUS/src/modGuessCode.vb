@@ -666,10 +666,6 @@ Module modGuessCode
             impfile.rstemp.MoveNext()
         Loop
         INDICATORS(False, False, False, "", 0)
-        If rst IsNot Nothing Then
-            rst.Close()
-            rst = Nothing
-        End If
 
         If dbG IsNot Nothing Then
             dbG.Close()
