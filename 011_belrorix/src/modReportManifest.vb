@@ -88,10 +88,6 @@ Module modReportManifest
         Dim pageLines As Short
         Dim pageNum As Short = 1
         Dim sortError As Short = 1
-        Dim totalPagePieces As Integer
-        Dim bunNum As Integer
-        Dim trayCount As Integer
-        Dim lastTray As Integer = 0
         Dim lastTrayKey As String = String.Empty
         Dim rowPending As Boolean = False
         Dim bundleCount As Integer = 0
@@ -171,7 +167,6 @@ Module modReportManifest
                     ' Process each record
                     sortError = 4
                     pageLines = 0
-                    totalPagePieces = 0
                     pageBundleCount = 0
                     pageRateTotals = 0
                     currentHeader = pageheader
@@ -187,10 +182,6 @@ Module modReportManifest
                     bundleNotation = FVS(rdr, "PIECE_FIRST_ID") & "-"
                     subtotalpriceSum = 0
                     bundleSortDone = False
-                    ' Starting at -1 makes bunNum (always 1) differ from trayCount, so the first
-                    ' row can open a tray even when its tray number is 0. lastTray also starts at
-                    ' 0, so the lastTray test alone would miss that case.
-                    trayCount = -1
 
                     Do While True 'we loop out at the bottom
                         'next comes a loop for getting all items in a tray until the tray number changes, this would be the primary loop
@@ -206,7 +197,6 @@ Module modReportManifest
                         tsize = FVS(rdr, "TRAY_SIZE")
                         tInfo = FVS(rdr, "t.TRAY_LEVEL")
 
-                        bunNum = 1
                         containerSortNumber = FVShort(rdr, "ContainerSortNumber")
                         crttyp = FVShort(rdr, "sortType")
 
@@ -260,10 +250,10 @@ Module modReportManifest
                         grouppriceSum = grouppriceSum + FVD(rdr, "PRICE_SUM")
 
                         'counter info part of data block.
-                        If bunNum <> trayCount And FVI(rdr, "Tray_Num") = 0 Or lastTray <> FVI(rdr, "tray_num") Or lastTrayKey <> containerSortNumber & "|" & FVS(rdr, "Pallet_ID") Then
-                            trayCount = bunNum
-                            lastTray = FVI(rdr, "tray_num")
-                            lastTrayKey = containerSortNumber & "|" & FVS(rdr, "Pallet_ID")
+                        ' The key starts empty, so the first row always opens a tray.
+                        Dim trayKey As String = containerSortNumber & "|" & FVS(rdr, "Pallet_ID") & "|" & FVI(rdr, "tray_num")
+                        If lastTrayKey <> trayKey Then
+                            lastTrayKey = trayKey
                             trayNumDone = True
 
                             ' Resetting the bundle number makes the first bundle of each tray show
@@ -365,7 +355,6 @@ Module modReportManifest
                                     ' These footer totals cover the whole container. A 70-line
                                     ' break inside WriteManifestToTable does not reset them.
                                     ratesTotals(r) += FVI(rdr, rates(r))
-                                    totalPagePieces += FVI(rdr, rates(r))
                                 End If
                             End If
                         Next
@@ -406,7 +395,6 @@ Module modReportManifest
                                 bundleNotation = FVS(rdr, "PIECE_FIRST_ID") & "-"
                                 subtotalpriceSum = 0
 
-                                totalPagePieces = 0
                                 rowPending = False
                                 pageBundleCount = 0
                                 pageRateTotals = 0
