@@ -31,8 +31,8 @@ Imports System.Xml
       returnString = "<PARCELCONTENT>" & Environment.NewLine
     End If
 
-    returnString &= "<mvarCustomsCategoryArticle>" & escapeText(Me._CustomsCategoryArticle) & "</mvarCustomsCategoryArticle>" & Environment.NewLine
-    returnString &= "<mvarCustomsDescription>" & escapeText(Me._CustomsDescription) & "</mvarCustomsDescription>" & Environment.NewLine
+    returnString &= "<mvarCustomsCategoryArticle>" & fixXml(Me._CustomsCategoryArticle) & "</mvarCustomsCategoryArticle>" & Environment.NewLine
+    returnString &= "<mvarCustomsDescription>" & fixXml(Me._CustomsDescription) & "</mvarCustomsDescription>" & Environment.NewLine
     returnString &= "<mvarValue>" & Me._Value & "</mvarValue>" & Environment.NewLine
     returnString &= "<mvarOunces>" & Me._Ounces & "</mvarOunces>" & Environment.NewLine
 
@@ -42,15 +42,11 @@ Imports System.Xml
   End Function
 
   ''' <summary>
-  ''' Ampersands are replaced before quotes so the ampersand in each new &amp;quot; is not escaped a
-  ''' second time.
+  ''' Ampersands are replaced before quotes and angle brackets so the ampersand in each new
+  ''' entity is not escaped a second time.
   ''' </summary>
   Private Function fixXml(ByRef xml As String) As String
-    Return Replace(Replace(xml, "&", "&amp;"), """", "&quot;")
-  End Function
-
-  Private Function escapeText(ByVal text As String) As String
-    Return Replace(Replace(fixXml(text), "<", "&lt;"), ">", "&gt;")
+    Return Replace(Replace(Replace(Replace(xml, "&", "&amp;"), """", "&quot;"), "<", "&lt;"), ">", "&gt;")
   End Function
 
   ''' <summary>
