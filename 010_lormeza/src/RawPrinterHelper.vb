@@ -109,12 +109,12 @@ Public Class RawPrinterHelper
         ' If Printer Opened, Start Doc, Write, then Close...
         pDi.pDocName = "JOB " & szPrinterName
         pDi.pOutputFile = Nothing
-        ' XPS drivers get XPS_PASS so the spooler passes the data through unchanged; other drivers
-        ' get RAW.
-        pDi.pDataType = If(bOpen <> 0, GetPrinterDataType(hPrinter), "RAW")
 
         ' OpenPrinter returns nonzero on success; ClosePrinter is called only in that case.
         If bOpen <> 0 Then ' Open the printer.
+            ' XPS drivers get XPS_PASS so the spooler passes the data through unchanged; other drivers
+            ' get RAW.
+            pDi.pDataType = GetPrinterDataType(hPrinter)
             ' Start A New Doc on Printer...
             bOpen = StartDocPrinter(hPrinter, 1, pDi)
             If bOpen <> 0 Then
