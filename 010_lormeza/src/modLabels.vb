@@ -178,8 +178,6 @@ Module modLabels
         Return (0)
     End Function
     Public Function LoadDefaults(inlabel As PackageLabel, ByRef printer As PrinterProperties, labelheight As Double, labelwidth As Double, recordCount As Integer, ByRef info As LabelInfo) As PackageLabel
-        Dim wmiClass As New ManagementClass("Win32_Printer")
-
         If inlabel Is Nothing Then
             inlabel = New PackageLabel
         End If
@@ -187,7 +185,7 @@ Module modLabels
         ' Matches the printer name without regard to case. The port is only refreshed when the
         ' name did not already match.
         If Not (printer.PrinterName.ToUpper = ZebraName.ToUpper) Then
-            Using instances As ManagementObjectCollection = wmiClass.GetInstances()
+            Using wmiClass As New ManagementClass("Win32_Printer"), instances As ManagementObjectCollection = wmiClass.GetInstances()
                 For Each prt As ManagementObject In instances
                     If (prt("name").ToString.ToUpper = ZebraName.ToUpper) Then
                         printer.PrinterName = prt("name").ToString
@@ -197,7 +195,6 @@ Module modLabels
                 Next
             End Using
         End If
-        wmiClass.Dispose()
         ' Returns Nothing when no printer matching ZebraName exists, so callers must handle a
         ' missing label.
         If Not (printer.PrinterName.ToUpper = ZebraName.ToUpper) Then
