@@ -135,19 +135,13 @@ Module modfilefunction
     ''' </summary>
     Public Function GetLine(ByRef fi As Integer) As String
         Dim s, temp As String
-        Dim foundone As Boolean
 
         temp = ""
-        foundone = False
 
         While Not EOF(fi)
             s = InputString(fi, 1)
             If Asc(s) = 10 Or Asc(s) = 13 Then
-                If Len(temp) > 0 Then
-                    lastBreak = Asc(s)
-                    Exit While
-                ElseIf Asc(s) = 10 And lastBreak = 13 And Not foundone Then
-                    foundone = True
+                If Len(temp) = 0 And Asc(s) = 10 And lastBreak = 13 Then
                     lastBreak = 0
                 Else
                     lastBreak = Asc(s)
