@@ -120,10 +120,11 @@ Module modRegistration
         ' The decrypted key holds the user name and password separated by a NUL character. If
         ' there is no NUL, the password is empty.
         userPassword = a.Split(CChar(vbNullChar))
+        Dim password As String = If(userPassword.Length > 1, userPassword(1), String.Empty)
 
         ' The password is sent twice, under passwd and under password. The scode is the same "WL"
         ' returned by GetSoftwareCodeString.
-        Return "user=" & userPassword(0) & "&passwd=" & If(userPassword.Length > 1, userPassword(1), String.Empty) & "&password=" & If(userPassword.Length > 1, userPassword(1), String.Empty) & "&scode=WL"
+        Return "user=" & userPassword(0) & "&passwd=" & password & "&password=" & password & "&scode=WL"
     End Function
     Public Function GetUserPasswordScodeArray() As String()
         ' returns the hws login string to generate token string for the end point call
@@ -134,9 +135,10 @@ Module modRegistration
         a = DecryptCipher(a.ToCharArray)
 
         userPassword = a.Split(CChar(vbNullChar))
+        Dim password As String = If(userPassword.Length > 1, userPassword(1), String.Empty)
 
 
-        Return {"user=" & userPassword(0), "passwd=" & If(userPassword.Length > 1, userPassword(1), String.Empty), "password=" & If(userPassword.Length > 1, userPassword(1), String.Empty), "scode=WL"}
+        Return {"user=" & userPassword(0), "passwd=" & password, "password=" & password, "scode=WL"}
 
     End Function
     Public Function GetUserPasswordV5String() As String
@@ -164,10 +166,11 @@ Module modRegistration
         a = DecryptCipher(a.ToCharArray)
 
         userPassword = a.Split(CChar(vbNullChar))
+        Dim password As String = If(userPassword.Length > 1, userPassword(1), String.Empty)
 
         result.Add("user", userPassword(0))
-        result.Add("passwd", If(userPassword.Length > 1, userPassword(1), String.Empty))
-        result.Add("password", If(userPassword.Length > 1, userPassword(1), String.Empty))
+        result.Add("passwd", password)
+        result.Add("password", password)
 
         Return result
 
