@@ -88,37 +88,21 @@ Public Class UpdaterTests
         Assert.Contains("Update complete: 2 updated, 2 kept", log)
     End Sub
 
-    <Fact>
-    Public Sub SilentUpdateKeepsAnInstalledFileOfHigherVersionThoughTheDownloadIsDatedLater()
+    <Theory>
+    <InlineData("1.0.0.0")>
+    <InlineData("1.0.1")>
+    Public Sub SilentUpdateKeepsAnInstalledFileOfHigherVersionThoughTheDownloadIsDatedLater(listed As String)
         Dim root As String = NewRoot()
         Dim src As String = Path.Combine(root, "tmp", "iAddressUpdate", "upd3")
         Dim data As String = Path.Combine(root, "home", ".config", "iAddress", "data")
-        ' The installed file reports file version 1.0.61.0; the download is listed as 1.0.0.0.
+        ' The installed file reports file version 1.0.61.0; the download is listed as 1.0.0.0, or as 1.0.1 in three parts.
         Dim installed As String = Path.Combine(data, "engine.dll")
         File.Copy(GetType(SqliteConnection).Assembly.Location, installed)
         File.SetLastWriteTime(installed, #1/1/2020#)
         WriteFile(Path.Combine(src, "engine.dll"), "downloaded", #1/1/2024#)
-        File.WriteAllText(Path.Combine(src, "datalist.tab"), "engine.dll" & vbTab & "$(DATA)" & vbTab & "1.0.0.0" & vbTab & "2030-01-01" & vbLf)
+        File.WriteAllText(Path.Combine(src, "datalist.tab"), "engine.dll" & vbTab & "$(DATA)" & vbTab & listed & vbTab & "2030-01-01" & vbLf)
 
         Dim log As String = RunUpdater(root, "/s /d upd3")
-
-        Assert.NotEqual("downloaded", File.ReadAllText(installed))
-        Assert.Contains("Kept (the installed file is newer): " & installed, log)
-    End Sub
-
-    <Fact>
-    Public Sub SilentUpdateKeepsAnInstalledFileOfHigherVersionListedWithFewerParts()
-        Dim root As String = NewRoot()
-        Dim src As String = Path.Combine(root, "tmp", "iAddressUpdate", "upd5")
-        Dim data As String = Path.Combine(root, "home", ".config", "iAddress", "data")
-        ' The installed file reports file version 1.0.61.0; the download is listed as 1.0.1, in three parts.
-        Dim installed As String = Path.Combine(data, "engine.dll")
-        File.Copy(GetType(SqliteConnection).Assembly.Location, installed)
-        File.SetLastWriteTime(installed, #1/1/2020#)
-        WriteFile(Path.Combine(src, "engine.dll"), "downloaded", #1/1/2024#)
-        File.WriteAllText(Path.Combine(src, "datalist.tab"), "engine.dll" & vbTab & "$(DATA)" & vbTab & "1.0.1" & vbTab & "2030-01-01" & vbLf)
-
-        Dim log As String = RunUpdater(root, "/s /d upd5")
 
         Assert.NotEqual("downloaded", File.ReadAllText(installed))
         Assert.Contains("Kept (the installed file is newer): " & installed, log)
