@@ -228,13 +228,15 @@ Partial Module ussort_modUSReportsV2
                                 ' ********* SELECT TRACKING RATE   *********** */
                                 If soptions.EsUSPSTracking Then
                                     service_rate = GetUSExtraServicesPrice(extraServiceTable, "USPS TRACKING", "PKG SERVICE", soptions.MailingDate)
-                                    tracking = service_rate * no_bpm_pcs
-                                    report.InsertValue(db, "SERVICE_USPS_TRACKING_FEE", service_rate, False)
-                                    report.InsertValue(db, "SERVICE_USPS_TRACKING_NUMBER", no_bpm_pcs, False)
-                                    report.InsertValue(db, "SERVICE_USPS_TRACKING_SUB_TOTAL", tracking, False)
-                                    report.InsertValue(db, "SERVICE_USPS_TRACKING_DISCOUNT_TOTAL", "0", False)
-                                    report.InsertValue(db, "SERVICE_USPS_TRACKING_TOTAL", tracking, False)
-                                    tracking = service_rate * no_bpm_pcs
+                                    If service_rate > 0 Then
+                                        tracking = service_rate * no_bpm_pcs
+                                        report.InsertValue(db, "SERVICE_USPS_TRACKING_FEE", service_rate, False)
+                                        report.InsertValue(db, "SERVICE_USPS_TRACKING_NUMBER", no_bpm_pcs, False)
+                                        report.InsertValue(db, "SERVICE_USPS_TRACKING_SUB_TOTAL", tracking, False)
+                                        report.InsertValue(db, "SERVICE_USPS_TRACKING_DISCOUNT_TOTAL", "0", False)
+                                        report.InsertValue(db, "SERVICE_USPS_TRACKING_TOTAL", tracking, False)
+                                        tracking = service_rate * no_bpm_pcs
+                                    End If
                                 End If
                                 ' This is the sum of the three fees for the single count row,
                                 ' rounded to 4 places.
@@ -268,9 +270,9 @@ Partial Module ussort_modUSReportsV2
         Dim request_cost As Double = GetAnyNumber(s_cost)
         ' If request_cost >600 then prepare rate table for insurance.
         If request_cost > 600 Then
-            ' This is the amount above 600 in units of 100, and it is not rounded up. For example,
-            ' 850 gives 2.5 units × the ADDITIONAL rate, plus the 600 rate.
-            Dim numberOfAdditionalInsurance As Double = (request_cost - 600) / 100
+            ' This is the amount above 600 in units of 100, rounded up to a whole unit. For example,
+            ' 850 gives 3 units × the ADDITIONAL rate, plus the 600 rate.
+            Dim numberOfAdditionalInsurance As Double = Ceiling((request_cost - 600) / 100)
             service_rate = GetUSExtraServicesPrice(extraServiceTable, "INSURANCE", "ADDITIONAL", mailing_date)
             service_rate = service_rate * numberOfAdditionalInsurance
             service_rate = service_rate + GetUSExtraServicesPrice(extraServiceTable, "INSURANCE", "600", mailing_date)
