@@ -43,7 +43,7 @@ Partial Module ussort_modUSReportsV2
         Try
 
             ' No sort order is given, so drs(0) is the first matching row in table order.
-            drs = GroundAdvantageTable.Select("Sort_Level='" & Sort_Level & "' AND Pricing_Type='" & Pricing_Type & "' AND Units >= " & CStr(Weight) & " AND Zone='" & Zone & "' AND ValidFrom <= '" & mailing_date.ToString("yyyy-MM-dd") & "' AND ValidTo >= '" & mailing_date.ToString("yyyy-MM-dd") & "'")
+            drs = GroundAdvantageTable.Select("Sort_Level='" & Sort_Level & "' AND Pricing_Type='" & Pricing_Type & "' AND Units >= " & Weight.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND Zone='" & Zone & "' AND ValidFrom <= '" & mailing_date.ToString("yyyy-MM-dd") & "' AND ValidTo >= '" & mailing_date.ToString("yyyy-MM-dd") & "'")
 
             If drs.Length > 0 Then
                 Return GetAnyNumber(CStr(drs(0).Item("price")))
@@ -80,9 +80,10 @@ Partial Module ussort_modUSReportsV2
                 Continue For
             End If
 
-            ' One entry point that does not start with the origin ZIP is enough to count as
+            ' One entry point that does not match the origin ZIP by prefix is enough to count as
             ' drop-ship. For example, origin 12345 and target 12346 return True.
-            If Not target.StartsWith(origin) Then
+            Dim entry As String = target.Trim()
+            If Not entry.StartsWith(origin) AndAlso Not origin.StartsWith(entry) Then
                 Return True
             End If
         Next
