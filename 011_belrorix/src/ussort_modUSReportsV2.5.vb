@@ -172,7 +172,7 @@ Partial Module ussort_modUSReportsV2
 				' From here totalPieces holds the total weight in pounds rather than a piece
 				' count.
 				If soptions.SimpleVariablePiece Then
-					cmd.CommandText = "SELECT SUM(US_WEIGHT_OZ) as total FROM addlist"
+					cmd.CommandText = "SELECT SUM(US_WEIGHT_OZ) as total FROM addlist WHERE not listOrder is null"
 					Using rdr As OleDb.OleDbDataReader = cmd.ExecuteReader()
 						If rdr.Read() Then
 							totalPieces = Convert.ToDouble(SciRound(FVD(rdr, "total"), 4))
