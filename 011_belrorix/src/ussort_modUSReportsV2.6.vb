@@ -62,7 +62,11 @@ Partial Module ussort_modUSReportsV2
                 End If
             Else
                 If soptions.CoBundling Then
-                    Sql = "SELECT [Rate_Code] as Rate, [piece_Price] as price, [zone], count([iAddressID]) AS total From [addlist] WHERE [bundleSortNumber] IN (" + NONAADCcontainerList + ") and [ZIP_4] is not null and [ZIP_4] <> '' and [DELIVERY_POINT] is not null and [DELIVERY_POINT] <> '' and not [listOrder] is null GROUP BY [Rate_Code], [piece_Price], [zone] order by [zone], min([ListOrder])"
+                    If NONAADCcontainerList <> "" Then
+                        Sql = "SELECT [Rate_Code] as Rate, [piece_Price] as price, [zone], count([iAddressID]) AS total From [addlist] WHERE [bundleSortNumber] IN (" + NONAADCcontainerList + ") and [ZIP_4] is not null and [ZIP_4] <> '' and [DELIVERY_POINT] is not null and [DELIVERY_POINT] <> '' and not [listOrder] is null GROUP BY [Rate_Code], [piece_Price], [zone] order by [zone], min([ListOrder])"
+                    Else
+                        Sql = "SELECT 1 FROM [addlist] WHERE 1=0"
+                    End If
                 Else
                     If AADCcontainerList <> "" Then
                         Sql = "SELECT [Rate_Code] as Rate, [piece_Price] as price, [zone], Count([iAddressID]) AS total From [addlist] WHERE [containerSortNumber] IN (" + AADCcontainerList + ") and not [listOrder] is null GROUP BY [Rate_Code], [piece_Price], [zone] order by [zone], min([ListOrder])"
@@ -82,7 +86,7 @@ Partial Module ussort_modUSReportsV2
                             ' matched below, so the full-service discount covers all of those
                             ' pieces.
                             Do Until reader.Read = False
-                                Dim price As Double = FVD(reader, "price")
+                                Dim price As Double = FVD(reader, If(soptions.SimpleVariablePiece, "avgPrice", "price"))
                                 piecesperrate += FVI(reader, "total")
                                 Rate = FVS(reader, "Rate").ToUpper
                                 ' Subtotal variables are tied to rate codes, not piece types.
@@ -96,40 +100,40 @@ Partial Module ussort_modUSReportsV2
                                     ' zone here is only the digit count handed to SciRound. The
                                     ' zone column from the query is never read into it.
                                     zone = 4
-                                    ' The subtotal is assigned, not added to. A later row with the
-                                    ' same rate code, such as another zone or price group,
-                                    ' replaces this value and its report fields.
-                                    FClletter = SciRound(rl_tmp, zone)
+                                    ' The subtotal is added to, so a later row with the same rate
+                                    ' code, such as another zone or price group, adds to this
+                                    ' value and its report fields.
+                                    FClletter += SciRound(rl_tmp, zone)
 
                                     report.InsertValue(db, "AUTO_CARDS_5DIGIT_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_SUB_TOTAL", CStr(FClletter))
-                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_TOTAL", CStr(FClletter))
+                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_CARDS_5DIGIT_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "3B" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClcard = SciRound(rl_tmp, zone)
+                                    FClcard += SciRound(rl_tmp, zone)
                                 ElseIf Rate = "AB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClvar = SciRound(rl_tmp, zone)
+                                    FClvar += SciRound(rl_tmp, zone)
 
                                     report.InsertValue(db, "AUTO_CARDS_AADC_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_CARDS_AADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_CARDS_AADC_SUB_TOTAL", CStr(FClvar))
-                                    report.InsertValue(db, "AUTO_CARDS_AADC_TOTAL", CStr(FClvar))
+                                    report.InsertValue(db, "AUTO_CARDS_AADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_CARDS_AADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_CARDS_AADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "MB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClflat = SciRound(rl_tmp, zone)
+                                    FClflat += SciRound(rl_tmp, zone)
 
                                     report.InsertValue(db, "AUTO_CARDS_MAADC_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_CARDS_MAADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_CARDS_MAADC_SUB_TOTAL", CStr(FClflat))
-                                    report.InsertValue(db, "AUTO_CARDS_MAADC_TOTAL", CStr(FClflat))
+                                    report.InsertValue(db, "AUTO_CARDS_MAADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_CARDS_MAADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_CARDS_MAADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 End If
                             Loop
                             ' The discount is the per-piece FULL_SERVICE_DISCOUNT for this piece
@@ -166,7 +170,7 @@ Partial Module ussort_modUSReportsV2
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClletter = SciRound(rl_tmp, zone)
+                                    FClletter += SciRound(rl_tmp, zone)
                                     ' An averaged price does not represent each piece's price, so
                                     ' the rate field shows VARIES while pieces and subtotal still
                                     ' use the average.
@@ -175,40 +179,40 @@ Partial Module ussort_modUSReportsV2
                                     Else
                                         report.InsertValue(db, "AUTO_LETTERS_5DIGIT_RATE", CStr(price))
                                     End If
-                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_SUB_TOTAL", CStr(FClletter))
-                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_TOTAL", CStr(FClletter))
+                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_5DIGIT_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "3B" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClcard = SciRound(rl_tmp, zone)
+                                    FClcard += SciRound(rl_tmp, zone)
                                 ElseIf Rate = "AB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClvar = SciRound(rl_tmp, zone)
+                                    FClvar += SciRound(rl_tmp, zone)
                                     If soptions.SimpleVariablePiece Then
                                         report.InsertValue(db, "AUTO_LETTERS_AADC_RATE", "VARIES")
                                     Else
                                         report.InsertValue(db, "AUTO_LETTERS_AADC_RATE", CStr(price))
                                     End If
-                                    report.InsertValue(db, "AUTO_LETTERS_AADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_LETTERS_AADC_SUB_TOTAL", CStr(FClvar))
-                                    report.InsertValue(db, "AUTO_LETTERS_AADC_TOTAL", CStr(FClvar))
+                                    report.InsertValue(db, "AUTO_LETTERS_AADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_AADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_AADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "MB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClflat = SciRound(rl_tmp, zone)
+                                    FClflat += SciRound(rl_tmp, zone)
                                     If soptions.SimpleVariablePiece Then
                                         report.InsertValue(db, "AUTO_LETTERS_MAADC_RATE", "VARIES")
                                     Else
                                         report.InsertValue(db, "AUTO_LETTERS_MAADC_RATE", CStr(price))
                                     End If
-                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_SUB_TOTAL", CStr(FClflat))
-                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_TOTAL", CStr(FClflat))
+                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_LETTERS_MAADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 End If
                             Loop
                             If isFullService Then
@@ -229,47 +233,47 @@ Partial Module ussort_modUSReportsV2
                             piecesperrate = 0
                             Do Until reader.Read = False
                                 piecesperrate += FVI(reader, "total")
-                                Dim price As Double = FVD(reader, "price")
+                                Dim price As Double = FVD(reader, If(soptions.SimpleVariablePiece, "avgPrice", "price"))
                                 Rate = FVS(reader, "Rate").ToUpper
                                 If Rate = "5B" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClletter = SciRound(rl_tmp, zone)
+                                    FClletter += SciRound(rl_tmp, zone)
 
                                     report.InsertValue(db, "AUTO_FLATS_5DIGIT_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_SUB_TOTAL", CStr(FClletter))
-                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_TOTAL", CStr(FClletter))
+                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_FLATS_5DIGIT_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "3B" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClcard = SciRound(rl_tmp, zone)
+                                    FClcard += SciRound(rl_tmp, zone)
                                     ' Only flats write a 3-digit line. AB and MB rows fill the ADC
                                     ' and MADC fields here instead of AADC and MAADC.
                                     report.InsertValue(db, "AUTO_FLATS_3DIGIT_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_SUB_TOTAL", CStr(FClcard))
-                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_TOTAL", CStr(FClcard))
+                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_FLATS_3DIGIT_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "AB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClvar = SciRound(rl_tmp, zone)
+                                    FClvar += SciRound(rl_tmp, zone)
                                     report.InsertValue(db, "AUTO_FLATS_ADC_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_FLATS_ADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_FLATS_ADC_SUB_TOTAL", CStr(FClvar))
-                                    report.InsertValue(db, "AUTO_FLATS_ADC_TOTAL", CStr(FClvar))
+                                    report.InsertValue(db, "AUTO_FLATS_ADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_FLATS_ADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_FLATS_ADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 ElseIf Rate = "MB" Then
                                     Dim rl_tmp As Double
                                     rl_tmp = FVD(reader, "total") * price
                                     zone = 4
-                                    FClflat = SciRound(rl_tmp, zone)
+                                    FClflat += SciRound(rl_tmp, zone)
                                     report.InsertValue(db, "AUTO_FLATS_MADC_RATE", CStr(price))
-                                    report.InsertValue(db, "AUTO_FLATS_MADC_NO_PIECES", FVS(reader, "total"))
-                                    report.InsertValue(db, "AUTO_FLATS_MADC_SUB_TOTAL", CStr(FClflat))
-                                    report.InsertValue(db, "AUTO_FLATS_MADC_TOTAL", CStr(FClflat))
+                                    report.InsertValue(db, "AUTO_FLATS_MADC_NO_PIECES", FVS(reader, "total"), True)
+                                    report.InsertValue(db, "AUTO_FLATS_MADC_SUB_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
+                                    report.InsertValue(db, "AUTO_FLATS_MADC_TOTAL", CStr(SciRound(rl_tmp, zone)), True)
                                 End If
                             Loop
                             If isFullService Then
