@@ -40,7 +40,7 @@ Partial Module ussort_modUSReportsV2
                 ' price, so one rate and zone can yield several rows.
                 If soptions.SimpleVariablePiece And sp <> "" Then
                     sql = "SELECT [Rate_Code] as Rate, avg([piece_Price]) as avgPrice, [zone], Count([iAddressID]) AS total From [addlist] WHERE [containerSortNumber] IN (" & sp & ") And Not [listOrder] Is null GROUP BY [Rate_Code], [zone] order by [zone], min([ListOrder])"
-                ElseIf soptions.CoBundling Then
+                ElseIf soptions.CoBundling And sp <> "" Then
                     ' Co-bundling counts only pieces missing ZIP+4 or a delivery point, where
                     ' either value is null or empty.
                     sql = "SELECT [Rate_Code] as Rate, [piece_Price] as price, [zone], count([iAddressID]) AS total From [addlist] WHERE [bundleSortNumber] IN (" & sp & ") And Not [listOrder] Is null And ([ZIP_4] Is null Or [ZIP_4] = '' or [DELIVERY_POINT] is null or [DELIVERY_POINT]='') GROUP BY [Rate_Code], [piece_Price], [zone] order by [zone], min([ListOrder])"
@@ -121,7 +121,7 @@ Partial Module ussort_modUSReportsV2
                                                     report.InsertValue(db, "NONAUTO_LETTERS_MB_RATE", rate)
                                                     report.InsertValue(db, "NONAUTO_LETTERS_MB_NO_PIECE", FVS(rsC, "total"))
                                                     report.InsertValue(db, "NONAUTO_LETTERS_MB_SUB_TOTAL", CStr(subTotal))
-                                                    report.InsertValue(db, "NONAUTO_LETTERS_MB_TOTAL  ", CStr(subTotal))
+                                                    report.InsertValue(db, "NONAUTO_LETTERS_MB_TOTAL", CStr(subTotal))
                                             End Select
                                         End If
                                     Else
