@@ -141,7 +141,7 @@ Partial Module ussort_modUSReportsV2
                 ' With no priced rows the total stays 0 and none of the summary fields are
                 ' written.
                 If PartCTotal <> 0 Then
-                    If GetAnyInteger(soptions.CubicType) = 0 Then
+                    If GetAnyNumber(soptions.CubicType) = 0 Then
                         report.InsertValue(db, "COMMERCIAL_PARCELS_SUBTOTAL", CStr(PartCTotal), False)
                     Else
                         report.InsertValue(db, "COMMERICAL_CUBIC_PARTC_SUBTOTAL", CStr(PartCTotal), False)
