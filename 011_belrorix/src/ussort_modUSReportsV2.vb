@@ -202,7 +202,7 @@ Partial Module ussort_modUSReportsV2
 
                                     zones(0) += FVI(reader, "total")
 
-                                Case "IC"
+                                Case "IC", "ICD"
 
                                     zones(8) += FVI(reader, "total")
 
