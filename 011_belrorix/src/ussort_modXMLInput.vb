@@ -44,9 +44,9 @@ Module ussort_modXMLInput
                 i = i + 1
 
             End If
-            ' Only elements with two or more child nodes are descended into. An element whose
-            ' single child is another element is handed to Load_Node as a leaf.
-            If node.ChildNodes.Count > 1 Then
+            ' Elements with two or more child nodes, or whose single child is another element,
+            ' are descended into. Other elements are handed to Load_Node as leaves.
+            If node.ChildNodes.Count > 1 OrElse (node.HasChildNodes AndAlso node.FirstChild.NodeType = XmlNodeType.Element) Then
                 Examine_Node(node, i, MYsOptions, mdo)
             Else
                 Load_Node(node, i, MYsOptions, mdo)
