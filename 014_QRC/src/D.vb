@@ -9,6 +9,7 @@ Public Class D
     Public Shared ReadOnly LOG_FILE_Export As String = "Export.log"
     Public Shared ReadOnly LOG_FILE_IMPORT_SETTINGS As String = "ImportSettings.log"
     Public Shared ReadOnly LOG_FILE_BATCH As String = "Batch.log"
+    Private Shared ReadOnly logLock As New Object()
 
     ''' <summary>
     ''' Any failure below, such as an unwritable file, is swallowed, so this overload never throws
@@ -30,19 +31,21 @@ Public Class D
             End If
             Dim logPath As String = dir & Path.DirectorySeparatorChar & filename
             ' Append creates a missing file; each call opens and closes the file again.
-            Using writer As New StreamWriter(File.Open(logPath, FileMode.Append))
-                writer.WriteLine("" & Thread.CurrentThread.ManagedThreadId & ": [" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message)
-            End Using
+            SyncLock logLock
+                Using writer As New StreamWriter(File.Open(logPath, FileMode.Append))
+                    writer.WriteLine("" & Thread.CurrentThread.ManagedThreadId & ": [" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message)
+                End Using
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
 
     Public Shared Sub FileLog(filename As String, e As Exception)
-        FileLog(filename, "Exception Thrown:" & e.StackTrace)
+        FileLog(filename, "Exception Thrown:" & e.ToString())
     End Sub
 
     Public Shared Sub FileLog(filename As String, e As Exception, CustomMessage As String)
-        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.StackTrace)
+        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.ToString())
     End Sub
 
     Public Shared Sub DebugLog(message As String)
