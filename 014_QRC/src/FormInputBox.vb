@@ -11,6 +11,7 @@ Public Class FormInputBox
     ''' </summary>
     Private cancel As Boolean
     Private Const LABELWIDTH As Short = 450, LABELHEIGHT As Short = 75
+    Private baseHeight As Integer = 0
 
     ''' <summary>
     ''' result is written only on OK; otherwise the caller's variable is left unchanged. An empty
@@ -26,8 +27,10 @@ Public Class FormInputBox
         cancel = True
         ' The form grows by the label's excess height. For example, a 120-high label makes the
         ' form 45 taller.
+        If baseHeight = 0 Then baseHeight = Height
+        Height = baseHeight
         If lblMessage.Height > LABELHEIGHT Then
-            Height += lblMessage.Height - LABELHEIGHT
+            Height = baseHeight + lblMessage.Height - LABELHEIGHT
         End If
         ShowDialog()
         If Not cancel Then
