@@ -44,11 +44,13 @@ Friend Class FormQRAddReport
 
         Try
             Using conn As New DBOLE(dbPath, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE, False, "")
-                conn.Execute("DELETE FROM QRReports")
-
-                ' All inserts run in one transaction and are committed only after every row
+                ' The delete and all inserts run in one transaction and are committed only after every row
                 ' succeeds; an exception skips Commit, so none of the new rows are kept.
                 Using x = conn.connection.BeginTransaction()
+                    Using del As New OleDbCommand("DELETE FROM QRReports WHERE CampaignID = @V1", conn.connection) With {.Transaction = x}
+                        del.Parameters.Add("@V1", OleDbType.Integer).Value = QRCampaignID
+                        del.ExecuteNonQuery()
+                    End Using
                     Using cmd As New OleDbCommand(sql, conn.connection) With {.Transaction = x}
                         For i = 0 To lstReports.Items.Count - 1
 
