@@ -61,9 +61,10 @@ Friend Class FormQRCCreate
             txtURLManage.Text = URLDecode(Mid(campaignInfo, InStr(campaignInfo, "|") + 1))
         End If
 
-        ' Setting txtURLManage.Text above fires TextChanged, so the flag is cleared after loading
-        ' and then tracks only the user's edits.
+        ' Setting the text boxes above fires TextChanged, so the flags are cleared after loading
+        ' and then track only the user's edits.
         changedURL = False
+        changedParams = False
     End Sub
 
     Private Function CheckStrictValues(ByVal staticUrl As String, ByVal dynamicUrl As String) As String
@@ -361,6 +362,11 @@ Friend Class FormQRCCreate
     Private Sub TxtUserDefined_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles txtUserDefined.KeyDown
         ' Blocks typing at 100 characters. Pasted text can still exceed that and is cut back to
         ' 100 on Validating.
+        Select Case eventArgs.KeyCode
+            Case Keys.Back, Keys.Delete, Keys.Left, Keys.Right, Keys.Home, Keys.End
+                Return
+        End Select
+        If eventArgs.Control Then Return
         If txtUserDefined.Text.Length >= 100 Then eventArgs.SuppressKeyPress = True
     End Sub
 
