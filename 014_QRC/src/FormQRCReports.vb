@@ -37,11 +37,12 @@ Public Class FormQRCReports
 
         '' get num of records
         Using db = New DBOLE(dbPath, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
-            Dim cmdr As New OleDb.OleDbCommand With {.Connection = db.connection, .CommandText = "SELECT count(*) as cnt FROM addlist"}
-            Using rd As OleDb.OleDbDataReader = cmdr.ExecuteReader()
-                If rd.Read() Then
-                    recordCount = modSTDRecordSetUtilsOLE.FVI(rd, "cnt")
-                End If
+            Using cmdr As New OleDb.OleDbCommand With {.Connection = db.connection, .CommandText = "SELECT count(*) as cnt FROM addlist"}
+                Using rd As OleDb.OleDbDataReader = cmdr.ExecuteReader()
+                    If rd.Read() Then
+                        recordCount = modSTDRecordSetUtilsOLE.FVI(rd, "cnt")
+                    End If
+                End Using
             End Using
         End Using
 
@@ -130,23 +131,24 @@ Public Class FormQRCReports
 
             Using db = New DBOLE(dbPath, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
 
-                Dim cmdr As New OleDb.OleDbCommand With {.Connection = db.connection, .CommandText = "SELECT * FROM QRReports WHERE CampaignID = " & CStr(QRCampaignID) & " ORDER BY ReportOrder"}
+                Using cmdr As New OleDb.OleDbCommand With {.Connection = db.connection, .CommandText = "SELECT * FROM QRReports WHERE CampaignID = " & CStr(QRCampaignID) & " ORDER BY ReportOrder"}
 
-                Using rd As OleDb.OleDbDataReader = cmdr.ExecuteReader()
-                    ' delete all pages of report first
-                    For i As Integer = tabQRReports.TabPages.Count - 1 To 1 Step -1
-                        tabQRReports.TabPages.RemoveAt(i)
-                    Next i
+                    Using rd As OleDb.OleDbDataReader = cmdr.ExecuteReader()
+                        ' delete all pages of report first
+                        For i As Integer = tabQRReports.TabPages.Count - 1 To 1 Step -1
+                            tabQRReports.TabPages.RemoveAt(i)
+                        Next i
 
-                    ' add tabs name
-                    While rd.Read()
-                        Dim x As New QRReport()
-                        x.ReportName = FVS(rd, "ReportName")
-                        x.ReportSQL = FVS(rd, "ReportSQL")
-                        x.MakePieChart = FVB(rd, "MakePieChart")
-                        reports.Add(x)
-                        tabQRReports.TabPages.Add(FVS(rd, "ReportName"))
-                    End While
+                        ' add tabs name
+                        While rd.Read()
+                            Dim x As New QRReport()
+                            x.ReportName = FVS(rd, "ReportName")
+                            x.ReportSQL = FVS(rd, "ReportSQL")
+                            x.MakePieChart = FVB(rd, "MakePieChart")
+                            reports.Add(x)
+                            tabQRReports.TabPages.Add(FVS(rd, "ReportName"))
+                        End While
+                    End Using
                 End Using
             End Using
 
@@ -219,7 +221,9 @@ Public Class FormQRCReports
         Using g As Graphics = Graphics.FromImage(b)
             g.Clear(Color.White)
         End Using
+        Dim oldImage As Image = picCharts.Image
         picCharts.Image = b
+        oldImage?.Dispose()
 
         Dim CPrinter As New GphPrinter()
 
