@@ -32,10 +32,10 @@ Friend Class FormQRReportDump
         Dim fn As String
         fn = GetExportFileName()
         If String.IsNullOrWhiteSpace(fn) Then Exit Sub
-        If File.Exists(fn) Then
-            Kill(fn)
-        End If
         If (grdData.SelectedRows.Count) > 0 Then
+            If File.Exists(fn) Then
+                Kill(fn)
+            End If
             DoExportDump(grdData, fn)
             MsgBox(Lt("Export complete."), vbOKOnly, "iAddress™")
         Else
@@ -102,6 +102,9 @@ Friend Class FormQRReportDump
             ' Export stays disabled after a failed search or when nothing is selected.
             If Not String.IsNullOrWhiteSpace(resultStr) OrElse (grdData.SelectedRows.Count) = 0 Then
                 cmdExport.Enabled = False
+                If Not String.IsNullOrWhiteSpace(resultStr) Then
+                    MsgBox(resultStr, vbOKOnly, "iAddress™")
+                End If
             Else
                 cmdExport.Enabled = True
             End If
