@@ -25,7 +25,7 @@ Class GphPrinter
 
 
     Private Function CreatePen(ByVal c As Color) As Pen
-        Dim myPen As Pen = New Pen(New SolidBrush(c))
+        Dim myPen As Pen = New Pen(c)
         myPen.Width = 1
         Return myPen
     End Function
@@ -44,15 +44,19 @@ Class GphPrinter
 
     ''' <summary>
     ''' A negative x or y means "use the current position". currentY advances even for empty text,
-    ''' so an empty string still moves down one line. The step is the font's measured height in
-    ''' surface units, not converted by ToScale.
+    ''' so an empty string still moves down one line. The step is the font's measured height,
+    ''' converted from surface units by ToScale.
     ''' </summary>
     Sub PrintText(ByRef val_Renamed As String, ByVal x As Double, ByVal y As Double)
         If x < 0 Then x = currentX
         If y < 0 Then y = currentY
 
-        If val_Renamed <> "" Then entryGraphics.DrawString(val_Renamed, picBoxFont, New SolidBrush(picBoxColor), FromScale(x, True), FromScale(y, False))
-        currentY += entryGraphics.MeasureString("X", picBoxFont).Height
+        If val_Renamed <> "" Then
+            Using textBrush As New SolidBrush(picBoxColor)
+                entryGraphics.DrawString(val_Renamed, picBoxFont, textBrush, FromScale(x, True), FromScale(y, False))
+            End Using
+        End If
+        currentY += ToScale(entryGraphics.MeasureString("X", picBoxFont).Height, False)
     End Sub
 
     ''' <summary>
@@ -87,7 +91,7 @@ Class GphPrinter
         If x < 0 Then x = currentX
         If y < 0 Then y = currentY
         If val_Renamed <> "" Then entryGraphics.DrawString(val_Renamed, picBoxFont, New SolidBrush(picBoxColor), FromScale(x, True) - FromScale(TEXTWIDTH(val_Renamed), True), FromScale(y, False))
-        currentY += entryGraphics.MeasureString("X", picBoxFont).Height
+        currentY += ToScale(entryGraphics.MeasureString("X", picBoxFont).Height, False)
     End Sub
 
     Public Function GetCurrentPageNum() As Short
@@ -120,14 +124,18 @@ Class GphPrinter
     ''' Coordinates go to the surface as given, with no FromScale.
     ''' </summary>
     Sub Line(ByRef startX As Double, ByRef starty As Double, ByRef endX As Double, ByRef endY As Double, ByRef colour As Color)
-        entryGraphics.DrawLine(CreatePen(colour), Convert.ToSingle(startX), Convert.ToSingle(starty), Convert.ToSingle(endX), Convert.ToSingle(endY))
+        Using myPen As Pen = CreatePen(colour)
+            entryGraphics.DrawLine(myPen, Convert.ToSingle(startX), Convert.ToSingle(starty), Convert.ToSingle(endX), Convert.ToSingle(endY))
+        End Using
     End Sub
 
     ''' <summary>
     ''' The color is an OLE color value, converted by ColorTranslator.FromOle.
     ''' </summary>
     Sub LineBox(ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef color As Integer)
-        entryGraphics.DrawRectangle(CreatePen(ColorTranslator.FromOle(color)), FromScale(startX, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        Using myPen As Pen = CreatePen(ColorTranslator.FromOle(color))
+            entryGraphics.DrawRectangle(myPen, FromScale(startX, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        End Using
     End Sub
 
     Sub LineBoxFill(ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef colour As Integer)
@@ -152,6 +160,7 @@ Class GphPrinter
         LineBoxFill(startx, starty, lenX, LenY, fillColor)
 
         Call entryGraphics.DrawRectangle(myPen, FromScale(startx, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        myPen.Dispose()
     End Sub
 
     Sub AddCircle(ByRef startx As Double, ByRef starty As Double, ByRef radius As Double, ByRef borderWidth As Double, ByRef borderColor As Integer, ByVal fillColor As Integer)
@@ -169,10 +178,10 @@ Class GphPrinter
         If fillColor = Color.White Then fillColor = Color.Transparent
         Dim myBrush As Brush = New SolidBrush(fillColor)
 
-        entryGraphics.DrawEllipse(myPen, FromScale(startx - radius, True), FromScale(starty - radius, False), FromScale((radius * 2), True), FromScale((radius * 2), False))
-        ' The fill is painted after the outline, so an opaque fill covers the inner half of the
-        ' border.
+        ' The fill is painted before the outline, so the border stays on top.
         entryGraphics.FillEllipse(myBrush, FromScale(startx - radius, True), FromScale(starty - radius, False), FromScale((radius * 2), True), FromScale((radius * 2), False))
+        entryGraphics.DrawEllipse(myPen, FromScale(startx - radius, True), FromScale(starty - radius, False), FromScale((radius * 2), True), FromScale((radius * 2), False))
+        myPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -187,6 +196,7 @@ Class GphPrinter
 
         entryGraphics.DrawPie(myPen, New Rectangle(startx - radius, starty - radius, (radius * 2), (radius * 2)), startAngle, sweepAngle)
         entryGraphics.FillPie(myBrush, New Rectangle(startx - radius, starty - radius, (radius * 2), (radius * 2)), startAngle, sweepAngle)
+        myPen.Dispose()
     End Sub
 
     Sub StartPage(ByRef PaperSize As Short, ByRef paperOrientation As Short)
@@ -256,12 +266,16 @@ Class GphPrinter
     Sub AddImage(ByRef image_pathname As String, ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double)
         ' The file is read on every call. A missing or unreadable image raises an exception to the
         ' caller.
-        entryGraphics.DrawImage(Bitmap.FromFile(image_pathname), FromScale(startX, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        Using img As Image = Bitmap.FromFile(image_pathname)
+            entryGraphics.DrawImage(img, FromScale(startX, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        End Using
     End Sub
 
     Sub AddImageDPI(ByVal image_pathname As String, ByVal startx As Double, ByVal starty As Double, ByVal lenX As Double, ByVal LenY As Double, ByVal DPI As Short)
 
-        entryGraphics.DrawImage(Bitmap.FromFile(image_pathname), FromScale(startx, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        Using img As Image = Bitmap.FromFile(image_pathname)
+            entryGraphics.DrawImage(img, FromScale(startx, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        End Using
 
     End Sub
 
