@@ -276,7 +276,7 @@ Public Class PDFSharp
         Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
 
             While (ReducedFont.Size > 0 And G.MeasureString(text, ReducedFont).Width > width)
-                ReducedFont = New XFont(ReducedFont.FontFamily.Name, ReducedFont.Size - 1, ReducedFont.Style, _
+                ReducedFont = New XFont(ReducedFont.FontFamily.Name, Math.Max(0, ReducedFont.Size - 1), ReducedFont.Style, _
                                         ReducedFont.PdfOptions)
             End While
         End Using
@@ -426,7 +426,7 @@ Public Class PDFSharp
         lines.AddRange(text.Split(Environment.NewLine.ToCharArray))
         cX = ScaleFrom(left)
         cY = ScaleFrom(top)
-        Call PrintTextList(lines, ScaleFrom(right), ScaleFrom(bottom), enforceTop)
+        Call PrintTextList(lines, If(-1 = right, -1.0, ScaleFrom(right)), If(-1 = bottom, -1.0, ScaleFrom(bottom)), enforceTop)
     End Sub
     Private Sub PrintScaledText(ByRef text As String, ByRef anchor As AnchorPoint)
         Call PrintScaledText(text, -1, -1, anchor, DefaultFont)
@@ -479,10 +479,12 @@ Public Class PDFSharp
                         ' Words are added while the joined text still measures narrower than the
                         ' room left. The first word that does not fit ends this pass, and the rest
                         ' is carried to the next pass.
+                        i = 0
                         For Each w In lineOfText.Split({" "c}) 'adds enough words
                             If G.MeasureString(passText & " " & w, DefaultFont).Width < right - cX Then _
-                                passText &= IIf(String.IsNullOrEmpty(passText), "", " ").ToString & w _
+                                passText &= IIf(i = 0, "", " ").ToString & w _
                         Else : Exit For
+                            i += 1
                         Next
                         ' No whole word fits, so letters are added until the width is reached. The
                         ' last letter is then removed so the piece stays inside.
@@ -545,7 +547,7 @@ Public Class PDFSharp
         Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
             Dim Template As New XForm(pdfDoc, G.MeasureString(text, internalFont).Width, G.MeasureString(text, internalFont).Height)
             Using TG As XGraphics = XGraphics.FromForm(Template)
-                TG.DrawString(text, internalFont, DefaultBrush, 0, 0, AnchorToFormat(anchor))
+                TG.DrawString(text, internalFont, DefaultBrush, New XRect(0, 0, G.MeasureString(text, internalFont).Width, G.MeasureString(text, internalFont).Height), AnchorToFormat(anchor))
             End Using
             ' The angle is negated here, while DrawTransformedImage passes its angle unchanged, so
             ' the same value turns text and images in opposite senses.
@@ -628,8 +630,9 @@ Public Class PDFSharp
         If Not System.IO.File.Exists(image_pathname) Then
             Call PrintText(Lt("Image file not found"))
         Else
-            Dim image_stream As System.IO.FileStream = System.IO.File.OpenRead(image_pathname)
-            Call DrawImage(image_stream, ScaleFrom(lenX), ScaleFrom(lenY))
+            Using image_stream As System.IO.FileStream = System.IO.File.OpenRead(image_pathname)
+                Call DrawImage(image_stream, ScaleFrom(lenX), ScaleFrom(lenY))
+            End Using
         End If
     End Sub
     Public Sub AddImage(ByRef image_stream As System.IO.Stream, ByRef startx As Double, ByRef starty As Double, ByRef lenX As Double, ByRef lenY As Double)
@@ -646,7 +649,7 @@ Public Class PDFSharp
         Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
             Dim image As XImage = XImage.FromStream(image_stream)
             ' If either length is -1, the image is drawn at its natural size.
-            If -1 = lenX Or -1 = lenY Then _
+            If ScaleFrom(-1) = lenX Or ScaleFrom(-1) = lenY Then _
                 G.DrawImage(image, cX, cY) _
             Else : G.DrawImage(image, cX, cY, lenX, lenY)
         End Using
@@ -656,18 +659,19 @@ Public Class PDFSharp
     ''' </summary>
     Private Sub DrawTransformedImage(ByRef image_pathname As String, ByRef rotation As Double)
         If Not System.IO.File.Exists(image_pathname) Then Throw New System.IO.IOException(Lt("Image file not found"))
-        Dim image As XImage = XImage.FromFile(image_pathname)
-        ' The size in points comes from the pixel count and the resolution. For example, 300
-        ' pixels at 150 dpi gives 300 * 72 / 150 = 144 points, which is 2 inches.
-        Dim lenX As Double = image.PixelWidth * 72 / image.HorizontalResolution
-        Dim lenY As Double = image.PixelHeight * 72 / image.VerticalResolution
-        Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim Template As New XForm(pdfDoc, lenX, lenY)
-            Using TG As XGraphics = XGraphics.FromForm(Template)
-                TG.DrawImage(image, 0, 0, lenX, lenY)
+        Using image As XImage = XImage.FromFile(image_pathname)
+            ' The size in points comes from the pixel count and the resolution. For example, 300
+            ' pixels at 150 dpi gives 300 * 72 / 150 = 144 points, which is 2 inches.
+            Dim lenX As Double = image.PixelWidth * 72 / image.HorizontalResolution
+            Dim lenY As Double = image.PixelHeight * 72 / image.VerticalResolution
+            Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
+                Dim Template As New XForm(pdfDoc, lenX, lenY)
+                Using TG As XGraphics = XGraphics.FromForm(Template)
+                    TG.DrawImage(image, 0, 0, lenX, lenY)
+                End Using
+                G.RotateAtTransform(rotation, New XPoint(cX, cY))
+                G.DrawImage(Template, cX, cY)
             End Using
-            G.RotateAtTransform(rotation, New XPoint(cX, cY))
-            G.DrawImage(Template, cX, cY)
         End Using
     End Sub
 
@@ -762,7 +766,7 @@ Public Class PDFSharp
     ''' </summary>
     Private Function ColorFromOle(ByVal oleColor As Long) As System.Drawing.Color
         Dim byteArr As Byte() = System.BitConverter.GetBytes(oleColor)
-        Return System.Drawing.Color.FromArgb(255, byteArr(2), byteArr(1), byteArr(0))
+        Return System.Drawing.Color.FromArgb(255, byteArr(0), byteArr(1), byteArr(2))
     End Function
     Public Sub SetfontExtended(ByVal fontFamilyName As String, ByVal fontSize As Short, ByVal fontBold As Boolean, ByVal fontItalic As Boolean, _
                                ByVal fontStrikeThru As Boolean, ByVal fontUnderline As Boolean, ByVal oleColor As Integer)
