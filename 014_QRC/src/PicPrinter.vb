@@ -28,7 +28,7 @@ Class PicPrinter
 
     Private Function CreatePen(ByVal c As Color) As Pen
         Dim ret As Pen
-        ret = New Pen(New SolidBrush(c))
+        ret = New Pen(c)
         ret.Width = 1
         Return ret
     End Function
@@ -79,6 +79,9 @@ Class PicPrinter
             ' So x and y are positions in the rotated frame, not on the page.
             gfx.RotateTransform(CType(angle, Single))
             gfx.DrawString(txt, fnt, New SolidBrush(picBoxColor), CType(FromScale(gfx, x, True), Single), CType(FromScale(gfx, y, False), Single))
+            If fnt IsNot picBoxFont Then
+                fnt.Dispose()
+            End If
         End Using
     End Sub
 
@@ -87,7 +90,9 @@ Class PicPrinter
     End Function
 
     Public Function GetDpiX() As Double
-        Return entryBox.CreateGraphics.DpiX
+        Using g As Graphics = entryBox.CreateGraphics
+            Return g.DpiX
+        End Using
     End Function
 
     Public Function GetFontSize() As Single
@@ -122,7 +127,9 @@ Class PicPrinter
     ''' </summary>
     Public Sub LineBox(ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef color As Integer)
         Using g As Graphics = entryBox.CreateGraphics
-            g.DrawRectangle(CreatePen(ColorTranslator.FromOle(color)), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using p As Pen = CreatePen(ColorTranslator.FromOle(color))
+                g.DrawRectangle(p, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
         End Using
     End Sub
 
@@ -195,7 +202,9 @@ Class PicPrinter
     ''' </summary>
     Public Sub AddImage(ByRef image_pathname As String, ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double)
         Using g As Graphics = entryBox.CreateGraphics
-            g.DrawImage(System.Drawing.Image.FromFile(image_pathname), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(image_pathname)
+                g.DrawImage(img, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
 
         End Using
     End Sub
@@ -285,9 +294,10 @@ Class PicPrinter
     ''' </summary>
     Public Sub PenWidth(ByRef startX As Double, ByRef starty As Double, ByRef endX As Double, ByRef endY As Double, ByRef penWidthValue As Double, ByRef color As Integer)
         Using g As Graphics = entryBox.CreateGraphics
-            Dim penP As New Pen(New SolidBrush(ColorTranslator.FromOle(color)))
-            penP.Width = CType(penWidthValue, Single)
-            g.DrawLine(penP, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, endX, True)), CSng(FromScale(g, endY, False)))
+            Using penP As New Pen(ColorTranslator.FromOle(color))
+                penP.Width = CType(penWidthValue, Single)
+                g.DrawLine(penP, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, endX, True)), CSng(FromScale(g, endY, False)))
+            End Using
         End Using
     End Sub
     ''' <summary>
