@@ -56,7 +56,7 @@ Public Class Properties
     Public Function GetProperty(ByVal key As String, ByVal defValue As String) As String
         Dim ret As String = GetProperty(key)
 
-        If ret Is Nothing Then
+        If Not m_Properties.ContainsKey(key) Then
             ret = defValue
         End If
 
