@@ -235,11 +235,12 @@ Public Class WebClientEx
         ' Only POST is checked. GET, STOR and any other value take the GET branch.
         If (method = HTTPMethodEnum.POST) Then
             D.FileLog(LOG_FILE_WEB, "POST URL:" & theURL & "?" & strdata)
-            ' Each &-separated piece must contain "=". A piece without one, including an empty
-            ' strdata, makes Mid get a length of -1 and throw before the request is sent. Only the
-            ' first "=" splits, so "a=b=c" gives name a and value "b=c".
+            ' Empty pieces are skipped, and a piece without "=" is sent as a name with an empty
+            ' value. Only the first "=" splits, so "a=b=c" gives name a and value "b=c".
             a = strdata.Split("&"c)
             For Each s In a
+                If s = "" Then Continue For
+                If InStr(s, "=", vbBinaryCompare) = 0 Then s &= "="
                 postName = Mid(s, 1, InStr(s, "=", vbBinaryCompare) - 1)
                 postValue = Mid(s, InStr(s, "=", vbBinaryCompare) + 1)
                 reqParm.Add(postName, URLDecode(postValue))
@@ -379,9 +380,9 @@ Public Class WebClientEx
             headerData = New NameValueCollection
         End If
         Try
-            ' When the caller passes a collection, this entry is added to that same object, so it
+            ' When the caller passes a collection, this entry is set on that same object, so it
             ' is still there after the call returns.
-            headerData.Add("Content-Type", "application/json")
+            headerData("Content-Type") = "application/json"
             Dim r As WebExResult = SendWebRequest(New Uri(url), jsonDataBytes, HttpMethod, headerData, security)
             Return r
         Catch ex As Exception
@@ -605,8 +606,7 @@ Public Class WebClientEx
                 requestLength += Encoding.UTF8.GetByteCount(formFieldLine)
             Next
             requestLength += boundaryBytes.Length
-            Dim fileHeaderLine As String = String.Format("--{0}{1}", boundary, Environment.NewLine) +
-                                        String.Format("Content-Disposition: form-data; name=""{0}""; filename=""{1}""{2}", fileheader, filename, Environment.NewLine) +
+            Dim fileHeaderLine As String = String.Format("Content-Disposition: form-data; name=""{0}""; filename=""{1}""{2}", fileheader, filename, Environment.NewLine) +
                                         String.Format("Content-Type: application/octet-stream{0}", Environment.NewLine)
             If additionalHeaders IsNot Nothing Then
                 For Each header As String In additionalHeaders.AllKeys
@@ -762,7 +762,8 @@ Public Class WebClientEx
                 D.FileLog(LOG_FILE_WEB, Le("Download File file with 0 Bytes:") & url & servlet & " strData:" & strData)
             End If
         Catch ex As Exception
-            D.FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & "?" & strData & " destFilename=" & destFilename)
+            D.FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & "?" & strData & " destFilename=" & destFilename & " " & ex.Message)
+            Throw
         End Try
 
     End Sub
@@ -783,7 +784,8 @@ Public Class WebClientEx
                 D.FileLog(LOG_FILE_WEB, Le("Download File file with 0 Bytes:") & url & servlet)
             End If
         Catch ex As Exception
-            D.FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet)
+            D.FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & " " & ex.Message)
+            Throw
         End Try
 
     End Sub
