@@ -39,7 +39,7 @@ Module modCheckColumnNames
         field = field.ToUpper.Replace("[", "").Replace("]", "").Trim
         Dim tmpField As String = field
         Select Case field
-            Case "BAGBUN", "DMC", "PUBLEVEL", "LISTORDER", "OEL", "BREAKS", "LISTORDER_", "BundleNum_", "Tray_Num_"
+            Case "BAGBUN", "DMC", "PUBLEVEL", "LISTORDER", "OEL", "BREAKS", "LISTORDER_", "BUNDLENUM_", "TRAY_NUM_"
                 Return True
             Case "BARCODE"
                 ' BARCODE counts as a sort column only for machineable mail. isMachineable is read
@@ -200,8 +200,8 @@ Module modCheckColumnNames
     Function IsFieldDemographicsColumn(field As String) As Boolean
         field = field.ToUpper.Replace("[", "").Replace("]", "").Trim
         Dim tmpField As String = field
-        If tmpField = "DemographicsMatchAverage" OrElse field = "DemographicsCategory" & Le("1") OrElse field = "DemographicsCategory" & Le("2") _
-            OrElse field = "DemographicsCategory" & Le("3") Then
+        If tmpField = "DEMOGRAPHICSMATCHAVERAGE" OrElse field = ("DemographicsCategory" & Le("1")).ToUpper OrElse field = ("DemographicsCategory" & Le("2")).ToUpper _
+            OrElse field = ("DemographicsCategory" & Le("3")).ToUpper Then
             Return True
         Else
             Return False
