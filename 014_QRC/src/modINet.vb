@@ -43,6 +43,8 @@ Module modINet
         Return "Access forbidden"
       Case HDR_500
         Return "Internal servlet error (with remote host)"
+      Case HDR_502
+        Return "Servlet received a bad response (from remote host)"
       Case HDR_503, NO_US_ACCESS
         Return "Out of service (may be temporary)"
       Case Else
