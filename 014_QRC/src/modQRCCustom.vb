@@ -102,8 +102,8 @@ Module modQRCCustom
     End Function
     ''' <summary>
     ''' Updates the row for Idx if one exists, otherwise inserts it. A Nothing key is stored as an
-    ''' empty string and the value is cut to 255 characters. Any error is swallowed, so a failed
-    ''' save goes unnoticed. OLE DB binds by position, so parameters are added in each statement's
+    ''' empty string and the value is cut to 255 characters. Any error is shown in a warning
+    ''' message and is not raised. OLE DB binds by position, so parameters are added in each statement's
     ''' own placeholder order.
     ''' </summary>
     Public Sub SaveField(ByVal db As DBOLE, ByVal pIdx As String, ByVal pValue As String)
@@ -130,7 +130,7 @@ Module modQRCCustom
                 End Using
             End If
         Catch ex As Exception
-
+            IAddressMessageErr(modGenericError.MessageType.mtWarningOKOnly, Lt("The setting could not be saved.") & " " & If(pIdx, String.Empty), "", Err.Number, ex.Message, ex.Source)
         End Try
     End Sub
     ''' <summary>
