@@ -111,7 +111,7 @@ Partial Module modQRCReport
         Dim lines() As String
         Dim lineCount As Integer
         Dim ptPieSize As SizeF
-        Dim bmPie As Bitmap
+        Dim bmPie As Bitmap = Nothing
         Dim picPath As String
         ' Every pie bitmap is 400x400, so pie centres at PIEWIDTH fall in its middle.
         pic.Size = New Size(400, 400)
@@ -130,6 +130,7 @@ Partial Module modQRCReport
                     pdfX.SetFont("COUR", 8, False, False)
                 End If
 
+                Dim prevPie As Bitmap = bmPie
                 bmPie = New Bitmap(pic.Width, pic.Height)
                 Using e As Graphics = Graphics.FromImage(bmPie)
                     e.Clear(Color.White)
@@ -138,6 +139,7 @@ Partial Module modQRCReport
                     ptPieSize = New SizeF(bmPie.Width / e.DpiX, bmPie.Height / e.DpiY)
                 End Using
                 pic.Image = bmPie
+                If prevPie IsNot Nothing Then prevPie.Dispose()
                 MakeOnePieChart(dbPath, pic, recordCount, PIEWIDTH, PIEWIDTH, reports(ii))
                 Dim ms As New MemoryStream()
                 pic.Image.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
@@ -216,7 +218,7 @@ Partial Module modQRCReport
                             ' Percent is of the summed cnt column. Example: 30 of 40 gives 75%.
                             LineOut.Append("""" & FVS(dr, "cnt") & """,""" & Math.Round(FVD(dr, "cnt") / totalCount * 100, 2).ToString + "%""")
                             For ii As Integer = 1 To ds.Columns.Count - 1
-                                LineOut.Append(",""" & FVS(dr, ii) & """")
+                                LineOut.Append(",""" & FVS(dr, ii).Replace("""", """""") & """")
                             Next
                             LineOut.Append(Environment.NewLine)
                         Next
@@ -278,7 +280,7 @@ Partial Module modQRCReport
                             ' The second slice is the remainder. Example: 25 responses out of 200
                             ' records gives slices of 25 and 175.
                             values(1) = recordCount - FVD(dataReader, "cnt")
-                            labels(0) = "Responded"
+                            labels(0) = Lt("Responded")
                             labels(1) = Lt("Not Responded")
                         End If
                     End Using
@@ -343,7 +345,7 @@ Partial Module modQRCReport
             End If
             ' More than 11 segments prints a notice instead of a pie.
             If (UBound(values) > 10) Then
-                gPrint.PrintText(Lt("Too many segments:") & Space(1) & UBound(values).ToString, x - PIEWIDTH, y)
+                gPrint.PrintText(Lt("Too many segments:") & Space(1) & (UBound(values) + 1).ToString, x - PIEWIDTH, y)
             Else
                 For ii As Integer = 0 To UBound(values)
                     ' Slices under 0.5% are not drawn. They are listed as text lines below the
