@@ -73,9 +73,9 @@ Module modRegistry
 
     Declare Function RegConnectRegistry Lib "advapi32.dll" Alias "RegConnectRegistryA" (ByVal lpMachinename As String, ByVal hKey As Integer, ByRef phkResult As Integer) As Integer
 
-    Declare Function RegEnumKey Lib "advapi32.dll" Alias "RegEnumKeyA" (ByVal hKey As Integer, ByVal dwIndex As Integer, ByVal lpname As String, ByRef ByValcbname As Integer) As Integer
+    Declare Function RegEnumKey Lib "advapi32.dll" Alias "RegEnumKeyA" (ByVal hKey As Integer, ByVal dwIndex As Integer, ByVal lpname As String, ByVal ByValcbname As Integer) As Integer
 
-    Declare Function RegEnumvalue Lib "advapi32.dll" Alias "RegEnumvalueA" (ByVal hKey As Integer, ByVal dwIndex As Integer, ByVal lpValueName As String, ByRef lpcbvaluename As Integer, ByVal lpreserved As Integer, ByRef lptype As Integer, ByVal lpData As String, ByRef lpcbData As Integer) As Integer
+    Declare Function RegEnumvalue Lib "advapi32.dll" Alias "RegEnumValueA" (ByVal hKey As Integer, ByVal dwIndex As Integer, ByVal lpValueName As String, ByRef lpcbvaluename As Integer, ByVal lpreserved As Integer, ByRef lptype As Integer, ByVal lpData As String, ByRef lpcbData As Integer) As Integer
 
     Declare Function RegFlushKey Lib "advapi32" (ByVal hKey As Integer) As Integer
 
@@ -95,12 +95,12 @@ Module modRegistry
     ''' This uses the same entry point as RegSetvalueEx, but passes the data as a string. cbData is
     ''' a byte count and should include the terminating NUL.
     ''' </summary>
-    Declare Function RegSetValueExString Lib "advapi32.dll" Alias "RegSetvalueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpvalue As String, ByVal cbData As Integer) As Integer
+    Declare Function RegSetValueExString Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpvalue As String, ByVal cbData As Integer) As Integer
 
     ''' <summary>
     ''' This uses the same entry point, passing an Integer by reference. For REG_DWORD, cbData is 4.
     ''' </summary>
-    Declare Function RegSetValueExLong Lib "advapi32.dll" Alias "RegSetvalueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpvalue As Integer, ByVal cbData As Integer) As Integer
+    Declare Function RegSetValueExLong Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpvalue As Integer, ByVal cbData As Integer) As Integer
 
     Declare Function RegQueryInfoKey Lib "advapi32.dll" Alias "RegQueryInfoKeyA" (ByVal hKey As Integer, ByVal lpClass As String, ByRef lpcbClass As Integer, ByVal lpreserved As Integer, ByRef lpcSubKeys As Integer, ByRef lpcbMaxSubKeyLen As Integer, ByRef lpcbMaxClassLen As Integer, ByRef lpcValues As Integer, ByRef lpcbMaxValueNameLen As Integer, ByRef lpcbMaxValueLen As Integer, ByRef lpcbSecurityDescriptor As Integer, ByRef lpftLastWriteTime As FILETIME) As Integer
 
