@@ -24,7 +24,8 @@ Module modStandardFileUtils
 
         ' FileShare.None makes this fail while any other handle has the file open.
         Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read, FileShare.None)
-            fs.Read(byData, 0, byData.Length)
+            Dim bytesRead As Integer = fs.Read(byData, 0, byData.Length)
+            ReDim Preserve byData(bytesRead - 1)
             byData = RemoveByteOrderMark(byData, textEncoding)
             outString = textEncoding.GetString(byData)
         End Using
@@ -40,10 +41,10 @@ Module modStandardFileUtils
                 File.Delete(newFilename)
             End If
         Catch e As System.IO.IOException
-            Exit Sub
+            Throw
         End Try
         Using fs As New FileStream(originalFilename, FileMode.Open, FileAccess.Read, FileShare.None)
-            Using fsDest As New FileStream(newFilename, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Using fsDest As New FileStream(newFilename, If(overwrite, FileMode.Create, FileMode.CreateNew), FileAccess.ReadWrite, FileShare.None)
 
                 ' Reads go in 1000-byte chunks. For example, a 2500-byte file takes
                 ' ceiling(2.5) = 3 reads, and an empty file takes none.
@@ -343,12 +344,10 @@ Module modStandardFileUtils
         ' and the result is False.
         While retryCounter < numOfRetries
             Try
-                ' The destination is deleted before the move, so for a moment neither the old
-                ' nor the new file exists at destFileName.
-                If System.IO.File.Exists(destFileName) Then
-                    System.IO.File.Delete(destFileName)
-                End If
-                System.IO.File.Move(srcFileName, destFileName)
+                ' The source is copied over the destination and then removed, so the old
+                ' destination stays in place if the source cannot be read.
+                System.IO.File.Copy(srcFileName, destFileName, True)
+                System.IO.File.Delete(srcFileName)
                 isReplaceSuccessful = True
                 retryCounter = numOfRetries
             Catch ex As Exception
