@@ -42,6 +42,7 @@ Public Class PrintFileType
         ' An unknown printer name keeps the previous Graphics. Hdc may then belong to the earlier
         ' printer while PrinterName reports the new one.
         If pdoc.PrinterSettings.IsValid Then
+            If _graphics IsNot Nothing Then _graphics.Dispose()
             _graphics = pdoc.PrinterSettings.CreateMeasurementGraphics
         Else
             'keep the current graphics for use
@@ -98,7 +99,7 @@ Public Class PrintFileType
         Dim pr As New PrinterSettings
         pr.PrinterName = _printerName
         ' If the name reads back differently after being set, no settings are returned.
-        If pr.PrinterName <> _printerName Then
+        If pr.PrinterName <> _printerName OrElse Not pr.IsValid Then
             'the printer was not found, settings cannot be loaded
             Return Nothing
         End If
@@ -114,7 +115,7 @@ Public Class PrintFileType
             pr = New PrinterSettings
             pr.PrinterName = _printerName
         Else
-            pr = LoadPrinter()
+            pr = New PrinterSettings
         End If
         Dim i As Integer
         For i = 0 To pr.PaperSources.Count - 1
@@ -130,6 +131,7 @@ Public Class PrintFileType
         'we search for vb6 enum bin id
         Dim pr As PrinterSettings
         pr = LoadPrinter()
+        If pr Is Nothing Then Return ""
         Dim ps As PaperSource
         For Each ps In pr.PaperSources
             If ps.RawKind = value Then
