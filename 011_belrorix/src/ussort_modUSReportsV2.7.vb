@@ -72,7 +72,7 @@ Partial Module ussort_modUSReportsV2
                                 End If
                                 ' Single-piece price for this weight and zone, used when the
                                 ' mailing falls under 500 presorted pieces.
-                                fccPrice = GetUSFirstClassPostagePrice(firstClassTable, "Nonautomation", "SP", CStr(soptions.PieceWeight), FVS(rsC, "zone"), soptions.pieceType, soptions.MailingDate)
+                                fccPrice = GetUSFirstClassPostagePrice(firstClassTable, "Nonautomation", "SP", soptions.PieceWeight.ToString(System.Globalization.CultureInfo.InvariantCulture), FVS(rsC, "zone"), soptions.pieceType, soptions.MailingDate)
                                 ' For example, 120 pieces at 0.5 give a listTotal of 60.
                                 listTotal = SciRound(FVD(rsC, "total") * fccPrice, 4)
                                 subTotal = 0.0#
