@@ -68,7 +68,9 @@ Class GphPrinter
         If angle <> 0 Then entryGraphics.RotateTransform(CSng(angle))
 
         If val_Renamed <> "" Then
-            entryGraphics.DrawString(val_Renamed, picBoxFont, New SolidBrush(picBoxColor), FromScale(x, True), FromScale(y, False))
+            Using textBrush As New SolidBrush(picBoxColor)
+                entryGraphics.DrawString(val_Renamed, picBoxFont, textBrush, FromScale(x, True), FromScale(y, False))
+            End Using
         End If
 
         ' Turning back by the same angle leaves the transform as it was, so later drawing is
@@ -83,14 +85,22 @@ Class GphPrinter
     ''' </summary>
     Sub PrintRightJustifiedTextH(ByRef val_Renamed As String, ByRef x As Double, ByRef y As Double, ByRef heightMM As Double)
         'HEIGHT DOES NOT SET - SO REMOVED******************************************************
-        If val_Renamed <> "" Then entryGraphics.DrawString(val_Renamed, picBoxFont, New SolidBrush(picBoxColor), FromScale(x, True) - FromScale(TEXTWIDTH(val_Renamed), True), FromScale(y, False))
+        If val_Renamed <> "" Then
+            Using textBrush As New SolidBrush(picBoxColor)
+                entryGraphics.DrawString(val_Renamed, picBoxFont, textBrush, FromScale(x, True) - FromScale(TEXTWIDTH(val_Renamed), True), FromScale(y, False))
+            End Using
+        End If
 
     End Sub
 
     Sub PrintRightJustifiedText(ByRef val_Renamed As String, ByRef x As Double, ByRef y As Double)
         If x < 0 Then x = currentX
         If y < 0 Then y = currentY
-        If val_Renamed <> "" Then entryGraphics.DrawString(val_Renamed, picBoxFont, New SolidBrush(picBoxColor), FromScale(x, True) - FromScale(TEXTWIDTH(val_Renamed), True), FromScale(y, False))
+        If val_Renamed <> "" Then
+            Using textBrush As New SolidBrush(picBoxColor)
+                entryGraphics.DrawString(val_Renamed, picBoxFont, textBrush, FromScale(x, True) - FromScale(TEXTWIDTH(val_Renamed), True), FromScale(y, False))
+            End Using
+        End If
         currentY += ToScale(entryGraphics.MeasureString("X", picBoxFont).Height, False)
     End Sub
 
@@ -149,6 +159,7 @@ Class GphPrinter
             myBrush = New SolidBrush(ColorTranslator.FromOle(colour))
         End If
         entryGraphics.FillRectangle(myBrush, FromScale(startX, True), FromScale(starty, False), FromScale(lenX, True), FromScale(LenY, False))
+        myBrush.Dispose()
     End Sub
 
     Sub LineBoxPenWidth(ByRef startx As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef penWidth As Double, ByRef color As Integer, ByRef fillColor As Integer)
@@ -182,6 +193,7 @@ Class GphPrinter
         entryGraphics.FillEllipse(myBrush, FromScale(startx - radius, True), FromScale(starty - radius, False), FromScale((radius * 2), True), FromScale((radius * 2), False))
         entryGraphics.DrawEllipse(myPen, FromScale(startx - radius, True), FromScale(starty - radius, False), FromScale((radius * 2), True), FromScale((radius * 2), False))
         myPen.Dispose()
+        myBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -194,9 +206,11 @@ Class GphPrinter
         If fillColor = Color.White Then fillColor = Color.Transparent
         Dim myBrush As Brush = New SolidBrush(fillColor)
 
-        entryGraphics.DrawPie(myPen, New Rectangle(startx - radius, starty - radius, (radius * 2), (radius * 2)), startAngle, sweepAngle)
+        ' The fill is painted before the outline, so the border stays on top.
         entryGraphics.FillPie(myBrush, New Rectangle(startx - radius, starty - radius, (radius * 2), (radius * 2)), startAngle, sweepAngle)
+        entryGraphics.DrawPie(myPen, New Rectangle(startx - radius, starty - radius, (radius * 2), (radius * 2)), startAngle, sweepAngle)
         myPen.Dispose()
+        myBrush.Dispose()
     End Sub
 
     Sub StartPage(ByRef PaperSize As Short, ByRef paperOrientation As Short)
@@ -404,11 +418,12 @@ Class GphPrinter
 
     Sub PenWidth(ByRef startX As Double, ByRef starty As Double, ByRef endX As Double, ByRef endY As Double, ByRef penWidth As Double, ByRef color As Integer)
         Dim myPen As Pen
-        myPen = New Pen(New SolidBrush(ColorTranslator.FromOle(color)))
+        myPen = New Pen(ColorTranslator.FromOle(color))
         ' The width is used as given, not halved as in LineBoxPenWidth and AddCircle.
         myPen.Width = penWidth
 
         entryGraphics.DrawLine(myPen, FromScale(startX, True), FromScale(starty, False), FromScale(endX, True), FromScale(endY, False))
+        myPen.Dispose()
     End Sub
 
     Function PHYSICALX() As Double
