@@ -46,7 +46,9 @@ Class PicPrinter
         ' Each call draws through a fresh Graphics onto the control surface, not into its Image
         ' property.
         Using g As Graphics = entryBox.CreateGraphics
-            g.DrawString(textValue, picBoxFont, New SolidBrush(picBoxColor), CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            Using br As New SolidBrush(picBoxColor)
+                g.DrawString(textValue, picBoxFont, br, CSng(FromScale(g, x, True)), CSng(FromScale(g, y, False)))
+            End Using
         End Using
 
     End Sub
@@ -78,7 +80,9 @@ Class PicPrinter
             ' The angle is in degrees, clockwise on screen, about the control's top-left corner.
             ' So x and y are positions in the rotated frame, not on the page.
             gfx.RotateTransform(CType(angle, Single))
-            gfx.DrawString(txt, fnt, New SolidBrush(picBoxColor), CType(FromScale(gfx, x, True), Single), CType(FromScale(gfx, y, False), Single))
+            Using br As New SolidBrush(picBoxColor)
+                gfx.DrawString(txt, fnt, br, CType(FromScale(gfx, x, True), Single), CType(FromScale(gfx, y, False), Single))
+            End Using
             If fnt IsNot picBoxFont Then
                 fnt.Dispose()
             End If
@@ -135,7 +139,9 @@ Class PicPrinter
 
     Public Sub LineBoxFill(ByRef startX As Double, ByRef starty As Double, ByRef lenX As Double, ByRef LenY As Double, ByRef color As Integer)
         Using g As Graphics = entryBox.CreateGraphics
-            g.FillRectangle(New SolidBrush(ColorTranslator.FromOle(color)), CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            Using br As New SolidBrush(ColorTranslator.FromOle(color))
+                g.FillRectangle(br, CSng(FromScale(g, startX, True)), CSng(FromScale(g, starty, False)), CSng(FromScale(g, lenX, True)), CSng(FromScale(g, LenY, False)))
+            End Using
         End Using
     End Sub
 
