@@ -544,7 +544,7 @@ Public Class PDFSharpW
             ' happens when width is zero or negative. VB And does not short-circuit, so the text
             ' is measured even at that size.
             While textFont.Size > 0 And g.MeasureString(text, textFont).Width > width
-                textFont = New Global.PdfSharp.Drawing.XFont(textFont.FontFamily.Name(), textFont.Size - 1, textFont.Style(), textFont.PdfOptions())
+                textFont = New Global.PdfSharp.Drawing.XFont(textFont.FontFamily.Name(), Math.Max(0, textFont.Size - 1), textFont.Style(), textFont.PdfOptions())
             End While
         End Using
         Return textFont
@@ -1240,7 +1240,7 @@ Public Class PDFSharpW
         ' through a little-endian BitConverter. For example, &H0000FF gives red and &HFF0000 gives
         ' blue. The fourth byte is ignored and alpha is always 255.
         Dim bytes() As Byte = BitConverter.GetBytes(oleColor)
-        Return System.Drawing.Color.FromArgb(255, bytes(2), bytes(1), bytes(0))
+        Return System.Drawing.Color.FromArgb(255, bytes(0), bytes(1), bytes(2))
     End Function
 
 
