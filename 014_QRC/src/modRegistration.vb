@@ -124,7 +124,7 @@ Module modRegistration
 
         ' The password is sent twice, under passwd and under password. The scode is the same "WL"
         ' returned by GetSoftwareCodeString.
-        Return "user=" & userPassword(0) & "&passwd=" & password & "&password=" & password & "&scode=WL"
+        Return "user=" & Uri.EscapeDataString(userPassword(0)) & "&passwd=" & Uri.EscapeDataString(password) & "&password=" & Uri.EscapeDataString(password) & "&scode=WL"
     End Function
     Public Function GetUserPasswordScodeArray() As String()
         ' returns the hws login string to generate token string for the end point call
