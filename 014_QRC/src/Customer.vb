@@ -181,8 +181,8 @@ Public Class Customer
         "Email:       " & Email & vbCrLf &
         "CPC Number:  " & ContractCPCNumber & vbCrLf &
         "CPC TOUSID:  " & TOUSID & vbCrLf &
-        "US Permit:   " & USPermit.ToString & vbCrLf &
-        "US MailerID: " & USMailerID.ToString
+        "US Permit:   " & If(USPermit Is Nothing, "", USPermit.ToString) & vbCrLf &
+        "US MailerID: " & If(USMailerID Is Nothing, "", USMailerID.ToString)
     End Function
 #End Region
 
@@ -276,10 +276,10 @@ Public Class Customer
         sb.AppendLine(CustomerPrefix & "ZIP_POSTAL=" & PCZip)
         sb.AppendLine(CustomerPrefix & "EMAIL=" & Email)
         sb.AppendLine(CustomerPrefix & "TELEPHONE=" & Telephone)
-        sb.AppendLine(CustomerPrefix & "US_PERMIT_NUMBER=" & USPermit.PermitNumber)
-        sb.AppendLine(CustomerPrefix & "US_PERMIT_ZIP=" & USPermit.PermitZip)
-        sb.AppendLine(CustomerPrefix & "MAILERID=" & USMailerID.MailerID)
-        sb.AppendLine(CustomerPrefix & "CRID=" & USMailerID.CRID)
+        sb.AppendLine(CustomerPrefix & "US_PERMIT_NUMBER=" & If(USPermit Is Nothing, "", USPermit.PermitNumber))
+        sb.AppendLine(CustomerPrefix & "US_PERMIT_ZIP=" & If(USPermit Is Nothing, "", USPermit.PermitZip))
+        sb.AppendLine(CustomerPrefix & "MAILERID=" & If(USMailerID Is Nothing, "", USMailerID.MailerID))
+        sb.AppendLine(CustomerPrefix & "CRID=" & If(USMailerID Is Nothing, "", USMailerID.CRID))
         sb.AppendLine(CustomerPrefix & "PAFID=" & USPAFID)
         Return sb.ToString
     End Function
@@ -289,8 +289,8 @@ Public Class Customer
     Public Function ToXML(ByVal objectName As String) As String
         'Converts to customer record to Xml formatted string
         Dim cust As String = "<" & objectName & "_CUSTOMERID>" & WLCustomerID & "</" & objectName & "_CUSTOMERID>" & Environment.NewLine &
-"<" & objectName & "_USMAILERIDINFO>" & USMailerID.ToString & "</" & objectName & "_USMAILERIDINFO>" & Environment.NewLine &
-"<" & objectName & "_USPERMITINFO>" & USPermit.ToString & "</" & objectName & "_USPERMITINFO>"
+"<" & objectName & "_USMAILERIDINFO>" & If(USMailerID Is Nothing, "", USMailerID.ToString) & "</" & objectName & "_USMAILERIDINFO>" & Environment.NewLine &
+"<" & objectName & "_USPERMITINFO>" & If(USPermit Is Nothing, "", USPermit.ToString) & "</" & objectName & "_USPERMITINFO>"
         ' With a customer id, only the id, the mailer ID and the permit are written; FromXml
         ' reloads everything else from the local cache by id. Without an id, the full address
         ' block is written. Mailer ID and permit appear in their "a-b" ToString form.
@@ -332,8 +332,8 @@ Public Class Customer
             If Not FromOldXml(xml, objectName) Then
                 SetDefault()
             End If
-            If USMailerID.IsEmpty And Not mailerid.IsEmpty Then USMailerID = mailerid
-            If USPermit.IsEmpty And Not permit.IsEmpty Then USPermit = permit
+            If (USMailerID Is Nothing OrElse USMailerID.IsEmpty) And Not mailerid.IsEmpty Then USMailerID = mailerid
+            If (USPermit Is Nothing OrElse USPermit.IsEmpty) And Not permit.IsEmpty Then USPermit = permit
         End If
         Return True
     End Function
@@ -1049,16 +1049,16 @@ Public Class Customer
             If "EU000000000" = c.tousid Then Continue For
             If "SP000000000" = c.tousid Then Continue For
 
-            ' A blank expiry is reported as invalid, and an expiry today or later gives no
-            ' message. An expiry up to 7 days past gets the "expire soon" text, so 5 days ago is
-            ' "soon" and 8 days ago is "expired".
+            ' A blank expiry is reported as invalid, and an expiry more than 7 days ahead gives no
+            ' message. An expiry from today up to 7 days ahead gets the "expire soon" text, so 3
+            ' days ahead is "soon" and 5 days ago is "expired".
             If "" = c.cpcexpiredate Then
                 retval &= c.customername & " " & Lt("has an invalid Terms of Use ID") & " (" & c.tousid & ") " & Lt("from Canada Post.") & vbCrLf
 
-            ElseIf Date.ParseExact(c.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) >= Date.Today Then
+            ElseIf Date.ParseExact(c.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) > DateAdd(DateInterval.Day, 7, Date.Today) Then
                 Continue For
 
-            ElseIf Date.ParseExact(c.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) >= DateAdd(DateInterval.Day, -7, Date.Today) Then
+            ElseIf Date.ParseExact(c.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) >= Date.Today Then
                 retval &= c.customername & " " & Lt("has a Terms of Use ID from Canada Post that is going to expire soon") & " (" & c.cpcexpiredate & "). " & vbCrLf
 
             Else
