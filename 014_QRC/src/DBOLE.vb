@@ -36,7 +36,7 @@ Public Class DBOLE
             ' file is then named as the table in the SQL.
             conn1 = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.GetDirectoryName(fileName) & ";Extended Properties='text'"
         ElseIf dbtype = DBOLE.DatabaseTypeEnum.TextFixed Then
-            conn1 = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.GetDirectoryName(fileName) & ";Extended Properties='text';FMT=Fixed;HDR=" & hdr
+            conn1 = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.GetDirectoryName(fileName) & ";Extended Properties='text;FMT=Fixed;HDR=" & hdr & "'"
         ElseIf dbtype = DatabaseTypeEnum.ExcelXLSX Then
             ' Excel 2010 Extended Properties='Excel 14.0; HDR={0}; IMEX={1}; ACCDB=YES';"
             conn1 = "Provider = Microsoft.ACE.OLEDB.12.0;Data Source=" & fileName & ";Extended Properties ='Excel 12.0 Xml;HDR=" & hdr '  'Excel 2010 Extended Properties='Excel 14.0; HDR={0}; IMEX={1}; 
@@ -54,6 +54,8 @@ Public Class DBOLE
             ' redirect and use current version DBASE 4 as is said to be the best format 3:limit on records 5:flaw on deleted record handling
             conn1 = $"Provider=Microsoft.Jet.OLEDB.4.0;Extended Properties=DBase IV;Data Source=""{fileName}"""
             conn2 = $"Provider=Microsoft.ACE.OLEDB.12.0;Extended Properties=DBase IV;Data Source=""{fileName}"""
+        ElseIf dbtype = DatabaseTypeEnum.ExcelXLSM Then
+            conn1 = "Provider = Microsoft.ACE.OLEDB.12.0;Data Source=" & fileName & ";Extended Properties ='Excel 12.0 Macro;HDR=" & hdr
         Else
             conn1 = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & fileName
         End If
@@ -75,17 +77,17 @@ Public Class DBOLE
             Case OpenModeEnum.SHARE_DENY_NONE
                 om = ";Mode=Share Deny None"
         End Select
-        If Not String.IsNullOrWhiteSpace(conn1) Then conn1 &= om
-        If Not String.IsNullOrWhiteSpace(conn2) Then conn2 &= om
-
         ' The Excel strings leave the Extended Properties quote open, and it is closed here. This
-        ' must stay after the mode suffix is appended above, because the two steps depend on each
+        ' must stay before the mode suffix is appended below, because the two steps depend on each
         ' other's order.
         Select Case dbtype
-            Case DatabaseTypeEnum.ExcelXLSX, DatabaseTypeEnum.ExcelXLSB, DatabaseTypeEnum.ExcelOld
+            Case DatabaseTypeEnum.ExcelXLSX, DatabaseTypeEnum.ExcelXLSB, DatabaseTypeEnum.ExcelOld, DatabaseTypeEnum.ExcelXLSM
                 conn1 &= "'"
                 If Not String.IsNullOrWhiteSpace(conn2) Then conn2 &= "'"
         End Select
+
+        If Not String.IsNullOrWhiteSpace(conn1) Then conn1 &= om
+        If Not String.IsNullOrWhiteSpace(conn2) Then conn2 &= om
 
         ' Ensure we get the connection for files with VERY short busy windows
         ' Try ACE first in case ACCDB with MDB file
@@ -289,7 +291,7 @@ Public Class DBOLE
         ' Only a tab delimiter writes schema.ini. Other delimiters rely on whatever schema.ini
         ' already exists in the folder, or on the provider defaults.
         If vbTab = delimiter Then CreateTabSchema(folderName, fileName, header)
-        Return GetDataTable(folderName, DatabaseTypeEnum.TextDelimited, OpenModeEnum.READ, header, "", sql)
+        Return GetDataTable(Path.Combine(folderName, fileName), DatabaseTypeEnum.TextDelimited, OpenModeEnum.READ, header, "", sql)
     End Function
 
 
