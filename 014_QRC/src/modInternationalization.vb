@@ -27,7 +27,7 @@ Module modInternationalization
         ' reads them as pairs from the end backwards, so when a text appears twice, the later pair
         ' in the resource is the one kept.
         Dim lines = System.Text.Encoding.UTF8.GetString(My.Resources.lang).Split(New Char() {ChrW(0)}, StringSplitOptions.None)
-        Dim i As Integer = lines.Length - 1
+        Dim i As Integer = lines.Length
         'Might be an extra empty character at the end
         If i Mod 2 = 1 Then
             i -= 1
