@@ -463,15 +463,19 @@ Module modSettings
     Public Sub WriteWorkPathRecord(ByVal filename As String)
         Dim numRetries As Integer = 0
 
-        Try
-            ' Each registered path is appended as one line to the register file in the work
-            ' folder. Any append failure is caught and followed by a 100 ms pause, so the caller
-            ' is never told whether the path was recorded.
-            If numRetries < 10 Then IO.File.AppendAllText(GetWorkPath(String.Empty) & WORKPATHREGISTER_FILE, filename & vbNewLine)
-        Catch ex As Exception
-            numRetries += 1
-            Threading.Thread.Sleep(100)
-        End Try
+        Do While numRetries < 10
+            Try
+                ' Each registered path is appended as one line to the register file in the work
+                ' folder. Any append failure is caught and followed by a 100 ms pause before the
+                ' append is tried again, up to 10 times, so the caller is never told whether the
+                ' path was recorded.
+                IO.File.AppendAllText(GetWorkPath(String.Empty) & WORKPATHREGISTER_FILE, filename & vbNewLine)
+                Exit Do
+            Catch ex As Exception
+                numRetries += 1
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
 
     End Sub
 
@@ -1103,7 +1107,7 @@ Module modSettings
         ElseIf str = "0" Then
             Return CompareMethod.Binary
         Else
-            SetDupesPrioritySequentialCompareType(CompareMethod.Text.ToString)
+            SetDupesPrioritySequentialCompareType("1")
             Return CompareMethod.Text
         End If
     End Function
