@@ -67,13 +67,13 @@ Module modStandardFileUtils
     ''' <param name="overwrite"></param>
     Public Sub CopyTextFileNoBOM(originalFilename As String, newFilename As String, overwrite As Boolean)
 
-        ' An IOException while deleting abandons the copy silently; other exceptions propagate.
+        ' An IOException while deleting is passed on to the caller.
         Try
             If IO.File.Exists(newFilename) AndAlso overwrite Then
                 IO.File.Delete(newFilename)
             End If
         Catch exIO As IOException
-            Return
+            Throw
         End Try
 
         Const CHUNK_SIZE As Int32 = 1000
@@ -81,7 +81,7 @@ Module modStandardFileUtils
 
         'Load bytes from text file
         Using copyOrigStream As New FileStream(originalFilename, FileMode.Open, FileAccess.Read, FileShare.None)
-            Using copyNewStream As New FileStream(newFilename, FileMode.Create, FileAccess.ReadWrite, FileShare.None)
+            Using copyNewStream As New FileStream(newFilename, If(overwrite, FileMode.Create, FileMode.CreateNew), FileAccess.ReadWrite, FileShare.None)
 
                 ' Example: a 2500-byte file gives Ceiling(2.5) = 3 chunks of 1000, 1000 and 500
                 ' bytes; an empty file gives 0 chunks and an empty output.
@@ -503,13 +503,10 @@ Module modStandardFileUtils
         ' False. Attempts follow each other without a pause, and each failure is logged.
         Do While NumberOfTries < numOfRetries
             Try
-                'Delete File before moving new file in case file is read only
-                If File.Exists(destFileName) Then
-                    ' File.Move throws if the destination exists, so it is deleted first; if the
-                    ' move then fails, the old destination is already gone.
-                    File.Delete(destFileName)
-                End If
-                File.Move(srcFileName, destFileName)
+                ' The source is copied over the destination and then removed, so the old
+                ' destination stays in place if the source cannot be read.
+                File.Copy(srcFileName, destFileName, True)
+                File.Delete(srcFileName)
                 IsSuccessful = True
                 ' Setting the counter to the limit ends the loop after success.
                 NumberOfTries = numOfRetries
