@@ -16,6 +16,7 @@ Public Class D
     Public Shared ReadOnly LOG_FILE_Export As String = "Export.log"
     Public Shared ReadOnly LOG_FILE_IMPORT_SETTINGS As String = "ImportSettings.log"
     Public Shared ReadOnly LOG_FILE_BATCH As String = "Batch.log"
+    Private Shared ReadOnly logLock As New Object()
 
     REM Cross System Debug Log File
 
@@ -43,11 +44,13 @@ Public Class D
 
             ' Append creates the file when missing; it is reopened and closed on every call, so no
             ' handle stays open between writes.
-            Using writer As StreamWriter = New StreamWriter(File.Open(logPath, FileMode.Append))
-                ' Each line reads "threadId: [yyyy-MM-dd HH:mm:ss] message" in local time, e.g.
-                ' "12: [...] text".
-                writer.WriteLine(Threading.Thread.CurrentThread.ManagedThreadId & ": " & "[" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message)
-            End Using
+            SyncLock logLock
+                Using writer As StreamWriter = New StreamWriter(File.Open(logPath, FileMode.Append))
+                    ' Each line reads "threadId: [yyyy-MM-dd HH:mm:ss] message" in local time, e.g.
+                    ' "12: [...] text".
+                    writer.WriteLine(Threading.Thread.CurrentThread.ManagedThreadId & ": " & "[" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message)
+                End Using
+            End SyncLock
 
         Catch ex As Exception
 
@@ -56,12 +59,11 @@ Public Class D
     End Sub
 
     Public Shared Sub FileLog(filename As String, e As Exception)
-        ' Only the stack trace is written, not the exception message or type.
-        FileLog(filename, "Exception Thrown:" & e.StackTrace)
+        FileLog(filename, "Exception Thrown:" & e.ToString())
     End Sub
 
     Public Shared Sub FileLog(filename As String, e As Exception, CustomMessage As String)
-        FileLog(filename, "Message:" & CustomMessage & System.Environment.NewLine & "Exception Thrown: " & e.StackTrace)
+        FileLog(filename, "Message:" & CustomMessage & System.Environment.NewLine & "Exception Thrown: " & e.ToString())
     End Sub
 
     Public Shared Sub DebugLog(message As String)
