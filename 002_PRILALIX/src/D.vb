@@ -8,6 +8,7 @@ Public Class D
     Public Shared ReadOnly LOG_FILE_Export As String = "Export.log"
     Public Shared ReadOnly LOG_FILE_IMPORT_SETTINGS As String = "ImportSettings.log"
     Public Shared ReadOnly LOG_FILE_BATCH As String = "Batch.log"
+    Private Shared ReadOnly logLock As New Object()
     '#################################################################################################################
     Public Shared Sub FileLog(filename As String, message As String)
         ' Any failure while writing is swallowed, so a logging problem never raises an exception
@@ -32,22 +33,24 @@ Public Class D
             Dim logPath As String = folder & IO.Path.DirectorySeparatorChar & filename
             ' Append mode creates the file if it is missing, and the handle is closed after each
             ' message, so the file is never held open between calls.
-            Using streamWriter As StreamWriter = New StreamWriter(File.Open(logPath, FileMode.Append))
-                ' Each line starts with the managed thread id, then the local time in 24-hour
-                ' form.
-                Dim log As String = Threading.Thread.CurrentThread.ManagedThreadId & ": [" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message
-                streamWriter.WriteLine(log)
-            End Using
+            SyncLock logLock
+                Using streamWriter As StreamWriter = New StreamWriter(File.Open(logPath, FileMode.Append))
+                    ' Each line starts with the managed thread id, then the local time in 24-hour
+                    ' form.
+                    Dim log As String = Threading.Thread.CurrentThread.ManagedThreadId & ": [" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & message
+                    streamWriter.WriteLine(log)
+                End Using
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
     '-----------------------------------------------------------------------------------------------------
     Public Shared Sub FileLog(filename As String, e As Exception)
-        FileLog(filename, "Exception Thrown:" & e.StackTrace)
+        FileLog(filename, "Exception Thrown:" & e.ToString())
     End Sub
     '-----------------------------------------------------------------------------------------------------
     Public Shared Sub FileLog(filename As String, e As Exception, CustomMessage As String)
-        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.StackTrace)
+        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.ToString())
     End Sub
     '####################################################################################################################################################################
     Public Shared Sub DebugLog(message As String)
