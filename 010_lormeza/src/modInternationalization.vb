@@ -96,11 +96,11 @@ Module modInternationalization
         ' The bundled list is UTF-8 text of NUL-separated entries that alternate English, French,
         ' English, French.
         langEnglishFrench = temp.Split(New Char() {ControlChars.NullChar}, StringSplitOptions.None)
-        Dim IdxEnd As Integer = langEnglishFrench.Length - 1
+        Dim IdxEnd As Integer = langEnglishFrench.Length
 
-        ' Pairs are taken only below the largest even index not above n-1. Example: 5 parts (0..4)
+        ' Pairs are taken below the largest even count not above n. Example: 5 parts (0..4)
         ' give pairs (2,3) and (0,1), and part 4, the text after the last NUL, is ignored. 4 parts
-        ' give only (0,1).
+        ' give (2,3) and (0,1).
         If (IdxEnd Mod 2 = 1) Then
             IdxEnd -= 1
         End If
