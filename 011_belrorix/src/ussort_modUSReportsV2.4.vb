@@ -157,8 +157,8 @@ Partial Module ussort_modUSReportsV2
         ' a whole pound: 90 -> 5.625 -> 6.
         If (RATE_LEVEL = "NON_PRESORTED" Or RATE_LEVEL = "NONPRESORTED") Then
             If soptions.PieceWeight / 16.0 < 5 Then
-                Weight = CStr(Ceiling((soptions.PieceWeight / 16.0) * 2) / 2)
-                If Weight = CStr(0.5) Then
+                Weight = (Ceiling((soptions.PieceWeight / 16.0) * 2) / 2).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                If Weight = "0.5" Then
                     Weight = CStr(1)
                 End If
             Else
