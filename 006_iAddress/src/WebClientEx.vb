@@ -174,9 +174,10 @@ Public Class WebClientEx
             FileLog(LOG_FILE_WEB, "POST URL:" & destURL & "?" & strdata)
             Dim spldata() As String = strdata.Split("&"c)
             For Each mdata As String In spldata
-                ' Every "&"-separated piece must contain "=". Without one, InStr returns 0 and Mid
-                ' gets length -1 and throws, and this loop is outside the Try, so an empty strdata
-                ' also throws. "a=b=c" gives name a and value "b=c".
+                ' Empty pieces are skipped, and a piece without "=" is sent as a name with an empty
+                ' value. "a=b=c" gives name a and value "b=c".
+                If mdata = "" Then Continue For
+                If InStr(mdata, "=", CompareMethod.Text) = 0 Then mdata &= "="
                 Dim pamameter As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
                 Dim paramvalue As String = Mid(mdata, InStr(mdata, "=", CompareMethod.Text) + 1)
                 paramDataCollection.Add(pamameter, URLDecode(paramvalue))
@@ -565,8 +566,7 @@ Public Class WebClientEx
             Next
             nTotalSize += bNewLine.Length
             ' ** Protocol for our additional headers
-            Dim sHdrProtocol1 As String = String.Format("--{0}{1}", boundary, Environment.NewLine) &
-                String.Format("Content-Disposition: form-data; name=""{0}""; filename=""{1}""{2}", fileheader, filename, Environment.NewLine) &
+            Dim sHdrProtocol1 As String = String.Format("Content-Disposition: form-data; name=""{0}""; filename=""{1}""{2}", fileheader, filename, Environment.NewLine) &
                 String.Format("Content-Type: application/octet-stream{0}", Environment.NewLine)
             ' ** Add in any other HTTP headers the user wants to apply
             If Not (additionalHeaders Is Nothing) Then
@@ -712,7 +712,8 @@ Public Class WebClientEx
             End If
 
         Catch ex As Exception
-            FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & "?" & strData & " destFilename=" & destFilename)
+            FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & "?" & strData & " destFilename=" & destFilename & " " & ex.Message)
+            Throw
         End Try
 
     End Sub
@@ -730,7 +731,8 @@ Public Class WebClientEx
             End If
 
         Catch ex As Exception
-            FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet)
+            FileLog(LOG_FILE_WEB, Le("Exception: Download File file with 0 Bytes:") & url & servlet & " " & ex.Message)
+            Throw
         End Try
 
     End Sub
