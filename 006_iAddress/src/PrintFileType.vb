@@ -51,6 +51,7 @@ Public Class PrintFileType
         ' When the name is not a valid printer, the previous Graphics is kept. Hdc then still
         ' refers to the earlier printer.
         If pd.PrinterSettings.IsValid Then
+            If _graphics IsNot Nothing Then _graphics.Dispose()
             _graphics = MeasurementGraphics(pd.PrinterSettings)
         End If
     End Sub
@@ -109,7 +110,7 @@ Public Class PrintFileType
 
         PSSettings.PrinterName = _printerName
         ' Option Compare Text makes this comparison case-insensitive.
-        If PSSettings.PrinterName <> _printerName Then
+        If PSSettings.PrinterName <> _printerName OrElse Not PSSettings.IsValid Then
             Return Nothing
         End If
         PSSettings.DefaultPageSettings.PaperSource = LoadPaperSource(PSSettings, FindNETPrinterPaperSourceRawKind(VB6Tray), PSSettings.DefaultPageSettings.PaperSource)
@@ -131,7 +132,7 @@ Public Class PrintFileType
                 .PrinterName = _printerName
             }
         Else
-            PSSettings = LoadPrinter()
+            PSSettings = New PrinterSettings
         End If
 
         ' Tray names match case-insensitively under Option Compare Text.
@@ -147,6 +148,7 @@ Public Class PrintFileType
     Private Function FindPaperBin(ByVal value As PaperSourceKind) As String
         Dim PaperSource As PaperSource
         Dim PS As PrinterSettings = LoadPrinter()
+        If PS Is Nothing Then Return ""
 
         For Each PaperSource In PS.PaperSources
             If PaperSource.RawKind = CInt(value) Then
