@@ -372,8 +372,8 @@ Module modStandardFileUtils
         While counter < numOfRetries
             Try
                 '
-                If IO.File.Exists(destFileName) Then IO.File.Delete(destFileName)
-                IO.File.Move(srcFileName, destFileName)
+                IO.File.Copy(srcFileName, destFileName, True)
+                IO.File.Delete(srcFileName)
                 moveSuccessful = True
                 ' Setting counter to the limit ends the loop after a successful move.
                 counter = numOfRetries
