@@ -1198,8 +1198,8 @@ Public Class Customer
     End Function
 
     ''' <summary>
-    ''' Builds one message line for each customer whose terms-of-use ID has no date or a past
-    ''' date. An empty result means there is nothing to report.
+    ''' Builds one message line for each customer whose terms-of-use ID has no date, a past
+    ''' date or a date within the next seven days. An empty result means there is nothing to report.
     ''' </summary>
     Private Function CheckTOUSIDExpiry(ByVal result_post As String) As String
         Dim jsonSerializer As New System.Web.Script.Serialization.JavaScriptSerializer
@@ -1217,11 +1217,11 @@ Public Class Customer
                 ' rather than expired. VB's = also matches Nothing here.
                 If String.Empty = js.cpcexpiredate Then
                     ExpiredTOUSID = ExpiredTOUSID & js.customername & " " & Lt("has an invalid Terms of Use ID") & " (" & js.tousid & ") " & Lt("from Canada Post.") & vbCrLf
-                ElseIf Date.ParseExact(js.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) < Date.Today Then
-                    ' A date within the last seven days gets the "expire soon" text. If today
-                    ' is day 15, days 8 to 14 land here, and day 7 or earlier gets the expired
-                    ' message.
-                    If Date.ParseExact(js.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) >= DateAdd(DateInterval.Day, -7, Date.Today) Then
+                ElseIf Date.ParseExact(js.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) <= DateAdd(DateInterval.Day, 7, Date.Today) Then
+                    ' A date from today up to seven days ahead gets the "expire soon" text. If
+                    ' today is day 15, days 15 to 22 get it, and day 14 or earlier gets the
+                    ' expired message.
+                    If Date.ParseExact(js.cpcexpiredate, "yyyy-MM-dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) >= Date.Today Then
                         ExpiredTOUSID = ExpiredTOUSID & js.customername & " " & Lt("has a Terms of Use ID from Canada Post that is going to expire soon") & " (" & js.cpcexpiredate & "). " & vbCrLf
                     Else
                         ExpiredTOUSID = ExpiredTOUSID & js.customername & " " & Lt("has an expired Terms of Use ID") & " (" & js.tousid & ") " & Lt("from Canada Post.") & vbCrLf
