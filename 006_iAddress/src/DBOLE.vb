@@ -117,16 +117,15 @@ Public Class DBOLE : Implements IDisposable
                 Mode = ";Mode=Share Deny None"
         End Select
 
-        If Not String.IsNullOrWhiteSpace(primaryString) Then primaryString &= Mode
-        If Not String.IsNullOrWhiteSpace(secondaryString) Then secondaryString &= Mode
-
-        ' Excel strings leave the quoted Extended Properties value open. Closing it here, after
-        ' Mode was appended, puts Mode inside the quotes, so this step must stay after the Mode
-        ' step.
+        ' Excel strings leave the quoted Extended Properties value open. It is closed here, before
+        ' Mode is appended below, so Mode stays outside the quotes.
         If dbtype = DatabaseTypeEnum.ExcelXLSX OrElse dbtype = DatabaseTypeEnum.ExcelXLSB OrElse dbtype = DatabaseTypeEnum.ExcelOld Then
             primaryString &= "'"
             If Not String.IsNullOrWhiteSpace(secondaryString) Then secondaryString &= "'"
         End If
+
+        If Not String.IsNullOrWhiteSpace(primaryString) Then primaryString &= Mode
+        If Not String.IsNullOrWhiteSpace(secondaryString) Then secondaryString &= Mode
 
         Try
             Dim retry As Boolean
