@@ -363,21 +363,22 @@ Module modSettings
     End Function
 
     ''' <summary>
-    ''' Appends one full path per line to the register file in the work folder. Any failure is
-    ''' swallowed after a 100 ms pause, so callers never see an error and that line is not written.
+    ''' Appends one full path per line to the register file in the work folder. A failed append
+    ''' is tried again after a 100 ms pause, up to 10 times; callers never see an error.
     ''' </summary>
     Public Sub WriteWorkPathRecord(filename As String)
         Dim retry As Integer = 0
-        Try
-            If retry < 10 Then
+        Do While retry < 10
+            Try
                 ' GetWorkPath is called with an empty name because it records only non-empty
                 ' names; passing a name here would loop back into this method.
                 System.IO.File.AppendAllText(GetWorkPath(String.Empty) & WORKPATHREGISTER_FILE, filename & vbCrLf)
-            End If
-        Catch exc As Exception
-            retry += 1
-            Threading.Thread.Sleep(100)
-        End Try
+                Exit Do
+            Catch exc As Exception
+                retry += 1
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
     End Sub
 
     Function GetIaddressUserPath() As String
