@@ -15,6 +15,7 @@ Public Class D
     Public Shared ReadOnly LOG_FILE_Export As String = "Export.log"
     Public Shared ReadOnly LOG_FILE_IMPORT_SETTINGS As String = "ImportSettings.log"
     Public Shared ReadOnly LOG_FILE_BATCH As String = "Batch.log"
+    Private Shared ReadOnly logLock As New Object()
 
     Public Shared Sub FileLog(filename As String, message As String)
         ' Every failure is swallowed, including a log file held open elsewhere. Logging never
@@ -33,24 +34,23 @@ Public Class D
             Dim fullFileName As String = logPath & System.IO.Path.DirectorySeparatorChar & filename
             ' The file is opened per call and closed at once. FileMode.Append creates it when
             ' missing.
-            Using writer As New StreamWriter(File.Open(fullFileName, FileMode.Append))
-                ' The thread id prefix separates lines written by different threads.
-                writer.WriteLine($"{Thread.CurrentThread.ManagedThreadId}: [{DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")}] {message}")
-            End Using
+            SyncLock logLock
+                Using writer As New StreamWriter(File.Open(fullFileName, FileMode.Append))
+                    ' The thread id prefix separates lines written by different threads.
+                    writer.WriteLine($"{Thread.CurrentThread.ManagedThreadId}: [{DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")}] {message}")
+                End Using
+            End SyncLock
         Catch ex As Exception
 
         End Try
     End Sub
 
 
-    ''' <summary>
-    ''' Only the stack trace is written, not e.Message.
-    ''' </summary>
     Public Shared Sub FileLog(filename As String, e As Exception)
-        FileLog(filename, "Exception Thrown:" & e.StackTrace)
+        FileLog(filename, "Exception Thrown:" & e.ToString())
     End Sub
      Public Shared Sub FileLog(filename As String, e As Exception, CustomMessage As String)
-        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.StackTrace)
+        FileLog(filename, "Message:" & CustomMessage & Environment.NewLine & "Exception Thrown: " & e.ToString())
 
     End Sub
 
