@@ -696,9 +696,8 @@ Public Class WebClientEx
         For Each mdata As String In spldata
             Dim pamameter As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
             Dim paramvalue As String = Mid(mdata, InStr(mdata, "=", CompareMethod.Text) + 1)
-            ' Values are passed as written here, without the URLDecode used in
-            ' DownloadInfoCustomPbar.
-            paramDataCollection.Add(pamameter, paramvalue)
+            ' Values are URL-decoded, as in DownloadInfoCustomPbar, since UploadValues encodes them.
+            paramDataCollection.Add(pamameter, URLDecode(paramvalue))
         Next
 
         Dim responseBytes As Byte()

@@ -120,8 +120,9 @@ Module modRegistration
         ' The decrypted login key holds the user name and the password separated by a NUL
         ' character. x(0) is the user and x(1) is the password.
         Dim x() As String = DecryptCipher(GetLoggedInUserKey.ToCharArray).Split(Chr(0))
-        ' The password is sent under both passwd and password.
-        Return "user=" & x(0) & "&passwd=" & If(x.Length > 1, x(1), String.Empty) & "&password=" & If(x.Length > 1, x(1), String.Empty) & "&scode=WL"
+        ' The password is sent under both passwd and password. Both values are escaped, so an
+        ' "&" or "=" in them stays part of the value.
+        Return "user=" & Uri.EscapeDataString(x(0)) & "&passwd=" & Uri.EscapeDataString(If(x.Length > 1, x(1), String.Empty)) & "&password=" & Uri.EscapeDataString(If(x.Length > 1, x(1), String.Empty)) & "&scode=WL"
     End Function
 
 
