@@ -105,6 +105,77 @@ Public Class QRCampaignTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SavingACampaignsReportsKeepsTheOtherCampaignsReports()
+        Dim ctl As New Controller()
+        Dim id = ctl.RunAutomation(dbPath, 0, "WINTER", "example.org/winter", "", False, "", "")
+        Visit(CStr(Scalar("SELECT QR_Code FROM ADDLIST WHERE iAddressID = 1")))
+        ctl.LoadQRCTable(dbPath, id)
+        ' Another campaign of the same job has its own saved report.
+        Scalar("INSERT INTO QRReports (CampaignID, ReportOrder, ReportName, ReportSQL, MakePieChart) VALUES (" & (id + 1) & ", 0, 'Hits', 'select count(*) as cnt from QRResponse', 1)")
+
+        ' The user views this campaign's reports, opens Add Report, presses OK, then closes.
+        Dim stage = 0
+        Using ticks As New Timer With {.Interval = 200}
+            AddHandler ticks.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If Not f.Visible Then Continue For
+                                           Dim button As String = Nothing
+                                           If f.GetType.Name = "MessageBoxForm" Then
+                                               f.AcceptButton.PerformClick()
+                                           ElseIf stage = 0 AndAlso f.GetType.Name = "FormQRCReports" Then
+                                               button = "cmdReportAdd"
+                                           ElseIf stage = 1 AndAlso f.GetType.Name = "FormQRAddReport" Then
+                                               button = "cmdOK"
+                                           ElseIf stage = 2 AndAlso f.GetType.Name = "FormQRCReports" Then
+                                               button = "cmdClose"
+                                           End If
+                                           If button IsNot Nothing Then
+                                               stage += 1
+                                               ' Clicked after this tick returns, so the timer goes on answering the dialog it opens.
+                                               f.BeginInvoke(New Action(AddressOf DirectCast(f.Controls.Find(button, True)(0), Button).PerformClick))
+                                               Return
+                                           End If
+                                       Next
+                                   End Sub
+            ticks.Start()
+            ctl.ViewReports(dbPath, id)
+        End Using
+
+        Assert.Equal(3, stage)
+        Assert.Equal(1L, Scalar("SELECT count(*) FROM QRReports WHERE CampaignID = " & id))
+        Assert.Equal("Hits", Scalar("SELECT ReportName FROM QRReports WHERE CampaignID = " & (id + 1)))
+    End Sub
+
+    <Fact>
+    Public Sub CampaignReportCsvKeepsANameWithQuotesInItsColumn()
+        Scalar("UPDATE ADDLIST SET NAME1 = 'ANN ""ANNIE"" LEE' WHERE iAddressID = 1")
+        Dim ctl As New Controller()
+        Dim id = ctl.RunAutomation(dbPath, 0, "SUMMER", "example.org/summer", "", False, "", "")
+        Visit(CStr(Scalar("SELECT QR_Code FROM ADDLIST WHERE iAddressID = 1")))
+        ctl.LoadQRCTable(dbPath, id)
+        ' Responses counted by name and city.
+        Dim reports As New List(Of QRReport) From {
+            New QRReport With {.ReportName = "By name", .ReportSQL = "SELECT count(*) as cnt, a.NAME1, a.CITY FROM addlist a, QRResponse q WHERE a.iAddressID = q.id GROUP BY a.NAME1, a.CITY"}}
+        Dim csv = Path.Combine(dir, "report.csv")
+
+        ' "Report export complete" is answered with OK.
+        Using ticks As New Timer With {.Interval = 200}
+            AddHandler ticks.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If f.Visible AndAlso f.GetType.Name = "MessageBoxForm" Then f.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            ticks.Start()
+            modQRCReport.DoPrintQRToCSV(dbPath, 1, csv, 3, reports)
+        End Using
+
+        Using parser As New FileIO.TextFieldParser(csv) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
+            parser.ReadFields()
+            Assert.Equal({"1", "100%", "ANN ""ANNIE"" LEE", "DENVER"}, parser.ReadFields())
+        End Using
+    End Sub
+
     ' A page fetched as a phone's browser fetches the code's link.
     Private Shared Function Visit(url As String) As String
         Using wc As New WebClient()

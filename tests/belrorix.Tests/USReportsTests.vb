@@ -56,4 +56,62 @@ Public Class USReportsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FirstClassPartAAddsEveryPriceGroupOfARateToItsLine()
+        Using job As New USSortJob
+            ' The 5-digit pieces of the second tray cost 0.60: part A reads two 5B rows, 3 at 0.50 and 2 at 0.60.
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+                db.Execute("UPDATE addlist SET Piece_Price = 0.6 WHERE TRAY_NUM = 2")
+            End Using
+
+            Assert.Equal("", Doit(job, job.Options("LETTER")))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                Dim statement = db.GetDataTable("SELECT Description, Data FROM Postage_Statement_Table").Rows.Cast(Of DataRow).ToDictionary(Function(r) r(0).ToString, Function(r) r(1).ToString)
+                Assert.Equal("5", statement("AUTO_LETTERS_5DIGIT_NO_PIECES"))
+                Assert.Equal("2.70", statement("AUTO_LETTERS_5DIGIT_SUB_TOTAL"))
+                ' With the 2 AADC pieces at 0.50.
+                Assert.Equal("3.70", statement("AUTO_PART_A_TOTAL"))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheVariableWeightStatementWeighsOnlyThePiecesOfTheMailing()
+        Using job As New USSortJob
+            Dim s As USSortOptions = job.Options("LETTER")
+            s.SimpleVariablePiece = True
+            ' The 7 pieces weigh 1 oz each; a record left out of the mailing (no list order) weighs 9 oz.
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+                db.Execute("UPDATE addlist SET US_WEIGHT_OZ = 1, Pound_Price = 0")
+                db.Execute("INSERT INTO addlist ([NAME], ZIP, US_WEIGHT_OZ) VALUES ('LEFT OUT', '10001', 9)")
+            End Using
+
+            Assert.Equal("", Doit(job, s))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                ' 7 oz are 0.4375 lb.
+                Assert.Equal("0.44", db.GetDataTable("SELECT Data FROM Postage_Statement_Table WHERE Description = 'TOTAL_WEIGHT'").Rows(0)(0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VariableWeightFlatsArePricedInPartAAtTheirAveragePrice()
+        Using job As New USSortJob
+            Dim s As USSortOptions = job.Options("FLAT")
+            s.SimpleVariablePiece = True
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+                db.Execute("UPDATE addlist SET US_WEIGHT_OZ = 1, Pound_Price = 0")
+            End Using
+
+            Assert.Equal("", Doit(job, s))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                ' The 5 pieces at 5B and the 2 at AB, at 0.50 each.
+                Assert.Equal("3.50", db.GetDataTable("SELECT Data FROM Postage_Statement_Table WHERE Description = 'AUTO_PART_A_TOTAL'").Rows(0)(0))
+            End Using
+        End Using
+    End Sub
+
 End Class
