@@ -145,23 +145,18 @@ Public Class JSONGenericTemplate
         ' The reader must already be positioned on the first row of the template, and rows must be
         ' grouped by TemplateID.
         Me.New()
-        ' Any exception is passed on to the caller.
-        Try
-            Me.TemplateID = FVI(reader, "TemplateID")
-            Me.TemplateName = FVS(reader, "TemplateName")
-            Me.CustomerOwnerID = FVI(reader, "CustomerOwnerID")
-            Me.FormName = FVS(reader, "Formname")
-            Me.Fields.Add(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
-            While reader.Read
-                ' The row with the next TemplateID has already been read when the loop exits, so
-                ' the caller must use that row before calling Read again.
-                If Me.TemplateID <> FVI(reader, "TemplateID") Then Exit While
-                ' A repeated field name keeps its last value.
-                Me.AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
-            End While
-        Catch ex As Exception
-            Throw
-        End Try
+        Me.TemplateID = FVI(reader, "TemplateID")
+        Me.TemplateName = FVS(reader, "TemplateName")
+        Me.CustomerOwnerID = FVI(reader, "CustomerOwnerID")
+        Me.FormName = FVS(reader, "Formname")
+        Me.Fields.Add(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
+        While reader.Read
+            ' The row with the next TemplateID has already been read when the loop exits, so
+            ' the caller must use that row before calling Read again.
+            If Me.TemplateID <> FVI(reader, "TemplateID") Then Exit While
+            ' A repeated field name keeps its last value.
+            Me.AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
+        End While
     End Sub
 
     Private Function IsInternalTemplate() As Boolean
