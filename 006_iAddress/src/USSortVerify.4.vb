@@ -267,7 +267,6 @@ assignMin:
                 ' The new destination's running total starts from the tray sum when one exists,
                 ' otherwise from this bundle's pieces.
                 firmOpen = bundleCount
-                lastBunType = p.BunType
                 lastPkgDest = pkgDest
                 lastCourtesy = p.Courtesy
 
@@ -276,8 +275,8 @@ assignMin:
 
             Else
                 firmOpen += presortPieces
-                lastBunType = bunType
             End If
+            lastBunType = bunType
 
         Next
 
