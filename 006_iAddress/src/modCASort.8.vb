@@ -63,11 +63,11 @@ Partial Module modCASort
                         ' value and get no header.
                         If FVI(rs, "MONOPAL") <> monoPalNo Then
                             'write footer first
+                            runningTotal = runningTotal + pieces
                             If monoPalNo <> 0 Then
                                 ' For example, 4000 pieces at a pieceWeight of 50 give 200 kg.
                                 ' Against the 803 monotainer limit that shows "25.0% full".
                                 monopalWeightPercentage = pieces * ImpFile.CASortOptions.pieceWeight / 1000.0
-                                runningTotal = runningTotal + pieces
                                 fullReport.AppendLine(SpacePad("Total".Lt, 11) & _
                                                       "Bundles: ".Lt & _
                                                       SpacePad(CStr(bundleCount), 10) & _
@@ -77,16 +77,12 @@ Partial Module modCASort
                                                       "kg".Lt & _
                                                       ". " & (monopalWeightPercentage / bundleCountLimit * 100).ToString("#.0") & "% " & "full (by weight)".Lt)
                                 fullReport.AppendLine("  ***" & "Running Total".Lt & " = " & runningTotal & "****")
-
-                                ' Reset the counters here so the next group starts its counts from
-                                ' zero.
-                                pieces = 0
-                                bundleCount = 0
-                            Else
-                                runningTotal = runningTotal + pieces
-                                pieces = 0
-                                bundleCount = 0
                             End If
+
+                            ' Reset the counters here so the next group starts its counts from
+                            ' zero.
+                            pieces = 0
+                            bundleCount = 0
 
                             monoPalNo = FVI(rs, "MONOPAL")
                             GetPalletInfo(db, monoPalNo, permitNumber, routeType, cityprovPC)
