@@ -1418,10 +1418,9 @@ Module modGuessCode
                         End If
 
                         For k As Long = 0 To number_of_cycles_through_each_us_record
-                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
-                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
 
                     ' Each share is rounded to two decimals before scaling. With 40 US and 35
@@ -1453,10 +1452,9 @@ Module modGuessCode
                                 us_records += 1
                             End If
                             For k As Long = 0 To number_of_cycles_through_each_us_record
-                                If rstemp.EOF Then rstemp.MoveFirst()
                                 rstemp.MoveNext()
+                                If rstemp.EOF Then rstemp.MoveFirst()
                             Next
-                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
                         usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                         caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
@@ -1484,10 +1482,9 @@ Module modGuessCode
                             ca_records += 1
                         End If
                         For k As Long = 0 To number_of_cycles_through_each_us_record
-                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
-                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                     usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                     caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
@@ -1514,10 +1511,9 @@ Module modGuessCode
                             ca_records += 1
                         End If
                         For k As Long = 0 To number_of_cycles_through_each_us_record
-                            If rstemp.EOF Then rstemp.MoveFirst()
                             rstemp.MoveNext()
+                            If rstemp.EOF Then rstemp.MoveFirst()
                         Next
-                        If rstemp.EOF Then rstemp.MoveFirst()
                     Next
                     usPercentage = Math.Round(CDbl(us_records / haveMaxSampleSize), 2) * 100
                     caPercentage = Math.Round(CDbl(ca_records / haveMaxSampleSize), 2) * 100
