@@ -208,11 +208,14 @@ End Class
 Public Class MergedFiles
     Public ReadOnly list As List(Of MergedFileDetails)
     Public lastMergeID As Integer
-    Public activeCount As Integer
+    Public ReadOnly Property activeCount As Integer
+        Get
+            Return list.Where(Function(md) Not md.Removed).Count()
+        End Get
+    End Property
     Public Sub New()
         list = New List(Of MergedFileDetails)
         lastMergeID = 0
-        activeCount = 0
     End Sub
 
     ''' <summary>
@@ -222,7 +225,6 @@ Public Class MergedFiles
     ''' <param name="inFileName">The name of the input or merged file to place in the list</param>
     Public Sub add(ByVal inFileName As String)
         lastMergeID += 1
-        activeCount += 1
         list.Add(New MergedFileDetails(inFileName, lastMergeID))
     End Sub
 
@@ -234,7 +236,6 @@ Public Class MergedFiles
         ' lastMergeID only ever goes up. Loading IDs 3 then 1 leaves it at 3, so the next add uses
         ' 4. Duplicate IDs are not checked.
         If mfd.MergeId > lastMergeID Then lastMergeID = mfd.MergeId
-        If (Not mfd.Removed) Then activeCount += 1
     End Sub
 
     Public Function countIncludingRemoved() As Integer
@@ -271,10 +272,7 @@ Public Class MergedFiles
             If item.MergeId = inMergFileID Then
                 ' Exit For stops the search once the entry is found. The entry is marked, not
                 ' deleted, so the positions of later entries stay the same.
-                If Not item.Removed Then
-                    item.remove()
-                    activeCount -= 1
-                End If
+                item.remove()
                 Exit For
             End If
         Next
@@ -285,7 +283,6 @@ Public Class MergedFiles
     ''' </summary>
     ''' <remarks>Throws an exception if no file to remove (list empty)</remarks>
     Public Sub removeLast()
-        If Not list.Last().Removed Then activeCount -= 1
         list.Last().remove() ' Will raise an exception if List empty or if Last is nothing
     End Sub
 
@@ -337,7 +334,6 @@ Public Class MergedFiles
     Friend Sub clear()
         list.Clear()
         lastMergeID = 0
-        activeCount = 0
     End Sub
 
     ''' <summary>
