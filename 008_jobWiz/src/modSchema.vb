@@ -403,7 +403,6 @@ Module modSchema
 			End If
 		Catch ex As Exception
 			Call GenericError(Err, "IADD:2012-3", modGenericError.MessageType.mtFatal, False)
-			Call CloseSchema()
 			Return False
 		Finally
 			If Not ffSchema = -1 Then
