@@ -68,13 +68,9 @@ Module modStandardFileUtils
     Public Sub CopyTextFileNoBOM(originalFilename As String, newFilename As String, overwrite As Boolean)
 
         ' An IOException while deleting is passed on to the caller.
-        Try
-            If IO.File.Exists(newFilename) AndAlso overwrite Then
-                IO.File.Delete(newFilename)
-            End If
-        Catch exIO As IOException
-            Throw
-        End Try
+        If IO.File.Exists(newFilename) AndAlso overwrite Then
+            IO.File.Delete(newFilename)
+        End If
 
         Const CHUNK_SIZE As Int32 = 1000
         Dim tempArray(0 To CHUNK_SIZE - 1) As Byte
