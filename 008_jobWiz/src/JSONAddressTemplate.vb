@@ -66,57 +66,53 @@ Imports System.Data.OleDb
     Sub New(ByRef reader As OleDbDataReader)
         ' Reads run top to bottom. If one throws, the later ones are skipped and the exception is
         ' passed on to the caller.
-        Try
-            TemplateID = FVI(reader, "TemplateID")
-            TemplateName = FVS(reader, "TemplateName")
-            Me.CustomerOwnerID = FVI(reader, "CustomerOwnerID")
-            Me.FilesCharacterSet = FVS(reader, "FilesCharacterSet") 'Append
-            Me.RemoveHeader = FVS(reader, "RemoveHeader") 'Append
-            Me.IsMergedName = FVS(reader, "isMergedName") 'Append
-            Me.IsMergedAddress = FVS(reader, "isMergedAddress") 'Append
-            Me.FieldMapNum = FVI(reader, "fieldMapNum") 'Append
-            Me.FirstName = FVS(reader, "firstName") 'Append
-            Me.LastName = FVS(reader, "LastName") 'Append
-            Me.Name1 = FVS(reader, "Name1") 'Append
-            Me.Name2 = FVS(reader, "Name2") 'Append
-            Me.Name3 = FVS(reader, "Name3") 'Append
-            Me.Name2Merge = FVS(reader, "Name2Merge") 'Append
-            Me.Name3Merge = FVS(reader, "Name3Merge") 'Append
-            Me.Address1 = FVS(reader, "Address1") 'Append
-            Me.Address2 = FVS(reader, "Address2") 'Append
-            Me.Add2Merge = FVS(reader, "add2Merge") 'Append
-            Me.City = FVS(reader, "City") 'Append
-            Me.Province = FVS(reader, "Province") 'Append
-            Me.PostalCode = FVS(reader, "PostalCode") 'Append
-            Me.Country = FVS(reader, "Country") 'Append
-            Me.BagBun = FVS(reader, "BagBun") 'Append
-            Me.DMC = FVS(reader, "DMC") 'Append
-            ' Column names do not always match property names, as with zip_4, Delivery_Point,
-            ' Carrier_Route, OrigFirm_Name, Firm_Name and WEIGHT. Renaming a property leaves its
-            ' column string unchanged.
-            Me.Zip4 = FVS(reader, "zip_4") 'Append
-            Me.ELOT = FVS(reader, "ELOT") 'Append
-            Me.WALK = FVS(reader, "WALK") 'Append
-            Me.DeliveryPoint = FVS(reader, "Delivery_Point") 'Append
-            Me.CarrierRoute = FVS(reader, "Carrier_Route") 'Append
-            Me.Urbanization = FVS(reader, "Urbanization") 'Append
-            Me.OnefieldCityProvPC = FVS(reader, "OneFieldCityProvPC") 'Append
-            Me.OneFieldCityProv = FVS(reader, "OneFieldCityProv") 'Append
-            Me.OneFieldPCList = FVS(reader, "OneFieldPCList") 'Append
-            Me.Language = FVS(reader, "Language") 'Append
-            Me.English = FVS(reader, "English") 'Append
-            Me.French = FVS(reader, "French") 'Append
-            Me.FirmCount = FVS(reader, "FirmCount") 'Append
-            Me.OrigFirmName = FVS(reader, "OrigFirm_Name") 'Append
-            Me.FirmName = FVS(reader, "Firm_Name") 'Append
-            Me.Weight = FVS(reader, "WEIGHT") 'Append
-            Me.Thickness = FVS(reader, "THICKNESS") 'Append
-            Me.WhichCountry = FVS(reader, "WhichCountry") 'Append
-            Me.WlloginID = FVI(reader, "wlloginID")
-            Me.Modified = FVDate(reader, "modified")
-        Catch ex As Exception
-            Throw
-        End Try
+        TemplateID = FVI(reader, "TemplateID")
+        TemplateName = FVS(reader, "TemplateName")
+        Me.CustomerOwnerID = FVI(reader, "CustomerOwnerID")
+        Me.FilesCharacterSet = FVS(reader, "FilesCharacterSet") 'Append
+        Me.RemoveHeader = FVS(reader, "RemoveHeader") 'Append
+        Me.IsMergedName = FVS(reader, "isMergedName") 'Append
+        Me.IsMergedAddress = FVS(reader, "isMergedAddress") 'Append
+        Me.FieldMapNum = FVI(reader, "fieldMapNum") 'Append
+        Me.FirstName = FVS(reader, "firstName") 'Append
+        Me.LastName = FVS(reader, "LastName") 'Append
+        Me.Name1 = FVS(reader, "Name1") 'Append
+        Me.Name2 = FVS(reader, "Name2") 'Append
+        Me.Name3 = FVS(reader, "Name3") 'Append
+        Me.Name2Merge = FVS(reader, "Name2Merge") 'Append
+        Me.Name3Merge = FVS(reader, "Name3Merge") 'Append
+        Me.Address1 = FVS(reader, "Address1") 'Append
+        Me.Address2 = FVS(reader, "Address2") 'Append
+        Me.Add2Merge = FVS(reader, "add2Merge") 'Append
+        Me.City = FVS(reader, "City") 'Append
+        Me.Province = FVS(reader, "Province") 'Append
+        Me.PostalCode = FVS(reader, "PostalCode") 'Append
+        Me.Country = FVS(reader, "Country") 'Append
+        Me.BagBun = FVS(reader, "BagBun") 'Append
+        Me.DMC = FVS(reader, "DMC") 'Append
+        ' Column names do not always match property names, as with zip_4, Delivery_Point,
+        ' Carrier_Route, OrigFirm_Name, Firm_Name and WEIGHT. Renaming a property leaves its
+        ' column string unchanged.
+        Me.Zip4 = FVS(reader, "zip_4") 'Append
+        Me.ELOT = FVS(reader, "ELOT") 'Append
+        Me.WALK = FVS(reader, "WALK") 'Append
+        Me.DeliveryPoint = FVS(reader, "Delivery_Point") 'Append
+        Me.CarrierRoute = FVS(reader, "Carrier_Route") 'Append
+        Me.Urbanization = FVS(reader, "Urbanization") 'Append
+        Me.OnefieldCityProvPC = FVS(reader, "OneFieldCityProvPC") 'Append
+        Me.OneFieldCityProv = FVS(reader, "OneFieldCityProv") 'Append
+        Me.OneFieldPCList = FVS(reader, "OneFieldPCList") 'Append
+        Me.Language = FVS(reader, "Language") 'Append
+        Me.English = FVS(reader, "English") 'Append
+        Me.French = FVS(reader, "French") 'Append
+        Me.FirmCount = FVS(reader, "FirmCount") 'Append
+        Me.OrigFirmName = FVS(reader, "OrigFirm_Name") 'Append
+        Me.FirmName = FVS(reader, "Firm_Name") 'Append
+        Me.Weight = FVS(reader, "WEIGHT") 'Append
+        Me.Thickness = FVS(reader, "THICKNESS") 'Append
+        Me.WhichCountry = FVS(reader, "WhichCountry") 'Append
+        Me.WlloginID = FVI(reader, "wlloginID")
+        Me.Modified = FVDate(reader, "modified")
     End Sub
 
     Public Overrides Function ToString() As String

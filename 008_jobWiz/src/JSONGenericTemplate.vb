@@ -43,23 +43,19 @@ Imports System.Web.Script.Serialization
     ''' </summary>
     Public Sub New(ByRef reader As System.Data.OleDb.OleDbDataReader)
         Me.New()
-        Try
-            TemplateID = FVI(reader, "TemplateID")
-            TemplateName = FVS(reader, "TemplateName")
-            CustomerOwnerID = FVI(reader, "CustomerOwnerID")
-            FormName = FVS(reader, "Formname")
-            ' The first row uses Add on the empty dictionary. Later rows go through AddToFields,
-            ' so a repeated field name keeps its last value.
-            Fields.Add(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
-            While reader.Read
-                If TemplateID <> FVI(reader, "TemplateID") Then
-                    Exit While
-                End If
-                AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
-            End While
-        Catch ex As Exception
-            Throw
-        End Try
+        TemplateID = FVI(reader, "TemplateID")
+        TemplateName = FVS(reader, "TemplateName")
+        CustomerOwnerID = FVI(reader, "CustomerOwnerID")
+        FormName = FVS(reader, "Formname")
+        ' The first row uses Add on the empty dictionary. Later rows go through AddToFields,
+        ' so a repeated field name keeps its last value.
+        Fields.Add(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
+        While reader.Read
+            If TemplateID <> FVI(reader, "TemplateID") Then
+                Exit While
+            End If
+            AddToFields(FVS(reader, "Fieldname"), FVS(reader, "theValue"))
+        End While
     End Sub
 
     Private Function IsInternalTemplate() As Boolean
