@@ -30,12 +30,6 @@ Friend Class FormSelectFields
     ''' </summary>
     Dim FieldNames(256) As String
     Dim LoopedOnce As Boolean
-    ''' <summary>
-    ''' Set in LoadFile from the last listed table name that contained doubled single quotes, with
-    ''' each pair collapsed to one. The table list shows that form, and it is stored as the chosen
-    ''' table name when picked.
-    ''' </summary>
-    Dim quoteString As String
     Public numberOfTabs As Short
     Const SCREEN_FIRST As Short = 1
     ''' <summary>
@@ -359,7 +353,7 @@ Friend Class FormSelectFields
                                 ' Names holding doubled single quotes are listed with each pair
                                 ' collapsed to one, and that form is used to open the table.
                                 If InStr(tableList(numTables), "''") <> 0 Then
-                                    quoteString = Replace(tableList(numTables), "''", "'")
+                                    Dim quoteString As String = Replace(tableList(numTables), "''", "'")
                                     ' Names already in the list are skipped, so a table reported
                                     ' twice appears only once.
                                     If Not formMoreThanOneTable.CheckTableNameExistsAlready(quoteString) Then
