@@ -134,11 +134,9 @@ CheckNetwork:
 			If IsValidDirectory(Drv) = True Then
 				Return Drv
 			End If
-			iState = 3
-		Else
-			' Setting the stage back to 3 means the next failed check asks for a new path again.
-			iState = 3
 		End If
+		' Setting the stage back to 3 means the next failed check asks for a new path again.
+		iState = 3
 NormalExit: 
 		If CStr(Dir(Drv, FileAttribute.ReadOnly + FileAttribute.Hidden + FileAttribute.System)) <> "" Then
 			Return Drv
