@@ -235,7 +235,6 @@ Partial Module ussort_modUSReportsV2
                                         report.InsertValue(db, "SERVICE_USPS_TRACKING_SUB_TOTAL", tracking, False)
                                         report.InsertValue(db, "SERVICE_USPS_TRACKING_DISCOUNT_TOTAL", "0", False)
                                         report.InsertValue(db, "SERVICE_USPS_TRACKING_TOTAL", tracking, False)
-                                        tracking = service_rate * no_bpm_pcs
                                     End If
                                 End If
                                 ' This is the sum of the three fees for the single count row,
