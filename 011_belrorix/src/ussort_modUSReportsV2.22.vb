@@ -14,27 +14,23 @@ Imports System.Drawing
 
 Partial Module ussort_modUSReportsV2
     Private Function IsValidLimitedCirculation(ByRef db As DBOLE, ByRef limitedCirculation As String) As Boolean
-        Try
-            If modStandardUtils.YesToBoolean(limitedCirculation) Then
-                Dim inside, outside As Integer
-                ' Only listed addresses (non-null ListOrder) are counted; zones IC and ICD
-                ' count as inside, every other zone as outside.
-                Using cmd As New OleDbCommand("SELECT IIF(Zone='IC' or Zone ='ICD', 'I', 'O') as county, Count(*) as cnt FROM addlist WHERE addlist.ListOrder Is Not Null group by IIF(Zone='IC' or Zone ='ICD', 'I', 'O')", db.connection)
-                    Using reader As OleDbDataReader = cmd.ExecuteReader()
-                        While reader.Read()
-                            If (modSTDRecordSetUtils.FVS(reader, "county") = "I") Then inside += modSTDRecordSetUtils.FVI(reader, "cnt") Else outside += modSTDRecordSetUtils.FVI(reader, "cnt")
-                        End While
-                    End Using
+        If modStandardUtils.YesToBoolean(limitedCirculation) Then
+            Dim inside, outside As Integer
+            ' Only listed addresses (non-null ListOrder) are counted; zones IC and ICD
+            ' count as inside, every other zone as outside.
+            Using cmd As New OleDbCommand("SELECT IIF(Zone='IC' or Zone ='ICD', 'I', 'O') as county, Count(*) as cnt FROM addlist WHERE addlist.ListOrder Is Not Null group by IIF(Zone='IC' or Zone ='ICD', 'I', 'O')", db.connection)
+                Using reader As OleDbDataReader = cmd.ExecuteReader()
+                    While reader.Read()
+                        If (modSTDRecordSetUtils.FVS(reader, "county") = "I") Then inside += modSTDRecordSetUtils.FVI(reader, "cnt") Else outside += modSTDRecordSetUtils.FVI(reader, "cnt")
+                    End While
                 End Using
-                ' Example: 1 inside and 4999 outside qualifies; 5000 outside, or no inside
-                ' address, does not.
-                If (inside > 0) And (outside < 5000) Then
-                    Return True
-                End If
+            End Using
+            ' Example: 1 inside and 4999 outside qualifies; 5000 outside, or no inside
+            ' address, does not.
+            If (inside > 0) And (outside < 5000) Then
+                Return True
             End If
-        Catch ex As Exception
-            Throw
-        End Try
+        End If
         ' Also reached when the option is off.
         Return False
     End Function
