@@ -16,43 +16,39 @@ Module modPDFUtil
 
     Public Function GetPDFFileName(ByVal defaultFName As String, ByVal title As String) As String
         Dim winreg As WinRegistry = New WinRegistry
-        Try
-            Dim filename As String
-            Using dialog As SaveFileDialog = New SaveFileDialog
-                If (String.IsNullOrWhiteSpace(title)) Then
-                    dialog.Title = Lt("Save As..")
-                Else
-                    dialog.Title = title
-                End If
-                dialog.InitialDirectory = winreg.GetUserOutputPath()
-                dialog.FileName = defaultFName
-                dialog.Filter = Le("PDF File (*.pdf)|*.pdf")
-                dialog.OverwritePrompt = True
-                If DialogResult.Cancel = dialog.ShowDialog Then
-                    Return String.Empty
-                End If
-
-                filename = dialog.FileName
-                If String.IsNullOrWhiteSpace(filename) Then
-                    Return String.Empty
-                End If
-                ' The dialog has already confirmed overwriting, so an old .pdf file is removed now and
-                ' the caller gets a path with nothing on it. A file of another extension stays, as the
-                ' caller gets that name with .pdf appended.
-                If File.Exists(filename) AndAlso StripButExtension(filename) = ".pdf" Then
-                    File.Delete(filename)
-                End If
-            End Using
-            ' When StripButExtension does not give ".pdf", the extension is appended rather than
-            ' replaced.
-            If (StripButExtension(filename) <> ".pdf") Then
-                Return filename + Le(".pdf")
+        Dim filename As String
+        Using dialog As SaveFileDialog = New SaveFileDialog
+            If (String.IsNullOrWhiteSpace(title)) Then
+                dialog.Title = Lt("Save As..")
             Else
-                Return filename
+                dialog.Title = title
             End If
-        Catch ex As Exception
-            Throw
-        End Try
+            dialog.InitialDirectory = winreg.GetUserOutputPath()
+            dialog.FileName = defaultFName
+            dialog.Filter = Le("PDF File (*.pdf)|*.pdf")
+            dialog.OverwritePrompt = True
+            If DialogResult.Cancel = dialog.ShowDialog Then
+                Return String.Empty
+            End If
+
+            filename = dialog.FileName
+            If String.IsNullOrWhiteSpace(filename) Then
+                Return String.Empty
+            End If
+            ' The dialog has already confirmed overwriting, so an old .pdf file is removed now and
+            ' the caller gets a path with nothing on it. A file of another extension stays, as the
+            ' caller gets that name with .pdf appended.
+            If File.Exists(filename) AndAlso StripButExtension(filename) = ".pdf" Then
+                File.Delete(filename)
+            End If
+        End Using
+        ' When StripButExtension does not give ".pdf", the extension is appended rather than
+        ' replaced.
+        If (StripButExtension(filename) <> ".pdf") Then
+            Return filename + Le(".pdf")
+        Else
+            Return filename
+        End If
 
 
     End Function
