@@ -541,28 +541,22 @@ Partial Friend Class FormPackageLabels
     End Function
 
     Private Sub PickRenderLabel(ByRef obj As OBJPrinter, ByVal t As Double, ByVal l As Double)
-        Try
 
-            ' Both operands are always evaluated here.
-            If IsUSInternationalDomestic(FVS(dataRow, "STATE")) And _
-                mdo.DoInternationalCustoms Then
-                If obj.GetObjType = 3 Then
-                    RenderCustomsPackageLabelPIC(obj, t, l)
-                Else
-                    RenderCustomsPackageLabelPDF(obj, t, l)
-                End If
-
+        ' Both operands are always evaluated here.
+        If IsUSInternationalDomestic(FVS(dataRow, "STATE")) And _
+            mdo.DoInternationalCustoms Then
+            If obj.GetObjType = 3 Then
+                RenderCustomsPackageLabelPIC(obj, t, l)
             Else
-                RenderPackageLabel(obj, t, l)
+                RenderCustomsPackageLabelPDF(obj, t, l)
             End If
 
-            Exit Sub
+        Else
+            RenderPackageLabel(obj, t, l)
+        End If
 
-        Catch ex As Exception
-            ' Any rendering exception is passed on to the caller, so it can tell that this label
-            ' did not render.
-            Throw
-        End Try
+        Exit Sub
+
     End Sub
 
 
