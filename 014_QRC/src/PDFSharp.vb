@@ -545,9 +545,10 @@ Public Class PDFSharp
     ''' </summary>
     Private Sub PrintScaledRotatedText(ByRef text As String, ByRef rotation As Double, ByRef anchor As AnchorPoint, ByRef internalFont As XFont)
         Using G As XGraphics = XGraphics.FromPdfPage(currentPage)
-            Dim Template As New XForm(pdfDoc, G.MeasureString(text, internalFont).Width, G.MeasureString(text, internalFont).Height)
+            Dim textSize As XSize = G.MeasureString(text, internalFont)
+            Dim Template As New XForm(pdfDoc, textSize.Width, textSize.Height)
             Using TG As XGraphics = XGraphics.FromForm(Template)
-                TG.DrawString(text, internalFont, DefaultBrush, New XRect(0, 0, G.MeasureString(text, internalFont).Width, G.MeasureString(text, internalFont).Height), AnchorToFormat(anchor))
+                TG.DrawString(text, internalFont, DefaultBrush, New XRect(0, 0, textSize.Width, textSize.Height), AnchorToFormat(anchor))
             End Using
             ' The angle is negated here, while DrawTransformedImage passes its angle unchanged, so
             ' the same value turns text and images in opposite senses.
