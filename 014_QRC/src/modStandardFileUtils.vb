@@ -36,13 +36,9 @@ Module modStandardFileUtils
 
     Public Sub CopyTextFileNoBOM(ByVal originalFilename As String, ByVal newFilename As String, ByVal overwrite As Boolean)
         Dim bytes As Byte() = New Byte(999) {}
-        Try
-            If File.Exists(newFilename) AndAlso overwrite Then
-                File.Delete(newFilename)
-            End If
-        Catch e As System.IO.IOException
-            Throw
-        End Try
+        If File.Exists(newFilename) AndAlso overwrite Then
+            File.Delete(newFilename)
+        End If
         Using fs As New FileStream(originalFilename, FileMode.Open, FileAccess.Read, FileShare.None)
             Using fsDest As New FileStream(newFilename, If(overwrite, FileMode.Create, FileMode.CreateNew), FileAccess.ReadWrite, FileShare.None)
 
