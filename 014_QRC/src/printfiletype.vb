@@ -109,13 +109,10 @@ Public Class PrintFileType
         LoadPrinter = pr
     End Function
     Private Function LoadPaperBin() As Integer
-        Dim pr As PrinterSettings
+        Dim pr As New PrinterSettings
         'if printername specified, load specified printername, else use default
         If _printerName <> "" Then
-            pr = New PrinterSettings
             pr.PrinterName = _printerName
-        Else
-            pr = New PrinterSettings
         End If
         Dim i As Integer
         For i = 0 To pr.PaperSources.Count - 1
