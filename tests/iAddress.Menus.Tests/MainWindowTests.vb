@@ -98,8 +98,8 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ''' <summary>Help > Email support, filled in and sent; gives what the server received.</summary>
-    Private Function SendSupportMail() As String
+    <Fact>
+    Public Sub HelpEmailSupportSendsTheMessageAndTheSettingsToTheServer()
         Dim sent As Boolean = False
         Script = Function(f)
                      Dim support = TryCast(f, FormEmailSupport2)
@@ -112,24 +112,15 @@ Public Class MainWindowTests
                      Return True
                  End Function
         Click(GetFormMainMenu().mnuEmailSupport)
-        Return received.Single(Function(r) r.StartsWith("/SASWL/EmailSupport?"))
-    End Function
 
-    <Fact>
-    Public Sub HelpEmailSupportSendsTheMessageAndTheSettingsToTheServer()
         ' The message in the form's fields and in the zip's email.txt, with the settings database.
-        Dim mail As String = SendSupportMail()
+        Dim mail As String = received.Single(Function(r) r.StartsWith("/SASWL/EmailSupport?"))
         Assert.Contains("The labels print twice.", mail)
         Assert.Contains("email.txt", mail)
         Assert.Contains(Path.GetFileName(GetSettingsFile()), mail)
         Assert.Empty(Messages)
-    End Sub
-
-    <Fact>
-    Public Sub HelpEmailSupportUploadsEveryPartWithItsHeaders()
         ' Between the multipart body's boundary lines, each part opens with its own headers: no
         ' empty part, no boundary read as a header of the file part.
-        Dim mail As String = SendSupportMail()
         Dim boundary As String = mail.Split({Environment.NewLine}, StringSplitOptions.None).First(Function(l) l.StartsWith("--"))
         Dim parts As String() = mail.Split({boundary}, StringSplitOptions.None)
         Assert.True(parts.Length > 2)
