@@ -91,10 +91,12 @@ Public Class MenuTests
             Next
         End Using
         ' The mapping screen: the character set "DOS" chosen (its sample grid read again), then OK.
+        ' Only once the screen has loaded (its template list filled): the subscription checks of its
+        ' Load let the timer in, and Load ends by choosing "Windows".
         Dim preview As String = Nothing
         Script = Function(f)
                      Dim mapping = TryCast(f, FormSelectAddress2)
-                     If mapping Is Nothing OrElse Not mapping.Enabled OrElse preview IsNot Nothing Then Return False
+                     If mapping Is Nothing OrElse Not mapping.Enabled OrElse mapping.cmbTemplates.Items.Count = 0 OrElse preview IsNot Nothing Then Return False
                      mapping.optDos.Checked = True
                      preview = String.Join("|", mapping.dgvFields.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value))
                      mapping.optCA.Checked = True
