@@ -227,10 +227,7 @@ Public Class Envset
                 ocmd.CommandText = "CREATE TABLE Version (Version number)"
                 ocmd.ExecuteNonQuery()
             End If
-            ocmd.CommandText = "UPDATE Version SET Version=@Version"
-            ocmd.Parameters.AddWithValue("@Version", ver)
-            If ocmd.ExecuteNonQuery() = 0 Then
-                ocmd.Parameters.Clear()
+            If db.Execute("UPDATE Version SET Version=?", ver) = 0 Then
                 ' The version is concatenated as a number. Example: ver 36 gives VALUES (36).
                 ocmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
                 ocmd.ExecuteNonQuery()
