@@ -283,7 +283,6 @@ Friend Class FormUpperLower
             shortenAcronyms.Checked = .shortenAcronyms
             LengthenAcronyms.Checked = .lengthenAcronyms
             chkRemoveAccents.Checked = .removeAccents
-            spaceInPostalCode.Checked = .spacePostalCodes
 
             ' Saved entries are matched to list items by exact text, so a field missing from the
             ' rebuilt list is silently left unselected.
@@ -291,7 +290,7 @@ Friend Class FormUpperLower
                 For count As Integer = 0 To DBFields.Items.Count - 1
                     If DBFields.Items(count).ToString() = item Then
                         ' Each SetSelected raises SelectedIndexChanged. That handler re-checks
-                        ' spaceInPostalCode, so the saved value is restored again after the loop.
+                        ' spaceInPostalCode, so the saved value is restored after the loop.
                         DBFields.SetSelected(count, True)
                     End If
                 Next
