@@ -208,10 +208,7 @@ Public Class Envset
 
                 ' Updating the existing row in place keeps TemplateSyncDate once update 42 has
                 ' added that column; a row is inserted only when Version has none.
-                cmd.CommandText = "UPDATE Version SET Version=?"
-                cmd.Parameters.AddWithValue("@Version", ver)
-                If cmd.ExecuteNonQuery() = 0 Then
-                    cmd.Parameters.Clear()
+                If db.Execute("UPDATE Version SET Version=?", ver) = 0 Then
                     ' ver is an Int16, so the concatenation gives a plain integer literal such as
                     ' "VALUES (40)".
                     cmd.CommandText = "INSERT INTO Version (Version) VALUES (" & ver & ")"
