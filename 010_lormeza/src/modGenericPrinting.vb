@@ -208,17 +208,17 @@ Module modGenericPrinting
                             pbarLabel.Text = Lt("Printing Page:") + Space(2) + CStr(objPrint.GetCurrentPageNum) + Space(1) + Lt("of") + Space(1) + CStr(li.PrintEndPage)
                             pbarLabel.Invalidate()
                             pbarLabel.Update()
-                        End If
-                    End If
 
-                    'this puts the page number on each page after the first
-                    If li.PrintNumberPages = True AndAlso leftCol = 0 AndAlso topRow = 0 Then
-                        ' This runs once per page, right after a NewPage above, and writes on the
-                        ' new page.
-                        Dim lastFontSize As Short = objPrint.GetFontSize()
-                        objPrint.Setfont(String.Empty, 10, False, False)
-                        objPrint.PrintText(Lt("Page:") + Space(1) + CStr(objPrint.GetCurrentPageNum + (li.PrintStartPage - 1)), -1, -1)
-                        objPrint.Setfont(String.Empty, lastFontSize, False, False)
+                            'this puts the page number on each page after the first
+                            If li.PrintNumberPages = True Then
+                                ' This runs once per page, right after the NewPage, and writes on
+                                ' the new page.
+                                Dim lastFontSize As Short = objPrint.GetFontSize()
+                                objPrint.Setfont(String.Empty, 10, False, False)
+                                objPrint.PrintText(Lt("Page:") + Space(1) + CStr(objPrint.GetCurrentPageNum + (li.PrintStartPage - 1)), -1, -1)
+                                objPrint.Setfont(String.Empty, lastFontSize, False, False)
+                            End If
+                        End If
                     End If
                 Loop
 
