@@ -7,32 +7,21 @@ Public Class SortPartTests
         Return "<MAIN><DATABASE>" & db & "</DATABASE><TABLE>addlist</TABLE><JOBNAME>Spring</JOBNAME><TAXRATE>13</TAXRATE></MAIN>"
     End Function
 
-    ''' <summary>Runs the part on a new job database with the options made for it (makeOptions(db)), its page answered by SortPage; gives the result's lines.</summary>
-    Private Shared Function RunSortPart(makeOptions As Func(Of String, String)) As List(Of String)
+    <Fact>
+    Public Sub SortPartReturnsTheOptionsThatTheProgramRuns()
         JobFixture.PrepareSettings()
         Dim db As String = JobFixture.CreateJobDatabase(IO.Path.GetTempPath())
         Dim driver As New WizardDriver
         driver.OnForm("FormSortation2011", AddressOf SortPage.Answer)
         Dim result As String = Nothing
-        driver.Run(Sub() result = New jobWiz.member().ExecutePart(3, 0, makeOptions(db)), 60)
-        Return result.Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim).ToList
-    End Function
+        ' A comment in the options, beside the values, is passed over and the values after it still load.
+        driver.Run(Sub() result = New jobWiz.member().ExecutePart(3, 0, Options(db).Replace("<JOBNAME>", "<!-- saved job --><JOBNAME>")), 60)
 
-    <Fact>
-    Public Sub SortPartReturnsTheOptionsThatTheProgramRuns()
-        Dim lines As List(Of String) = RunSortPart(AddressOf Options)
+        Dim lines As List(Of String) = result.Split({vbCrLf, vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim).ToList
         For Each expected As String In {"SORT=Y", "MAIL_TYPE=PERSONALIZED_SPECIAL_HANDLING", "CONTAINER_TYPE=LETTERFLATAINER", "MONOPAL_TYPE=Pallet",
                                         "MAIL_SIZE=STANDARD", "TAX_RATE=13", "CA_CLIENT_INFORMATION=Spring", "OFFICE_OF_DEPOSIT=OTTAWA ON"}
             Assert.Contains(expected, lines)
         Next
-    End Sub
-
-    ''' <summary>A comment in the options, beside the values, is passed over and the values after it still load.</summary>
-    <Fact>
-    Public Sub OptionsWithACommentStillRunThePart()
-        Dim lines As List(Of String) = RunSortPart(Function(db) Options(db).Replace("<JOBNAME>", "<!-- saved job --><JOBNAME>"))
-        Assert.Contains("CA_CLIENT_INFORMATION=Spring", lines)
-        Assert.Contains("TAX_RATE=13", lines)
     End Sub
 
     ''' <summary>
