@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Text
 
-' modCACorrection, second piece: the Canadian correction of a job's addresses through the CA engine
+' modCACorrection: the Canadian correction of a job's addresses through the CA engine
 ' (CAPcad, the CanPocadCLI engine) -- the batch (DoPOCADCorrectionBatch), the automation's cluster
 ' call, the Validation menu (CorrectionValidationCommon), the re-correction after edits (Recorrect),
 ' one address (CorrectOneAddress), the dupe check's pre-correction (PCADCorrectDBForDupe) and the

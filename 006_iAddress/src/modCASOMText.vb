@@ -6,10 +6,10 @@ Imports System.IO
 Imports System.Text
 
 ' The Canadian sort's text reports and costs that the files call and no file of the first commit
-' holds under those names. The statement of mailing as text is modCASort.5's (private, uncalled)
+' holds under those names. The statement of mailing as text is modCASort.SummaryStatementText's (private, uncalled)
 ' DoCASummaryStatementText, reached here as GetCASummaryStatementText, with its total cost as
 ' GetCASortTotalCost; GetApproxNDGCost prices the same pieces as Publications Mail DFP, as
-' GetPhantomPrice prices DFP. The delivery office volume summary (FormVolumeSummary2, modCASort.4's
+' GetPhantomPrice prices DFP. The delivery office volume summary (FormVolumeSummary2, modCASort.ServiceEntriesAndVolumeReport's
 ' print, text and PDF saves) is read from the sorted job's BUNDLE table (CaSort.vb).
 Partial Module modCASort
 

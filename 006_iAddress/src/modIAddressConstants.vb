@@ -7,13 +7,13 @@ Public Module modIAddressConstants
 #Region "Job file (work file) tables and versions"
     ''' <summary>The table that holds the job's records (the files also name it "addlist" directly).</summary>
     Public Const ADDLIST_TABLE As String = "addlist"
-    ''' <summary>The job file's version table; modProject.3 reads it as VERSION with the field workfile.</summary>
+    ''' <summary>The job file's version table; modProject.SaveJob reads it as VERSION with the field workfile.</summary>
     Public Const TABLE_NAME_VERSION As String = "VERSION"
     Public Const FLD_NAME_VERSION_VERSION As String = "VERSION"
     Public Const FLD_NAME_VERSION_WORKFILE As String = "WORKFILE"
     Public Const PJF64_EXTENSION As String = ".pjf64"
 
-    ''' <summary>Job file versions, upgraded one step at a time by modProject.6.</summary>
+    ''' <summary>Job file versions, upgraded one step at a time by modProject.JobFileVersions.</summary>
     Public Const INVALID_VERSION As Short = -1
     Public Const VERSION_0 As Short = 0
     Public Const VERSION_1 As Short = 1
@@ -65,7 +65,7 @@ Public Module modIAddressConstants
         MonoTray = 3004
     End Enum
 
-    ''' <summary>Where the OEL stars go (CASortOptions.OELStarsPosition, checked as a contiguous range by modConfigFile.5).</summary>
+    ''' <summary>Where the OEL stars go (CASortOptions.OELStarsPosition, checked as a contiguous range by ModConfigFile.ValidateJobSortCA).</summary>
     Public Enum OELStars As Short
         first = 4001
         last = 4002
@@ -172,8 +172,8 @@ Public Module modIAddressConstants
 
 #Region "Automation steps of the older address-process list"
     ''' <summary>
-    ''' The step names of the default order that modAutomate.2 queues when a job's ProcessOrder is
-    ''' empty, numbered as the AutomateSettings.PROCESS_ steps that the runner (modAutomate.3) acts on:
+    ''' The step names of the default order that modAutomate.RunAutomation queues when a job's ProcessOrder is
+    ''' empty, numbered as the AutomateSettings.PROCESS_ steps that the runner (modAutomate.RunAutomationCA) acts on:
     ''' the order without the legacy filter's extra entry is the runner's order.
     ''' </summary>
     Public Enum AddressProcess As Short
@@ -200,7 +200,7 @@ Public Module modIAddressConstants
 #End Region
 
 #Region "Other names of the US mail class codes"
-    ''' <summary>The mail class codes as USSortVerify.8 and USPaveVerifyDT name them; each name carries its number (ParcelPost: 108, Parcel Select, which replaced it).</summary>
+    ''' <summary>The mail class codes as USSortVerify.ProperTrayLevel and USPaveVerifyDT name them; each name carries its number (ParcelPost: 108, Parcel Select, which replaced it).</summary>
     Public Enum MailClass As Short
         bound_printed_100 = 100
         Parcel_102 = 102
@@ -251,7 +251,7 @@ Public Module modIAddressConstants
     Public Const xlDown As Integer = -4121
 
     ''' <summary>
-    ''' The split state that modAutomate.3 resets to "open" before field formatting. No code puts a
+    ''' The split state that modAutomate.RunAutomationCA resets to "open" before field formatting. No code puts a
     ''' job in it (the job states are modSetProgramState's 1 to 4).
     ''' </summary>
     Public Const STATE_SPLIT As Short = 5

@@ -5,7 +5,7 @@ Option Compare Text
 Imports System.IO
 
 ' Names that the first commit's files call and that no file of it holds: the job backup helpers of
-' modProject.3 (GetProgramsPath, UTCTimeJobEnd, modCustom.CleanDirectory, C.NUMBER_OF_BACKUPS_KEPT,
+' modProject.SaveJob (GetProgramsPath, UTCTimeJobEnd, modCustom.CleanDirectory, C.NUMBER_OF_BACKUPS_KEPT,
 ' modStartUp.isRunningFromCdRom, DBOLE.CreateConnectionString), Trunc (FormNCOAaccount2), IsUnitType
 ' (modDupesThreaded), GetAccountInfo (modMain), CheckEUTOUS (FormCustomerAdd),
 ' CreateNCOASubscriptionFile (modStartUp, "ncoasub" switch), CreateIEnvelopeIEN (modIEnvelope),
@@ -18,7 +18,7 @@ Module modIAddressHelpers
 
     ''' <summary>
     ''' The program's own folder (the Path64 setting, repaired to the running folder by
-    ''' GetApplicationPath). modProject.3 keeps job backups under its "JOBS\Backups" folder.
+    ''' GetApplicationPath). modProject.SaveJob keeps job backups under its "JOBS\Backups" folder.
     ''' </summary>
     Public Function GetProgramsPath() As String
         Return GetApplicationPath().TrimEnd("\"c, "/"c)
@@ -154,7 +154,7 @@ Public Class CommonRecordExportClass
 End Class
 
 Partial Public Class Constants
-    ''' <summary>How many job backups modProject.3 keeps in JOBS\Backups.</summary>
+    ''' <summary>How many job backups modProject.SaveJob keeps in JOBS\Backups.</summary>
     Public Const NUMBER_OF_BACKUPS_KEPT As Integer = 10
 End Class
 

@@ -3,11 +3,11 @@ Option Compare Text
 Imports System.IO
 Imports System.Text
 
-' modNCOA, second piece: the Canadian move update's cancel, undo, the filling of the NCOAupdate
+' modNCOA: the Canadian move update's cancel, undo, the filling of the NCOAupdate
 ' table's ORIG/CORR columns (called by the US run too) and the export of the move results. No file
 ' of the first commit holds them; they follow their US siblings in modNCOAUS (RegularUSNcoaCancel,
 ' RestoreNCOAUS, CreateNCOAUStable) and their callers (FormNCOAview2, FormNCOAexport2,
-' modAutomate.3/.10).
+' modAutomate.RunAutomationCA, modAutomate.NcoaAndADM).
 Partial Module modNCOA
 
     ''' <summary>1 once a cancel of the Canadian move update was asked for.</summary>

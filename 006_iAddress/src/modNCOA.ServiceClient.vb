@@ -1,7 +1,7 @@
 Option Compare Text
 
-' modNCOA, third piece: the client of the Canadian move update (NCOA) service, called by the
-' automation's and the Move update menu's CA run (modAutomate.10: AutoSetupNcoaProcessing) and by
+' modNCOA: the client of the Canadian move update (NCOA) service, called by the
+' automation's and the Move update menu's CA run (modAutomate.NcoaAndADM: AutoSetupNcoaProcessing) and by
 ' WebClientArray.ProcessReturnNCOA for each reply page (UpdateNCOA). It follows the US client
 ' (modNCOAUS) where the Canadian code says nothing else.
 ' The service lives at SERVERURL(PROCESSNCOARECORDS) (modNCOAConstants):
