@@ -692,10 +692,10 @@ Module modGuessCodeDBTable
                 i = 1
             End If
 
-            Dim Jjj = 1
-            Do While Jjj < MaxT
+            Dim rowIndex = 1
+            Do While rowIndex < MaxT
                 For j = 0 To dataTable.Columns.Count - 1
-                    Dim cont = dataTable.Rows(Jjj)(j).ToString.ToUpper.Trim
+                    Dim cont = dataTable.Rows(rowIndex)(j).ToString.ToUpper.Trim
                     ' A bare "CA" never counts as a state hit here, even though IsStateDBT accepts
                     ' it; its column only becomes the fallback result.
                     If Not cont.Equals("CA") Then
@@ -711,7 +711,7 @@ Module modGuessCodeDBTable
                         t = j
                     End If
                 Next
-                Jjj = Jjj + i
+                rowIndex = rowIndex + i
             Loop
             Return t
 
