@@ -203,18 +203,18 @@ Module modDemographicData
     Private Function GetColourChoice() As Integer
         Dim colrs() As String = Split(COLORS, "|")
         Dim counter, elements As Short
-        Dim deemcolr As Boolean
+        Dim colorInUse As Boolean
 
         ' The palette is used only when it has exactly three entries. The first colour no category
         ' currently holds is returned, and black is the fallback.
         If colrs.Length - 1 = 2 Then
             For elements = 0 To colrs.Length - 1
-                deemcolr = False
+                colorInUse = False
                 For counter = 0 To categories.Length - 1
-                    If categories(counter).nodeColor = colrs(elements) Then deemcolr = True
+                    If categories(counter).nodeColor = colrs(elements) Then colorInUse = True
                 Next
 
-                If Not deemcolr Then Return GetAnyNumber(colrs(elements))
+                If Not colorInUse Then Return GetAnyNumber(colrs(elements))
             Next
         End If
 
