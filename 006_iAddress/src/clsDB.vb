@@ -14,9 +14,9 @@ Public Class CityAlternatesTable
     Private Sub loadTable(ByRef filename As String)
         Dim swatch = Stopwatch.StartNew()
         Dim tgz = New GZip
-        Dim mattText = tgz.ReadFileToString(filename, System.Text.Encoding.ASCII)
+        Dim maltText = tgz.ReadFileToString(filename, System.Text.Encoding.ASCII)
         ' The file is a flat run of NUL-separated fields, with six consecutive fields per record.
-        Dim aryVariations = mattText.Split(ControlChars.NullChar)
+        Dim aryVariations = maltText.Split(ControlChars.NullChar)
         dt = New DataTable("Malt")
         Dim alternateMunicipalityName = New DataColumn("AlternateMunicipalityName")
         alternateMunicipalityName.DataType = System.Type.GetType("System.String")
@@ -78,8 +78,8 @@ Public Class CityProvinceTable
     Private Sub loadTable(ByRef filename As String)
         Dim swatch = Stopwatch.StartNew()
         Dim tgz = New GZip
-        Dim mattText = tgz.ReadFileToString(filename, System.Text.Encoding.ASCII)
-        Dim aryVariations = mattText.Split(ControlChars.NullChar)
+        Dim maltText = tgz.ReadFileToString(filename, System.Text.Encoding.ASCII)
+        Dim aryVariations = maltText.Split(ControlChars.NullChar)
         dt = New DataTable("MuniProv")
         Dim municipalityName = New DataColumn("MunicipalityName")
         municipalityName.DataType = System.Type.GetType("System.String")
