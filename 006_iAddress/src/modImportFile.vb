@@ -1150,11 +1150,11 @@ jumpToSearchRenameMerge:
             ' The record count is re-read from the loaded table and replaces the source count.
             ImpFile.DbTemp = DBADO.OpenDatabase(DBnameTemp)
             CreateCurrentVersionTable()
-            Dim rzo As ADODB.Recordset = Nothing
-            rzo = ImpFile.DbTemp.OpenForwardOnly("SELECT count(*) FROM addlist")
-            ImpFile.recordcount = FVIADODB(rzo.Fields(0), 0)
-            rzo.Close()
-            rzo = Nothing
+            Dim countRs As ADODB.Recordset = Nothing
+            countRs = ImpFile.DbTemp.OpenForwardOnly("SELECT count(*) FROM addlist")
+            ImpFile.recordcount = FVIADODB(countRs.Fields(0), 0)
+            countRs.Close()
+            countRs = Nothing
             CP = "120"
             ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
 
