@@ -546,7 +546,7 @@ L2:
 
                 End If
 
-                Dim searchKee As Integer
+                Dim nextLorder As Integer
                 Dim TrayStr As String
                 ' The whole result is held in memory, and its column names and order define the
                 ' layout of CertExportTable.
@@ -575,9 +575,9 @@ L2:
                     Using cmd As New OleDb.OleDbCommand("SELECT min(ListOrder) as orderMin FROM addlist", db.connection)
                         Using rs As OleDb.OleDbDataReader = cmd.ExecuteReader
                             If rs.Read = True Then
-                                searchKee = FVI(rs, "orderMin")
+                                nextLorder = FVI(rs, "orderMin")
                             Else
-                                searchKee = 1
+                                nextLorder = 1
                             End If
                         End Using
 
@@ -673,8 +673,8 @@ L2:
                                                         ' so the counter advances exactly once per row. A
                                                         ' value over 7 digits makes the pad count negative,
                                                         ' and New String then throws.
-                                                        TrayStr = New String("0"c, 7 - Len(searchKee.ToString)) & searchKee.ToString
-                                                        searchKee = searchKee + 1
+                                                        TrayStr = New String("0"c, 7 - Len(nextLorder.ToString)) & nextLorder.ToString
+                                                        nextLorder = nextLorder + 1
                                                         newRow(c) = TrayStr
                                                     Case UCase("TRAY_NUM")
                                                         TrayStr = FVS(curRow, c)
@@ -714,11 +714,11 @@ L2:
                                     ' ListOrder, the first flush can come before 1000 rows. After
                                     ' an Update the sent rows are accepted, so they are not
                                     ' inserted again.
-                                    If searchKee Mod 1000 = 0 Then
+                                    If nextLorder Mod 1000 = 0 Then
                                         objDA.UpdateCommand = objCB.GetUpdateCommand
                                         objDA.Update(objData)
                                     End If
-                                    MovePBar((searchKee / dt.Rows.Count) * 100)
+                                    MovePBar((nextLorder / dt.Rows.Count) * 100)
                                 Next
                                 ' Sends the rows added since the last flush.
                                 objDA.UpdateCommand = objCB.GetUpdateCommand
@@ -759,8 +759,8 @@ L2:
                                     Next
                                     ' The counter continues from the sorted rows, which keeps
                                     ' Lorder unique against the index.
-                                    TrayStr = New String("0"c, 7 - Len(searchKee.ToString)) & searchKee.ToString
-                                    searchKee = searchKee + 1
+                                    TrayStr = New String("0"c, 7 - Len(nextLorder.ToString)) & nextLorder.ToString
+                                    nextLorder = nextLorder + 1
                                     newRow("lorder") = TrayStr
                                     ' Unsorted rows get the same "XX" split used for null
                                     ' indicators in the report.
