@@ -178,9 +178,9 @@ Public Class WebClientEx
                 ' value. "a=b=c" gives name a and value "b=c".
                 If mdata = "" Then Continue For
                 If InStr(mdata, "=", CompareMethod.Text) = 0 Then mdata &= "="
-                Dim pamameter As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
+                Dim paramName As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
                 Dim paramvalue As String = Mid(mdata, InStr(mdata, "=", CompareMethod.Text) + 1)
-                paramDataCollection.Add(pamameter, URLDecode(paramvalue))
+                paramDataCollection.Add(paramName, URLDecode(paramvalue))
             Next
 
             Dim responseBytes As Byte()
@@ -247,9 +247,9 @@ Public Class WebClientEx
 
         Dim spldata() As String = params.Split("&"c)
         For Each mdata As String In spldata
-            Dim pamameter As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
+            Dim paramName As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
             Dim paramvalue As String = Mid(mdata, InStr(mdata, "=", CompareMethod.Text) + 1)
-            paramDataCollection.Add(pamameter, URLDecode(paramvalue))
+            paramDataCollection.Add(paramName, URLDecode(paramvalue))
         Next
 
         Me._URL = url
@@ -480,7 +480,7 @@ Public Class WebClientEx
                 System.Net.ServicePointManager.SecurityProtocol = security
             End If
             Dim auth As String = headers("Authorization")
-            Dim realnme As String = IO.Path.GetFileName(fieldValues("filename"))
+            Dim bareFileName As String = IO.Path.GetFileName(fieldValues("filename"))
             Dim env As String = fieldValues("environment")
             Dim fullfilename As String = fieldValues("filename")
             Dim uploadUrl As String = C.PDX_URL & "manifests"
@@ -490,7 +490,7 @@ Public Class WebClientEx
                 client.DefaultRequestHeaders.Authorization = New System.Net.Http.Headers.AuthenticationHeaderValue("Basic", auth.Substring(6))
                 client.DefaultRequestHeaders.Accept.Add(New System.Net.Http.Headers.MediaTypeWithQualityHeaderValue(headers("Accept")))
                 Using content As MultipartFormDataContent = New MultipartFormDataContent()
-                    content.Add(New StringContent(realnme), "filename")
+                    content.Add(New StringContent(bareFileName), "filename")
                     content.Add(New StringContent(env), "environment")
                     ' Disposing content at End Using also disposes fileContent and, through it,
                     ' this stream.
@@ -694,10 +694,10 @@ Public Class WebClientEx
         'read the string one at a time.
         Dim spldata() As String = strData.Split("&"c)
         For Each mdata As String In spldata
-            Dim pamameter As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
+            Dim paramName As String = Mid(mdata, 1, InStr(mdata, "=", CompareMethod.Text) - 1)
             Dim paramvalue As String = Mid(mdata, InStr(mdata, "=", CompareMethod.Text) + 1)
             ' Values are URL-decoded, as in DownloadInfoCustomPbar, since UploadValues encodes them.
-            paramDataCollection.Add(pamameter, URLDecode(paramvalue))
+            paramDataCollection.Add(paramName, URLDecode(paramvalue))
         Next
 
         Dim responseBytes As Byte()
