@@ -46,22 +46,22 @@ Friend Class CAGeocode
             Return missingText + openText + Path + Le(Name)
         End If
 
-        Dim looupResult As String = CanPCAD.doExecute(XMlString("GEOCODEPCLOOKUP", Postal))
+        Dim lookupResult As String = CanPCAD.doExecute(XMlString("GEOCODEPCLOOKUP", Postal))
 
         ' The checks run in this order: an empty reply, then a reply starting with "F", then a
         ' reply with no "|", which is returned as the message itself.
-        If looupResult.Length = 0 Then
+        If lookupResult.Length = 0 Then
             Name = "An unexpected error has occurred."
             Return Lt(Name)
-        ElseIf (Mid(looupResult, 1, 1) = "F") Then
+        ElseIf (Mid(lookupResult, 1, 1) = "F") Then
             Name = "The Geocoding data has not been initialized."
             Return Lt(Name)
-        ElseIf (InStr(1, looupResult, "|") <= 0) Then
-            Return Lt(looupResult)
+        ElseIf (InStr(1, lookupResult, "|") <= 0) Then
+            Return Lt(lookupResult)
         End If
 
         'each field is separated by "|"
-        Dim addresses As String() = Split(looupResult, "|")
+        Dim addresses As String() = Split(lookupResult, "|")
 
         ' Field 0 is the status. On "V", fields 1, 2 and 4 hold latitude, longitude and time zone,
         ' so at least five fields are required. Field 3 is not read.
