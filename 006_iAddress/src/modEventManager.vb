@@ -113,7 +113,7 @@ Module modEventManager
             ' non-empty return means failure.
             Dim containerTypeAlpha As String = GetXMLContainerTypeAlpha(sTmp)
             If containerTypeAlpha = "" Then
-                IAddressMessage(Nothing, 6, Lt("An Invalid Container type has been used."), "iAddress")
+                IAddressMessage(Nothing, MessageType.mtFatal, Lt("An Invalid Container type has been used."), "iAddress")
                 Return Lt("An Invalid Container type has been used.")
             End If
             ' Pallet type 3001 takes the direct-entry branch below. Every other type writes
