@@ -2535,7 +2535,7 @@ ErrHere:
         ' The up-test reply is also the token that every later request encrypts into
         ' securityToken; an empty reply means the server is down.
         If String.IsNullOrEmpty(customerPasswordGuid) Then
-            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         End If
 
@@ -2546,12 +2546,12 @@ ErrHere:
 
         ' if the user does not seem to exist on the remote system then show the result and see what happens...
         If String.IsNullOrEmpty(customerID) Then
-            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         ElseIf LE("User not found") <> customerID Then
             If True <> customerID.Contains("tempLogin.xhtml") Then
                 ' if the return text does not contain tempLogin.xhtml then this is an error.
-                MsgBox(customerID, 48, LE("iAddress"))
+                MsgBox(customerID, MsgBoxStyle.Exclamation, LE("iAddress"))
                 Return
             End If
             isUserFound = True
@@ -2568,7 +2568,7 @@ ErrHere:
 
         ' Confirm that we got a result and if not warn the user, the software must flow.
         If String.IsNullOrEmpty(results) Then
-            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         End If
 
@@ -2586,20 +2586,20 @@ ErrHere:
                     End Using
 
                     If String.IsNullOrEmpty(customerID) Then
-                        MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+                        MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
                         Return
                     ElseIf LE("User not found") = customerID Then
                         Using parentWizard As FormPAFAlert = New FormPAFAlert()
                             customerID = parentWizard.NewPAFBroker(parent, blankCustomer, False, isTestMode)
                         End Using
                     ElseIf Not customerID.Contains("tempLogin.xhtml") Then
-                        MsgBox(customerID, 48, LE("iAddress"))
+                        MsgBox(customerID, MsgBoxStyle.Exclamation, LE("iAddress"))
                         Return
                     End If
 
                     If (Not String.IsNullOrWhiteSpace(customerID)) Then
                         If Not customerID.Contains("tempLogin.xhtml") Then
-                            MsgBox(LT("Invalid return from server:") & Space(1) & customerID, 48, LE("iAddress"))
+                            MsgBox(LT("Invalid return from server:") & Space(1) & customerID, MsgBoxStyle.Exclamation, LE("iAddress"))
                             Return
                         End If
                     Else
@@ -2621,13 +2621,13 @@ ErrHere:
 
         ' A "cancel" result ends quietly; only a reply with a login link opens the browser.
         If String.IsNullOrWhiteSpace(results) Then
-            MsgBox(LT("Invalid return from server"), 48, LT("iAddress"))
+            MsgBox(LT("Invalid return from server"), MsgBoxStyle.Exclamation, LT("iAddress"))
             Return
         ElseIf results = "cancel" Then
             ' do nothing, just exit
         ElseIf True <> results.Contains("tempLogin.xhtml") Then
             ' if the return text does not contain tempLogin.xhtml then this is an error.
-            MsgBox(results, 48, LE("iAddress"))
+            MsgBox(results, MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         Else
             LaunchBrowser(results)
@@ -2651,7 +2651,7 @@ ErrHere:
         ' if the server is down then we cannot proceed;
         ' so a false value here stops the flow.
         If String.IsNullOrEmpty(customerPasswordGuid) Then
-            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         End If
 
@@ -2662,7 +2662,7 @@ ErrHere:
 
         ' if the user does not seem to exist on the remote system then show the result and see what happens...
         If String.IsNullOrEmpty(customerID) Then
-            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), 48, LE("iAddress"))
+            MsgBox(LT("Failed to connect to the server:") & Space(1) & C.SERVER_PAF_URL(), MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         ElseIf LE("User not found") = customerID Then
             Using parentWizard As FormPAFAlert = New FormPAFAlert()
@@ -2670,14 +2670,14 @@ ErrHere:
             End Using
         ElseIf True <> customerID.Contains("tempLogin.xhtml") Then
             ' if the return text does not contain tempLogin.xhtml then this is an error.
-            MsgBox(customerID, 48, LE("iAddress"))
+            MsgBox(customerID, MsgBoxStyle.Exclamation, LE("iAddress"))
             Return
         End If
 
         ' if it does contain the login link then we access that login page
         If (Not String.IsNullOrWhiteSpace(customerID)) Then
             If Not customerID.Contains("tempLogin.xhtml") Then
-                MsgBox(LT("Invalid return from server:") & Space(1) & customerID, 48, LE("iAddress"))
+                MsgBox(LT("Invalid return from server:") & Space(1) & customerID, MsgBoxStyle.Exclamation, LE("iAddress"))
                 Return
             End If
             LaunchBrowser(customerID)
