@@ -42,7 +42,7 @@ Module modAcrobatStuff
         ' message.
         If filename <> "" Then
             If IO.File.Exists(filename) = False Then
-                MsgBox(Lt("Failed to display pdf.  File does not exist"), 0, Lt("File Not Found"))
+                MsgBox(Lt("Failed to display pdf.  File does not exist"), MsgBoxStyle.OkOnly, Lt("File Not Found"))
                 Exit Sub
             End If
             ' A background thread cannot keep the application running after the forms close.
