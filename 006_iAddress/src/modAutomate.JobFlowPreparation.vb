@@ -43,10 +43,10 @@ Partial Module modAutomate
             Dim unzipDir = New DirectoryInfo(unzipPath)
             Dim cfgFiles = unzipDir.GetFiles("*.cfg").OrderByDescending(Function(x) x.CreationTime).Select(Function(x) x.FullName).ToArray
             If cfgFiles.Length = 0 Then
-                MsgBox(Lt("Invalid zip file, contains no cfg file."), 48, Lt("IAddress Command Line Help"))
+                MsgBox(Lt("Invalid zip file, contains no cfg file."), MsgBoxStyle.Exclamation, Lt("IAddress Command Line Help"))
                 Return "-1"
             ElseIf cfgFiles.Length > 1 Then
-                MsgBox(Lt("Invalid zip file, contains multiple cfg files."), 48, Lt("IAddress Command Line Help"))
+                MsgBox(Lt("Invalid zip file, contains multiple cfg files."), MsgBoxStyle.Exclamation, Lt("IAddress Command Line Help"))
                 Return "-1"
             End If
             i = InStr(UCase(myfile), ".ZIP", CompareMethod.Text)
@@ -101,7 +101,7 @@ Partial Module modAutomate
         normalExport = 1 'default value
 
         If String.IsNullOrWhiteSpace(cfgFile) AndAlso Not KeepIAddressOpen Then
-            MsgBox(Lt("Command line input incorrect.  To display help type ""iAddress -H""") & Environment.NewLine & Lt("Input: ") & myfile, 64, Lt("iAddress"))
+            MsgBox(Lt("Command line input incorrect.  To display help type ""iAddress -H""") & Environment.NewLine & Lt("Input: ") & myfile, MsgBoxStyle.Information, Lt("iAddress"))
             Return "-1"
         End If
         configText = My.Computer.FileSystem.ReadAllText(cfgFile)
@@ -119,7 +119,7 @@ Partial Module modAutomate
             Else
                 i = InStr(part, "=", CompareMethod.Text)
                 If i = 0 Then
-                    MsgBox(Lt("All field names must be followed by (=) and the data to be updated.") + Environment.NewLine + part + Environment.NewLine + Lt("Batch job halting."), 16, Lt("Input Error"))
+                    MsgBox(Lt("All field names must be followed by (=) and the data to be updated.") + Environment.NewLine + part + Environment.NewLine + Lt("Batch job halting."), MsgBoxStyle.Critical, Lt("Input Error"))
                     ' Input errors return an empty string, while the zip and help paths return
                     ' "-1".
                     Return ""
@@ -128,13 +128,13 @@ Partial Module modAutomate
                     fieldData = Trim(Mid(part, i + 1))
                     i = MakeChange(fieldName, fieldData, JobNumber, FileNumber, normalExport)
                     If i = -1 Then
-                        MsgBox(Lt("Invalid argument passed to iAddress.") + Environment.NewLine + fieldName + "=" + fieldData + Environment.NewLine + Lt("Batch job halting."), 16, Lt("Command Line Error"))
+                        MsgBox(Lt("Invalid argument passed to iAddress.") + Environment.NewLine + fieldName + "=" + fieldData + Environment.NewLine + Lt("Batch job halting."), MsgBoxStyle.Critical, Lt("Command Line Error"))
                         Return ""
                     ElseIf i = -2 Then
-                        MsgBox(Lt("All field names must be preceded by the job number and file number") + Environment.NewLine + Lt("with the exception of KEEP_IADDRESS_OPEN") + Environment.NewLine + fieldName + Environment.NewLine + Lt("Batch job halting."), 16, Lt("Input Error"))
+                        MsgBox(Lt("All field names must be preceded by the job number and file number") + Environment.NewLine + Lt("with the exception of KEEP_IADDRESS_OPEN") + Environment.NewLine + fieldName + Environment.NewLine + Lt("Batch job halting."), MsgBoxStyle.Critical, Lt("Input Error"))
                         Return ""
                     ElseIf i = -3 Then
-                        MsgBox(Lt("The file ") + cfgFile + Lt(" does not exist or is corrupt.") + Environment.NewLine + Lt("Batch job halting."), 16, Lt("File Access Error"))
+                        MsgBox(Lt("The file ") + cfgFile + Lt(" does not exist or is corrupt.") + Environment.NewLine + Lt("Batch job halting."), MsgBoxStyle.Critical, Lt("File Access Error"))
                         Return ""
                     End If
                 End If
