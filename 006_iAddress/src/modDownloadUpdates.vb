@@ -30,7 +30,7 @@ Module modDownloadUpdates
 
 	Function DoDownload(ByVal parameters As String) As Boolean
 		If CountRunningiAddressTask() > 1 Then
-			MsgBox(Lt("You have more than one copy of iAddress running. Please close the other copies of iAddress and then try updating again."), 64, Lt("Download Updates"))
+			MsgBox(Lt("You have more than one copy of iAddress running. Please close the other copies of iAddress and then try updating again."), MsgBoxStyle.Information, Lt("Download Updates"))
 			Return False
 		End If
 		Dim pathToViewer As String = AddDirSep(GetApplicationPath()) + C.DOWNLOAD_APP
@@ -54,7 +54,7 @@ Module modDownloadUpdates
                 Dim psi As New ProcessStartInfo(AddDirSep(GetApplicationPath()) + C.DOWNLOAD_APP_OLD) With {.Arguments = Global.iAddress.C.DOWNLOAD_PARAM & " " & parameters}
                 Process.Start(psi)
             Catch ex2 As Exception
-                MsgBox(Lt("Unable to locate") & " " & AddDirSep(GetApplicationPath()) + C.DOWNLOAD_APP & Lt(" or you do not have permission to access it."), 16, Lt("Download Updates"))
+                MsgBox(Lt("Unable to locate") & " " & AddDirSep(GetApplicationPath()) + C.DOWNLOAD_APP & Lt(" or you do not have permission to access it."), MsgBoxStyle.Critical, Lt("Download Updates"))
                 Return False
             End Try
 		End Try
