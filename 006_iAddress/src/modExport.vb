@@ -233,10 +233,10 @@ Module modExport
             ' 429 is the VB error for a COM object that cannot be created, which is treated as
             ' missing ACE drivers. MsgBox style 36 is Yes/No with a question icon, and 6 is Yes.
             If Err.Number = 429 Then
-                If MsgBox(Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), 36, Lt("Microsoft Office Drivers Missing")) = 6 Then
+                If MsgBox(Lt("iAddress couldn't find the Microsoft Office drivers. Would you like to run the installer?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Lt("Microsoft Office Drivers Missing")) = MsgBoxResult.Yes Then
                     ' Dir returns "" when the installer is not in the application folder.
                     If Dir(AddDirSep(GetIAddressPath()) & "AccessDatabaseEngine.exe", vbNormal) = "" Then
-                        If MsgBox(Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), 36, Lt("Unable to Find Microsoft Office Drivers Installer")) = 6 Then
+                        If MsgBox(Lt("Unable to find the Access Database Engine installer. Would you like to be directed to the installer?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Lt("Unable to Find Microsoft Office Drivers Installer")) = MsgBoxResult.Yes Then
                             Dim strUrl As String = "https://www.google.ca/search?q=access+database+engine&oq=access+database+engine&aqs=chrome.0.69i57j0l3j69i62l2.3923j0&sourceid=chrome&ie=UTF-8#bav=on.2,or.r_cp.r_qf.&fp=c79ffe694d8ab3c6&q=access+database+engine+site:microsoft.com"
                             LaunchBrowser(Le(strUrl))
                         End If
