@@ -485,8 +485,8 @@ Module modIMB
             Dim listquery = "SELECT iAddressID, ListOrder, PALLET, TRAY_NUM, BundleNum, RATE_CODE, USPS_IMB_SERIAL, ZIP, ZIP_4, DELIVERY_POINT, Barcode FROM addlist WHERE NOT listorder IS NULL ORDER BY listorder"
             If isEncoded Then
                 ' 36 is Yes/No buttons plus the question icon; 6 is the Yes result.
-                Dim yesResponse = MsgBox(Lt("The IMB is currently NOT encoded, encode all IMB's?"), 36, Lt("Encode IMB?"))
-                If yesResponse = 6 Then
+                Dim yesResponse = MsgBox(Lt("The IMB is currently NOT encoded, encode all IMB's?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Lt("Encode IMB?"))
+                If yesResponse = MsgBoxResult.Yes Then
                     If EncodeAllIMBs(parent, db, listquery) Then
                         MsgBox(Lt("Processing Complete"), MsgBoxStyle.OkOnly, Lt("IMB Encode"))
                     Else
@@ -494,8 +494,8 @@ Module modIMB
                     End If
                 End If
             Else
-                Dim yesResponse = MsgBox(Lt("The IMB is currently encoded, decode all IMB's?"), 36, Lt("Decode IMB?"))
-                If yesResponse = 6 Then
+                Dim yesResponse = MsgBox(Lt("The IMB is currently encoded, decode all IMB's?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Lt("Decode IMB?"))
+                If yesResponse = MsgBoxResult.Yes Then
                     DecodeAllIMBS(db, listquery, soptions, mdo, GenerateOELDictionary(db))
                     MsgBox(Lt("Processing Complete"), MsgBoxStyle.OkOnly, Lt("IMB Decode"))
                 End If
