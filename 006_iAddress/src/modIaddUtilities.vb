@@ -621,7 +621,7 @@ ErrHandler:
                 strWarningMsg(4) = Lt("Do you wish to modify the data in these fields to reflect what is being shown in excel?")
 
                 ' 36 is Yes/No buttons (4) plus the question icon (32).
-                If MsgBox(String.Concat(strWarningMsg), 36, Lt("Convert Special to Text")) = vbYes Then
+                If MsgBox(String.Concat(strWarningMsg), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, Lt("Convert Special to Text")) = vbYes Then
 
                     ' 11 selects the last used cell, so specrow is the last used row.
                     specrow = xlsheet.Cells.SpecialCells(11).row.ToString
