@@ -213,9 +213,7 @@ Class Preferences
     ''' </summary>
     Public Property StarsFirstUS As Short
         Get
-            Dim StarsFirstUSRet = mvarStarsFirstUS
-
-            Return StarsFirstUSRet
+            Return mvarStarsFirstUS
         End Get
         Set
             mvarStarsFirstUS = Value
@@ -223,9 +221,7 @@ Class Preferences
     End Property
     Public Property StarsLastUS As Short
         Get
-            Dim StarsLastUSRet = mvarStarsLastUS
-
-            Return StarsLastUSRet
+            Return mvarStarsLastUS
         End Get
         Set
             mvarStarsLastUS = Value
@@ -233,9 +229,7 @@ Class Preferences
     End Property
     Public Property OELStarsUS As String
         Get
-            Dim OELStarsUSRet = mvarOELStarsUS
-
-            Return OELStarsUSRet
+            Return mvarOELStarsUS
         End Get
         Set
             mvarOELStarsUS = Value
@@ -243,9 +237,7 @@ Class Preferences
     End Property
     Public Property BreakMarkBundle As String
         Get
-            Dim BreakMarkBundleRet = mvarBreakMarkBundle
-
-            Return BreakMarkBundleRet
+            Return mvarBreakMarkBundle
         End Get
         Set
             mvarBreakMarkBundle = Value
@@ -253,9 +245,7 @@ Class Preferences
     End Property
     Public Property BreakMarkContainer As String
         Get
-            Dim BreakMarkContainerRet = mvarBreakMarkContainer
-
-            Return BreakMarkContainerRet
+            Return mvarBreakMarkContainer
         End Get
         Set
             mvarBreakMarkContainer = Value
@@ -263,9 +253,7 @@ Class Preferences
     End Property
     Public Property BreakMarkPallet As String
         Get
-            Dim BreakMarkPalletRet = mvarBreakMarkPallet
-
-            Return BreakMarkPalletRet
+            Return mvarBreakMarkPallet
         End Get
         Set
             mvarBreakMarkPallet = Value
@@ -273,9 +261,7 @@ Class Preferences
     End Property
     Public Property IMBEncode As String
         Get
-            Dim IMBEncodeRet = mvarIMBEncode
-
-            Return IMBEncodeRet
+            Return mvarIMBEncode
         End Get
         Set
             mvarIMBEncode = Value
@@ -283,9 +269,7 @@ Class Preferences
     End Property
     Public Property NCOAServer As String
         Get
-            Dim NCOAServerRet = mvarNCOAServer
-
-            Return NCOAServerRet
+            Return mvarNCOAServer
         End Get
         Set
             mvarNCOAServer = Value
@@ -293,9 +277,7 @@ Class Preferences
     End Property
     Public Property SecureTransfer As String
         Get
-            Dim SecureTransferRet = mvarSecureTransfer
-
-            Return SecureTransferRet
+            Return mvarSecureTransfer
         End Get
         Set
             mvarSecureTransfer = Value
@@ -303,9 +285,7 @@ Class Preferences
     End Property
     Public Property UserInputPath As String
         Get
-            Dim UserInputPathRet = mvarUserInputPath
-
-            Return UserInputPathRet
+            Return mvarUserInputPath
         End Get
         Set
             mvarUserInputPath = Value
@@ -313,9 +293,7 @@ Class Preferences
     End Property
     Public Property UserOutputPath As String
         Get
-            Dim UserOutputPathRet = mvarUserOutputPath
-
-            Return UserOutputPathRet
+            Return mvarUserOutputPath
         End Get
         Set
             mvarUserOutputPath = Value
@@ -323,9 +301,7 @@ Class Preferences
     End Property
     Public Property UserExportPrintPath As String
         Get
-            Dim RetVal = mvarUserExportPrintPath
-
-            Return RetVal
+            Return mvarUserExportPrintPath
         End Get
         Set
             mvarUserExportPrintPath = Value
@@ -333,9 +309,7 @@ Class Preferences
     End Property
     Public Property UserDownloadPath As String
         Get
-            Dim RetVal = mvarUserDownloadPath
-
-            Return RetVal
+            Return mvarUserDownloadPath
         End Get
         Set
             mvarUserDownloadPath = Value
@@ -343,9 +317,7 @@ Class Preferences
     End Property
     Public Property OELAuto As String
         Get
-            Dim OELAutoRet = mvarOELAuto
-
-            Return OELAutoRet
+            Return mvarOELAuto
         End Get
         Set
             mvarOELAuto = Value
@@ -353,9 +325,7 @@ Class Preferences
     End Property
     Public Property USTrayLabels128 As String
         Get
-            Dim USTrayLabels128Ret = mvarUSTrayLabels128
-
-            Return USTrayLabels128Ret
+            Return mvarUSTrayLabels128
         End Get
         Set
             mvarUSTrayLabels128 = Value
@@ -363,9 +333,7 @@ Class Preferences
     End Property
     Public Property FastSort As Short
         Get
-            Dim FastSortRet = mvarFastSort
-
-            Return FastSortRet
+            Return mvarFastSort
         End Get
         Set
             mvarFastSort = Value
@@ -373,9 +341,7 @@ Class Preferences
     End Property
     Public Property StarsFirstCA As Short
         Get
-            Dim StarsFirstCARet = mvarStarsFirstCA
-
-            Return StarsFirstCARet
+            Return mvarStarsFirstCA
         End Get
         Set
             mvarStarsFirstCA = Value
@@ -383,9 +349,7 @@ Class Preferences
     End Property
     Public Property StarsLastCA As Short
         Get
-            Dim StarsLastCARet = mvarStarsLastCA
-
-            Return StarsLastCARet
+            Return mvarStarsLastCA
         End Get
         Set
             mvarStarsLastCA = Value
@@ -393,9 +357,7 @@ Class Preferences
     End Property
     Public Property AutoSave As Short
         Get
-            Dim AutoSaveRet = mvarAutoSave
-
-            Return AutoSaveRet
+            Return mvarAutoSave
         End Get
         Set
             mvarAutoSave = Value
@@ -403,9 +365,7 @@ Class Preferences
     End Property
     Public Property SaveToCloud As Short
         Get
-            Dim RetVal = mvarSaveToCloud
-
-            Return RetVal
+            Return mvarSaveToCloud
         End Get
         Set
             mvarSaveToCloud = Value
@@ -413,9 +373,7 @@ Class Preferences
     End Property
     Public Property AutoCheckUpdates As Short
         Get
-            Dim AutoCheckUpdatesRet = mvarAutoCheckUpdates
-
-            Return AutoCheckUpdatesRet
+            Return mvarAutoCheckUpdates
         End Get
         Set
             mvarAutoCheckUpdates = Value
@@ -423,9 +381,7 @@ Class Preferences
     End Property
     Public Property CABagbunAddBreak As CheckState
         Get
-            Dim RetVal = _CABagbunAddBreak
-
-            Return RetVal
+            Return _CABagbunAddBreak
         End Get
         Set
             _CABagbunAddBreak = Value
@@ -433,9 +389,7 @@ Class Preferences
     End Property
     Public Property CAOELFrontAndEnd As CheckState
         Get
-            Dim RetVal = _CAOELFrontAndEnd
-
-            Return RetVal
+            Return _CAOELFrontAndEnd
         End Get
         Set
             _CAOELFrontAndEnd = Value
@@ -443,9 +397,7 @@ Class Preferences
     End Property
     Public Property CABundleBreakString As String
         Get
-            Dim CABundleBreakStringRet = mvarCABundleBreakString
-
-            Return CABundleBreakStringRet
+            Return mvarCABundleBreakString
         End Get
         Set
             mvarCABundleBreakString = Value
@@ -453,9 +405,7 @@ Class Preferences
     End Property
     Public Property CAContainerBreakString As String
         Get
-            Dim CAContainerBreakStringRet = mvarCAContainerBreakString
-
-            Return CAContainerBreakStringRet
+            Return mvarCAContainerBreakString
         End Get
         Set
             mvarCAContainerBreakString = Value
@@ -463,9 +413,7 @@ Class Preferences
     End Property
     Public Property CAPalletBreakString As String
         Get
-            Dim CAPalletBreakStringRet = mvarCAPalletBreakString
-
-            Return CAPalletBreakStringRet
+            Return mvarCAPalletBreakString
         End Get
         Set
             mvarCAPalletBreakString = Value
@@ -473,9 +421,7 @@ Class Preferences
     End Property
     Public Property CACityBreakString As String
         Get
-            Dim CACityBreakStringRet = mvarCACityBreakString
-
-            Return CACityBreakStringRet
+            Return mvarCACityBreakString
         End Get
         Set
             mvarCACityBreakString = Value
@@ -483,9 +429,7 @@ Class Preferences
     End Property
     Public Property CAOELNumberOfStars As String
         Get
-            Dim CAOELNumberOfStarsRet = mvarCAOELNumberOfStars
-
-            Return CAOELNumberOfStarsRet
+            Return mvarCAOELNumberOfStars
         End Get
         Set
             mvarCAOELNumberOfStars = Value
@@ -493,9 +437,7 @@ Class Preferences
     End Property
     Public Property CATextReportMargin As String
         Get
-            Dim CATextReportMarginRet = mvarCATextReportMargin
-
-            Return CATextReportMarginRet
+            Return mvarCATextReportMargin
         End Get
         Set
             mvarCATextReportMargin = Value
@@ -503,9 +445,7 @@ Class Preferences
     End Property
     Public Property ContainerLeftMarginOffset As String
         Get
-            Dim ContainerLeftMarginOffsetRet = mvarContainerLeftMarginOffset
-
-            Return ContainerLeftMarginOffsetRet
+            Return mvarContainerLeftMarginOffset
         End Get
         Set
             mvarContainerLeftMarginOffset = Value
@@ -513,9 +453,7 @@ Class Preferences
     End Property
     Public Property ContainerTopMarginOffset As String
         Get
-            Dim ContainerTopMarginOffsetRet = mvarContainerTopMarginOffset
-
-            Return ContainerTopMarginOffsetRet
+            Return mvarContainerTopMarginOffset
         End Get
         Set
             mvarContainerTopMarginOffset = Value
@@ -523,9 +461,7 @@ Class Preferences
     End Property
     Public Property DataPath As String
         Get
-            Dim DataPathRet = mvarDataPath
-
-            Return DataPathRet
+            Return mvarDataPath
         End Get
         Set
             mvarDataPath = Value
@@ -533,9 +469,7 @@ Class Preferences
     End Property
     Public Property DataCurrentPath As String
         Get
-            Dim DataCurrentPathRet = mvarDataCurrentPath
-
-            Return DataCurrentPathRet
+            Return mvarDataCurrentPath
         End Get
         Set
             mvarDataCurrentPath = Value
@@ -543,9 +477,7 @@ Class Preferences
     End Property
     Public Property DataFuturePath As String
         Get
-            Dim DataFuturePathRet = mvarDataFuturePath
-
-            Return DataFuturePathRet
+            Return mvarDataFuturePath
         End Get
         Set
             mvarDataFuturePath = Value
@@ -553,9 +485,7 @@ Class Preferences
     End Property
     Public Property DataCurrentPathUS As String
         Get
-            Dim DataCurrentPathUSRet = mvarDataCurrentPathUS
-
-            Return DataCurrentPathUSRet
+            Return mvarDataCurrentPathUS
         End Get
         Set
             mvarDataCurrentPathUS = Value
@@ -563,9 +493,7 @@ Class Preferences
     End Property
     Public Property XBaseCodePage As String
         Get
-            Dim XBaseCodePageRet = mvarXBaseCodePage
-
-            Return XBaseCodePageRet
+            Return mvarXBaseCodePage
         End Get
         Set
             mvarXBaseCodePage = Value
@@ -573,9 +501,7 @@ Class Preferences
     End Property
     Public Property PalletWeightKgMax As String
         Get
-            Dim PalletWeightKgMaxRet = mvarPalletWeightKgMax
-
-            Return PalletWeightKgMaxRet
+            Return mvarPalletWeightKgMax
         End Get
         Set
             mvarPalletWeightKgMax = Value
@@ -583,9 +509,7 @@ Class Preferences
     End Property
     Public Property PalletLetterFlatainerMinInProv As String
         Get
-            Dim PalletLetterFlatainerMinInProvRet = mvarPalletLetterFlatainerMinInProv
-
-            Return PalletLetterFlatainerMinInProvRet
+            Return mvarPalletLetterFlatainerMinInProv
         End Get
         Set
             mvarPalletLetterFlatainerMinInProv = Value
@@ -593,9 +517,7 @@ Class Preferences
     End Property
     Public Property PalletLetterFlatainerMinOutProv As String
         Get
-            Dim PalletLetterFlatainerMinOutProvRet = mvarPalletLetterFlatainerMinOutProv
-
-            Return PalletLetterFlatainerMinOutProvRet
+            Return mvarPalletLetterFlatainerMinOutProv
         End Get
         Set
             mvarPalletLetterFlatainerMinOutProv = Value
@@ -603,9 +525,7 @@ Class Preferences
     End Property
     Public Property PalletLetterFlatainerMax As String
         Get
-            Dim PalletLetterFlatainerMaxRet = mvarPalletLetterFlatainerMax
-
-            Return PalletLetterFlatainerMaxRet
+            Return mvarPalletLetterFlatainerMax
         End Get
         Set
             mvarPalletLetterFlatainerMax = Value
@@ -613,9 +533,7 @@ Class Preferences
     End Property
     Public Property PalletFlatTubMinInProv As String
         Get
-            Dim PalletFlatTubMinInProvRet = mvarPalletFlatTubMinInProv
-
-            Return PalletFlatTubMinInProvRet
+            Return mvarPalletFlatTubMinInProv
         End Get
         Set
             mvarPalletFlatTubMinInProv = Value
@@ -623,9 +541,7 @@ Class Preferences
     End Property
     Public Property PalletFlatTubMinOutProv As String
         Get
-            Dim PalletFlatTubMinOutProvRet = mvarPalletFlatTubMinOutProv
-
-            Return PalletFlatTubMinOutProvRet
+            Return mvarPalletFlatTubMinOutProv
         End Get
         Set
             mvarPalletFlatTubMinOutProv = Value
@@ -633,9 +549,7 @@ Class Preferences
     End Property
     Public Property PalletFlatTubMax As String
         Get
-            Dim PalletFlatTubMaxRet = mvarPalletFlatTubMax
-
-            Return PalletFlatTubMaxRet
+            Return mvarPalletFlatTubMax
         End Get
         Set
             mvarPalletFlatTubMax = Value
@@ -643,9 +557,7 @@ Class Preferences
     End Property
     Public Property PalletHeightMMMinInProv As String
         Get
-            Dim PalletHeightMMMinInProvRet = mvarPalletHeightMMMinInProv
-
-            Return PalletHeightMMMinInProvRet
+            Return mvarPalletHeightMMMinInProv
         End Get
         Set
             mvarPalletHeightMMMinInProv = Value
@@ -657,9 +569,7 @@ Class Preferences
     ''' </summary>
     Public Property PalletHeightMMMinoutProv As String
         Get
-            Dim PalletHeightMMMinoutProvRet = mvarPalletHeightMMMinOutProv
-
-            Return PalletHeightMMMinoutProvRet
+            Return mvarPalletHeightMMMinOutProv
         End Get
         Set
             mvarPalletHeightMMMinOutProv = Value
@@ -667,9 +577,7 @@ Class Preferences
     End Property
     Public Property PalletHeightMMMax As String
         Get
-            Dim PalletHeightMMMaxRet = mvarPalletHeightMMMax
-
-            Return PalletHeightMMMaxRet
+            Return mvarPalletHeightMMMax
         End Get
         Set
             mvarPalletHeightMMMax = Value
@@ -677,9 +585,7 @@ Class Preferences
     End Property
     Public Property MonotainerWeightKGMax As String
         Get
-            Dim MonotainerWeightKGMaxRet = mvarMonotainerWeightKGMax
-
-            Return MonotainerWeightKGMaxRet
+            Return mvarMonotainerWeightKGMax
         End Get
         Set
             mvarMonotainerWeightKGMax = Value
@@ -687,9 +593,7 @@ Class Preferences
     End Property
     Public Property MonotainerLetterflatainerMinInProv As String
         Get
-            Dim MonotainerLetterflatainerMinInProvRet = mvarMonotainerLetterflatainerMinInProv
-
-            Return MonotainerLetterflatainerMinInProvRet
+            Return mvarMonotainerLetterflatainerMinInProv
         End Get
         Set
             mvarMonotainerLetterflatainerMinInProv = Value
@@ -697,9 +601,7 @@ Class Preferences
     End Property
     Public Property MonotainerLetterflatainerMinOutProv As String
         Get
-            Dim MonotainerLetterflatainerMinOutProvRet = mvarMonotainerLetterflatainerMinOutProv
-
-            Return MonotainerLetterflatainerMinOutProvRet
+            Return mvarMonotainerLetterflatainerMinOutProv
         End Get
         Set
             mvarMonotainerLetterflatainerMinOutProv = Value
@@ -707,9 +609,7 @@ Class Preferences
     End Property
     Public Property MonotainerLetterflatainerMax As String
         Get
-            Dim MonotainerLetterflatainerMaxRet = mvarMonotainerLetterflatainerMax
-
-            Return MonotainerLetterflatainerMaxRet
+            Return mvarMonotainerLetterflatainerMax
         End Get
         Set
             mvarMonotainerLetterflatainerMax = Value
@@ -717,9 +617,7 @@ Class Preferences
     End Property
     Public Property MonotainerFlatTubMinInProv As String
         Get
-            Dim MonotainerFlatTubMinInProvRet = mvarMonotainerFlatTubMinInProv
-
-            Return MonotainerFlatTubMinInProvRet
+            Return mvarMonotainerFlatTubMinInProv
         End Get
         Set
             mvarMonotainerFlatTubMinInProv = Value
@@ -727,9 +625,7 @@ Class Preferences
     End Property
     Public Property MonotainerFlatTubMinOutProv As String
         Get
-            Dim MonotainerFlatTubMinOutProvRet = mvarMonotainerFlatTubMinOutProv
-
-            Return MonotainerFlatTubMinOutProvRet
+            Return mvarMonotainerFlatTubMinOutProv
         End Get
         Set
             mvarMonotainerFlatTubMinOutProv = Value
@@ -737,9 +633,7 @@ Class Preferences
     End Property
     Public Property MonotainerFlatTubMax As String
         Get
-            Dim MonotainerFlatTubMaxRet = mvarMonotainerFlatTubMax
-
-            Return MonotainerFlatTubMaxRet
+            Return mvarMonotainerFlatTubMax
         End Get
         Set
             mvarMonotainerFlatTubMax = Value
@@ -747,9 +641,7 @@ Class Preferences
     End Property
     Public Property MonotainerHeightMMMinInProv As String
         Get
-            Dim MonotainerHeightMMMinInProvRet = mvarMonotainerHeightMMMinInProv
-
-            Return MonotainerHeightMMMinInProvRet
+            Return mvarMonotainerHeightMMMinInProv
         End Get
         Set
             mvarMonotainerHeightMMMinInProv = Value
@@ -757,9 +649,7 @@ Class Preferences
     End Property
     Public Property MonotainerHeightMMMinOutProv As String
         Get
-            Dim MonotainerHeightMMMinOutProvRet = mvarMonotainerHeightMMMinOutProv
-
-            Return MonotainerHeightMMMinOutProvRet
+            Return mvarMonotainerHeightMMMinOutProv
         End Get
         Set
             mvarMonotainerHeightMMMinOutProv = Value
@@ -767,9 +657,7 @@ Class Preferences
     End Property
     Public Property MonotainerHeightMMMax As String
         Get
-            Dim MonotainerHeightMMMaxRet = mvarMonotainerHeightMMMax
-
-            Return MonotainerHeightMMMaxRet
+            Return mvarMonotainerHeightMMMax
         End Get
         Set
             mvarMonotainerHeightMMMax = Value
@@ -777,9 +665,7 @@ Class Preferences
     End Property
     Public Property DefaultUnits As String
         Get
-            Dim DefaultUnitsRet = mvarDefaultUnits
-
-            Return DefaultUnitsRet
+            Return mvarDefaultUnits
         End Get
         Set
             mvarDefaultUnits = Value
@@ -787,9 +673,7 @@ Class Preferences
     End Property
     Public Property CurrentLanguageIs As String
         Get
-            Dim CurrentLanguageIsRet = mvarCurrentLanguageIs
-
-            Return CurrentLanguageIsRet
+            Return mvarCurrentLanguageIs
         End Get
         Set
             mvarCurrentLanguageIs = Value
@@ -797,9 +681,7 @@ Class Preferences
     End Property
     Public Property OELTrayPosition As String
         Get
-            Dim OELTrayPositionRet = mvarOELTrayPosition
-
-            Return OELTrayPositionRet
+            Return mvarOELTrayPosition
         End Get
         Set
             mvarOELTrayPosition = Value
@@ -807,9 +689,7 @@ Class Preferences
     End Property
     Public Property OELBundlePosition As String
         Get
-            Dim OELBundlePositionRet = mvarOELBundlePosition
-
-            Return OELBundlePositionRet
+            Return mvarOELBundlePosition
         End Get
         Set
             mvarOELBundlePosition = Value
@@ -817,9 +697,7 @@ Class Preferences
     End Property
     Public Property DeleteAutoSave As Boolean
         Get
-            Dim DeleteAutoSaveRet = mvarDeleteAutoSave
-
-            Return DeleteAutoSaveRet
+            Return mvarDeleteAutoSave
         End Get
         Set
             mvarDeleteAutoSave = Value
@@ -831,9 +709,7 @@ Class Preferences
     ''' </summary>
     Public Property NumDaysAutoDelete As Short
         Get
-            Dim NumDaysAutoDeleteRet = mvarNumDaysAutoDelete
-
-            Return NumDaysAutoDeleteRet
+            Return mvarNumDaysAutoDelete
         End Get
         Set
             mvarNumDaysAutoDelete = Value
