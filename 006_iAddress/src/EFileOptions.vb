@@ -74,8 +74,7 @@ Public Class EFileOptions
         iFormatter.Serialize(iStream, Me)
         iStream.Seek(0, IO.SeekOrigin.Begin)
 
-        Dim objectCopy As Object = iFormatter.Deserialize(iStream)
-        Return objectCopy
+        Return iFormatter.Deserialize(iStream)
     End Function
     Public Function ToXml() As String
         Dim builder As String = "<MDO>" & System.Environment.NewLine
@@ -146,8 +145,7 @@ Public Class EFileOptions
         Return FixXml(builder)
     End Function
     Private Function FixXml(ByRef xml As String) As String
-        Dim builder As String = Replace(Replace(xml, "&", "&amp;"), Chr(34), "&quot;")
-        Return builder
+        Return Replace(Replace(xml, "&", "&amp;"), Chr(34), "&quot;")
     End Function
     Public Function FromXml(ByRef xml As String) As Boolean
         '//find all the package Content
