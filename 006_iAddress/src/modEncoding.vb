@@ -79,8 +79,7 @@ Module modEncoding
 		' Convert the new byte array into a char array and then into a string.
 		Dim ansiChars(ansiEncoding.GetCharCount(ansiBytes, 0, ansiBytes.Length) - 1) As Char
 		ansiEncoding.GetChars(ansiBytes, 0, ansiBytes.Length, ansiChars, 0)
-		Dim ansiString As String = New [String](ansiChars)
-		Return ansiString
+		Return New [String](ansiChars)
 
 	End Function
 
