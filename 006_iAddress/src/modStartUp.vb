@@ -698,8 +698,7 @@ errprHandler:
     End Sub
 
     Public Function GetAppPath() As String
-        Dim s As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress", "Path64", "", True)
-        Return s
+        Return gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress", "Path64", "", True)
     End Function
 
     Private Function MaskedCommandLine() As String
