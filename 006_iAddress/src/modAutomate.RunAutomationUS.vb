@@ -551,7 +551,7 @@ Partial Module modAutomate
 
             ImpFile.currentCountryMode = "US_DB"
             ImpFile.soptions = typeAutomate.JobFlow(index).USSortOptions
-            ImpFile.soptions.SetCubicType()     'fix 4806
+            ImpFile.soptions.SetCubicType()
             ImpFile.mdo = typeAutomate.JobFlow(index).mdo
             ' ImpFile.soptions and ImpFile.mdo are set from the job before SetUSSortOptions.
             ' WriteSaveTable then runs before the sort starts.
