@@ -4,7 +4,6 @@ Option Explicit On
 
 Partial Module modProject
 
-    ''116540 bug fix
     Public Sub SetRecordCountADO(ByVal quietMode As Boolean)
         ' Counts use -1 to mean "not taken". The labels and ImpFile.recordcount are only set from
         ' a count above -1, so a failed or skipped query leaves them as they were.
