@@ -1170,7 +1170,6 @@ Module modUSCorrection
         param = Replace(param, " N ", " NORTH ", 1, -1, CompareMethod.Text)
         param = Replace(param, " E ", " EAST ", 1, -1, CompareMethod.Text)
 
-        'IADD-462
         param = Replace(param, " CP ", " BP ", 1, -1, CompareMethod.Text)
         param = Replace(param, " HTS ", " HEIGHTS ", 1, -1, CompareMethod.Text)
         param = Replace(param, " AVE ", " AVENUE ", 1, -1, CompareMethod.Text)
