@@ -422,7 +422,7 @@ Module modUtility
     Public Function SearchStringProvSymbol(ByVal param As String) As String
         ' Padding with spaces lets a code at the very start or end of the text match as a whole
         ' word, so "OTTAWA ON" finds ON but "DONALD" does not.
-        param = " " & param.Trim.ToUpper & " " ' bug #6167
+        param = " " & param.Trim.ToUpper & " "
         ' Codes are tried in this order and the first found wins, so text holding both " ON " and
         ' " QC " returns "ON".
         If InStr(1, param, " ON ", CompareMethod.Text) > 0 Then
