@@ -15,18 +15,18 @@ Public Class CacheLabelList
 	Dim disposedValue As Boolean
 	Dim dbPave As DBOLE = Nothing
 
-	Dim _Cllmm As Dictionary(Of String, LabelList)
-	Private Property Cllmm As Dictionary(Of String, LabelList)
+	Dim _labelListMap As Dictionary(Of String, LabelList)
+	Private Property labelListMap As Dictionary(Of String, LabelList)
 		Get
-			Return _Cllmm
+			Return _labelListMap
 		End Get
 		Set(value As Dictionary(Of String, LabelList))
-			_Cllmm = value
+			_labelListMap = value
 		End Set
 	End Property
 
 	Public Sub New(pavePath As String)
-		Cllmm = New Dictionary(Of String, LabelList)
+		labelListMap = New Dictionary(Of String, LabelList)
 		ClearLabelListMap()
 		' The database is opened read-only. Construction fails with a DataException if any
 		' required table is missing or empty.
@@ -41,10 +41,10 @@ Public Class CacheLabelList
 	End Sub
 
 	Private Sub ClearLabelListMap()
-		For Each LB In Cllmm
+		For Each LB In labelListMap
 			LB.Value.Clear()
 		Next
-		Cllmm.Clear()
+		labelListMap.Clear()
 	End Sub
 
 	Private Function VerifyPaveTables() As String
@@ -144,7 +144,7 @@ Public Class CacheLabelList
 			' The list is cached only if its table exists. A missing table leaves no entry, so
 			' every later lookup tries to load it again. Add throws on a duplicate name, so
 			' callers must check the cache before loading.
-			Cllmm.Add(labelListName, LB)
+			labelListMap.Add(labelListName, LB)
 		End If
 	End Sub
 
@@ -184,10 +184,10 @@ Public Class CacheLabelList
 		Dim LB As LabelList
 		Dim zip5 As String
 		Try
-			LB = Cllmm(labelListName)
+			LB = labelListMap(labelListName)
 		Catch ex As Exception
 			LoadCacheLabelList(labelListName)
-			Try : LB = Cllmm(labelListName)
+			Try : LB = labelListMap(labelListName)
 			Catch ex2 As Exception : Return Nothing : End Try
 		End Try
 		If Nothing Is LB Then : Return Nothing : End If
@@ -203,9 +203,9 @@ Public Class CacheLabelList
 	Public Function FindAllCacheLabelListMappings(labelListName As String, pieceZip As String) As List(Of LabelList.ZipMapping)
 
 		If String.IsNullOrWhiteSpace(labelListName) OrElse "--" = labelListName Then : Return Nothing : End If
-		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
+		If Not labelListMap.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
-		Dim LB As LabelList = If(Cllmm.ContainsKey(labelListName), Cllmm.Item(labelListName), Nothing)
+		Dim LB As LabelList = If(labelListMap.ContainsKey(labelListName), labelListMap.Item(labelListName), Nothing)
 
 		If Nothing Is LB Then : Return Nothing : End If
 
@@ -233,7 +233,7 @@ Public Class CacheLabelList
 			Return pieceZip
 		End If
 
-		For Each entry In Cllmm(labelListName).ZipMap
+		For Each entry In labelListMap(labelListName).ZipMap
 			For Each zipMapping In entry.Value
 				If zipMapping.LabelZip = indexZip Then
 					' Returns the first matching key in dictionary order.
@@ -252,7 +252,7 @@ Public Class CacheLabelList
 			Return pieceZip
 		End If
 
-		For Each entry In Cllmm(labelListName).ZipMap
+		For Each entry In labelListMap(labelListName).ZipMap
 			For Each zipMapping In entry.Value
 				If zipMapping.LabelZip = indexZip Then
 					' Produces quoted, comma-separated keys, e.g. '12345','12346'. Every
@@ -272,7 +272,7 @@ Public Class CacheLabelList
 			Return New List(Of String) From {pieceZip}
 		End If
 
-		For Each entry In Cllmm(labelListName).ZipMap
+		For Each entry In labelListMap(labelListName).ZipMap
 			For Each zipMapping In entry.Value
 				If zipMapping.LabelZip = indexZip Then
 					result.Add(entry.Key)
@@ -283,11 +283,11 @@ Public Class CacheLabelList
 	End Function
 
 	Public Function FindAllLabelZipMappings(labelListName As String, destZip As String) As List(Of LabelList.ZipMapping)
-		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
+		If Not labelListMap.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
 		Dim zipMappingList As New List(Of LabelList.ZipMapping)
-		If Not Cllmm.ContainsKey(labelListName) Then : Return zipMappingList : End If
-		For Each entry In Cllmm.Item(labelListName).ZipMap
+		If Not labelListMap.ContainsKey(labelListName) Then : Return zipMappingList : End If
+		For Each entry In labelListMap.Item(labelListName).ZipMap
 			For Each zm In entry.Value
 				Dim fromZip = zm.LabelZip
 				' Matches on a prefix of the label ZIP, not of the source key.
@@ -303,11 +303,11 @@ Public Class CacheLabelList
 	End Function
 
 	Public Function FindAllOriginZipList(labelListName As String, destZip As String) As List(Of String)
-		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
+		If Not labelListMap.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
 		Dim zipMappingList As New List(Of String)
-		If Not Cllmm.ContainsKey(labelListName) Then : Return zipMappingList : End If
-		For Each entry In Cllmm.Item(labelListName).ZipMap
+		If Not labelListMap.ContainsKey(labelListName) Then : Return zipMappingList : End If
+		For Each entry In labelListMap.Item(labelListName).ZipMap
 			For Each zm In entry.Value
 				Dim fromZip = zm.LabelZip
 				If fromZip.Length > destZip.Length Then
@@ -324,12 +324,12 @@ Public Class CacheLabelList
 	End Function
 
 	Public Function FindAllLabelListMappings(labelListName As String) As Dictionary(Of String, List(Of LabelList.ZipMapping))
-		If Not Cllmm.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
+		If Not labelListMap.ContainsKey(labelListName) Then : LoadCacheLabelList(labelListName) : End If
 
 		Try
 			' Returns the cached dictionary itself, so changes made by the caller alter the
 			' cache.
-			Return Cllmm.Item(labelListName).ZipMap
+			Return labelListMap.Item(labelListName).ZipMap
 		Catch exKeyNotFoundException As KeyNotFoundException
 			Return New Dictionary(Of String, List(Of LabelList.ZipMapping))
 		End Try
