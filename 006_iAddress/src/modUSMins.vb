@@ -565,13 +565,13 @@ Module modUSMins
                 'E1 tray
                 piecesPerTrayMax = modStandardUtils.Floor(21.75 / pieceThickness)
                 piecesPerTrayMin = modStandardUtils.Ceiling(modStandardUtils.Floor(21.75 / pieceThickness) * 0.85)
-                Dim angelBack = modStandardUtils.CalculateAngleBack(4.625, pieceHeight)
-                If (-1 = angelBack) Then
+                Dim angleBack = modStandardUtils.CalculateAngleBack(4.625, pieceHeight)
+                If (-1 = angleBack) Then
                     piecesPerTraySmallerDirectionMax = 0
                     piecesPerTraySmallerDirectionMin = 0
                 Else
-                    piecesPerTraySmallerDirectionMax = modStandardUtils.Floor((10.25 - angelBack) / pieceThickness)
-                    piecesPerTraySmallerDirectionMin = modStandardUtils.Ceiling(modStandardUtils.Floor((10.25 - angelBack) / pieceThickness) * 0.85)
+                    piecesPerTraySmallerDirectionMax = modStandardUtils.Floor((10.25 - angleBack) / pieceThickness)
+                    piecesPerTraySmallerDirectionMin = modStandardUtils.Ceiling(modStandardUtils.Floor((10.25 - angleBack) / pieceThickness) * 0.85)
                 End If
             ElseIf containerTypeCode = "E" Then
 
@@ -642,13 +642,13 @@ Module modUSMins
                 'E1 tray
                 piecesPerTrayMax = modStandardUtils.Floor(21.75 / pieceThickness)
                 piecesPerTrayMin = modStandardUtils.Ceiling(modStandardUtils.Floor(21.75 / pieceThickness) * 0.85)
-                Dim angelBack = modStandardUtils.CalculateAngleBack(4.625, pieceHeight)
-                If (-1 = angelBack) Then
+                Dim angleBack = modStandardUtils.CalculateAngleBack(4.625, pieceHeight)
+                If (-1 = angleBack) Then
                     piecesPerTraySmallerDirectionMax = 0
                     piecesPerTraySmallerDirectionMin = 0
                 Else
-                    piecesPerTraySmallerDirectionMax = modStandardUtils.Floor((10.25 - angelBack) / pieceThickness)
-                    piecesPerTraySmallerDirectionMin = modStandardUtils.Ceiling(modStandardUtils.Floor((10.25 - angelBack) / pieceThickness) * 0.85)
+                    piecesPerTraySmallerDirectionMax = modStandardUtils.Floor((10.25 - angleBack) / pieceThickness)
+                    piecesPerTraySmallerDirectionMin = modStandardUtils.Ceiling(modStandardUtils.Floor((10.25 - angleBack) / pieceThickness) * 0.85)
                 End If
             ElseIf containerTypeCode = "E" Then
                 'E tray
