@@ -1,6 +1,6 @@
 ' LCPUSLabels: the mail classes as modUSSortComponentStart names them when it picks the container
-' codes (no file of the first commit holds this enum). The values are USSortOptions.MailClass codes:
-' 100 First-Class, 101 Marketing (standard), 102 Periodicals, 103 package services (parcels).
+' codes. The values are USSortOptions.MailClass codes: 100 First-Class, 101 Marketing (standard),
+' 102 Periodicals, 103 package services (parcels).
 Partial Class LCPUSLabels
     Public Enum EMailClassEnum As Short
         USA_FIRST_CLASS_MAIL = 100
