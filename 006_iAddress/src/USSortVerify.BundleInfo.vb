@@ -1,10 +1,9 @@
 Option Compare Text
 
-' USSortVerify, a piece that no file of the first commit holds: the bundle check that DoSortVerify
-' runs between the table check and the tray check. It is written from its call and from the
-' bundle rules that the other checks read: each sort's bundle minimum and maximum (SubSortDetails,
-' loaded into SortInfo), the mixed and firm bundles that have no minimum (as IsValidMinMax leaves
-' them out).
+' USSortVerify: the bundle check that DoSortVerify runs between the table check and the tray check.
+' It applies the bundle rules that the other checks read: each sort's bundle minimum and maximum
+' (SubSortDetails, loaded into SortInfo), with no minimum for the mixed and firm bundles (as
+' IsValidMinMax leaves them out).
 Partial Module USSortVerify
 
     ''' <summary>
