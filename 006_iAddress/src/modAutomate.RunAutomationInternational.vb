@@ -1,10 +1,9 @@
 ' modAutomate: the automation of an international job (jobCountryIs "INT_DB"), which Run_automation
-' calls and no file of the first commit holds. It follows Run_automation_ca step for step with the
-' steps that apply to addresses outside Canada and the US: load, undo, duplicates, field
-' formatting, international validation (InternationalValidation.process, the job's
-' internationalOption), e-mail and phone validation, the exports and the save. The Canadian
-' steps (move update, geocoding, filter, PCT, presort, genderize, demographics, QR) have no
-' international counterpart and are skipped.
+' calls. It follows Run_automation_ca step for step with the steps that apply to addresses outside
+' Canada and the US: load, undo, duplicates, field formatting, international validation
+' (InternationalValidation.process, the job's internationalOption), e-mail and phone validation,
+' the exports and the save. The Canadian steps (move update, geocoding, filter, PCT, presort,
+' genderize, demographics, QR) have no international counterpart and are skipped.
 Option Compare Text
 
 Partial Module modAutomate
