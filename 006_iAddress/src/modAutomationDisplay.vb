@@ -1,8 +1,8 @@
-' modAutomationDisplay: the automation log. No file of the first commit holds it; it is written from
-' its callers: LogIt(message, where, clear) writes a line to the automation report file
-' (iAddSettings.logfile, which modSAS zips with the job) and/or to the automation window's log box
-' (FormAutomation.txtInfo, while an automation runs); StartAutomateLog starts a new report, ClearAutomateLogString empties the
-' text kept in memory before the job wizard runs.
+' modAutomationDisplay: the automation log. LogIt(message, where, clear) writes a line to the
+' automation report file (iAddSettings.logfile, which modSAS zips with the job) and/or to the
+' automation window's log box (FormAutomation.txtInfo, while an automation runs); StartAutomateLog
+' starts a new report, ClearAutomateLogString empties the text kept in memory before the job
+' wizard runs.
 Imports System.IO
 Imports System.Text
 
