@@ -6,10 +6,9 @@ Imports System.Text
 ' (CAPcad, the CanPocadCLI engine) -- the batch (DoPOCADCorrectionBatch), the automation's cluster
 ' call, the Validation menu (CorrectionValidationCommon), the re-correction after edits (Recorrect),
 ' one address (CorrectOneAddress), the dupe check's pre-correction (PCADCorrectDBForDupe) and the
-' cancel. No file of the first commit holds them; they are written from their callers and from the
-' engine's reply as PostalAddress (008) reads it: "id+" and the engine's 26 "+"-separated fields
-' (status, address 1, address 2, municipality, province, postal code, correction codes ...) and one
-' more part.
+' cancel. Each engine reply is read through PostalAddress (008) as "id+", the engine's 26
+' "+"-separated fields (status, address 1, address 2, municipality, province, postal code,
+' correction codes ...) and one more part.
 Partial Module modCACorrection
 
     ''' <summary>The correction engine of a running correction; the main menu drops it on close.</summary>

@@ -1,5 +1,4 @@
-' modCACorrection: the Canadian address correction module that the files use as modCACorrection and
-' that no file of the first commit holds. This piece holds the job's address accuracy
+' modCACorrection: the Canadian address correction. This piece holds the job's address accuracy
 ' (GetPercentValid), which the presort, the statement of mailing and the automation check against
 ' Canada Post's 95% standard, and the undo of a correction (DoUncorrect), which puts the input back
 ' from the ORIG columns that the import keeps.
