@@ -5,12 +5,12 @@ Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Text
 
-' The Canadian sort's text reports and costs that the files call and no file of the first commit
-' holds under those names. The statement of mailing as text is modCASort.SummaryStatementText's (private, uncalled)
-' DoCASummaryStatementText, reached here as GetCASummaryStatementText, with its total cost as
-' GetCASortTotalCost; GetApproxNDGCost prices the same pieces as Publications Mail DFP, as
-' GetPhantomPrice prices DFP. The delivery office volume summary (FormVolumeSummary2, modCASort.ServiceEntriesAndVolumeReport's
-' print, text and PDF saves) is read from the sorted job's BUNDLE table (CaSort.vb).
+' The Canadian sort's text reports and costs. The statement of mailing as text is
+' modCASort.SummaryStatementText's private DoCASummaryStatementText, called only from here: as
+' GetCASummaryStatementText, and for its total cost as GetCASortTotalCost; GetApproxNDGCost prices
+' the same pieces as Publications Mail DFP, as GetPhantomPrice prices DFP. The delivery office
+' volume summary (FormVolumeSummary2, modCASort.ServiceEntriesAndVolumeReport's print, text and PDF
+' saves) is read from the sorted job's BUNDLE table (CaSort.vb).
 Partial Module modCASort
 
     ''' <summary>The statement of mailing as text (FormSummary2, the report printing, "print all").</summary>
