@@ -1,10 +1,9 @@
 ' modCorrectionReports: the Canadian correction reports (validation summary, corrected records,
 ' uncorrectable records) that FormValidationReport2, the main menu's Print All Reports and
-' modPrintSave show, print and save; no file of the first commit holds them. Each report is text
-' built from the job's addlist (VALID V valid, C corrected, U uncorrectable, G foreign; the ORIG
-' columns keep the input, Correct_Text the correction's reasons). Printing lays the text out page
-' by page in Courier New as FormBagBunReport2 does; saving writes the text (or a PDF through
-' modPDFUtil.StringToPDF).
+' modPrintSave show, print and save. Each report is text built from the job's addlist (VALID V
+' valid, C corrected, U uncorrectable, G foreign; the ORIG columns keep the input, Correct_Text the
+' correction's reasons). Printing lays the text out page by page in Courier New as
+' FormBagBunReport2 does; saving writes the text (or a PDF through modPDFUtil.StringToPDF).
 Imports System.Drawing.Printing
 Imports System.Text
 
