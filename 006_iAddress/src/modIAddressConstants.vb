@@ -1,11 +1,10 @@
-' modIAddressConstants: enumerations and constants that the files use and no file of the first
-' commit declares. Each value is the one that the code around its callers already uses as a number
-' or a text (named at each member).
+' modIAddressConstants: enumerations and constants of the program. Each value is the one that the
+' code around its callers uses as a number or a text (named at each member).
 
 Public Module modIAddressConstants
 
 #Region "Job file (work file) tables and versions"
-    ''' <summary>The table that holds the job's records (the files also name it "addlist" directly).</summary>
+    ''' <summary>The table that holds the job's records (much code also names it "addlist" directly).</summary>
     Public Const ADDLIST_TABLE As String = "addlist"
     ''' <summary>The job file's version table; modProject.SaveJob reads it as VERSION with the field workfile.</summary>
     Public Const TABLE_NAME_VERSION As String = "VERSION"
