@@ -4,12 +4,12 @@ Option Compare Text
 
 Imports System.IO
 
-' Names that the first commit's files call and that no file of it holds: the job backup helpers of
-' modProject.SaveJob (GetProgramsPath, UTCTimeJobEnd, modCustom.CleanDirectory, C.NUMBER_OF_BACKUPS_KEPT,
+' The helpers here, with their callers: the job backup helpers of modProject.SaveJob
+' (GetProgramsPath, UTCTimeJobEnd, modCustom.CleanDirectory, C.NUMBER_OF_BACKUPS_KEPT,
 ' modStartUp.isRunningFromCdRom, DBOLE.CreateConnectionString), Trunc (FormNCOAaccount2), IsUnitType
 ' (modDupesThreaded), GetAccountInfo (modMain), CheckEUTOUS (FormCustomerAdd),
 ' CreateNCOASubscriptionFile (modStartUp, "ncoasub" switch), CreateIEnvelopeIEN (modIEnvelope),
-' CommonRecordExportClass (FormDupesPriorityMain2). Each is written from what its callers do with it.
+' CommonRecordExportClass (FormDupesPriorityMain2).
 
 ''' <summary>
 ''' Helpers that the program's modules call by their plain names.
