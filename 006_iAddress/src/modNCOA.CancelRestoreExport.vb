@@ -3,11 +3,10 @@ Option Compare Text
 Imports System.IO
 Imports System.Text
 
-' modNCOA: the Canadian move update's cancel, undo, the filling of the NCOAupdate
-' table's ORIG/CORR columns (called by the US run too) and the export of the move results. No file
-' of the first commit holds them; they follow their US siblings in modNCOAUS (RegularUSNcoaCancel,
-' RestoreNCOAUS, CreateNCOAUStable) and their callers (FormNCOAview2, FormNCOAexport2,
-' modAutomate.RunAutomationCA, modAutomate.NcoaAndADM).
+' modNCOA: the Canadian move update's cancel, undo, the filling of the NCOAupdate table's ORIG/CORR
+' columns (called by the US run too) and the export of the move results, called by FormNCOAview2,
+' FormNCOAexport2, modAutomate.RunAutomationCA and modAutomate.NcoaAndADM. They work like their US
+' siblings in modNCOAUS (RegularUSNcoaCancel, RestoreNCOAUS, CreateNCOAUStable).
 Partial Module modNCOA
 
     ''' <summary>1 once a cancel of the Canadian move update was asked for.</summary>

@@ -2,8 +2,8 @@ Option Compare Text
 
 ' modNCOA: the client of the Canadian move update (NCOA) service, called by the
 ' automation's and the Move update menu's CA run (modAutomate.NcoaAndADM: AutoSetupNcoaProcessing) and by
-' WebClientArray.ProcessReturnNCOA for each reply page (UpdateNCOA). It follows the US client
-' (modNCOAUS) where the Canadian code says nothing else.
+' WebClientArray.ProcessReturnNCOA for each reply page (UpdateNCOA). It works like the US client
+' (modNCOAUS).
 ' The service lives at SERVERURL(PROCESSNCOARECORDS) (modNCOAConstants):
 '  - OpenJob (OpenTousJob for a forced TOUS run "J", OpenJobCMAOnly for DNM only, and
 '    OpenJobMoveUpdateExtraOnly for deceased only) opens the job on the user's account and answers

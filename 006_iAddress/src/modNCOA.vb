@@ -1,7 +1,6 @@
-' modNCOA: the Canadian move update (NCOA) module that the files use as modNCOA and that no file of
-' the first commit holds. This piece holds its shared state as its callers set and read it: the
-' name fields of a run (NcoaNameInfo, also used by the US module) and the apply/purge choices of
-' the automation (modAutomate.NcoaAndADM), read by the US module and the results view (FormNCOAview2).
+' modNCOA: the Canadian move update (NCOA). This piece holds its shared state: the name fields of a
+' run (NcoaNameInfo, also used by the US module) and the apply/purge choices of the automation
+' (modAutomate.NcoaAndADM), read by the US module and the results view (FormNCOAview2).
 Partial Module modNCOA
 
     ''' <summary>The names of the job's fields that hold the parts of a person's or company's name.</summary>
