@@ -1,6 +1,5 @@
 ' modStandardUtils: the shared helper module that the parts import as <RootNamespace>.modStandardUtils.
-' No part of the first commit holds it; this file is written from its callers and is linked into
-' every project that uses it (its members take the project's root namespace).
+' This file is linked into every project that uses it (its members take the project's root namespace).
 Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.CompilerServices
