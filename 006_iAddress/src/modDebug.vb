@@ -19,7 +19,7 @@ Module modDebug
     End Sub
     ''' <summary>
     ''' The trace line that modGuessCode writes while it looks for the data; it goes to the debug
-    ''' output like DebugPrint (no file of the first commit holds Trace itself).
+    ''' output like DebugPrint.
     ''' </summary>
     Public Sub Trace(ByVal s As String)
         DebugPrint(s)
