@@ -5,7 +5,7 @@ Imports System.Management
 Module modPrinting
     ''' <summary>
     ''' The print-progress window's stop request (PrintProgressForm sets it to "1" on Cancel or
-    ''' close) and its closing flag. No file of the first commit declares them.
+    ''' close) and its closing flag.
     ''' </summary>
     Public CancelPrint As String = String.Empty
     Public FormIsUnloading As Boolean
