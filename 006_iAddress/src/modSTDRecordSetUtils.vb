@@ -147,7 +147,7 @@ Module modSTDRecordSetUtils
     End Function
     ''' <summary>
     ''' A row's field value as text, "" for a null field (USSortVerify reads the PRESORT codes with
-    ''' it; no file of the first commit holds it).
+    ''' it).
     ''' </summary>
     Public Function EFI(ByVal value As Object) As String
         If value Is Nothing OrElse IsDBNull(value) Then Return String.Empty
