@@ -1,7 +1,7 @@
 ' FormAuthenticate: the second-factor dialog of FormLogin.TryLogin ("xxxx" answer of the login
-' server: the account asks for the code from its QR authenticator). No file of the first commit
-' holds it. Authenticate shows the user name and the previous attempt's message, and returns the
-' code that the user types, or "" when the user cancels (FormLogin then returns to the login).
+' server: the account asks for the code from its QR authenticator). Authenticate shows the user name
+' and the previous attempt's message, and returns the code that the user types, or "" when the user
+' cancels (FormLogin then returns to the login).
 Public Class FormAuthenticate
 
     Private ReadOnly username As String
