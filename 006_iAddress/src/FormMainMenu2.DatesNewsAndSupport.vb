@@ -1,8 +1,7 @@
-' FormMainMenu2: the main window's members that its code calls and no file of the first commit
-' holds: the Load work (LoadMainMenuForm), the data-date rows (ForceReLoadDates), the news feed
-' (DisplayNewsFeed, refreshed by NewsTimer), the release notes tab (DisplayReleaseNotes), the Download
-' Updates button (CheckDownloadUpdates) and the
-' US correction entry that the automation calls on the form (DoCorrectionValidation).
+' FormMainMenu2: the main window's members that its code calls: the Load work (LoadMainMenuForm),
+' the data-date rows (ForceReLoadDates), the news feed (DisplayNewsFeed, refreshed by NewsTimer),
+' the release notes tab (DisplayReleaseNotes), the Download Updates button (CheckDownloadUpdates)
+' and the US correction entry that the automation calls on the form (DoCorrectionValidation).
 Partial Class FormMainMenu2
 
     ''' <summary>

@@ -3,9 +3,9 @@ Option Compare Text
 Imports System.ComponentModel
 Imports System.IO
 
-' FormMainMenu2: the handlers of the main window's menu items that no file of the first commit
-' joins (no Handles, no AddHandler). Each hands on to the function or form of the program that
-' does the item's job, as the item's name, its menu and the code around it point to.
+' FormMainMenu2: handlers of the main window's menu items. Each hands on to the function or form of
+' the program that does the item's job, as the item's name, its menu and the code around it point
+' to.
 Partial Friend Class FormMainMenu2
 
 #Region "File"

@@ -1,7 +1,7 @@
-' InitializeComponent of FormMainMenu2: no file of the first commit holds it. It is written in its plainest
-' working form from the controls that the form's designer pieces declare: each control is created,
-' named, placed and added to its parent; each menu item is added to its menu with the text that its
-' name gives. The code sets the rest (captions by language, visibility, data) at run time.
+' InitializeComponent of FormMainMenu2, in its plainest working form: each control that the form's
+' designer pieces declare is created, named, placed and added to its parent; each menu item is added
+' to its menu with the text that its name gives. The code sets the rest (captions by language,
+' visibility, data) at run time.
 Partial Class FormMainMenu2
 
     <System.Diagnostics.DebuggerStepThrough()>
