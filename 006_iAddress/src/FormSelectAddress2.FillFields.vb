@@ -2,11 +2,10 @@ Option Compare Text
 
 Imports System.Windows.Forms
 
-' FormSelectAddress2, a piece that no file of the first commit holds: the column guess that
-' SetRecordSet runs for a new file (FillFields) and the grid's role display (SetOptionsToSelection),
-' written from their callers and the role order of SetRecordSet (0 NAME3, 1 ADD2, 2 CITY, 3 PROV,
-' 4 ADD, 5 FNAM, 6 LNAM, 7 NAME1, 8 NAME2, 9 PC, 10 USER_LANG) with the guessing routines of
-' modGuessCode.
+' FormSelectAddress2: the column guess that SetRecordSet runs for a new file (FillFields) and the
+' grid's role display (SetOptionsToSelection), in the role order of SetRecordSet (0 NAME3, 1 ADD2, 2
+' CITY, 3 PROV, 4 ADD, 5 FNAM, 6 LNAM, 7 NAME1, 8 NAME2, 9 PC, 10 USER_LANG), with the guessing
+' routines of modGuessCode.
 Partial Friend Class FormSelectAddress2
 
     ''' <summary>

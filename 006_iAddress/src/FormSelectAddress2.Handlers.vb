@@ -2,11 +2,10 @@ Option Compare Text
 
 Imports System.Windows.Forms
 
-' FormSelectAddress2 (the address-mapping screen): the handlers of its controls that no file of
-' the first commit joins. They hand on to the screen's own routines: DBScroll_Change (the record
-' shown in the role boxes), LoadFieldsGrid (the sample grid), CreateDataTable (the samples in the
-' chosen character set), LBFields_DoubleClick (a column given to the focused role) and the seed
-' groups.
+' FormSelectAddress2 (the address-mapping screen): handlers of its controls' events. They hand on to
+' the screen's own routines: DBScroll_Change (the record shown in the role boxes), LoadFieldsGrid
+' (the sample grid), CreateDataTable (the samples in the chosen character set), LBFields_DoubleClick
+' (a column given to the focused role) and the seed groups.
 Partial Friend Class FormSelectAddress2
 
     Private Sub DBScroll_Scroll(sender As Object, e As ScrollEventArgs) Handles DBScroll.Scroll
