@@ -1,9 +1,9 @@
 ' FormSelectTextFormat2: the layout question that modImport.GetTextFileFormat asks before an
-' interactive import of a text file; no file of the first commit holds it. The user picks the field
-' delimiter (or fixed length, FormFixedLength2) and whether the first line holds the field names;
-' the choice is set on the file's InputFileOptions and written to schema.ini beside the file, as the
-' automation does it for a configured delimiter (modAutomate.4): fields as text, CreateTabSchema for
-' tab, CreateSpecifySchema for the others.
+' interactive import of a text file. The user picks the field delimiter (or fixed length,
+' FormFixedLength2) and whether the first line holds the field names; the choice is set on the
+' file's InputFileOptions and written to schema.ini beside the file, as the automation does it for a
+' configured delimiter (modAutomate.CA_Auto_InputFile): fields as text, CreateTabSchema for tab,
+' CreateSpecifySchema for the others.
 Imports System.IO
 
 Friend Class FormSelectTextFormat2
