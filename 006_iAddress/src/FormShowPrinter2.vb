@@ -1,6 +1,6 @@
-' FormShowPrinter2: the printer window that modFormControl.GetFormShowPrinter keeps; no file of the
-' first commit holds it. Its callers (FormPCTPrint2) read the paper size of the printer, in inches
-' (the unit of the indents they check against it), from the printer settings that printing uses.
+' FormShowPrinter2: the printer window that modFormControl.GetFormShowPrinter keeps. Its callers
+' (FormPCTPrint2) read the paper size of the printer, in inches (the unit of the indents they check
+' against it), from the printer settings that printing uses.
 Imports System.Drawing.Printing
 
 Public Class FormShowPrinter2
