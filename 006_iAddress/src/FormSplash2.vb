@@ -1,6 +1,6 @@
-' FormSplash2: the start-up splash with a timer, which no file of the first commit holds. It is the
-' splash screen (FormSimpleSplash) with the timer that modStartUp.OnStartup pauses while the
-' settings form is open (ToggleTimer); when the timer runs out the splash closes itself.
+' FormSplash2: the start-up splash with a timer. It is the splash screen (FormSimpleSplash) with the
+' timer that modStartUp.OnStartup pauses while the settings form is open (ToggleTimer); when the
+' timer runs out the splash closes itself.
 Public Class FormSplash2
     Inherits FormSimpleSplash
 
