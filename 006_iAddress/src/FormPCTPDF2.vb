@@ -14,10 +14,10 @@ Friend Class FormPCTPDF2
     Private Sub CmdBrowseBackground_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBrowseBackground.Click
         On Error GoTo ErrorHandler
         Dim sFileName As String = ""
-        Dim sxtension As String = ".pdf"
+        Dim sExtension As String = ".pdf"
         Dim sFilter As String = "PDF File (*.pdf)|*.pdf"
         Dim Dialog1 As New System.Windows.Forms.OpenFileDialog
-        Dim trtcount As Short
+        Dim dotPos As Short
 
         With Dialog1
             .Title = Lt("PDF background file")
@@ -37,15 +37,15 @@ Friend Class FormPCTPDF2
         If Len(sFileName) > 4 Then
             ' InStr returns 0 when the last four characters lack the extension, and 0 equals False
             ' here. The match ignores case, so "PLAN.PDF" is kept as is.
-            If InStr(1, Strings.Right(sFileName, 4), sxtension, CompareMethod.Text) = False Then
+            If InStr(1, Strings.Right(sFileName, 4), sExtension, CompareMethod.Text) = False Then
                 ' InStrRev gives a 1-based position. For "plan.doc" the dot is at 5, Substring(0,
                 ' 4) keeps "plan", and the result is "plan.pdf". With no dot the extension is
                 ' appended.
-                trtcount = InStrRev(sFileName, ".", , CompareMethod.Text)
-                If trtcount > 0 Then
-                    sFileName = sFileName.Substring(0, trtcount - 1) & sxtension
+                dotPos = InStrRev(sFileName, ".", , CompareMethod.Text)
+                If dotPos > 0 Then
+                    sFileName = sFileName.Substring(0, dotPos - 1) & sExtension
                 Else
-                    sFileName = sFileName & sxtension
+                    sFileName = sFileName & sExtension
                 End If
             End If
         End If
@@ -62,10 +62,10 @@ ErrorHandler:
     Private Sub CmdBrowseInput_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBrowseInput.Click
         On Error GoTo ErrorHandler
         Dim sFileName As String = ""
-        Dim sxtension As String = ".txt"
+        Dim sExtension As String = ".txt"
         Dim sFilter As String = "Canada Post Postal Code Mail File (*.txt)|*.txt"
         Dim Dialog1 As New System.Windows.Forms.OpenFileDialog
-        Dim trtcount As Short
+        Dim dotPos As Short
 
         With Dialog1
             .Title = Lt("Canada Post Postal Code Mail file")
@@ -84,12 +84,12 @@ ErrorHandler:
         'Make sure that the proper extension has been included with the filename
         If Len(sFileName) > 4 Then
             ' Same rule as the background browse, with .txt: "mail.csv" becomes "mail.txt".
-            If InStr(1, Strings.Right(sFileName, 4), sxtension, CompareMethod.Text) = False Then
-                trtcount = InStrRev(sFileName, ".", , CompareMethod.Text)
-                If trtcount > 0 Then
-                    sFileName = sFileName.Substring(0, trtcount - 1) & sxtension
+            If InStr(1, Strings.Right(sFileName, 4), sExtension, CompareMethod.Text) = False Then
+                dotPos = InStrRev(sFileName, ".", , CompareMethod.Text)
+                If dotPos > 0 Then
+                    sFileName = sFileName.Substring(0, dotPos - 1) & sExtension
                 Else
-                    sFileName = sFileName & sxtension
+                    sFileName = sFileName & sExtension
                 End If
             End If
         End If
