@@ -370,13 +370,13 @@ Partial Class FormPCT2
         lstCategories.FocusedItem = Nothing
     End Sub
     Private Sub LstCategories_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstCategories.MouseMove
-        Dim aSericeItem As ListViewItem
+        Dim hoveredItem As ListViewItem
         Me.Font = lstCategories.Font
 
-        aSericeItem = lstCategories.GetItemAt(eventArgs.X, eventArgs.Y)
+        hoveredItem = lstCategories.GetItemAt(eventArgs.X, eventArgs.Y)
 
-        If Not aSericeItem Is Nothing Then
-            ToolTip1.SetToolTip(lstCategories, aSericeItem.Text)
+        If Not hoveredItem Is Nothing Then
+            ToolTip1.SetToolTip(lstCategories, hoveredItem.Text)
         Else
             ToolTip1.SetToolTip(lstCategories, Nothing)
         End If
