@@ -355,16 +355,16 @@ Public Class FormCustomerAdd
 
 
     Private Sub CmdAddPermitNumber_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAddPermitNumber.Click
-        Dim aPermixXAD As Customer.USPermitInfo
+        Dim permitInfo As Customer.USPermitInfo
 		' Only the trimmed length is checked, which must be 5 or 9 characters.
 		If txtPermitZip.Text.Trim.Length <> 5 AndAlso txtPermitZip.Text.Trim.Length <> 9 Then
 			modIAddressMessage.MsgBox(Lt("Permit zipcode must be 5 or 9 digits."), MsgBoxStyle.Information, Text)
 			Exit Sub
 		End If
-		For Each aPermixXAD In lstPermitNumbers.Items
+		For Each permitInfo In lstPermitNumbers.Items
 			' Duplicates are found by permit number alone. A second entry with another ZIP is
 			' dropped silently and both boxes are cleared.
-			If aPermixXAD.PermitNumber.Trim = txtUSPSPermitNumber.Text.Trim Then
+			If permitInfo.PermitNumber.Trim = txtUSPSPermitNumber.Text.Trim Then
 				txtUSPSPermitNumber.Text = String.Empty
 				txtPermitZip.Text = String.Empty
 				Exit Sub
