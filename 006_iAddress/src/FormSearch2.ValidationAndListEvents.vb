@@ -189,9 +189,9 @@ Partial Friend Class FormSearch2
                                 ' it, and Finally still restores the cursor and txtAdd.
                                 longitude = CDbl(RecID)
                                 RecID = ToMinutesSeconds(longitude, False)
-                                Dim latitue As Double
-                                latitue = CDbl(addTo)
-                                addTo = ToMinutesSeconds(latitue, True)
+                                Dim latitude As Double
+                                latitude = CDbl(addTo)
+                                addTo = ToMinutesSeconds(latitude, True)
                             End If
                             txtLongitude.Text = RecID
                             txtLatitude.Text = addTo
