@@ -207,11 +207,11 @@ Friend Class FormBagBunReport2
             filename = "Bag_Bundle_Report.txt"
         End If
         If (Dir(filename) <> "") Then
-            Dim pefix As String = Now.ToString("yyyy-MM-dd_HH-mm-ss") & ".txt"
+            Dim timestampSuffix As String = Now.ToString("yyyy-MM-dd_HH-mm-ss") & ".txt"
             ' Replace removes every ".txt" in the name, ignoring case, and the timestamp is
             ' appended with no separator. "Report.txt" becomes "Report" plus the timestamp plus
             ' ".txt".
-            filename = Replace(filename, ".txt", "", , , CompareMethod.Text) + pefix
+            filename = Replace(filename, ".txt", "", , , CompareMethod.Text) + timestampSuffix
         End If
         wizzardFileName = filename
     End Sub
