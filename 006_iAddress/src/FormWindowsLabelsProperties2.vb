@@ -255,22 +255,22 @@ Friend Class FormWindowsLabelsProperties2
 	End Sub
 
 	Private Sub FormWindowsLabelsProperties2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-		Dim location_Renamed As String
-		Dim startCualifier As Integer
+		Dim sheetName As String
+		Dim parenPos As Integer
 
 		Call UpdateCaptions(Me)
 		' Snapshot used by Cancel and OK to restore formInfo.
 		tempFormInfo = formInfo
 
 		If Trim(winPrint.cmbTemplates.Text) <> "" Then
-			location_Renamed = winPrint.cmbTemplates.Text
+			sheetName = winPrint.cmbTemplates.Text
 			' Takes the text between the first "(" and the next ")". For example, "12 (My Sheet)"
 			' gives "My Sheet".
-			startCualifier = InStr(location_Renamed, "(")
-			location_Renamed = VB.Right(location_Renamed, Len(location_Renamed) - startCualifier)
-			startCualifier = InStr(location_Renamed, ")")
-			location_Renamed = VB.Left(location_Renamed, startCualifier - 1)
-			txtTemplateName.Text = Trim(location_Renamed)
+			parenPos = InStr(sheetName, "(")
+			sheetName = VB.Right(sheetName, Len(sheetName) - parenPos)
+			parenPos = InStr(sheetName, ")")
+			sheetName = VB.Left(sheetName, parenPos - 1)
+			txtTemplateName.Text = Trim(sheetName)
 		End If
 
 
