@@ -71,7 +71,7 @@ Partial Friend Class FormCustomerData2
 
     Private Sub FormCustomerData2_Shown(sender As Object, ev As System.EventArgs) Handles Me.Shown
         UpdateCaptions(Me)
-        Dim myLgXCode As String = ""
+        Dim stepCode As String = ""
 
         grdCustomer.ClearSelection()
         grdCustomer.Rows.Clear()
@@ -82,31 +82,31 @@ Partial Friend Class FormCustomerData2
         SetMainCustomerInformation()
 
         Try
-            ' myLgXCode records the last step reached, so the error code shows which step failed,
+            ' stepCode records the last step reached, so the error code shows which step failed,
             ' for example "IADD:2152_2_5" for the customer combo.
-            myLgXCode = "_1"
+            stepCode = "_1"
 
-            myLgXCode = "_2"
+            stepCode = "_2"
             Using db As New DBOLE(modSettings.GetSettingsFile, DBOLE.DatabaseTypeEnum.Access2000, DBOLE.OpenModeEnum.READWRITE, False, "")
                 SetupSeedRecords(db)
             End Using
 
-            myLgXCode = "_3"
+            stepCode = "_3"
             Call RefreshCustomerDataGrid()
 
-            myLgXCode = "_4"
+            stepCode = "_4"
             Call RefreshPublicationGrid()
 
-            myLgXCode = "_5"
+            stepCode = "_5"
             LoadCustomersToCombo(cmbPubOwner)
 
-            myLgXCode = "_6"
+            stepCode = "_6"
             txtOriginCity.Text = modUSSettings.GetDefaultOriginCity
-            myLgXCode = "_7"
+            stepCode = "_7"
             txtOriginState.Text = modUSSettings.GetDefaultOriginState
-            myLgXCode = "_8"
+            stepCode = "_8"
             txtOriginZip.Text = modUSSettings.GetDefaultOriginZip
-            myLgXCode = "_9"
+            stepCode = "_9"
 
             If SeedRecordGrid.Rows.Count = 0 Then
                 cmdDeleteSeed.Enabled = False
@@ -118,7 +118,7 @@ Partial Friend Class FormCustomerData2
                 cmdAddToFile.Enabled = False
             End If
         Catch myException As Exception
-            GenericException(myException, "IADD:2152_2" & myLgXCode)
+            GenericException(myException, "IADD:2152_2" & stepCode)
         End Try
 
     End Sub

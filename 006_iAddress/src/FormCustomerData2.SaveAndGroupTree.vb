@@ -314,7 +314,7 @@ Partial Friend Class FormCustomerData2
 
                 lstGroups.Nodes.Clear()
                 Dim i As Integer = 0
-                Dim zText As String
+                Dim nodeText As String
                 While groupReader.Read
                     ' Group nodes are keyed "key<groupId>". Record nodes are keyed
                     ' "key<groupId>-<recordId>", and the "-" is how the other handlers tell a
@@ -326,27 +326,27 @@ Partial Friend Class FormCustomerData2
                             Using seedRecordReader = seedRecordCommand.ExecuteReader
                                 While seedRecordReader.Read
 
-                                    zText = String.Empty
+                                    nodeText = String.Empty
 
                                     ' Each non-blank name part is followed by a space, so first
                                     ' name "Ann" and last name "Lee" give "Ann Lee ".
-                                    zText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "firstName")), String.Empty, FVS(seedRecordReader, "firstName") & Space(1))
+                                    nodeText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "firstName")), String.Empty, FVS(seedRecordReader, "firstName") & Space(1))
 
-                                    zText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "lastName")), String.Empty, FVS(seedRecordReader, "lastName") & Space(1))
+                                    nodeText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "lastName")), String.Empty, FVS(seedRecordReader, "lastName") & Space(1))
 
-                                    zText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME1")), String.Empty, FVS(seedRecordReader, "NAME1") & Space(1))
+                                    nodeText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME1")), String.Empty, FVS(seedRecordReader, "NAME1") & Space(1))
 
-                                    zText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME2")), String.Empty, FVS(seedRecordReader, "NAME2") & Space(1))
+                                    nodeText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME2")), String.Empty, FVS(seedRecordReader, "NAME2") & Space(1))
 
-                                    zText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME3")), String.Empty, FVS(seedRecordReader, "NAME3") & Space(1))
+                                    nodeText &= If(String.IsNullOrWhiteSpace(FVS(seedRecordReader, "NAME3")), String.Empty, FVS(seedRecordReader, "NAME3") & Space(1))
 
                                     ' With no name parts, the label falls back to address1 and
                                     ' address2. If both are blank, the label stays empty.
-                                    If String.IsNullOrWhiteSpace(zText) Then
+                                    If String.IsNullOrWhiteSpace(nodeText) Then
                                         If String.IsNullOrWhiteSpace(FVS(seedRecordReader, "address1")) AndAlso String.IsNullOrWhiteSpace(FVS(seedRecordReader, "address2")) Then
                                             'leave blank
                                         Else
-                                            zText &= FVS(seedRecordReader, "address1") & Space(1) & FVS(seedRecordReader, "address2")
+                                            nodeText &= FVS(seedRecordReader, "address1") & Space(1) & FVS(seedRecordReader, "address2")
                                         End If
 
                                     End If
@@ -354,7 +354,7 @@ Partial Friend Class FormCustomerData2
 
                                     ' i is the index of the group node just added, so records are
                                     ' attached under their own group.
-                                    lstGroups.Nodes.Item(i).Nodes.Add("key" & FVS(groupReader, "seedGroupID") & "-" & FVS(seedRecordReader, "ID"), zText)
+                                    lstGroups.Nodes.Item(i).Nodes.Add("key" & FVS(groupReader, "seedGroupID") & "-" & FVS(seedRecordReader, "ID"), nodeText)
 
 
                                 End While
