@@ -196,7 +196,7 @@ Partial Friend Class FormWindowsLabels2
             Exit Sub
         End If
 
-        Dim XXX As Double, YYY As Double
+        Dim oneLabelX As Double, oneLabelY As Double
         ' First record on the page that holds recordId. With 30 labels per page and recordId 47,
         ' Floor(47 / 30) = 1, so i = 30.
         Dim i As Integer = Convert.ToInt32(Math.Floor(recordId / GetNumberOfLabelsPerPage())) * GetNumberOfLabelsPerPage()
@@ -233,7 +233,7 @@ Partial Friend Class FormWindowsLabels2
             snapShotLeft = snapShotLeft * labelZoomFactor
             snapShotTop = snapShotTop * labelZoomFactor
 
-            OneLabelScrolling(XXX, YYY)
+            OneLabelScrolling(oneLabelX, oneLabelY)
 
             ' Lets pending layout and paint messages run before drawing, because anything drawn
             ' with CreateGraphics is erased by a later repaint.
@@ -315,7 +315,7 @@ Partial Friend Class FormWindowsLabels2
                             'need to lookup and write record: i row (records), txtForm (list from form) cell (c, r)
                             If i >= dt.Rows.Count Then Exit Sub
 
-                            modWindowsPrint.DoPrintLabelGlobal(Me, dt, i, recordId, labelLeft, labelTop, "Picture Box", picBoxPreview.CreateGraphics, X, Y, oldLabelWidth, oldLabelHeight, XXX, YYY)
+                            modWindowsPrint.DoPrintLabelGlobal(Me, dt, i, recordId, labelLeft, labelTop, "Picture Box", picBoxPreview.CreateGraphics, X, Y, oldLabelWidth, oldLabelHeight, oneLabelX, oneLabelY)
 
                             i = i + 1
 
@@ -512,10 +512,10 @@ Partial Friend Class FormWindowsLabels2
     End Sub
 
     ''' <summary>
-    ''' t3 and t4 are written only while the matching scroll bar is shown. Otherwise they keep the
-    ''' caller's value, which is 0 in displayPageView.
+    ''' offsetX and offsetY are written only while the matching scroll bar is shown. Otherwise they
+    ''' keep the caller's value, which is 0 in displayPageView.
     ''' </summary>
-    Private Sub OneLabelScrolling(ByRef t3 As Double, ByRef t4 As Double)
+    Private Sub OneLabelScrolling(ByRef offsetX As Double, ByRef offsetY As Double)
 
         'find out if the horizontal scroll bar should be enabled
         Dim labelWidth As Double = Math.Round(formInfo.labelwidth - picBoxOneLabel.ClientRectangle.Width, 3)
@@ -525,8 +525,8 @@ Partial Friend Class FormWindowsLabels2
             ' the highest Value a WinForms scroll bar reaches is Maximum - LargeChange + 1. With
             ' an overflow of 100, Value 50, Maximum 109 and LargeChange 10, the offset is 100 * 50
             ' / 100 = 50, then negated to -50.
-            t3 = (labelWidth) * (HScrollOneLabel.Value / (HScrollOneLabel.Maximum - HScrollOneLabel.LargeChange + 1))
-            t3 = -t3 'this must be negative in the DrawString command
+            offsetX = (labelWidth) * (HScrollOneLabel.Value / (HScrollOneLabel.Maximum - HScrollOneLabel.LargeChange + 1))
+            offsetX = -offsetX 'this must be negative in the DrawString command
             HScrollOneLabel.Visible = True
         Else
             HScrollOneLabel.Visible = False
@@ -536,8 +536,8 @@ Partial Friend Class FormWindowsLabels2
         Dim labelHeight As Double = Math.Round(formInfo.labelheight - picBoxOneLabel.ClientRectangle.Height, 3)
 
         If labelHeight > 1.5 Then
-            t4 = (labelHeight) * (VScrollOneLabel.Value / (VScrollOneLabel.Maximum - VScrollOneLabel.LargeChange + 1))
-            t4 = -t4
+            offsetY = (labelHeight) * (VScrollOneLabel.Value / (VScrollOneLabel.Maximum - VScrollOneLabel.LargeChange + 1))
+            offsetY = -offsetY
             VScrollOneLabel.Visible = True
         Else
             VScrollOneLabel.Visible = False
