@@ -81,7 +81,7 @@ Partial Friend Class FormSelectAddress2
         Debug.Print("recordCount " & rs.RecordCount)
         ' This stage marker is passed to GenericException so an error report shows how far loading
         ' got.
-        Dim dummy As String = "1"
+        Dim stepCode As String = "1"
 
         Try
             HasFocus = 0
@@ -111,7 +111,7 @@ Partial Friend Class FormSelectAddress2
             If NumFields > 255 Then NumFields = 255
             fieldMax = modIaddUtilities.GetMaxNumberOfFieldsForAddlist(rs)
 
-            dummy = "2"
+            stepCode = "2"
 
             ' Bug 9156 - Limit the total number of fields for automated merges based on the found content in the fields in the input file.
             If Not Automation_ON Then
@@ -167,7 +167,7 @@ Partial Friend Class FormSelectAddress2
                 End If
             End If
 
-            dummy = "3"
+            stepCode = "3"
             m_sConnect = inFileOptions.GetSConnect()
             m_importFileName = inFileOptions.InputFile
 
@@ -182,7 +182,7 @@ Partial Friend Class FormSelectAddress2
             If NumFields > 255 Then
                 NumFields = 255
             End If
-            dummy = "4"
+            stepCode = "4"
             ' Clear every slot so values from a previously loaded file cannot show through when
             ' this file has fewer columns or records.
             For Cnt = 0 To 255
@@ -190,12 +190,12 @@ Partial Friend Class FormSelectAddress2
                     fieldNames(Cnt, curSpot) = ""
                 Next
             Next
-            dummy = "5"
+            stepCode = "5"
 
             For Cnt = 0 To NumFields
                 fieldNames(Cnt, 0) = rs.Fields(Cnt).Name
             Next
-            dummy = "6"
+            stepCode = "6"
 
             For curSpot = 1 To 255
                 fieldNames(NumFields, curSpot) = ""
@@ -212,7 +212,7 @@ Partial Friend Class FormSelectAddress2
                 ' before CreateDataTable runs.
                 If curSpot + 1 > ImpFile.recordcount OrElse rs.EOF Then Exit For
             Next
-            dummy = "7"
+            stepCode = "7"
             ' The combos are cleared before refilling so items do not accumulate across repeated
             ' calls.
             For Cnt = 0 To 27
@@ -273,7 +273,7 @@ Partial Friend Class FormSelectAddress2
                     tempString = Trim(tempString)
                 Loop
             End If
-            dummy = "8"
+            stepCode = "8"
 
             ' Columns are guessed only when no role was already assigned from the loaded job.
             If Not Automation_ON Then
@@ -302,7 +302,7 @@ Partial Friend Class FormSelectAddress2
                     LstOptions(Loc).Text = entriesMerged(Loc)
                 End If
             Next Loc
-            dummy = "9"
+            stepCode = "9"
 
             ' Bug [6264]
             '-Show options.
@@ -314,16 +314,16 @@ Partial Friend Class FormSelectAddress2
                 ChkPCList_CheckStateChanged(chkPCList, New System.EventArgs())
             End If
 
-            dummy = "10" & If(rs Is Nothing, " nothing", " not nothing")
+            stepCode = "10" & If(rs Is Nothing, " nothing", " not nothing")
             rs.MoveFirst()
-            dummy = "11"
+            stepCode = "11"
             rawDataTable = CreateDataTable(rs)
-            dummy = "12"
+            stepCode = "12"
             LoadFieldsGrid(rawDataTable, 0)
 
-            dummy = "13"
+            stepCode = "13"
         Catch err As Exception
-            GenericException(err, Le("IADD:2326"), dummy)
+            GenericException(err, Le("IADD:2326"), stepCode)
             Return False
         End Try
         elapsedTimer.Stop()
