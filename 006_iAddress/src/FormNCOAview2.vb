@@ -391,9 +391,8 @@ Friend Class FormNCOAview2
                 Return jt
             End If
         Catch ex As Exception
-            Dim sEX As Exception = ex
             Dim localjobLabel As String = "IADD:2224"
-            Call GenericException(sEX, Le(localjobLabel), jobLabel)
+            Call GenericException(ex, Le(localjobLabel), jobLabel)
         Finally
             Call UnsetPBar()
         End Try
@@ -494,9 +493,8 @@ Friend Class FormNCOAview2
                 Return jt
             End If
         Catch ex As Exception
-            Dim sEX As Exception = ex
             Dim localjobLabel As String = "IADD:2162"
-            Call GenericException(sEX, Le(localjobLabel), jobLabel)
+            Call GenericException(ex, Le(localjobLabel), jobLabel)
         Finally
             Call UnsetPBar()
         End Try
@@ -645,11 +643,10 @@ Friend Class FormNCOAview2
                 End If
             End If
         Catch ex As Exception
-            Dim sEX As Exception = ex
             Dim localjobLabel As String = "IADD:2239"
             Dim jobLabel As String = Le(localjobLabel)
             jt = "Failed to purge nixies."
-            Call GenericException(sEX, jobLabel, Lt(jt), Lt("Failed to purge nixies"))
+            Call GenericException(ex, jobLabel, Lt(jt), Lt("Failed to purge nixies"))
         Finally
             If updateRecordCount Then
                 ImpFile.recordcount = db.getCountFromSSQL("SELECT count(*) FROM [addlist]")
