@@ -95,8 +95,8 @@ Friend Class FormRealGenderization2
         Dim count As Integer
         Dim nm As String
         Dim tnm As String
-        Dim seX As String = String.Empty
-        Dim LAng As String = String.Empty
+        Dim sex As String = String.Empty
+        Dim lang As String = String.Empty
         Dim compareResult As Short
         Dim DS As Recordset = Nothing
         Dim tds As Recordset = Nothing
@@ -153,7 +153,7 @@ Friend Class FormRealGenderization2
 
                         If Not tds.EOF Then
                             ' A null first name is read as empty, so DupStrComp returns 1 and the
-                            ' record gets "U". LAng is left unset for that record.
+                            ' record gets "U". lang is left unset for that record.
                             If IsDBNull(tds.Fields(colName).Value) Then
                                 tnm = ""
                             Else
@@ -162,15 +162,15 @@ Friend Class FormRealGenderization2
                                     tnm = StripAccents(tnm)
                                 End If
                                 If optLangIndicator.Checked Then
-                                    LAng = FVSADODB(tds.Fields("USER_LANG"))
+                                    lang = FVSADODB(tds.Fields("USER_LANG"))
                                 ElseIf optAutomatic.Checked Then
-                                    LAng = FVSADODB(tds.Fields("LANG"))
+                                    lang = FVSADODB(tds.Fields("LANG"))
                                 End If
                             End If
                         End If
                         If Not DS.EOF Then
                             nm = Trim(FVSADODB(DS.Fields("name")))
-                            seX = FVSADODB(DS.Fields("sex"))
+                            sex = FVSADODB(DS.Fields("sex"))
                         End If
 
                         ' Merge join over two name-sorted sets. -1 means the database name is
@@ -182,15 +182,15 @@ Friend Class FormRealGenderization2
                             Select Case compareResult
                                 Case 0 'We have a match
                                     If optEnglish.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue(seX, "E")
+                                        tds.Fields.Item(genderColName).Value = GetUserValue(sex, "E")
                                     ElseIf optFrench.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue(seX, "F")
+                                        tds.Fields.Item(genderColName).Value = GetUserValue(sex, "F")
                                     ElseIf optAutomatic.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue(seX, LAng)
+                                        tds.Fields.Item(genderColName).Value = GetUserValue(sex, lang)
                                     ElseIf optLangIndicator.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue(seX, LAng)
+                                        tds.Fields.Item(genderColName).Value = GetUserValue(sex, lang)
                                     Else
-                                        tds.Fields.Item(genderColName).Value = GetUserValue(seX, "E")
+                                        tds.Fields.Item(genderColName).Value = GetUserValue(sex, "E")
                                     End If
                                     tds.Update()
                                 ' The record's name sorts before the current database name, so the
@@ -203,9 +203,9 @@ Friend Class FormRealGenderization2
                                     ElseIf optFrench.Checked Then
                                         tds.Fields.Item(genderColName).Value = GetUserValue("U", "F")
                                     ElseIf optAutomatic.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue("U", LAng)
+                                        tds.Fields.Item(genderColName).Value = GetUserValue("U", lang)
                                     ElseIf optLangIndicator.Checked Then
-                                        tds.Fields.Item(genderColName).Value = GetUserValue("U", LAng)
+                                        tds.Fields.Item(genderColName).Value = GetUserValue("U", lang)
                                     Else
                                         tds.Fields.Item(genderColName).Value = GetUserValue("U", "E")
                                     End If
@@ -215,7 +215,7 @@ Friend Class FormRealGenderization2
                                 DS.MoveNext()
                                 If Not DS.EOF Then
                                     nm = Trim(FVSADODB(DS.Fields("name")))
-                                    seX = FVSADODB(DS.Fields("sex"))
+                                    sex = FVSADODB(DS.Fields("sex"))
                                 End If
                             Else
                                 tds.MoveNext()
@@ -225,9 +225,9 @@ Friend Class FormRealGenderization2
                                         tnm = StripAccents(tnm)
                                     End If
                                     If optLangIndicator.Checked Then
-                                        LAng = FVSADODB(tds.Fields("USER_LANG"))
+                                        lang = FVSADODB(tds.Fields("USER_LANG"))
                                     ElseIf (optAutomatic.Checked AndAlso lastLoop <> "") Then
-                                        LAng = FVSADODB(tds.Fields(lastLoop))
+                                        lang = FVSADODB(tds.Fields(lastLoop))
                                     End If
                                     count = count + 1
                                 End If
