@@ -292,44 +292,44 @@ Friend Class FormSplitDatabase2
 
         Try
 
-            Dim Where_Renamed As String = ""
+            Dim whereClause As String = ""
             If canCheck Then
-                Where_Renamed = Where_Renamed & " OR COUNTRY = 'CA'"
+                whereClause = whereClause & " OR COUNTRY = 'CA'"
             End If
 
             If usaCheck Then
-                Where_Renamed = Where_Renamed & " OR COUNTRY = 'US'"
+                whereClause = whereClause & " OR COUNTRY = 'US'"
             End If
 
             If ukCheck Then
-                Where_Renamed = Where_Renamed & " OR COUNTRY = 'UK'"
+                whereClause = whereClause & " OR COUNTRY = 'UK'"
             End If
 
             If unkCheck Then
                 ' COUNTRY <> 'x' never matches a null, so null countries are added separately to
                 ' agree with unkCount.
-                Where_Renamed = Where_Renamed & " OR (COUNTRY <> 'CA' AND COUNTRY <> 'US' AND COUNTRY <> 'UK') OR COUNTRY IS NULL"
+                whereClause = whereClause & " OR (COUNTRY <> 'CA' AND COUNTRY <> 'US' AND COUNTRY <> 'UK') OR COUNTRY IS NULL"
             End If
 
-            If Where_Renamed <> "" Then
+            If whereClause <> "" Then
                 ' Drops the leading " OR " (4 characters) and brackets the rest so a later AND
                 ' applies to the whole group, e.g. " OR COUNTRY = 'CA' OR COUNTRY = 'UK'" becomes
                 ' " (COUNTRY = 'CA' OR COUNTRY = 'UK')".
-                Where_Renamed = " (" & VB.Right(Where_Renamed, Len(Where_Renamed) - 4) & ")"
+                whereClause = " (" & VB.Right(whereClause, Len(whereClause) - 4) & ")"
                 'if in sort state and sort is checked, then also bagbun is null
                 If (ImpFile.LastState = 4 And chkUncoded.CheckState = System.Windows.Forms.CheckState.Checked) Then
-                    Where_Renamed = Where_Renamed & " AND bagbun is NULL"
+                    whereClause = whereClause & " AND bagbun is NULL"
                 End If
             End If
 
             Using frm As New FormExportDatabase2
                 Call SetFormExport(frm)
-                Call frm.DoDatabaseExport(Where_Renamed, "", "")
+                Call frm.DoDatabaseExport(whereClause, "", "")
             End Using
 
-            ' If Where_Renamed equals Le("CANCEL") after the export, nothing is deleted and the
+            ' If whereClause equals Le("CANCEL") after the export, nothing is deleted and the
             ' counts are not refreshed.
-            If Where_Renamed = Le("CANCEL") Then
+            If whereClause = Le("CANCEL") Then
                 Return False
             End If
 
@@ -339,7 +339,7 @@ Friend Class FormSplitDatabase2
                 ' The same where clause that chose the exported rows removes them.
                 ImpFile.Rstemp.Close()
                 ImpFile.Rstemp = Nothing
-                Dim newfile As String = "delete from addlist WHERE " & Where_Renamed
+                Dim newfile As String = "delete from addlist WHERE " & whereClause
                 ImpFile.DbTemp.Execute(newfile)
                 ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
             End If
