@@ -816,7 +816,7 @@ Friend Class FormFixedLength2
 
     Private Sub ModifyEnd()
         'Start the next one where the end of the previous one leaves off
-        Dim End_Renamed As Short
+        Dim fieldEnd As Short
         Dim RowID, stField As Integer
 
         Dim num As String = txtEnd.Text
@@ -824,7 +824,7 @@ Friend Class FormFixedLength2
         If CheckValidEntry(num) Then
             ' A field ending at column E means the next field starts at E + 1; RowID is that next
             ' start's index in SepList.
-            End_Renamed = CShort(GetAnyShort(txtEnd.Text) + 1)
+            fieldEnd = CShort(GetAnyShort(txtEnd.Text) + 1)
             RowID = dbGridFieldList.SelectedRows(0).Index + 1
 
             stField = RowID
@@ -833,7 +833,7 @@ Friend Class FormFixedLength2
                     Exit Select 'Do nothing
                 ' The end of the last field is the end entry and stays fixed.
                 Case SepList.Count - 1
-                    If Not End_Renamed = Val(SepList(stField)) Then
+                    If Not fieldEnd = Val(SepList(stField)) Then
                         num = "Can not change the end value for the last field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         txtEnd.Text = CStr(Val(SepList(stField)) - 1)
@@ -847,7 +847,7 @@ Friend Class FormFixedLength2
                     ' The new boundary must lie between this field's start and the following
                     ' start. With starts 1, 10, 20, 31, ending row 1 at 14 moves the next start to
                     ' 15.
-                    If End_Renamed >= Val(SepList(stField + 1)) Then
+                    If fieldEnd >= Val(SepList(stField + 1)) Then
                         num = "New end can not be greater than the start of the end of the next field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         dbGridFieldList.Rows(RowID - 1).Selected = True
@@ -857,7 +857,7 @@ Friend Class FormFixedLength2
 
                     'Check the end value of the preceding one - If start of the current is less, then not valid. If equal, then invalid
                     'Unless an inclusive end date is defined
-                    If stField > 0 And End_Renamed <= Val(SepList(stField - 1)) Then
+                    If stField > 0 And fieldEnd <= Val(SepList(stField - 1)) Then
                         num = "New end can not be less than the the start of the field"
                         MsgBox(Lt(num), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         dbGridFieldList.Rows(RowID - 1).Selected = True
@@ -865,7 +865,7 @@ Friend Class FormFixedLength2
                         Exit Sub
                     End If
                     SepList.RemoveAt(stField)
-                    SepList.Insert(stField, Space(10 - CStr(End_Renamed).Trim.Length) & Trim(CStr(End_Renamed)))
+                    SepList.Insert(stField, Space(10 - CStr(fieldEnd).Trim.Length) & Trim(CStr(fieldEnd)))
                     UpdateBox()
                     UpdateGrid()
                     ' UpdateGrid cleared the rows, so the selection is set again.
@@ -956,7 +956,7 @@ Friend Class FormFixedLength2
 
     Private Sub ModifyLength()
         'Start the next one where the end of the previous one leaves off
-        Dim End_Renamed As Short
+        Dim fieldEnd As Short
         Dim RowID, stField As Integer
 
         ' The selected field's start plus the length gives the next field's start: start 10 and
@@ -965,7 +965,7 @@ Friend Class FormFixedLength2
         ' Check for validity
         If CheckValidEntry(str) Then
             ' Check start value of this to make sure it won't extend beyond it
-            End_Renamed = CShort(Val(txtLength.Text) + Val(SepList(dbGridFieldList.SelectedRows(0).Index)))
+            fieldEnd = CShort(Val(txtLength.Text) + Val(SepList(dbGridFieldList.SelectedRows(0).Index)))
             RowID = dbGridFieldList.SelectedRows(0).Index + 1
 
             stField = RowID
@@ -978,14 +978,14 @@ Friend Class FormFixedLength2
                     txtLength.Text = CStr(Val(SepList(stField)) - Val(SepList(stField - 1)))
                     Exit Sub
                 Case Else
-                    If End_Renamed >= Val(SepList(stField + 1)) Then
+                    If fieldEnd >= Val(SepList(stField + 1)) Then
                         str = "New length can not extend beyond the end of the next field"
                         MsgBox(Lt(str), MsgBoxStyle.OkOnly, Lt("Fixed Length"))
                         txtLength.Text = CStr(Val(SepList(stField)) - Val(SepList(stField - 1)))
                         Exit Sub
                     End If
                     SepList.RemoveAt(stField)
-                    SepList.Insert(stField, Space(10 - CStr(End_Renamed).Trim.Length) & Trim(CStr(End_Renamed)))
+                    SepList.Insert(stField, Space(10 - CStr(fieldEnd).Trim.Length) & Trim(CStr(fieldEnd)))
                     UpdateBox()
                     UpdateGrid()
                     dbGridFieldList.Rows(CurrentField).Selected = True
