@@ -1212,15 +1212,15 @@ FormLoadError:
         End If
         Return tFields
     End Function
-    Private Sub EnableButtons(ByRef enabled_Renamed As Boolean)
-        cmdRefresh.Enabled = enabled_Renamed
-        cmdSearch.Enabled = enabled_Renamed
-        cmdLookup.Enabled = enabled_Renamed
-        cmdAddField.Enabled = enabled_Renamed
-        cmdDeflag.Enabled = enabled_Renamed
-        cmdSetKeepRecord.Enabled = enabled_Renamed
+    Private Sub EnableButtons(ByRef enable As Boolean)
+        cmdRefresh.Enabled = enable
+        cmdSearch.Enabled = enable
+        cmdLookup.Enabled = enable
+        cmdAddField.Enabled = enable
+        cmdDeflag.Enabled = enable
+        cmdSetKeepRecord.Enabled = enable
 
-        If enabled_Renamed Then
+        If enable Then
             ' Merge is allowed only after duplicate detection, while the job is fielded. Delete is
             ' disabled from modSetProgramState.StateAfterValidation onward.
             If ImpFile.DupeDone And ImpFile.LastState = modSetProgramState.StateBeforeValidation Then
