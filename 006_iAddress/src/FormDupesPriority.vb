@@ -473,8 +473,8 @@ Partial Friend Class FormDupesPriority
     ''' the same name in different folders both resolve to the first one's ID. IDs must fit in a
     ''' Short for CShort to succeed.
     ''' </summary>
-    Private Function GetMergeFileID(ByRef str_Renamed As String) As Short
-        If str_Renamed = vbNullString Then
+    Private Function GetMergeFileID(ByRef mergeFileName As String) As Short
+        If mergeFileName = vbNullString Then
             GetMergeFileID = 0
             Exit Function
         End If
@@ -482,7 +482,7 @@ Partial Friend Class FormDupesPriority
         For Each Mfile As MergedFileDetails In ImpFile.mergedFiles.getList()
             fullName = Mfile.FileName
             strippedName = StripPathName(fullName)
-            If str_Renamed.Equals(strippedName) Then
+            If mergeFileName.Equals(strippedName) Then
                 GetMergeFileID = CShort(Mfile.MergeId)
                 Exit Function
             End If
@@ -596,11 +596,11 @@ Partial Friend Class FormDupesPriority
         End If
     End Sub
     Private Sub RemoveFromList(ByRef lst As System.Windows.Forms.ListBox, Optional ByRef lstBox As System.Windows.Forms.ListBox = Nothing)
-        Dim select_Renamed As String
+        Dim removeIndex As String
         Dim index, index2 As Short
         Dim last As Short
         Dim Value() As String
-        select_Renamed = ""
+        removeIndex = ""
         ' Items are copied out, the list is cleared, and then it is refilled without the selected
         ' item. Only the last selected index is moved.
         last = CShort(lst.Items.Count - 1)
@@ -617,10 +617,10 @@ Partial Friend Class FormDupesPriority
                     MsgBox(Lt("Cannot remove random priority"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "iAddress™")
                     Exit Sub
                 End If
-                select_Renamed = CStr(index)
+                removeIndex = CStr(index)
             End If
         Next
-        If select_Renamed = vbNullString Then
+        If removeIndex = vbNullString Then
             'we have trouble cancel the action
             Exit Sub
         End If
@@ -629,7 +629,7 @@ Partial Friend Class FormDupesPriority
 
 
             ' The selected item goes to lstBox. When lstBox is Nothing, the item is dropped.
-            If index <> CDbl(select_Renamed) Then
+            If index <> CDbl(removeIndex) Then
                 lst.Items.Add(Value(index))
             ElseIf Not lstBox Is Nothing Then
                 lstBox.Items.Add(Value(index))
@@ -641,11 +641,11 @@ Partial Friend Class FormDupesPriority
         End If
     End Sub
     Private Sub RestoreUnit(ByRef lst As System.Windows.Forms.ListBox, Optional ByRef lstBox As System.Windows.Forms.ListBox = Nothing)
-        Dim select_Renamed As String
+        Dim removeIndex As String
         Dim index, index2 As Short
         Dim last As Short
         Dim Value() As String
-        select_Renamed = ""
+        removeIndex = ""
         last = CShort(lst.Items.Count - 1)
         If last < 0 Then
             Exit Sub
@@ -664,17 +664,17 @@ Partial Friend Class FormDupesPriority
                         Exit Sub
                     End If
                 End If
-                select_Renamed = CStr(index)
+                removeIndex = CStr(index)
             End If
         Next
-        If select_Renamed = vbNullString Then
+        If removeIndex = vbNullString Then
             Exit Sub
         End If
         lst.Items.Clear()
         For index = 0 To last
             ' This mirrors RemoveFromList: the selected item moves from the removed list back into
             ' lst.
-            If index <> CDbl(select_Renamed) Then
+            If index <> CDbl(removeIndex) Then
                 lst.Items.Add(Value(index))
             ElseIf Not lstBox Is Nothing Then
                 lstBox.Items.Add(Value(index))
