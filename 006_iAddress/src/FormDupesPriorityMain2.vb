@@ -1003,8 +1003,8 @@ L0:
 	''' <summary>
 	''' The position must already exist in priorityOrderArray. This method never appends.
 	''' </summary>
-	Public Sub SetPriorityOrder(ByRef dupeOptions As DupeOptions, ByRef position As Short, ByRef str_Renamed As String)
-        dupeOptions.priorities.priorityOrderArray(CInt(position)) = str_Renamed
+	Public Sub SetPriorityOrder(ByRef dupeOptions As DupeOptions, ByRef position As Short, ByRef priority As String)
+        dupeOptions.priorities.priorityOrderArray(CInt(position)) = priority
 		
 	End Sub
 	
