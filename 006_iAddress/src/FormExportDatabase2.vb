@@ -651,12 +651,12 @@ Friend Class FormExportDatabase2
 
     End Function
 
-    Public Sub SetExtraFieldsExport(ByRef str_Renamed As String)
-        ExtraFieldsExports = str_Renamed
+    Public Sub SetExtraFieldsExport(ByRef fieldList As String)
+        ExtraFieldsExports = fieldList
     End Sub
 
-    Public Sub SetNormalFields(ByRef str_Renamed As String)
-        NormalFields = str_Renamed
+    Public Sub SetNormalFields(ByRef fieldList As String)
+        NormalFields = fieldList
     End Sub
 
     Private Function SetExportOptions(_exportFilename As String) As ExportOptions
