@@ -275,7 +275,7 @@ Friend Class FormExportExtraFields2
     '
     'Parameters: name of the fields
     '********************************************************************************************
-    Private Sub RemoveFromArray(ByRef str_Renamed As String)
+    Private Sub RemoveFromArray(ByRef fieldName As String)
         Dim i As Integer
         Dim Change() As String
         Dim count As Integer
@@ -284,7 +284,7 @@ Friend Class FormExportExtraFields2
         ReDim Change(Me.lstFields.Items.Count)
         count = 0
         For i = 0 To Me.lstFields.Items.Count - 1
-            If FieldNames(i) = str_Renamed Then
+            If FieldNames(i) = fieldName Then
                 FieldNames(i) = ""
             End If
         Next i
@@ -310,12 +310,12 @@ Friend Class FormExportExtraFields2
     '
     'Parameters: name of the fields
     '********************************************************************************************
-    Private Sub AddToArray(ByRef str_Renamed As String)
+    Private Sub AddToArray(ByRef fieldName As String)
         Dim i As Integer
         ' Takes the first empty slot; if none is free the name is not recorded.
         For i = 0 To Me.lstFields.Items.Count - 1
             If FieldNames(i) = "" Then
-                FieldNames(i) = str_Renamed
+                FieldNames(i) = fieldName
                 Exit For
             End If
         Next
@@ -327,7 +327,7 @@ Friend Class FormExportExtraFields2
     '
     'Parameters: none
     '********************************************************************************************
-    Private Sub SetFieldsSelected(export As Boolean, ByRef load_Renamed As Boolean)
+    Private Sub SetFieldsSelected(export As Boolean, ByRef loadSaved As Boolean)
         Dim strExprt As String
         Dim Words() As String
         Dim iLook As Integer
@@ -335,7 +335,7 @@ Friend Class FormExportExtraFields2
 
         strExprt = ""
 
-        If load_Renamed Then
+        If loadSaved Then
             If export Then
                 strExprt = GetExportExtraFields()
             Else
