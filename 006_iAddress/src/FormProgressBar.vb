@@ -64,8 +64,8 @@ Friend Class FormProgressBar
         ProgressBar1.Value = 0
     End Sub
 
-    Public Sub SetCalledFromForm(ByRef str_Renamed As String)
-        CalledFromForm = str_Renamed
+    Public Sub SetCalledFromForm(ByRef formName As String)
+        CalledFromForm = formName
     End Sub
 
     Public Sub SetPBarOwner(ByVal owner_Renamed As Integer, ByRef pBar As ProgressBar, ByRef lblCaption As Label)
