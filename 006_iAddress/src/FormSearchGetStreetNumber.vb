@@ -75,8 +75,8 @@ Friend Class FormSearchGetStreetNumber
         ' box.
         completeAddress = ""
     End Sub
-    Public Sub SetStreetName(ByVal str_Renamed As String)
-        lblStreetName.Text = str_Renamed
+    Public Sub SetStreetName(ByVal streetName As String)
+        lblStreetName.Text = streetName
     End Sub
 
     Private Sub TxtStreetNumber_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtStreetNumber.KeyPress
