@@ -260,24 +260,24 @@ NextOne:
   End Sub
 
   ''' <summary>
-  ''' True if Name_Renamed is already listed, either as it is or with "$" added on either side. If
+  ''' True if tableName is already listed, either as it is or with "$" added on either side. If
   ''' the list holds "Sheet1" and "Sheet1$" arrives, the entry becomes "Sheet1$".
   ''' </summary>
-  Function CheckTableNameExistsAlready(ByRef Name_Renamed As String) As Boolean
+  Function CheckTableNameExistsAlready(ByRef tableName As String) As Boolean
 
     Dim pos As Integer, nme As String
     For I As Integer = 0 To Me.lstTables.Items.Count - 1
       nme = Me.lstTables.Items(I).SubItems(0).Text
 
-      If nme = Name_Renamed Then
+      If nme = tableName Then
         Return True
       End If
-      If nme = Name_Renamed + "$" Then
+      If nme = tableName + "$" Then
         Return True
       End If
 
 
-      If nme & "$" = Name_Renamed Then
+      If nme & "$" = tableName Then
         pos = InStr(Me.lstTables.Items(I).SubItems(0).Text, nme, CompareMethod.Text)
         If pos > 0 Then
           Me.lstTables.Items(I).SubItems(0).Text = nme & "$" & Mid(Me.lstTables.Items(I).SubItems(0).Text, pos + Len(nme))
