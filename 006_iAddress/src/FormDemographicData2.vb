@@ -268,11 +268,11 @@ ErrHand:
 	''' Option Compare Text makes this comparison case-insensitive, so "filter 1" clashes with
 	''' "Filter 1".
 	''' </summary>
-	Private Function IsUniqueFilterName(ByRef Name_Renamed As String) As Boolean
+	Private Function IsUniqueFilterName(ByRef filterName As String) As Boolean
 		
 		Dim i As Short
 		For i = 0 To lstFilters.Items.Count - 1
-			If lstFilters.Items(i) = Name_Renamed Then
+			If lstFilters.Items(i) = filterName Then
 				IsUniqueFilterName = False
 				Exit Function
 			End If
@@ -826,9 +826,9 @@ ErrHand:
 	''' Sends one request and waits for it. The result is whatever ended up in
 	''' demoDownloadData(0).str2, and an empty string is treated as failure by the callers.
 	''' </summary>
-	Public Function webProcess(ByRef site_Renamed As String, ByRef postData As String) As String
+	Public Function webProcess(ByRef pageName As String, ByRef postData As String) As String
 		ClearWebData()
-		waitResult(site_Renamed, postData)
+		waitResult(pageName, postData)
 		finishResults()
 		webProcess = demoDownloadData(0).str2
 	End Function
@@ -862,14 +862,14 @@ ErrHand:
 	''' Polls every 100 ms, without limit, until PullResults finds a free slot, then starts the
 	''' request on it.
 	''' </summary>
-	Public Sub waitResult(ByRef site_Renamed As String, ByRef postData As String)
+	Public Sub waitResult(ByRef pageName As String, ByRef postData As String)
 		Dim connection As Short
 		Do 
 			System.Windows.Forms.Application.DoEvents()
 			connection = PullResults
 			If connection >= 0 Then
 				postString(connection) = postData
-                Call executeURL(connection, C.DEMOGRAPHICS_URL & site_Renamed, postString(connection))
+                Call executeURL(connection, C.DEMOGRAPHICS_URL & pageName, postString(connection))
 				System.Windows.Forms.Application.DoEvents()
 				Exit Do
 			End If
@@ -905,7 +905,7 @@ ErrHand:
 	''' request.
 	''' </summary>
 	Private Function PullResult(ByRef Index As Short) As Integer
-		Dim site_Renamed, strState, domain As String
+		Dim pageName, strState, domain As String
 		PullResult = -1
 		If readString(Index) = "" Then
 			PullResult = Index
@@ -914,12 +914,12 @@ ErrHand:
 		
 		strState = readString(Index)
 		readString(Index) = ""
-    	site_Renamed = GetUrlPage(webClients(Index).URL)
+    	pageName = GetUrlPage(webClients(Index).URL)
         ' Single-value pages overwrite slot 0, which is what webProcess returns.
-        If "Lookup" = site_Renamed Or "OpenJob" = site_Renamed Or "AccountInfo" = site_Renamed Or "ReserveAccounting" = site_Renamed Or "CloseJob" = site_Renamed Then
+        If "Lookup" = pageName Or "OpenJob" = pageName Or "AccountInfo" = pageName Or "ReserveAccounting" = pageName Or "CloseJob" = pageName Then
             'We are expecting a single value only, it must be zero or success
             demoDownloadData(0).str2 = strState
-        ElseIf "Filter" = site_Renamed Or "Append" = site_Renamed Or "SimpleFilter" = site_Renamed Or "SimpleAppend" = site_Renamed Then
+        ElseIf "Filter" = pageName Or "Append" = pageName Or "SimpleFilter" = pageName Or "SimpleAppend" = pageName Then
             ' Data pages must answer "domain|data". For example "d1|rows" stores str1 "d1" and
             ' str2 "rows". A reply with no "|" is shown as a server error and cancels the job.
             If InStr(strState, "|") Then
@@ -937,7 +937,7 @@ ErrHand:
                 DoCancel()
             End If
         Else
-            IAddressMessage(Nothing, MessageType.mtFatal, modInternationalization.Lt("Invalid page: ") & site_Renamed, modInternationalization.Lt("Unhandled Return"))
+            IAddressMessage(Nothing, MessageType.mtFatal, modInternationalization.Lt("Invalid page: ") & pageName, modInternationalization.Lt("Unhandled Return"))
         End If
         PullResult = Index
 	End Function
