@@ -21,7 +21,7 @@ Friend Class FormOfficeOfDeposit2
     Const COL_OVERSIZE As Short = 7
 
     Dim Machineable As Short
-    Dim depositOffice_Renamed As DepositOffice
+    Dim selectedOffice As DepositOffice
     Dim cancelled As Boolean
     Dim selectingCol As Boolean
 
@@ -34,13 +34,13 @@ Friend Class FormOfficeOfDeposit2
         Machineable = inMachineable
 
         'initialize to have everything
-        depositOffice_Renamed = New DepositOffice
+        selectedOffice = New DepositOffice
         ' Assume cancel until a row is accepted in SetReturnValues.
         cancelled = True
 
         ShowDialog(parent)
         If (Not cancelled) Then
-            GetDepositOffice = depositOffice_Renamed
+            GetDepositOffice = selectedOffice
         Else
             GetDepositOffice = Nothing
         End If
@@ -148,16 +148,16 @@ Friend Class FormOfficeOfDeposit2
 
         ' Values are read from the first selected row; MultiSelect is False, so there is at most
         ' one.
-        depositOffice_Renamed.outlet = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_OUTLET).Value)
-        depositOffice_Renamed.address = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_ADDRESS).Value)
-        depositOffice_Renamed.city = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_CITY).Value)
-        depositOffice_Renamed.prov = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_PROV).Value)
-        depositOffice_Renamed.pc = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_PC).Value)
-        depositOffice_Renamed.site = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_OUTLET_NUM).Value)
+        selectedOffice.outlet = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_OUTLET).Value)
+        selectedOffice.address = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_ADDRESS).Value)
+        selectedOffice.city = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_CITY).Value)
+        selectedOffice.prov = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_PROV).Value)
+        selectedOffice.pc = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_PC).Value)
+        selectedOffice.site = CStr(gridOfficeDeposit.SelectedRows(0).Cells(COL_OUTLET_NUM).Value)
         ' The cell text must match "ACCEPTS" exactly as written in PopulateFlexGrid; Option
         ' Compare Text makes the comparison case-insensitive, and an empty cell gives False.
-        depositOffice_Renamed.shortLong = gridOfficeDeposit.SelectedRows(0).Cells(COL_SHORTLONG).Value = "ACCEPTS"
-        depositOffice_Renamed.oversize = gridOfficeDeposit.SelectedRows(0).Cells(COL_OVERSIZE).Value = "ACCEPTS"
+        selectedOffice.shortLong = gridOfficeDeposit.SelectedRows(0).Cells(COL_SHORTLONG).Value = "ACCEPTS"
+        selectedOffice.oversize = gridOfficeDeposit.SelectedRows(0).Cells(COL_OVERSIZE).Value = "ACCEPTS"
 
         ' This is the only place that clears cancelled, so Cancel, Esc and the window close box
         ' all make GetDepositOffice return Nothing.
