@@ -655,11 +655,11 @@ Friend Class FormEmailSupport2
     End Sub
 
     ''' <summary>
-    ''' Empty strings keep the current field values. With auto_Renamed the form is never shown, so
+    ''' Empty strings keep the current field values. With automatic the form is never shown, so
     ''' Load does not run: cmbReplyBy has no selection, DoSend's contact checks are skipped, and the
     ''' upload goes out with replyby "email".
     ''' </summary>
-    Public Sub LoadSpecific(ByRef parent As Form, ByRef sendVersion As Boolean, ByRef sendSettings As Boolean, ByRef sendCurrentJob As Boolean, ByRef sendInputFile As Boolean, ByRef setFrom As String, ByRef setSubject As String, ByRef setMessage As String, ByRef auto_Renamed As Boolean, ByRef in_CustomAttach As String)
+    Public Sub LoadSpecific(ByRef parent As Form, ByRef sendVersion As Boolean, ByRef sendSettings As Boolean, ByRef sendCurrentJob As Boolean, ByRef sendInputFile As Boolean, ByRef setFrom As String, ByRef setSubject As String, ByRef setMessage As String, ByRef automatic As Boolean, ByRef in_CustomAttach As String)
         customAttach = in_CustomAttach
         Me.chkVersion.Checked = sendVersion
         Me.chkSettings.Checked = sendSettings
@@ -676,7 +676,7 @@ Friend Class FormEmailSupport2
             Me.txtBody.Text = setMessage
         End If
 
-        If auto_Renamed Then
+        If automatic Then
             DoMail()
             Exit Sub
         End If
