@@ -652,12 +652,12 @@ Partial Friend Class FormDOSLabels2
         Me.ShowDialog(parent)
     End Sub
     ''' <summary>
-    ''' Overwrites part of one label line in place. val_Renamed is written starting at 1-based
+    ''' Overwrites part of one label line in place. lineText is written starting at 1-based
     ''' column LPos of LabelBuff(pLine). Text before that column is kept, padded with spaces if the
     ''' line is shorter. Text after the written span is also kept, and trailing blanks are trimmed.
-    ''' pLine must be 0 to 9, and val_Renamed must not be Nothing because its Length is read.
+    ''' pLine must be 0 to 9, and lineText must not be Nothing because its Length is read.
     ''' </summary>
-    Public Sub InsertLine(ByRef pLine As Integer, ByRef LPos As Integer, ByRef val_Renamed As String)
+    Public Sub InsertLine(ByRef pLine As Integer, ByRef LPos As Integer, ByRef lineText As String)
 
         ' A column of zero or less has no place on the line, so nothing is written.
         If LPos <= 0 Then Exit Sub
@@ -670,6 +670,6 @@ Partial Friend Class FormDOSLabels2
         ' outer Mid drops the leading space again. Continuing the example with "xy", " AB" & "xy"
         ' & "EFG" gives "ABxyEFG". The 250 spaces pad short lines so columns past their end come
         ' out blank before the RTrim.
-        LabelBuff(pLine) = RTrim(Mid(tstr & val_Renamed & Mid(LabelBuff(pLine) & Space(250), LPos + val_Renamed.Length), 2))
+        LabelBuff(pLine) = RTrim(Mid(tstr & lineText & Mid(LabelBuff(pLine) & Space(250), LPos + lineText.Length), 2))
     End Sub
 End Class

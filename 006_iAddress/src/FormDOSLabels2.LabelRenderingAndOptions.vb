@@ -396,9 +396,9 @@ Partial Friend Class FormDOSLabels2
 
     End Sub
 
-    Public Sub SetSortOrder(ByRef i As Short, ByRef val_Renamed As String)
+    Public Sub SetSortOrder(ByRef i As Short, ByRef sortField As String)
 
-        SortOrder(i) = val_Renamed
+        SortOrder(i) = sortField
 
     End Sub
 
