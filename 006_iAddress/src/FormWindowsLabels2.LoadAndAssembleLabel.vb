@@ -542,25 +542,25 @@ Partial Friend Class FormWindowsLabels2
 
 
     ''' <summary>
-    ''' Clears elements 0 to size_Renamed, as far as the array reaches.
+    ''' Clears elements 0 to lastLine, as far as the array reaches.
     ''' </summary>
-    Public Sub WindowsClearLabel(ByRef inBuff() As String, ByRef size_Renamed As Integer)
+    Public Sub WindowsClearLabel(ByRef inBuff() As String, ByRef lastLine As Integer)
 
         'A clear label is an empty Array 
 
         Dim I As Integer
 
-        For I = 0 To Math.Min(size_Renamed, UBound(inBuff))
+        For I = 0 To Math.Min(lastLine, UBound(inBuff))
             inBuff(I) = ""
         Next
 
     End Sub
     '-End Method -WindowsClearLabel
 
-    Public Sub SetSortOrder(ByRef i As Integer, ByRef val_Renamed As String)
+    Public Sub SetSortOrder(ByRef i As Integer, ByRef sortField As String)
         ' Slots 0 to 5 are read by WindowsLabelsSetRecordSet in index order. An empty string
         ' leaves the slot out of the ORDER BY.
-        SortOrder(i) = val_Renamed
+        SortOrder(i) = sortField
     End Sub
     '-End Method -SetSortOrder
 
@@ -679,9 +679,9 @@ Partial Friend Class FormWindowsLabels2
 
     ''' <summary>
     ''' Expands the template of text box textBoxIndex for row currentIndex of dt into labelArray,
-    ''' one label line per element. Elements 0 to size_Renamed are cleared first.
+    ''' one label line per element. Elements 0 to lastLine are cleared first.
     ''' </summary>
-    Public Sub SetCurrentLabel(ByRef labelArray() As String, ByRef size_Renamed As Integer, ByRef textBoxIndex As Integer, ByVal currentIndex As Integer)
+    Public Sub SetCurrentLabel(ByRef labelArray() As String, ByRef lastLine As Integer, ByRef textBoxIndex As Integer, ByVal currentIndex As Integer)
 
         Dim oppositeText As String
         Dim fieldName As String
@@ -697,7 +697,7 @@ Partial Friend Class FormWindowsLabels2
         ' The rows are split on CR LF; a template written with Mono's line break (LF alone) gets
         ' CR LF too.
         oppositeText = Replace(Replace(windowsPrintOptions.TextBox(textBoxIndex).labelTemplate, vbCrLf, vbLf), vbLf, vbCrLf)
-        WindowsClearLabel(labelArray, size_Renamed)
+        WindowsClearLabel(labelArray, lastLine)
 
 
         ' A template that starts with a line break gets a line break in row 0, and filling moves
@@ -710,8 +710,8 @@ Partial Friend Class FormWindowsLabels2
         oppositeText = RTrim(oppositeText) & " "
         ' The template was right-trimmed and given one trailing space, so the two-character window
         ' Mid(..., 2) still reaches the last real character while indexMax stays below Len. Rows
-        ' are filled while namePos is at most size_Renamed.
-        Do While indexMax < Len(oppositeText) And namePos <= size_Renamed And _
+        ' are filled while namePos is at most lastLine.
+        Do While indexMax < Len(oppositeText) And namePos <= lastLine And _
         Len(oppositeText) >= 2
 
             Select Case Mid(oppositeText, indexMax, 2)
@@ -746,10 +746,10 @@ Partial Friend Class FormWindowsLabels2
                     Else
                         '-- check to see if we actually have a value in fldName
                         If fieldName.Trim.Length > 0 Then
-                            ' While the value is read, an error skips to finish_Renamed and leaves
+                            ' While the value is read, an error skips to finish and leaves
                             ' the current row as it is. After the token, error trapping is turned
                             ' off for the rest of the sub.
-                            On Error GoTo finish_Renamed
+                            On Error GoTo finish
 
                             '--------------------------------------------------------------------------
                             '-- check to see if column exists
@@ -787,7 +787,7 @@ Partial Friend Class FormWindowsLabels2
 
                                 labelArray(namePos) = labelArray(namePos) & fieldVal
 
-finish_Renamed:
+finish:
                             Else
                                 'set text into label 
                                 labelArray(namePos) = labelArray(namePos) & "<<" & fieldName & ">>"
