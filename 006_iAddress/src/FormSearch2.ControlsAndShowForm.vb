@@ -73,8 +73,8 @@ Partial Class FormSearch2
 			eventArgs.Handled = True
 		End If
 	End Sub
-	Public Sub SetEditMode(ByVal val_Renamed As Boolean)
-		If (val_Renamed = True) Then
+	Public Sub SetEditMode(ByVal editing As Boolean)
+		If (editing = True) Then
 			lblStatus.Visible = True
 			cmdNext.Visible = True
 			cmdPrev.Visible = True
@@ -84,7 +84,7 @@ Partial Class FormSearch2
 			cmdNext.Visible = False
 			cmdPrev.Visible = False
 		End If
-		editMode = val_Renamed
+		editMode = editing
 		' editMode is set before this call, so AddEditRecord sees the new mode.
 		Me.AddEditRecord()
 	End Sub
