@@ -520,8 +520,8 @@ Partial Friend Class FormSelectAddress2
         Return ValidateTemplateRet
 
     End Function
-    Public Sub PopulateQueryString(ByRef position As Short, ByRef str_Renamed As String)
-        QueryString(position) = str_Renamed
+    Public Sub PopulateQueryString(ByRef position As Short, ByRef value As String)
+        QueryString(position) = value
     End Sub
     Private Function PositionInList(ByVal itemValue As String) As Integer
         Dim i As Integer
