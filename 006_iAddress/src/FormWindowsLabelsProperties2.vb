@@ -635,8 +635,8 @@ Friend Class FormWindowsLabelsProperties2
 		End If
 
 	End Sub
-	Private Sub CopyChanges(ByRef location_Renamed As String)
-		Call CopyVariables(location_Renamed)
+	Private Sub CopyChanges(ByRef direction As String)
+		Call CopyVariables(direction)
 	End Sub
 
 	Private Sub TxtTemplateName_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtTemplateName.KeyPress
@@ -695,9 +695,9 @@ Friend Class FormWindowsLabelsProperties2
 	''' into formInfo.
 	''' </summary>
 	Public Sub CopyVariables(ByRef toFrom As String)
-		Dim location_Renamed As String = VB.UCase(toFrom)
+		Dim direction As String = VB.UCase(toFrom)
 
-		Select Case location_Renamed
+		Select Case direction
 			Case Le(COPY_TO)
 				txtLabelAcross.Text = formInfo.LabelAcross
 				txtLabelDown.Text = formInfo.LabelDown
