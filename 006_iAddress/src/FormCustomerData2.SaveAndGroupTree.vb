@@ -256,8 +256,7 @@ Partial Friend Class FormCustomerData2
                     txttele.Mask = telephoneMask
                     ' Only digits go into the masked box, so "(555) 123-4567" becomes
                     ' "5551234567".
-                    Dim justNumbers As String = Regex.Replace(cust.jsonCustomer.telephonenum, "[^\d]", "")
-                    txttele.Text = justNumbers
+                    txttele.Text = Regex.Replace(cust.jsonCustomer.telephonenum, "[^\d]", "")
                 End If
             End If
             txtcustomeradd.Text = cust.jsonCustomer.address
