@@ -421,8 +421,7 @@ Friend Class FormFieldFormatting
                 ' code through SpacePostalCode.
                 If chkSpacePC.Enabled Then
                     Dim PC As ADODB.Field = ImpFile.Rstemp.Fields("PC") 'OUTPCHNDLER
-                    Dim outPC As String = SpacePostalCode(FVSADODB(ImpFile.Rstemp.Fields("PC")), chkSpacePC.Checked)
-                    PC.Value = outPC
+                    PC.Value = SpacePostalCode(FVSADODB(ImpFile.Rstemp.Fields("PC")), chkSpacePC.Checked)
                     ImpFile.Rstemp.Update()
                 End If
 
