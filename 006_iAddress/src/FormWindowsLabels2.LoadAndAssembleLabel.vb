@@ -658,8 +658,7 @@ Partial Friend Class FormWindowsLabels2
 
             ' FontStyle flags are Bold 1, Italic 2, Underline 4 and Strikeout 8.
             st = (If(windowsPrintOptions.TextBox(currTextBox).font.bold, 1, 0) Or If(windowsPrintOptions.TextBox(currTextBox).font.italic, 2, 0) Or If(windowsPrintOptions.TextBox(currTextBox).font.strike, 8, 0) Or If(windowsPrintOptions.TextBox(currTextBox).font.underline, 4, 0))
-            Dim ft As New System.Drawing.Font(New FontFamily(windowsPrintOptions.TextBox(currTextBox).font.name), CSng(windowsPrintOptions.TextBox(currTextBox).font.fontSize), st)
-            .Font = ft
+            .Font = New System.Drawing.Font(New FontFamily(windowsPrintOptions.TextBox(currTextBox).font.name), CSng(windowsPrintOptions.TextBox(currTextBox).font.fontSize), st)
             ' The color is stored as an OLE color value.
             .ForeColor = ColorTranslator.FromOle(windowsPrintOptions.TextBox(currTextBox).font.color)
         End With
