@@ -284,7 +284,6 @@ Friend Class FormEmailSupport2
     End Function
 
     Public Function GetMessage() As String
-        Dim RtnMsg As String
         Dim topMsg As String
 
         ' Drops a closing line that holds only ".". NewLine is two characters here, so the
@@ -313,8 +312,7 @@ Friend Class FormEmailSupport2
             outputMessage &= GetVersions() & System.Environment.NewLine & "---------------------------------" & System.Environment.NewLine
             outputMessage &= System.Environment.NewLine & "See versions.csv for file versions"
         End If
-        RtnMsg = outputMessage
-        Return RtnMsg
+        Return outputMessage
     End Function
 
     ''' <summary>
