@@ -33,22 +33,16 @@ Friend Class FormValidationReport2
     Private Function Datetime(ByRef thedate As String, ByRef which As String) As String
 
         Dim space As Short
-        Dim thistime As String
-        Dim thisdate As String
 
-        thistime = ""
-        thisdate = ""
         space = InStr(thedate, " ", CompareMethod.Text)
 
         If which = "dated" Then
 
-            thisdate = Mid(thedate, 1, space - 1)
-            Return thisdate
+            Return Mid(thedate, 1, space - 1)
 
         ElseIf which = "timed" Then
 
-            thistime = Mid(thedate, space + 1)
-            Return thistime
+            Return Mid(thedate, space + 1)
 
         End If
         Return ""
