@@ -149,16 +149,16 @@ Partial Friend Class FormSelfOrder
     Dim productText As String
     
     Select Case tabOrderForms.SelectedIndex
-      Case 0
+      Case TAB_NCOA
         productcode = Le("NCOA")
         productText = Lt("NCOA")
-      Case 1
+      Case TAB_EMAIL
         productcode = Le("EMAIL")
         productText = Lt("email validation")
-      Case 2
+      Case TAB_TELEPHONE
         productcode = Le("PHONE")
         productText = Lt("telephone number validation")
-      Case 3
+      Case TAB_INTERNATIONCORRECTION
         productcode = Le("INTCORR")
         productText = Lt("international correction")
       ' For an unknown tab index nothing is sent and no message is shown.
@@ -229,25 +229,25 @@ Partial Friend Class FormSelfOrder
   ''' </summary>
   Private Function GetOptionSelected(ByVal pageSelected As Integer) As OrderInfo
     Select Case pageSelected
-      Case 0
+      Case TAB_NCOA
         For Each info As OrderInfo In INFO_NCOA
           If info.OptBtn.Checked Then
             Return info
           End If
         Next
-      Case 1
+      Case TAB_EMAIL
         For Each info As OrderInfo In INFO_EMAIL
           If info.OptBtn.Checked Then
             Return info
           End If
         Next
-      Case 2
+      Case TAB_TELEPHONE
         For Each info As OrderInfo In INFO_PHONE
           If info.OptBtn.Checked Then
             Return info
           End If
         Next
-      Case 3
+      Case TAB_INTERNATIONCORRECTION
         For Each info As OrderInfo In INFO_INTERNATIONALCORRECTION
           If info.OptBtn.Checked Then
             Return info
