@@ -278,7 +278,7 @@ herr:
             MsgBox(Lt("An active subscription is required to place an order for transactions."), MsgBoxStyle.OkOnly, "iAddress™")
         Else
             Using frmOrder As New FormSelfOrder
-                frmOrder.OpenOrderForm(Me, 1)
+                frmOrder.OpenOrderForm(Me, FormSelfOrder.TAB_EMAIL)
             End Using
         End If
     End Sub

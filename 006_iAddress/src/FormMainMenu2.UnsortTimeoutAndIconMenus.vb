@@ -472,7 +472,7 @@ end_routin:
         Else
             If Subscription.VerifyProductCANCOAOrderAllowed() Then
                 Using f As New FormSelfOrder
-                    f.OpenOrderForm(Me, 0)
+                    f.OpenOrderForm(Me, FormSelfOrder.TAB_NCOA)
                 End Using
             Else
                 MsgBox(Lt("This feature is not currently enabled on your account.") & Environment.NewLine & Lt("Please contact Flagship Software administration to enable the feature."), MsgBoxStyle.OkOnly, "iAddress™")
