@@ -421,7 +421,7 @@ ErrorHandler:
 
                     ' Print All After-Sort / After-Correction Reports
 
-                    If (ImpFile.PreviousState = 3 And ImpFile.LastState = 4) Then
+                    If (ImpFile.PreviousState = modSetProgramState.StateAfterValidation And ImpFile.LastState = modSetProgramState.StateAfterSort) Then
 
                         ' These reports print only when the state goes from 3 to 4.
                         DoValidationPrint(PFType)
@@ -616,7 +616,7 @@ ErrorHandler:
 
                     ' When LastState is 4, the state set by the sort is kept instead of being
                     ' restored.
-                    If ImpFile.LastState <> 4 Then
+                    If ImpFile.LastState <> modSetProgramState.StateAfterSort Then
                         Setup_RestoreState()
                     End If
 
@@ -630,7 +630,7 @@ ErrorHandler:
                     If (ImpFile.jobLoaded) Then
                         SetRecordCountADO(False)
 
-                        If ImpFile.LastState <> 4 Then
+                        If ImpFile.LastState <> modSetProgramState.StateAfterSort Then
                             Setup_RestoreState()
                         End If
                     End If
