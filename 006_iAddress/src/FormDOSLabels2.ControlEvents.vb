@@ -482,7 +482,7 @@ Partial Friend Class FormDOSLabels2
 
             ' Below state 4 the uncoded option is fixed on and disabled, so the user cannot narrow
             ' the records.
-            If ImpFile.LastState >= 4 Then
+            If ImpFile.LastState >= modSetProgramState.StateAfterSort Then
                 chkIncludeUncoded.Enabled = True
                 GetOptionCheck(DOS_LABEL_INCLUDE_UNCODED, chkIncludeUncoded)
             Else

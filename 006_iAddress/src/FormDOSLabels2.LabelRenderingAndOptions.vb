@@ -566,7 +566,7 @@ Partial Friend Class FormDOSLabels2
 
         ' Include-uncoded is loaded and saved under the same ImpFile.LastState test, so the stored
         ' value is only touched in that state.
-        If ImpFile.LastState = 4 Then
+        If ImpFile.LastState = modSetProgramState.StateAfterSort Then
             str = DOS_LABEL_INCLUDE_UNCODED
             GetOptionCheck(str, chkIncludeUncoded)
         End If
@@ -634,7 +634,7 @@ Partial Friend Class FormDOSLabels2
         intVal = GetAnyInteger(Me.txtLabelPos(3).Text)
         SaveDosPrintOption(str, intVal)
 
-        If ImpFile.LastState = 4 Then
+        If ImpFile.LastState = modSetProgramState.StateAfterSort Then
             str = DOS_LABEL_INCLUDE_UNCODED
             ' CheckState is stored as 0 for unchecked, 1 for checked and 2 for indeterminate.
             intVal = Me.chkIncludeUncoded.CheckState
