@@ -42,7 +42,7 @@ Partial Friend Class FormFilterMailing2
 
         ' State 4 keeps only the postal sort page. Otherwise that page is removed, and the page 7
         ' tab stays only in CA_DB mode.
-        If ImpFile.LastState = 4 Then
+        If ImpFile.LastState = modSetProgramState.StateAfterSort Then
             Call RemovePage("_SSTab1_TabPage0")
             Call RemovePage("_SSTab1_TabPage1")
             Call RemovePage("_SSTab1_TabPage2")

@@ -574,7 +574,7 @@ Partial Friend Class FormFilterMailing2
 
             Call LoadMergeFilesList()
             ' When LastState is 2, only the uncoded filter is available.
-            If ImpFile.LastState = 2 Then
+            If ImpFile.LastState = modSetProgramState.StateBeforeValidation Then
                 chkFuncorrectable.Enabled = False
                 chkFquestionable.Enabled = False
                 chkFCorrected.Enabled = False
