@@ -415,7 +415,7 @@ Partial Friend Class FormWindowsLabels2
 
         SetTemplateList(Template.STR_NEW_TEMPLATE)
 
-        If ImpFile.LastState <> 4 Then
+        If ImpFile.LastState <> modSetProgramState.StateAfterSort Then
             frameIncludeUncoded.Visible = False
         End If
 
