@@ -406,7 +406,7 @@ Friend Class FormValidationReport2
         Me.txtDMDSerial.Text = "P3102025561101"
 
         ' From LastState 4 onward, filtering is blocked because it would invalidate the sort.
-        If ImpFile.LastState >= 4 Then
+        If ImpFile.LastState >= modSetProgramState.StateAfterSort Then
             Me.cmdFilterRecords.Enabled = False
             Me.ToolTip1.SetToolTip(cmdFilterRecords, Lt("Unable to filter mailing. Filtering the job after sort will invalidate the sort"))
         Else
