@@ -1158,7 +1158,7 @@ Friend Class FormExportDatabase2
             chkCorrectedOnly.Enabled = True
             chkValidOnly.Enabled = True
             chkInncorrectOnly.Enabled = True
-            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
+            chkUncodedOnly.Enabled = (ImpFile.LastState < modSetProgramState.StateBeforeJob Or ImpFile.LastState > modSetProgramState.StateAfterValidation)
             chkQuestionable.Enabled = True
         End If
     End Sub
@@ -1182,8 +1182,8 @@ Friend Class FormExportDatabase2
             chkCorrectedOnly.Enabled = True
             chkValidOnly.Enabled = True
             chkInncorrectOnly.Enabled = True
-            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
-            chkForeignOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 2)
+            chkUncodedOnly.Enabled = (ImpFile.LastState < modSetProgramState.StateBeforeJob Or ImpFile.LastState > modSetProgramState.StateAfterValidation)
+            chkForeignOnly.Enabled = (ImpFile.LastState < modSetProgramState.StateBeforeJob Or ImpFile.LastState > modSetProgramState.StateBeforeValidation)
         End If
     End Sub
 
@@ -1200,7 +1200,7 @@ Friend Class FormExportDatabase2
             chkUncodedOnly.Enabled = False
         Else
             chkUnSortedEnd.Enabled = True
-            chkUncodedOnly.Enabled = (ImpFile.LastState < 1 Or ImpFile.LastState > 3)
+            chkUncodedOnly.Enabled = (ImpFile.LastState < modSetProgramState.StateBeforeJob Or ImpFile.LastState > modSetProgramState.StateAfterValidation)
         End If
     End Sub
 
