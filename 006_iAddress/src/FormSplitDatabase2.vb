@@ -75,9 +75,9 @@ Friend Class FormSplitDatabase2
     End Sub
     Private Sub SetForm()
 
-        If ImpFile.LastState = 2 Then
+        If ImpFile.LastState = modSetProgramState.StateBeforeValidation Then
             'do nothing
-        ElseIf ImpFile.LastState = 3 Then
+        ElseIf ImpFile.LastState = modSetProgramState.StateAfterValidation Then
             Me.Frame1.Height = FRAME1_CORRECT_HEIGHT
             Me.Frame2.Height = FRAME2_CORRECT_HEIGHT
             Me.Frame2.Top = FRAME2_CORRECT_TOP
@@ -91,7 +91,7 @@ Friend Class FormSplitDatabase2
             ' from blocking the save check.
             Me.chkUncoded.CheckState = System.Windows.Forms.CheckState.Unchecked
 
-        ElseIf ImpFile.LastState = 4 Then
+        ElseIf ImpFile.LastState = modSetProgramState.StateAfterSort Then
             'Show all sort records
             Me.Frame1.Height = FRAME1_SORT_HEIGHT
             Me.Frame2.Height = FRAME2_SORT_HEIGHT
@@ -317,7 +317,7 @@ Friend Class FormSplitDatabase2
                 ' " (COUNTRY = 'CA' OR COUNTRY = 'UK')".
                 whereClause = " (" & VB.Right(whereClause, Len(whereClause) - 4) & ")"
                 'if in sort state and sort is checked, then also bagbun is null
-                If (ImpFile.LastState = 4 And chkUncoded.CheckState = System.Windows.Forms.CheckState.Checked) Then
+                If (ImpFile.LastState = modSetProgramState.StateAfterSort And chkUncoded.CheckState = System.Windows.Forms.CheckState.Checked) Then
                     whereClause = whereClause & " AND bagbun is NULL"
                 End If
             End If
