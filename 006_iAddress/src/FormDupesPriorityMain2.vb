@@ -242,7 +242,7 @@ L0:
             End If
             ' This warning appears only for interactive runs, and only when the correction box is
             ' unchecked in that state.
-            If ImpFile.LastState = 2 AndAlso chkDoCorrection.Checked = False Then
+            If ImpFile.LastState = modSetProgramState.StateBeforeValidation AndAlso chkDoCorrection.Checked = False Then
                 If MsgBox(Lt("You are running a dupe extraction before running Correction. Do you wish to continue?"), MsgBoxStyle.YesNo, "iAddress™") = MsgBoxResult.No Then
                     Exit Sub
                 End If
@@ -809,7 +809,7 @@ L0:
         cmbPriorityOrder.Text = cmbPriorityOrder.Items.Item(0).ToString
 
         ' The precorrection option is shown, and checked, only in LastState 2.
-        allVisible = ImpFile.LastState = 2
+        allVisible = ImpFile.LastState = modSetProgramState.StateBeforeValidation
 
         Select Case ImpFile.currentCountryMode
             Case "CA_DB", "INT_DB"
