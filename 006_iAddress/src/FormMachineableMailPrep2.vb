@@ -130,7 +130,7 @@ getout:
             Customer.FillComboBoxCompanyAndCustomerAndSet(cmdCustomerName, ImpFile.company.CustomerName, True)
         End If
 
-        If ImpFile.LastState <= 2 Then
+        If ImpFile.LastState <= modSetProgramState.StateBeforeValidation Then
             lblWarning.Text = Lt("WARNING") & ": " & _
                 Lt("Correction or Validation has not been run on this job.")
             ' Before correction or validation, any job over 5000 records gets the surcharge note,
