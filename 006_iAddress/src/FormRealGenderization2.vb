@@ -310,7 +310,7 @@ Friend Class FormRealGenderization2
 
 
         ' Address-based language is offered only when LastState is 3 or more.
-        If ImpFile.LastState >= 3 Then
+        If ImpFile.LastState >= modSetProgramState.StateAfterValidation Then
             optAutomatic.Enabled = True
         Else
             optAutomatic.Enabled = False
