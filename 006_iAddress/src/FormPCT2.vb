@@ -288,7 +288,7 @@ Partial Class FormPCT2
             ' An empty message means the chosen categories are accepted.
             msg = CheckValidDemographicCategories()
             If msg <> "" Then
-                IAddressMessage(Nothing, 4, msg, Lt("Invalid Demographic Filter"))
+                IAddressMessage(Nothing, MessageType.mtWarningOKOnly, msg, Lt("Invalid Demographic Filter"))
                 Exit Sub
 
             End If
