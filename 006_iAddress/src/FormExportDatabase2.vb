@@ -1035,10 +1035,9 @@ Friend Class FormExportDatabase2
                             End If
                         Else
                             Dim Answer As Short
-                            ' 4 gives Yes/No buttons and 7 is No. Any other answer deletes the
-                            ' existing file.
-                            Answer = MsgBox(Lt("The database") & Space(1) & DBSave.FileName & Space(1) & Lt("already exists") & vbCrLf & Lt("Do you want to overwrite the file?"), 4, Lt("File Already Exists"))
-                            If Answer = 7 Then
+                            ' Any answer but No deletes the existing file.
+                            Answer = MsgBox(Lt("The database") & Space(1) & DBSave.FileName & Space(1) & Lt("already exists") & vbCrLf & Lt("Do you want to overwrite the file?"), MsgBoxStyle.YesNo, Lt("File Already Exists"))
+                            If Answer = MsgBoxResult.No Then
                                 exportOptions.exportFile = String.Empty
                                 Exit Sub
                             Else
