@@ -160,9 +160,8 @@ ErrorHandler:
         'make sure the file does not already exist
         If File.Exists(PDFFile) Then
 
-            ' Style 52 is Yes/No with an exclamation icon, and 7 is No. No abandons the run; Yes
-            ' lets the existing file be deleted once the other checks pass.
-            If 7 = MsgBox(Lt("PDF file already exists (" & PDFFile & ")") & ". Do you want to overwrite the file?", 52, Lt("OVERWRITE?")) Then
+            ' No abandons the run; Yes lets the existing file be deleted once the other checks pass.
+            If MsgBoxResult.No = MsgBox(Lt("PDF file already exists (" & PDFFile & ")") & ". Do you want to overwrite the file?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, Lt("OVERWRITE?")) Then
 
                 GoTo ExitFunction
 
