@@ -45,8 +45,7 @@ GetFileDlgName:
 
 		If System.IO.File.Exists(savefilename) = True Then
 			Dim response As MsgBoxResult
-			' 51 is Yes/No/Cancel buttons (3) plus the exclamation icon (48).
-			response = MsgBox(Lt("The file selected already exists, overwrite?"), 51, Lt("OVERWRITE?"))
+			response = MsgBox(Lt("The file selected already exists, overwrite?"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation, Lt("OVERWRITE?"))
 			' No reopens the save dialog so another name can be chosen.
 			If response = MsgBoxResult.No Then GoTo GetFileDlgName
 			If response = MsgBoxResult.Cancel Then GoTo PressedCancel
