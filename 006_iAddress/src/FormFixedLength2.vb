@@ -368,7 +368,7 @@ Friend Class FormFixedLength2
                 End If
             End With
 
-            MsgBox(Lt("Template saved"), 0, Lt("Saved"))
+            MsgBox(Lt("Template saved"), MsgBoxStyle.OkOnly, Lt("Saved"))
             SaveTemplateFileName = temp
         Catch ex As Exception
             GenericException(ex, Le("IADD:2160"))
