@@ -197,7 +197,7 @@ Partial Friend Class FormWindowsLabels2
         If bFound Then
             DisplayLabel()
         Else
-            MsgBox(Lt("The value entered is not a valid percentage"), 0 + 0, "iAddress™")
+            MsgBox(Lt("The value entered is not a valid percentage"), MsgBoxStyle.OkOnly, "iAddress™")
             ' An unmatched entry is replaced with the first zoom item and focus stays on the box.
             cmbZoom.Text = cmbZoom.Items(0).ToString
             cmbZoom.Focus()
