@@ -86,8 +86,7 @@ Friend Class FormWindowsLabelsProperties2
 	End Sub
 	Private Sub CmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
 		If InfoChanged Then
-			' 52 is YesNo (4) plus Exclamation (48).
-			If MsgBox(Lt("Discard Changes?"), 52, Lt("Windows Print")) = MsgBoxResult.No Then Exit Sub
+			If MsgBox(Lt("Discard Changes?"), MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, Lt("Windows Print")) = MsgBoxResult.No Then Exit Sub
 		End If
 		If winPrint.cmbLabelForms.Text = CUSTOM_FORM And txtTemplateName.Text <> "" Then
 			If optImperial.Checked Then
@@ -107,8 +106,7 @@ Friend Class FormWindowsLabelsProperties2
 
 	Private Sub CmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		If InfoChanged Then
-			' 68 is YesNo (4) plus Information (64).
-			If MsgBox(Lt("Save changes?"), 68, Lt("Windows Print")) = MsgBoxResult.Yes Then
+			If MsgBox(Lt("Save changes?"), MsgBoxStyle.YesNo + MsgBoxStyle.Information, Lt("Windows Print")) = MsgBoxResult.Yes Then
 				' Saving closes the form itself, so the rest of this handler must not run.
 				Call CmdSaveTemplate_Click(cmdSaveTemplate, eventArgs)
 				Return
