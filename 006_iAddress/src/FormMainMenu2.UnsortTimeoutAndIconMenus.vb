@@ -257,7 +257,7 @@ bad_error:
         ' anything.
         If DoExitRoutine(False) = False Then Exit Sub
         ' 6 is the value of MsgBoxResult.Yes.
-        If 6 = MsgBox(Lt("Are you sure you want to log out?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Me.Text) Then
+        If MsgBoxResult.Yes = MsgBox(Lt("Are you sure you want to log out?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Me.Text) Then
             RemoveLoggedInUserKey()
             Me.Close()
         End If
