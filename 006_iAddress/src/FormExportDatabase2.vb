@@ -1051,7 +1051,7 @@ Friend Class FormExportDatabase2
                 If MatchEXT(DBSave.FileName, DBType.Text) = False Then
                     If Not typeAutomate.Automation_ON Then
                         Dim answer As MsgBoxResult
-                        answer = MsgBox(DBSave.FileName + " " + Lt("is not a(n)") + " " + DBType.Text + " " + Lt("database.") + Environment.NewLine + Lt("Change extension to") + " " + DBType.Text + "?", 36, Le("iAddress"))
+                        answer = MsgBox(DBSave.FileName + " " + Lt("is not a(n)") + " " + DBType.Text + " " + Lt("database.") + Environment.NewLine + Lt("Change extension to") + " " + DBType.Text + "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Le("iAddress"))
                         If answer = MsgBoxResult.Yes Then
                             ' Keeps the old extension in the name and appends the right one. For
                             ' example, "list.dat" exported as Comma Delimited becomes
