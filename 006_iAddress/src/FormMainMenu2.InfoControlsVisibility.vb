@@ -1,10 +1,10 @@
 Partial Class FormMainMenu2
     Inherits System.Windows.Forms.Form
 
-    Partial Private Class InfoControlsVisibilty
+    Partial Private Class InfoControlsVisibility
 
         ''' <summary>
-        ''' Each property holds the Visible value a statistics label had before SetInvisibile hid
+        ''' Each property holds the Visible value a statistics label had before SetInvisible hid
         ''' it, so SetVisible restores that state rather than showing every label.
         ''' </summary>
         Private Property LblUnSortableRecordCount As Boolean
@@ -35,7 +35,7 @@ Partial Class FormMainMenu2
 #End Region
 
         ''' <summary>
-        ''' True from the first SetInvisibile until ClearVisibilitySet; it keeps the saved values
+        ''' True from the first SetInvisible until ClearVisibilitySet; it keeps the saved values
         ''' from being overwritten.
         ''' </summary>
         Private _IsSet As Boolean
@@ -53,7 +53,7 @@ Partial Class FormMainMenu2
         ''' Saves and hides only when nothing is saved yet. Repeat calls do nothing, so the saved
         ''' values stay those from before the first hide.
         ''' </summary>
-        Public Sub SetInvisibile(ByRef frm As FormMainMenu2)
+        Public Sub SetInvisible(ByRef frm As FormMainMenu2)
             If Not IsSet Then
                 ' Each value is read before its label is hidden. Reversing a pair would save
                 ' False, and the label would stay hidden after SetVisible.
@@ -101,7 +101,7 @@ Partial Class FormMainMenu2
             End If
         End Sub
         ''' <summary>
-        ''' Does nothing without a prior SetInvisibile. IsSet stays True, so a later SetInvisibile
+        ''' Does nothing without a prior SetInvisible. IsSet stays True, so a later SetInvisible
         ''' hides nothing until ClearVisibilitySet is called.
         ''' </summary>
         Public Sub SetVisible(ByRef frm As FormMainMenu2)
@@ -130,7 +130,7 @@ Partial Class FormMainMenu2
         End Sub
 
         ''' <summary>
-        ''' Call after SetVisible so the next SetInvisibile saves fresh visibility values.
+        ''' Call after SetVisible so the next SetInvisible saves fresh visibility values.
         ''' </summary>
         Public Sub ClearVisibilitySet()
             _IsSet = False

@@ -500,11 +500,11 @@ herr:
         Else
             lblImportFile.Visible = False
             lbxMergedFilesList.Visible = True
-            InfoVisibility.SetInvisibile(Me)
+            InfoVisibility.SetInvisible(Me)
         End If
     End Sub
 
-    Partial Private Class InfoControlsVisibilty
+    Partial Private Class InfoControlsVisibility
         Private Property LblRecordCountWord As Boolean
         Private Property LblRecordCount As Boolean
         Private Property LblUnSortableCountWord As Boolean

@@ -21,7 +21,7 @@ Partial Friend Class FormMainMenu2
 
 #Region " Global Variables "
 
-    Private ReadOnly InfoVisibility As New InfoControlsVisibilty
+    Private ReadOnly InfoVisibility As New InfoControlsVisibility
     Private newsFeedHtml As String = String.Empty
 #End Region
 
