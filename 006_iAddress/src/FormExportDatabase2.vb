@@ -15,7 +15,7 @@ Friend Class FormExportDatabase2
     Private dupeExport As Boolean
     Private addAccessTableName As String = String.Empty
     Private exportTable As String = "addlist"
-    Private aexportTable As String
+    Private auditTable As String
     Private DbaseError As Boolean
     Private errorHappened As Boolean
     Private enableCanadian As Boolean
@@ -336,7 +336,7 @@ Friend Class FormExportDatabase2
 
             msg = "4"
 
-            aexportTable = "audit"
+            auditTable = "audit"
             msg = "5"
             DBType.Items.Clear()
             DBType.Items.Add("MS Access ACCDB")
@@ -724,7 +724,7 @@ Friend Class FormExportDatabase2
             .ExportCertificationExport = chkCertExport.Checked
             .US_Force_Tray_Order = USExportOrderForceTrayOrder
             .ExportAuditLog = chkAuditLog.Checked
-            .ExportAuditTable = aexportTable
+            .ExportAuditTable = auditTable
 
             '-----------------------------------------------------
             'File Type
