@@ -21,25 +21,24 @@ Imports System.Text
     ''' </summary>
     Public Property Value As String()
         Get
-            Dim shit As String() = Values.ToArray
-            Return shit
+            Return Values.ToArray
         End Get
         Set(value As String())
             ' Each element must be a decimal byte value (0 to 255); anything else makes Byte.Parse
             ' throw, and a null array throws before any change.
-            Dim hah As Byte() = New Byte(value.Length - 1) {}
+            Dim bytes As Byte() = New Byte(value.Length - 1) {}
 
             For i As Integer = 0 To value.Length - 1
-                hah(i) = Byte.Parse(value(i))
+                bytes(i) = Byte.Parse(value(i))
             Next
 
-            Dim EncodedString As String = Encoding.UTF8.GetString(hah)
+            Dim EncodedString As String = Encoding.UTF8.GetString(bytes)
             ' The separator is CR followed by LF. Values is replaced only after every element has
             ' parsed.
-            Dim yeah As String() = Split(EncodedString, vbCrLf)
+            Dim lines As String() = Split(EncodedString, vbCrLf)
             Values.Clear()
-            For z As Integer = 0 To yeah.Length - 1
-                Values.Add(yeah(z))
+            For z As Integer = 0 To lines.Length - 1
+                Values.Add(lines(z))
             Next
         End Set
     End Property
