@@ -69,7 +69,7 @@ Module modJwizUtility
         Next
 
         If found = True Then
-            Dim Retural As ADODB.Recordset
+            Dim rsRural As ADODB.Recordset
             'Name of the base rural file for later deletion
             Const Rtable As String = "RURAL"
             'Append the rural recordset
@@ -78,35 +78,35 @@ Module modJwizUtility
             JWiz_modGlobals.ImpFile.Rstemp.MoveLast()
 
             'Reset pointers to the base rural file to begin reading
-            Retural = JWiz_modGlobals.ImpFile.DbTemp.OpenRecordSet("RURAL")
-            Retural.MoveFirst()
+            rsRural = JWiz_modGlobals.ImpFile.DbTemp.OpenRecordSet("RURAL")
+            rsRural.MoveFirst()
 
             'Loop until all records have been appended
             Dim x As Integer
-            Do While Retural.EOF <> True
+            Do While rsRural.EOF <> True
 
                 'Append a new record
                 JWiz_modGlobals.ImpFile.Rstemp.AddNew()
 
                 'Write the values into the new record
-                For x = 0 To (Retural.Fields.Count - 1) Step 1
+                For x = 0 To (rsRural.Fields.Count - 1) Step 1
                     ' Fields are copied by position, not by name. RURAL's columns must line up
                     ' with the first columns of addlist, and addlist must have at least as many
                     ' fields as RURAL.
-                    JWiz_modGlobals.ImpFile.Rstemp.Fields(x).Value = (Retural.Fields(x).Value)
+                    JWiz_modGlobals.ImpFile.Rstemp.Fields(x).Value = (rsRural.Fields(x).Value)
                 Next
 
                 'Save the updates to the new record
                 JWiz_modGlobals.ImpFile.Rstemp.Update()
 
                 'Delete the read record from the rural recordset
-                Call Retural.Delete(AffectEnum.adAffectCurrent)
+                Call rsRural.Delete(AffectEnum.adAffectCurrent)
 
-                Retural.MoveNext()
+                rsRural.MoveNext()
             Loop
 
             'Close the recordset and delete the base rural file
-            Retural.Close()
+            rsRural.Close()
             ' Runs only after every row has been moved, so the table is dropped empty.
             JWiz_modGlobals.ImpFile.DbTemp.Execute("DROP TABLE " & Rtable)
         End If
