@@ -1358,22 +1358,22 @@ Friend Class CASortDetails
     ''' children and loading each leaf by name.
     ''' </summary>
     Private Sub examine_Node(ByRef parentNode As XmlElement)
-        Dim chileNode As XmlElement
+        Dim childNode As XmlElement
         ' Child nodes are visited in document order, which is the order load_Node depends on for
         ' the MONO elements.
-        For Each chileNode In parentNode.ChildNodes
+        For Each childNode In parentNode.ChildNodes
             ' Elements with two or more child nodes are walked, so tags are matched by name at any
             ' depth, and any wrapper level is flattened. An element with no children, or with
             ' exactly one child, is loaded as a leaf. A wrapper holding a single child element is
             ' therefore loaded under the wrapper's own name, with the combined text of its child.
-            If chileNode.ChildNodes.Count > 1 Then
+            If childNode.ChildNodes.Count > 1 Then
                 'if the node has multiple children - we know that it needs to be parsed
-                examine_Node(chileNode)
+                examine_Node(childNode)
             Else
-                load_Node(chileNode)
+                load_Node(childNode)
             End If
 
-        Next chileNode
+        Next childNode
     End Sub
 
     ''' <summary>
