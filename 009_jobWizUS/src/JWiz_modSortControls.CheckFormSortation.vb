@@ -669,47 +669,47 @@ Partial Module JWiz_modSortControls
                     ' These are upper limits on tray fill and bag weight for each container code.
                     ' A limit of zero turns its check off through the "<> 0" guards below, so code
                     ' "N" and any unlisted code get no bag weight ceiling.
-                    Dim bunddMax As Double = 0D
-                    Dim bunddMin As Double = 0D
-                    Dim bunndMax As Double = 2285.714285714286
-                    Dim bagwMax As Double = 0D
+                    Dim oneFootTrayCeiling As Double = 0D
+                    Dim twoFootTrayCeiling As Double = 0D
+                    Dim bundleCeiling As Double = 2285.714285714286
+                    Dim bagWeightCeiling As Double = 0D
                     Select Case .USContainerTypeCode
                         Case "12"
-                            bunddMax = 2928.5714285714284
-                            bunddMin = 6000.0
+                            oneFootTrayCeiling = 2928.5714285714284
+                            twoFootTrayCeiling = 6000.0
                         Case "E1"
-                            bunddMin = 6214.285714285714
+                            twoFootTrayCeiling = 6214.285714285714
                             ' CalculateAngleBack returning -1 sets the limit to zero, and that
                             ' skips the one-foot tray ceiling for this job.
                             Dim angleBack As Double = CalculateAngleBack(4.625, .PieceHeight)
                             If -1 = angleBack Then
-                                bunddMax = 0
+                                oneFootTrayCeiling = 0
                             Else
                                 ' For example, an angle-back of 0.5 gives (10.25 - 0.5) / 0.007 *
                                 ' 2, about 2785.7.
-                                bunddMax = ((10.25 - angleBack) / 0.007) * 2
+                                oneFootTrayCeiling = ((10.25 - angleBack) / 0.007) * 2
                             End If
                         Case "E"
-                            bunddMin = 6214.285714285714
-                            bunddMax = bunddMin
+                            twoFootTrayCeiling = 6214.285714285714
+                            oneFootTrayCeiling = twoFootTrayCeiling
                         Case "T"
-                            bunddMin = 6428.571428571428
-                            bunddMax = bunddMin
+                            twoFootTrayCeiling = 6428.571428571428
+                            oneFootTrayCeiling = twoFootTrayCeiling
                         Case "R", "S", "P"
-                            bagwMax = 640
+                            bagWeightCeiling = 640
                         Case "N"
-                            bagwMax = 0
+                            bagWeightCeiling = 0
                     End Select
 
-                    ' bunndMax is a fixed nonzero constant, so the bundle ceiling applies to every
+                    ' bundleCeiling is a fixed nonzero constant, so the bundle ceiling applies to every
                     ' container code.
-                    If blmx > bunndMax AndAlso bunndMax <> 0 Then
+                    If blmx > bundleCeiling AndAlso bundleCeiling <> 0 Then
                         Return Lt("Bundle maximum is unreasonably high.")
-                    ElseIf t1fm > bunddMax AndAlso bunddMax <> 0 Then
+                    ElseIf t1fm > oneFootTrayCeiling AndAlso oneFootTrayCeiling <> 0 Then
                         Return Lt("Tray maximum is unreasonably high.")
-                    ElseIf t2fm > bunddMin AndAlso bunddMin <> 0 Then
+                    ElseIf t2fm > twoFootTrayCeiling AndAlso twoFootTrayCeiling <> 0 Then
                         Return Lt("Tray maximum is unreasonably high.")
-                    ElseIf bwmx > bagwMax AndAlso bagwMax <> 0 Then
+                    ElseIf bwmx > bagWeightCeiling AndAlso bagWeightCeiling <> 0 Then
                         Return Lt("Bag weight is unreasonably high.")
                     ' The tray-specific limits are reached only when none of the ceilings above
                     ' has failed.
