@@ -720,11 +720,9 @@ Partial Module JWiz_modSortControls
                         t2Limit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, False)
                         trayLimit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, True)
                         If t2fm < t2Limit Then
-                            ' 7 is the value MsgBox returns for No. No keeps the thickness and
-                            ' fails the page; Yes goes on to replace the piece thickness with one
-                            ' derived from the tray fill.
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your 2ft tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            ' No keeps the thickness and fails the page; Yes goes on to replace
+                            ' the piece thickness with one derived from the tray fill.
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your 2ft tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t2fm = 0 Then
                                 Return Lt("Two foot tray fill is zero.")
@@ -737,8 +735,7 @@ Partial Module JWiz_modSortControls
                             End If
                         End If
                         If t1fm < trayLimit Then
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your 1ft tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your 1ft tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t1fm = 0 Then
                                 Return Lt("One foot tray fill is zero.")
@@ -753,8 +750,7 @@ Partial Module JWiz_modSortControls
                         t2Limit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, False)
                         trayLimit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, True)
                         If t2fm < t2Limit Then
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your EMM tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your EMM tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t2fm = 0 Then
                                 Return Lt("Two foot tray fill is zero.")
@@ -768,8 +764,7 @@ Partial Module JWiz_modSortControls
                             End If
                         End If
                         If t1fm < trayLimit Then
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your 1ft tray maximum with pieces angled back.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your 1ft tray maximum with pieces angled back.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t1fm = 0 Then
                                 Return Lt("One foot tray fill is zero.")
@@ -787,8 +782,7 @@ Partial Module JWiz_modSortControls
                         trayLimit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, False)
 
                         If t1fm < trayLimit Then
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your EMM tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your EMM tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t1fm = 0 Then
                                 Return Lt("EMM tray fill is zero.")
@@ -805,8 +799,7 @@ Partial Module JWiz_modSortControls
                         trayLimit = GetContainerMaxMin("MAX", .PieceWeight, .PubRAWeight, .PieceThickness, .PieceLength, .PieceHeight, .HasAnyAutomation, .Presorted, .SimpleCotrayed, .HasAnyCarrierRoute, .MailClass, .USContainerTypeCode, .PieceType, False)
 
                         If t2fm < trayLimit Then
-                            Const ddc_no As Short = 7
-                            If ddc_no = MsgBox(Lt("Your piece thickness does not match your Flat tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
+                            If MsgBoxResult.No = MsgBox(Lt("Your piece thickness does not match your Flat tray maximum.") & System.Environment.NewLine & Lt("Do you want to adjust your piece thickness to match?"), MsgBoxStyle.Information + MsgBoxStyle.YesNo, Lt("Mismatch")) Then
                                 Return Lt("Piece thickness and tray fill do not match the tray dimensions.")
                             ElseIf t2fm = 0 Then
                                 Return Lt("Flat tray fill is zero.")
