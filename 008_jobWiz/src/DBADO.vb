@@ -551,10 +551,9 @@ Public Class DBADO
         If _adoConn Is Nothing Then
             Throw New ObjectDisposedException(Lt("ADO connection is closed."))
         End If
-        Dim lra As Long = 0
         ' The count is passed in as an Object so that ADO can write the number of affected rows
         ' back into it.
-        Dim rows As Object = lra
+        Dim rows As Object = 0L
         Dim st As DateTime = DateTime.Now
         If async Then
             _adoConn.Execute(sql, rows, ADODB.ExecuteOptionEnum.adAsyncExecute Or ADODB.ExecuteOptionEnum.adExecuteNoRecords)
