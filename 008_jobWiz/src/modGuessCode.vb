@@ -231,9 +231,9 @@ Partial Module modGuessCode
 
   Public Function HashPCode(PPCode As String) As Integer
 
-    Dim ht As String
-    Dim ln As String
-    Dim fr As String
+    Dim lt1 As String
+    Dim lt2 As String
+    Dim dg1 As String
     Dim dg2 As String
     Dim lt3 As String
     Dim dg3 As String
@@ -252,9 +252,9 @@ Partial Module modGuessCode
     If Len(PPCode) <> 6 Then
       Return 0
     Else
-      ht = Left(PPCode, 1)
-      fr = Mid(PPCode, 2, 1)
-      ln = Mid(PPCode, 3, 1)
+      lt1 = Left(PPCode, 1)
+      dg1 = Mid(PPCode, 2, 1)
+      lt2 = Mid(PPCode, 3, 1)
       dg2 = Mid(PPCode, 4, 1)
       lt3 = Mid(PPCode, 5, 1)
       dg3 = Mid(PPCode, 6, 1)
@@ -262,10 +262,10 @@ Partial Module modGuessCode
 
     ' Letters must sit at positions 1, 3 and 5 and digits at 2, 4 and 6, or the result is 0. Lower
     ' case already passed because of the UCase above.
-    If ht < "A" Or ht > "Z" Or
-      ln < "A" Or ln > "Z" Or
+    If lt1 < "A" Or lt1 > "Z" Or
+      lt2 < "A" Or lt2 > "Z" Or
       lt3 < "A" Or lt3 > "Z" Or
-      fr < "0" Or fr > "9" Or
+      dg1 < "0" Or dg1 > "9" Or
       dg2 < "0" Or dg2 > "9" Or
       dg3 < "0" Or dg3 > "9" Then
       Return 0
@@ -274,9 +274,9 @@ Partial Module modGuessCode
     ' Packs the code in mixed radix (26, 10, 26, 10, 26, 10). For example, "A1B2C3" gives 0, then
     ' 1, 27, 272, 7074 and finally 70743. The largest, "Z9Z9Z9", gives 17575999, so the result
     ' always fits in an Integer.
-    tp = Asc(ht) - 65
-    tp = tp * 10 + Asc(fr) - 48
-    tp = tp * 26 + Asc(ln) - 65
+    tp = Asc(lt1) - 65
+    tp = tp * 10 + Asc(dg1) - 48
+    tp = tp * 26 + Asc(lt2) - 65
     tp = tp * 10 + Asc(dg2) - 48
     tp = tp * 26 + Asc(lt3) - 65
     Return tp * 10 + Asc(dg3) - 48
