@@ -1030,7 +1030,7 @@ Module modGuessCode
         ' It will return the column or -1 if not found
 
         Try
-            Dim transfert As String
+            Dim fieldValue As String
             Dim JCOUNT, j As Integer
             Dim maxcol As Short
             If rstemp Is Nothing Then Return -1
@@ -1045,10 +1045,10 @@ Module modGuessCode
             For JCOUNT = 1 To maxrow
                 For j = 0 To maxcol
                     If Not rstemp.EOF Then
-                        transfert = FVSADODB(rstemp.Fields(j)).Trim.ToUpper
+                        fieldValue = FVSADODB(rstemp.Fields(j)).Trim.ToUpper
                         ' Values of 4 characters or fewer are never tested.
-                        If transfert.Length > 4 Then
-                            If GuessAddLine(transfert) = True Then Return j
+                        If fieldValue.Length > 4 Then
+                            If GuessAddLine(fieldValue) = True Then Return j
                         End If
                     End If
                 Next
