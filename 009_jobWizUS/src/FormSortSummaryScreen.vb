@@ -113,7 +113,7 @@ Friend Class FormSortSummaryScreen
         Handles cmdCFGout.Click
 
         Dim filename As String
-        Dim CfgOutputt As String
+        Dim cfgOutput As String
         Dim result As DialogResult
         ' Repeats until the chosen file does not exist or its overwrite is confirmed. No reopens
         ' the dialog, Cancel quits.
@@ -145,10 +145,10 @@ Friend Class FormSortSummaryScreen
 
         If filename = "" Then Exit Sub
 
-        CfgOutputt = GetAutomationInformation(True)
+        cfgOutput = GetAutomationInformation(True)
 
         If IO.File.Exists(filename) Then Kill(filename)
-        My.Computer.FileSystem.WriteAllText(filename, CfgOutputt, False)
+        My.Computer.FileSystem.WriteAllText(filename, cfgOutput, False)
 
     End Sub
 
@@ -156,7 +156,7 @@ Friend Class FormSortSummaryScreen
         Handles cmdIntCfgOut.Click
 
         Dim filename As String
-        Dim CfgOutputt As String
+        Dim cfgOutput As String
         Dim result As DialogResult
         Do
             Using OutPutFD As New SaveFileDialog
@@ -183,13 +183,13 @@ Friend Class FormSortSummaryScreen
 
         If filename = "" Then Exit Sub
 
-        CfgOutputt = GetAutomationInformation(True)
+        cfgOutput = GetAutomationInformation(True)
 
         ' This is the only difference from the plain test CFG output.
-        CfgOutputt = ReformatConfig(CfgOutputt)
+        cfgOutput = ReformatConfig(cfgOutput)
         IO.File.Delete(filename)
 
-        My.Computer.FileSystem.WriteAllText(filename, CfgOutputt, False)
+        My.Computer.FileSystem.WriteAllText(filename, cfgOutput, False)
 
     End Sub
 
