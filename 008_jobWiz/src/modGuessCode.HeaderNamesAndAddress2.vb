@@ -13,11 +13,11 @@ Partial Module modGuessCode
         For ccount As Integer = 0 To maxFields
 
             If DBADO.IsColumnString(rsTemp.Fields(ccount).Type) = True Then
-                Dim xx As String = FVSADODB(rsTemp.Fields(ccount)).ToUpper.Trim
-                Dim xy As String = rsTemp.Fields(ccount).Name.ToUpper.Trim
+                Dim fieldValue As String = FVSADODB(rsTemp.Fields(ccount)).ToUpper.Trim
+                Dim fieldName As String = rsTemp.Fields(ccount).Name.ToUpper.Trim
 
                 ' When several columns match, the last one wins.
-                Select Case xy
+                Select Case fieldName
                     Case "ADD", "ADD1", "ADDRESS", "ADDRESS1", "ADDRESS 1"
                         ADD = ccount
                     Case "ADD2", "ADDRESS2", "ADDRESS 2"
@@ -32,7 +32,7 @@ Partial Module modGuessCode
 
                         ' An unmatched header falls back to the first-row value, for imports whose
                         ' header row arrived as data.
-                        Select Case xx
+                        Select Case fieldValue
                             Case "ADD", "ADD1", "ADDRESS", "ADDRESS1", "ADDRESS 1"
                                 ADD = ccount
                             Case "ADD2", "ADDRESS2", "ADDRESS 2"
