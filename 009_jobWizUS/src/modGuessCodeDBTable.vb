@@ -259,18 +259,18 @@ Module modGuessCodeDBTable
         Dim i As Integer
         For i = 0 To dataTable.Columns.Count - 1
             If DBTable.IsColumnString(dataTable.Columns(i)) Then
-                Dim val1 = dataTable.Rows(0)(i).ToString.ToUpper.Trim
-                Dim val2 = dataTable.Columns(i).ColumnName.ToUpper.Trim
+                Dim firstRow = dataTable.Rows(0)(i).ToString.ToUpper.Trim
+                Dim columnName = dataTable.Columns(i).ColumnName.ToUpper.Trim
 
 
-                Select Case val2
+                Select Case columnName
                     Case "ADD", "ADD1", "ADDRESS", "ADDRESS1", "ADDRESS 1" : ADD = i
                     Case "ADD2", "ADDRESS2", "ADDRESS 2" : add2 = i
                     Case "CITY", "CITYPROV", "CITYPROVPC" : city = i
                     Case "PROV", "PROVINCE", "STATE" : prov = i
                     Case "PC", "POSTAL", "POSTALCODE", "POSTAL CODE", "ZIP", "ZIPCODE", "ZIP CODE" : pc = i
                     Case Else
-                        Select Case val1
+                        Select Case firstRow
                             Case "ADD", "ADD1", "ADDRESS", "ADDRESS1", "ADDRESS 1" : ADD = i
                             Case "ADD2", "ADDRESS2", "ADDRESS 2" : add2 = i
                             Case "CITY", "CITYPROV", "CITYPROVPC" : city = i
