@@ -34,7 +34,7 @@ Friend Class FormExtendedExport
     ''' SelectedIndexChanged raised by those changes from applying a template again.
     ''' </summary>
     Private loadingExtExportTemplate As Boolean
-    Private activeExtExportTempalte As String
+    Private activeExtExportTemplate As String
 
     ''' <summary>
     ''' Passed to DoQuickSelect as the text of the numeric value, so ADDRESS_COMPONENTS becomes "3".
@@ -826,7 +826,7 @@ done:
                 ResetJobDefaults()
             End If
 
-            activeExtExportTempalte = cmbExtExportTemplate.Text
+            activeExtExportTemplate = cmbExtExportTemplate.Text
 
         Finally
             ' Restores the caption read at entry. The guard is still set, so this does not
