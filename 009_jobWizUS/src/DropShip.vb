@@ -726,7 +726,7 @@ Public Class DropShip
     ''' 50 are written, so exactly 50 is left out. For example, {"123": 80, "456": 40} gives
     ''' "|ADC|123,ABC NY,80*".
     ''' </summary>
-    Private Function ReturnString(ByRef ll As DataTable, type As String, ByRef mapOfZips As Dictionary(Of String, Integer)) As String
+    Private Function ReturnString(ByRef labelListTable As DataTable, type As String, ByRef mapOfZips As Dictionary(Of String, Integer)) As String
         Dim sb As StringBuilder = New StringBuilder("")
 
         sb.Append("|")
@@ -739,7 +739,7 @@ Public Class DropShip
 
             If cnt > 50 Then
                 ''Use pc3 to derive which mailgroup/default labellist output use
-                sb.Append(zip & "," & FindReverseLabelListCityStateMapping(ll, zip) & "," & cnt.ToString() & "*")
+                sb.Append(zip & "," & FindReverseLabelListCityStateMapping(labelListTable, zip) & "," & cnt.ToString() & "*")
             End If
         Next
 
