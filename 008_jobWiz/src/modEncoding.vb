@@ -55,7 +55,7 @@ Module modEncoding
         ' Resize string container
         SUTF8ToUni = New String(Chr(0), nChars)
 
-        Dim nConverted As Integer = CInt(0)
+        Dim nConverted As Integer = 0
 
         SUTF8ToUni = Left(SUTF8ToUni, nConverted)
     End Function
