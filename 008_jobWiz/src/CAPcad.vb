@@ -40,14 +40,12 @@ L0: ' An Error Has Popped !
         Return (canPcad.doExecute(SingleAddressXMLPart(caCorrectionOptions, add, add2, add3, add4, city, prov, pc, country)))
     End Function
     Private Function UnparcedCorrectionXml(unparsedAddress As String) As String
-        Dim toReturn As String = "<CAPOCAD><ACTION>PARSE_UNFORMATTED_ADDRESS</ACTION><ADDRESS1>" + URLEncode(unparsedAddress) + "</ADDRESS1></CAPOCAD>"
-        Return toReturn
+        Return "<CAPOCAD><ACTION>PARSE_UNFORMATTED_ADDRESS</ACTION><ADDRESS1>" + URLEncode(unparsedAddress) + "</ADDRESS1></CAPOCAD>"
     End Function
 
 
     Private Function SingleAddressXMLPart(caCorrectionOptions As CACorrectionOptions, address1 As String, address2 As String, address3 As String, address4 As String, municipality As String, province As String, postal As String, country As String) As String
-        Dim toReturn As String = "<CAPOCAD><ACTION>BATCH_CORRECTION_PCAD</ACTION><ADDRESS1>" + URLEncode(address1) + "</ADDRESS1><ADDRESS2>" + URLEncode(address2) + "</ADDRESS2><ADDRESS3>" + URLEncode(address3) + "</ADDRESS3><ADDRESS4>" + URLEncode(address4) + "</ADDRESS4><MUNICIPALITY>" + URLEncode(municipality) + "</MUNICIPALITY><PROVINCE>" + URLEncode(province) + "</PROVINCE><POSTAL>" + URLEncode(postal) + "</POSTAL><COUNTRY>" + URLEncode(country) + "</COUNTRY>" + caCorrectionOptions.ToXML + "</CAPOCAD>"
-        Return toReturn
+        Return "<CAPOCAD><ACTION>BATCH_CORRECTION_PCAD</ACTION><ADDRESS1>" + URLEncode(address1) + "</ADDRESS1><ADDRESS2>" + URLEncode(address2) + "</ADDRESS2><ADDRESS3>" + URLEncode(address3) + "</ADDRESS3><ADDRESS4>" + URLEncode(address4) + "</ADDRESS4><MUNICIPALITY>" + URLEncode(municipality) + "</MUNICIPALITY><PROVINCE>" + URLEncode(province) + "</PROVINCE><POSTAL>" + URLEncode(postal) + "</POSTAL><COUNTRY>" + URLEncode(country) + "</COUNTRY>" + caCorrectionOptions.ToXML + "</CAPOCAD>"
     End Function
 
     ''' <summary>
@@ -79,13 +77,11 @@ L0: ' An Error Has Popped !
     End Function
     Private Function ToXML(caCorrectionOptions As CACorrectionOptions, singleAddressXML As String) As String
 
-        Dim toReturn As String = "<CAPOCAD><ACTION>" + Action + "</ACTION><PJFFILE>" + URLEncode(PJFFile) + "</PJFFILE><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><JOBNAME>" + URLEncode(jobName) + "</JOBNAME>" + caCorrectionOptions.ToXML + singleAddressXML + "</CAPOCAD>"
-        Return toReturn
+        Return "<CAPOCAD><ACTION>" + Action + "</ACTION><PJFFILE>" + URLEncode(PJFFile) + "</PJFFILE><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><JOBNAME>" + URLEncode(jobName) + "</JOBNAME>" + caCorrectionOptions.ToXML + singleAddressXML + "</CAPOCAD>"
     End Function
     Private Function ToXML(caCorrectionOptions As CACorrectionOptions) As String
 
-        Dim toReturn As String = "<CAPOCAD><ACTION>" + Action + "</ACTION><PJFFILE>" + URLEncode(PJFFile) + "</PJFFILE><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><JOBNAME>" + URLEncode(jobName) + "</JOBNAME>" + caCorrectionOptions.ToXML + "</CAPOCAD>"
-        Return toReturn
+        Return "<CAPOCAD><ACTION>" + Action + "</ACTION><PJFFILE>" + URLEncode(PJFFile) + "</PJFFILE><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><JOBNAME>" + URLEncode(jobName) + "</JOBNAME>" + caCorrectionOptions.ToXML + "</CAPOCAD>"
     End Function
     ''' <summary>
     ''' Splits on "+" and never reads element 0. Elements 1 to 7 are street, second line, city,
