@@ -61,9 +61,9 @@ L0: ' An Error Has Popped !
             openPCADData(CACorrectionOptions, RootDBPath, DBPath)
             If Not isOpen Then Return ""
         End If
-        Dim toReturn As String = "<CAPOCAD><ACTION>PCLOOKUP</ACTION><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><POSTAL>" + URLEncode(pc) + "</POSTAL></CAPOCAD>"
+        Dim requestXml As String = "<CAPOCAD><ACTION>PCLOOKUP</ACTION><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><POSTAL>" + URLEncode(pc) + "</POSTAL></CAPOCAD>"
 
-        Return canPcad.doExecute(toReturn)
+        Return canPcad.doExecute(requestXml)
     End Function
     Function AddressPrediction(CACorrectionOptions As CACorrectionOptions, address1 As String, address2 As String, address3 As String, address4 As String, municipality As String, province As String, postal As String, inRootDBPAth As String, inDBPath As String) As String
         RootDBPath = inRootDBPAth
@@ -71,9 +71,9 @@ L0: ' An Error Has Popped !
         If Not isOpen Then
             openPCADData(CACorrectionOptions, RootDBPath, DBPath)
         End If
-        Dim toReturn As String = "<CAPOCAD><ACTION>SINGLE_SUGGEST_PCAD</ACTION><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><ADDRESS1>" + URLEncode(address1) + "</ADDRESS1><ADDRESS2>" + URLEncode(address2) + "</ADDRESS2><ADDRESS3>" + URLEncode(address3) + "</ADDRESS3><ADDRESS4>" + URLEncode(address4) + "</ADDRESS4><MUNICIPALITY>" + URLEncode(municipality) + "</MUNICIPALITY><PROVINCE>" + URLEncode(province) + "</PROVINCE><POSTAL>" + URLEncode(postal) + "</POSTAL></CAPOCAD>"
+        Dim requestXml As String = "<CAPOCAD><ACTION>SINGLE_SUGGEST_PCAD</ACTION><DBPATH>" + URLEncode(DBPath) + "</DBPATH><ROOTDBPATH>" + URLEncode(RootDBPath) + "</ROOTDBPATH><ADDRESS1>" + URLEncode(address1) + "</ADDRESS1><ADDRESS2>" + URLEncode(address2) + "</ADDRESS2><ADDRESS3>" + URLEncode(address3) + "</ADDRESS3><ADDRESS4>" + URLEncode(address4) + "</ADDRESS4><MUNICIPALITY>" + URLEncode(municipality) + "</MUNICIPALITY><PROVINCE>" + URLEncode(province) + "</PROVINCE><POSTAL>" + URLEncode(postal) + "</POSTAL></CAPOCAD>"
 
-        Return canPcad.doExecute(toReturn)
+        Return canPcad.doExecute(requestXml)
     End Function
     Private Function ToXML(caCorrectionOptions As CACorrectionOptions, singleAddressXML As String) As String
 
@@ -124,8 +124,8 @@ L0: ' An Error Has Popped !
         If Not isOpen Then
             openPCADData(caCorrectionOptions, GetDataPath(), dataPath)
         End If
-        Dim toReturn As String = "<CAPOCAD><ACTION>PARSE_UNFORMATTED_ADDRESS</ACTION><ADDRESS1>" + URLEncode(unparcedFullAddress) + "</ADDRESS1></CAPOCAD>"
-        Return canPcad.doExecute(toReturn)
+        Dim requestXml As String = "<CAPOCAD><ACTION>PARSE_UNFORMATTED_ADDRESS</ACTION><ADDRESS1>" + URLEncode(unparcedFullAddress) + "</ADDRESS1></CAPOCAD>"
+        Return canPcad.doExecute(requestXml)
     End Function
     ''' <summary>
     ''' ADDRESS3 and ADDRESS4 are always sent empty for a single correction.
