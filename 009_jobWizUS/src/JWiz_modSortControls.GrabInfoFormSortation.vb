@@ -13,8 +13,8 @@ Partial Module JWiz_modSortControls
     ''' that other pages stored, so the order in which pages are grabbed matters.
     ''' </summary>
     Public Sub GrabInfoFormSortationStuff(ByRef frm As FormSortation, ByRef currentlyShowing As Short)
-        Dim ckts As USSortOptions = typeAutomate.JobFlow(JobNumber).USSortOptions
-        With ckts
+        Dim sortOptions As USSortOptions = typeAutomate.JobFlow(JobNumber).USSortOptions
+        With sortOptions
             ' Each Case reads only its own page's controls. Options that belong to other pages
             ' keep whatever was stored before.
             Select Case currentlyShowing
