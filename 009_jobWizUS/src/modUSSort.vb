@@ -369,9 +369,9 @@ Module modUSSort
             Dim rczip As Integer = 0
             ' The piece count is the number of rows in addlist. A missing addlist throws, and the
             ' step is reported as "Add Job Details Records".
-            Dim llocalOperation As New OleDb.OleDbCommand("SELECT count(*) as cc FROM addlist", db.connection)
-            Using llocalOperation
-                Using reader As OleDb.OleDbDataReader = llocalOperation.ExecuteReader
+            Dim countCommand As New OleDb.OleDbCommand("SELECT count(*) as cc FROM addlist", db.connection)
+            Using countCommand
+                Using reader As OleDb.OleDbDataReader = countCommand.ExecuteReader
                     If reader.Read Then
                         rczip = FVI(reader, "cc")
                     End If
