@@ -251,15 +251,15 @@ Module JWiz_modRunParts
 
         ' Create the field list
         currentFieldList = New List(Of String)
-        Dim nw As Dictionary(Of String, ColumnData)
+        Dim fieldData As Dictionary(Of String, ColumnData)
         ' currentFieldList was just replaced, so a failed read leaves it empty rather than holding
         ' the previous file's fields. The field list is always read from the addlist table, opened
         ' read-only as an Accdb file, whatever TableName and InputFileType say.
         Using dtb As New DBOLE(JobFlow(JobNumber).jfi(FILES.INPUT_FILE).InputFile, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ, False, "")
-            nw = dtb.GetFieldData("addlist")
+            fieldData = dtb.GetFieldData("addlist")
         End Using
         ' Load the field list into the global address list
-        For Each kvp As KeyValuePair(Of String, ColumnData) In nw
+        For Each kvp As KeyValuePair(Of String, ColumnData) In fieldData
             currentFieldList.Add(kvp.Key)
         Next
         ' Open the database
