@@ -712,14 +712,14 @@ Public Class Template
 
 #Region "V4 Import Code"
     Public Shared Sub CopyAddressTemplate(ByRef dbOld As DBOLE, templateName As String)
-        Dim tv As Long
+        Dim dbVersion As Long
         Dim addressSQL As String = ""
 
-        tv = dbOld.getCountFromSSQL("SELECT Version FROM Version")
+        dbVersion = dbOld.getCountFromSSQL("SELECT Version FROM Version")
         ' V4 databases below version 39 lack ELOT, WALK, WEIGHT, THICKNESS and OrigFirm_Name.
         ' These are selected as empty strings so the mapping below reads the same columns either
         ' way.
-        If tv < 39 Then
+        If dbVersion < 39 Then
             addressSQL = "SELECT [TemplateName], [firstName], [LastName], [Language], [Address1], [Address2], [City], [Province]," &
                     " [PostalCode], [Country], [BagBun], [DMC], [OneFieldCityProvPC], [OneFieldCityProv], [FilesCharacterSet], [RemoveHeader]," &
                     " [Name1], [Name2], [Name3], [isMergedName], [isMergedAddress], [fieldMapNum], [Name2Merge], [Name3Merge], [add2Merge]," &
