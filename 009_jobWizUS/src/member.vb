@@ -32,17 +32,17 @@ Public Class member
 				globalNCOAUSSubscription = False
 			End If
 
-			Dim s5AppStartup As Windows.Forms.Form
+			Dim startForm As Windows.Forms.Form
 			Dim printLocation As Drawing.Point
 			' The mode flags are only ever set to True here, so SetRegularMode or
 			' SetProfessionalMode must be called before Execute to skip FormStart.
 			If (Not regularMode) And (Not professionalMode) Then
-				s5AppStartup = New FormStart
+				startForm = New FormStart
             Else
-                s5AppStartup = New FormJobNameDate
+                startForm = New FormJobNameDate
             End If
 
-			AddNextForm(s5AppStartup)
+			AddNextForm(startForm)
 			' Centres the form on the parent's centre with integer halves, e.g. centre (800,600)
 			' and a 400x300 form give (600,450).
 			printLocation = New Drawing.Point(parentCentreLocation.X - CurrentFormSize().Width \ 2, _
