@@ -4,7 +4,7 @@ Imports CanPocadCLI
 
 Module modGuessCodeCA
     '================================================================================
-    ' 09/05/2014	ID#9878	Auto Add City.
+    ' Auto Add City.
     '================================================================================
 
     Public Sub FindAddCityCA(ByRef ADD As Integer, ByRef city As Integer, ByRef rstemp As ADODB.Recordset, ByRef Pcode As Integer, ByVal recordCount As Long, ByVal maxFields As Integer)
