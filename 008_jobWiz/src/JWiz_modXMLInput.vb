@@ -82,40 +82,40 @@ Module JWiz_modXMLInput
                     Case "FIELD_FNAM"
                         ' Column mappings always go to the first input file entry, never to later
                         ' ones.
-                        JobFlow(JobNumber).jfi(0).fNameColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).fNameColumn = GetNodeValue(node)
 
                     Case "FIELD_LNAM"
-                        JobFlow(JobNumber).jfi(0).lNameColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).lNameColumn = GetNodeValue(node)
 
                     Case "FIELD_NAME1"
-                        JobFlow(JobNumber).jfi(0).name1Column = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name1Column = GetNodeValue(node)
 
                     Case "FIELD_NAME2"
-                        JobFlow(JobNumber).jfi(0).name2Column = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name2Column = GetNodeValue(node)
 
                     Case "FIELD_NAME3"
-                        JobFlow(JobNumber).jfi(0).name3Column = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name3Column = GetNodeValue(node)
 
                     Case "FIELD_ADD"
-                        JobFlow(JobNumber).jfi(0).add1Column = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).add1Column = GetNodeValue(node)
 
                     Case "FIELD_ADD2"
-                        JobFlow(JobNumber).jfi(0).add2Column = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).add2Column = GetNodeValue(node)
 
                     Case "FIELD_CITY"
-                        JobFlow(JobNumber).jfi(0).cityColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).cityColumn = GetNodeValue(node)
 
                     Case "FIELD_PROV"
-                        JobFlow(JobNumber).jfi(0).provinceColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).provinceColumn = GetNodeValue(node)
 
                     Case "FIELD_PC"
-                        JobFlow(JobNumber).jfi(0).postalCodeColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).postalCodeColumn = GetNodeValue(node)
 
                     Case "FIELD_COUNTRY"
-                        JobFlow(JobNumber).jfi(0).countryColumn = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).countryColumn = GetNodeValue(node)
 
                     Case "FIELD_USER_LANG"
-                        JobFlow(JobNumber).jfi(0).LanguageField = GetNodeValue(node)
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).LanguageField = GetNodeValue(node)
 
                     Case "INPUTFILECOUNT"
                         ' -1 marks a missing count.
