@@ -61,31 +61,31 @@ Module JWiz_modXMLInput
                     Case Is = "FILETYPE"
                         .InputFileType = GetNodeValue(node, "")
                     Case Is = "FIELD_FNAM"
-                        JobFlow(JobNumber).jfi(0).fNameColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).fNameColumn = GetNodeValue(node, "")
                     Case Is = "FIELD_LNAM"
-                        JobFlow(JobNumber).jfi(0).lNameColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).lNameColumn = GetNodeValue(node, "")
                     Case Is = "FIELD_NAME1"
-                        JobFlow(JobNumber).jfi(0).name1Column = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name1Column = GetNodeValue(node, "")
                     Case Is = "FIELD_NAME2"
-                        JobFlow(JobNumber).jfi(0).name2Column = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name2Column = GetNodeValue(node, "")
                     Case Is = "FIELD_NAME3"
-                        JobFlow(JobNumber).jfi(0).name3Column = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).name3Column = GetNodeValue(node, "")
                     Case Is = "FIELD_ADD"
-                        JobFlow(JobNumber).jfi(0).add1Column = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).add1Column = GetNodeValue(node, "")
                     Case Is = "FIELD_ADD2"
-                        JobFlow(JobNumber).jfi(0).add2Column = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).add2Column = GetNodeValue(node, "")
                     Case Is = "FIELD_CITY"
-                        JobFlow(JobNumber).jfi(0).cityColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).cityColumn = GetNodeValue(node, "")
                     ' Both tag pairs fill the same column, so if both tags are present the later
                     ' one wins.
                     Case Is = "FIELD_PROV", "FIELD_STATE"
-                        JobFlow(JobNumber).jfi(0).provinceColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).provinceColumn = GetNodeValue(node, "")
                     Case Is = "FIELD_PC", "FIELD_ZIP"
-                        JobFlow(JobNumber).jfi(0).postalCodeColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).postalCodeColumn = GetNodeValue(node, "")
                     Case Is = "FIELD_COUNTRY"
-                        JobFlow(JobNumber).jfi(0).countryColumn = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).countryColumn = GetNodeValue(node, "")
                     Case "FIELD_USER_LANG"
-                        JobFlow(JobNumber).jfi(0).LanguageField = GetNodeValue(node, "")
+                        JobFlow(JobNumber).jfi(FILES.INPUT_FILE).LanguageField = GetNodeValue(node, "")
                     Case Is = "IMPFILE.HASCORRECTION"
                         impfile.hasCorrection = modStandardUtils.YesToBoolean(GetNodeValue(node, "N"))
                     Case Is = "NCOA_US_SUBSCRIPTION"
