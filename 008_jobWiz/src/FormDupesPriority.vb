@@ -604,7 +604,7 @@ Friend Class FormDupesPriority
 
         If String.IsNullOrWhiteSpace(text) Then Return 0
 
-        If text = StripPathName(JobFlow(JobNumber).jfi(0).InputFile) Then Return 1
+        If text = StripPathName(JobFlow(JobNumber).jfi(FILES.INPUT_FILE).InputFile) Then Return 1
 
         Dim index As Integer = 0
 
