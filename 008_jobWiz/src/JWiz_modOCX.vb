@@ -196,7 +196,7 @@ EVENT_MANAGER:
 
                 If thisJob.JOBNAME <> "" Then StackPush(LoadStack, "SELECT_FIELDS")
                 If thisJob.jfi.Count > 0 Then
-                    If thisJob.jfi(0).add1Column <> "" Then StackPush(LoadStack, "SELECT_OPTIONS")
+                    If thisJob.jfi(FILES.INPUT_FILE).add1Column <> "" Then StackPush(LoadStack, "SELECT_OPTIONS")
                 End If
 
                 If thisJob.fieldFormattingOption.doUpperLower Then StackPush(LoadStack, "UPPER_LOWER")
