@@ -695,11 +695,11 @@ Friend Class FormNCOAUS
         With JobFlow(JobNumber)
             ' Only the first input file is checked. Its mapped columns were renamed to FNAM and
             ' LNAM in DoPageSetup, so they are searched for under those names.
-            If Not String.IsNullOrWhiteSpace(.jfi(0).fNameColumn) Then
+            If Not String.IsNullOrWhiteSpace(.jfi(FILES.INPUT_FILE).fNameColumn) Then
                 cmbFirstName.SelectedIndex = FindListIndex(cmbFirstName, "FNAM")
                 firstnamedone = True
             End If
-            If Not String.IsNullOrWhiteSpace(.jfi(0).lNameColumn) Then
+            If Not String.IsNullOrWhiteSpace(.jfi(FILES.INPUT_FILE).lNameColumn) Then
                 cmbLastName.SelectedIndex = FindListIndex(cmbLastName, "LNAM")
                 lastnamedone = True
             End If
