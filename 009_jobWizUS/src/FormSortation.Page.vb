@@ -308,7 +308,7 @@ Partial Friend Class FormSortation
         GrabInfoFormSortationStuff(Me, currentlyShowing)
         Dim picked As String
         Using dropPoints As New FormDropPoints
-            picked = dropPoints.SelectDropPoints(New DropShip, JobFlow(JobNumber).jfi(0).zipCodeColumn, JobFlow(JobNumber).selectedTable, JobFlow(JobNumber).USSortOptions, DropPointList)
+            picked = dropPoints.SelectDropPoints(New DropShip, JobFlow(JobNumber).jfi(FILES.INPUT_FILE).zipCodeColumn, JobFlow(JobNumber).selectedTable, JobFlow(JobNumber).USSortOptions, DropPointList)
         End Using
         If picked = "-" Then Return
 
