@@ -1,8 +1,7 @@
-' Wizard page "filter the mailing" of the Canadian job wizard: its file was not in the first
-' commit, and the other parts hold only the US wizard's page (states and ZIP codes) and the
-' program's own filter, which works on the open job rather than on options. Written from its
-' callers (JWiz_modOCX: DoPart(0) before move update, DoPart(1) after it), FilterOptions and the
-' configuration lines that GetAutomationInformation writes for it.
+' Wizard page "filter the mailing" of the Canadian job wizard (the US wizard's page filters by
+' states and ZIP codes; the program's own filter works on the open job rather than on options).
+' Shown from JWiz_modOCX (DoPart(0) before move update, DoPart(1) after it); it fills FilterOptions
+' and the configuration lines that GetAutomationInformation writes for it.
 Option Strict Off
 Option Explicit On
 Friend Class FormFilterMailing

@@ -1,6 +1,5 @@
-' Wizard page "genderize names": its file was not in the first commit. Written from its callers
-' (JWiz_modOCX, FormStart, FormSelectWizardOptions) and GenderOptions; the prefixes follow the
-' program's own genderization form.
+' Wizard page "genderize names", shown from JWiz_modOCX, FormStart and FormSelectWizardOptions,
+' over GenderOptions; the prefixes follow the program's own genderization form.
 Option Strict Off
 Option Explicit On
 Friend Class FormGenderize

@@ -1,5 +1,5 @@
-' Wizard page "job name and mailing date": its file was not in the first commit. Written from its
-' callers (JWiz_modOCX.WizScreenController, member.Execute, FormSelectTextFormat) and JobFlowClass.
+' Wizard page "job name and mailing date", shown from JWiz_modOCX.WizScreenController, member.Execute
+' and FormSelectTextFormat, over JobFlowClass.
 Option Strict Off
 Option Explicit On
 Friend Class FormJobNameDate

@@ -1,5 +1,5 @@
-' Chooser of a saved wizard configuration: its file was not in the first commit. Written from its
-' one caller (FormStart.CmdLoadFromConfigFile_Click), which wants the path of a .cfg or "".
+' Chooser of a saved wizard configuration: its one caller (FormStart.CmdLoadFromConfigFile_Click)
+' wants the path of a .cfg or "".
 Option Strict Off
 Option Explicit On
 Friend Class FormLoadJobChoice

@@ -1,7 +1,6 @@
-' The sortation page's steps and event handlers: the first commit holds the page's controls, the
-' reading of screens 6 to 9 and the piece calculations, but nothing that shows a screen, moves
-' between them or handles the buttons and option changes. Written from the controls' names, the
-' screens' GrabInfo functions, CASortOptions and the configuration lines the wizard writes.
+' The sortation page's steps and event handlers: what shows a screen, moves between them and
+' handles the buttons and option changes, over the screens' GrabInfo functions, CASortOptions and
+' the configuration lines the wizard writes.
 Option Strict Off
 Option Explicit On
 

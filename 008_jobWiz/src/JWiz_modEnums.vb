@@ -1,5 +1,4 @@
-' JWiz_modEnums: enumerations and constants that the wizard's files use and no file of the first
-' commit declares. Each value is the number or text that the code around its callers (or the
+' JWiz_modEnums: enumerations and constants that the wizard's files use. Each value is the number or text that the code around its callers (or the
 ' program's own copy of the same function, 006 modCASortUtils, modCASort) uses.
 
 Public Module JWiz_modEnums

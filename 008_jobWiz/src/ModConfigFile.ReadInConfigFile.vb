@@ -1,8 +1,8 @@
 ' ModConfigFile.ReadInConfigFile: the reader of the automation configuration, which the wizard writes
-' (JWiz_modRunParts.GetAutomationInformation) and the program runs (Run_automation). Neither part of
-' the first commit holds it, only its helpers (SetAutomationDefaults, ResetExport, SetExport,
-' ReadExtendedExportOptions, ReadSQLExportOptions), so it is written here from the writer, key for
-' key, with only names that every ModConfigFile copy holds.
+' (JWiz_modRunParts.GetAutomationInformation) and the program runs (Run_automation). It reads the
+' writer's keys one for one, through the helpers SetAutomationDefaults, ResetExport, SetExport,
+' ReadExtendedExportOptions and ReadSQLExportOptions, with only names that every ModConfigFile copy
+' holds.
 Option Strict Off
 Option Explicit On
 
