@@ -1,6 +1,6 @@
 ' FormLicenseAgreement2: the licence agreement dialog that modStartUp.CheckLicenseAgreementDates
-' opens when the account's accepted agreement is older than the current one. No file of the first
-' commit holds it. ReadLicenseAgreement shows the agreement (the text file that ships beside the
+' opens when the account's accepted agreement is older than the current one.
+' ReadLicenseAgreement shows the agreement (the text file that ships beside the
 ' program, when there is one) and returns True only when the user accepts; closing or declining
 ' returns False, and the check then fails.
 Imports System.IO

@@ -1,4 +1,4 @@
-' InitializeComponent of FormMainMenu2, in its plainest working form: each control that the form's
+' InitializeComponent of FormMainMenu2: each control that the form's
 ' designer pieces declare is created, named, placed and added to its parent; each menu item is added
 ' to its menu with the text that its name gives. The code sets the rest (captions by language,
 ' visibility, data) at run time.

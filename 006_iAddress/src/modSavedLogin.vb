@@ -1,6 +1,5 @@
-' modSavedLogin: the login keys that FormLogin keeps in the registry. No file of the first commit
-' holds these members; they are written from FormLogin's calls and modRegistration's keys: the
-' logged-in and last-active keys hold "user" NUL "password" enciphered (as GetUserPasswordScode
+' modSavedLogin: the login keys that FormLogin keeps in the registry, as FormLogin calls them and under
+' modRegistration's keys: the logged-in and last-active keys hold "user" NUL "password" enciphered (as GetUserPasswordScode
 ' and DoLogin read them back), and each user who once signed in online is remembered with the
 ' serial and key that the login server gave, so that CheckSavedLogin can sign the same user in
 ' again while the server is unreachable. A user who never signed in online is not remembered.
