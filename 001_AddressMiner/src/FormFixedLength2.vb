@@ -4,14 +4,14 @@
 ''' </summary>
 Friend Class FormFixedLength2
 
-    Const ss As Short = 50
+    Const MaxSampleSize As Short = 50
     Const MaxFields As Short = 200
     ''' <summary>
     ''' Fraction of sample lines that must share a boundary for Compare to keep it.
     ''' </summary>
     Const PercentMatch As Double = 0.1
-    Private SampleSize As Integer = ss
-    Private ReadOnly Starts(MaxFields, ss) As Integer
+    Private SampleSize As Integer = MaxSampleSize
+    Private ReadOnly Starts(MaxFields, MaxSampleSize) As Integer
     Private fi As Integer
     Private Const spacing As Short = 10
     Private recordLength As Integer
@@ -19,7 +19,7 @@ Friend Class FormFixedLength2
     Private previousLength As Integer
     Private previousEnd As Integer
     Private filename As String
-    Private ReadOnly dataLine(ss) As String
+    Private ReadOnly dataLine(MaxSampleSize) As String
     Private fixedFileName As String
     Private fixedFilePath As String
     Public SaveTemplateFileName As String
@@ -102,19 +102,19 @@ Friend Class FormFixedLength2
             columnNames(i) = dbGridFieldList.Item(0, i).Value.ToString()
         Next i
 
-        Dim fiedLengths As Integer()
+        Dim fieldLengths As Integer()
         Using FLBL As New FormFixedLengthByLength
-            fiedLengths = FLBL.GetFixedLengthValues(recordLength)
+            fieldLengths = FLBL.GetFixedLengthValues(recordLength)
         End Using
         ' Check if form was cancelled
-        If fiedLengths.Length = 0 OrElse fiedLengths(0) < 1 Then
+        If fieldLengths.Length = 0 OrElse fieldLengths(0) < 1 Then
             Return
         End If
 
         CurrentField = 1
 
-        If fiedLengths.Length <> columnNames.Length Then
-            ReDim Preserve columnNames(fiedLengths.Length)
+        If fieldLengths.Length <> columnNames.Length Then
+            ReDim Preserve columnNames(fieldLengths.Length)
         End If
 
         Dim safety As Integer
@@ -124,8 +124,8 @@ Friend Class FormFixedLength2
         safety = 1
         ' Entries are running sums from 1: lengths 3 and 2 give 1, 4, 6.
         SepList.Add(Space(spacing - Len(CStr(safety) & "")) & CStr(safety))
-        For indx As Integer = 0 To fiedLengths.Length - 1
-            safety = safety + fiedLengths(indx)
+        For indx As Integer = 0 To fieldLengths.Length - 1
+            safety = safety + fieldLengths(indx)
             SepList.Add(Space(spacing - Len(CStr(safety) & "")) & CStr(safety))
         Next
 
@@ -350,9 +350,9 @@ Friend Class FormFixedLength2
     End Sub
 
     Public Sub Process()
-        Dim temp_Keep As String
-        Dim temp_ksave As String
-        Dim temp_lead As Integer
+        Dim lineText As String
+        Dim restOfLine As String
+        Dim leadingSpaces As Integer
         Dim j As Integer
         Dim k As Integer
         Dim i As Integer
@@ -366,77 +366,77 @@ Friend Class FormFixedLength2
             j = 0
             Starts(j, k) = 1
             j = j + 1
-            temp_Keep = GetLine(fi)
+            lineText = GetLine(fi)
             ' Every run of two or more spaces marks a boundary. For "AB  CD" the run starts at 3,
             ' the two spaces move i to 5, and 4, the last blank, is stored; InitDataDisplay later
             ' adds 1 to get the start of "CD".
-            i = InStr(1, temp_Keep, "  ")
+            i = InStr(1, lineText, "  ")
             While i > 0
-                temp_ksave = Mid(temp_Keep, i, Len(temp_Keep))
-                temp_lead = Len(temp_ksave) - Len(LTrim(temp_ksave))
-                i = i + temp_lead
+                restOfLine = Mid(lineText, i, Len(lineText))
+                leadingSpaces = Len(restOfLine) - Len(LTrim(restOfLine))
+                i = i + leadingSpaces
                 Starts(j, k) = i - 1
                 j = j + 1
                 ' When characters 3 to 8 of the text after the run pass IsPC, a second boundary is
                 ' recorded so that the text is split after its first two characters.
-                If Len(temp_ksave) >= 8 Then
-                    If IsPC(Mid(LTrim(temp_ksave), 3, 6)) Then
+                If Len(restOfLine) >= 8 Then
+                    If IsPC(Mid(LTrim(restOfLine), 3, 6)) Then
                         Starts(j, k) = i + 1
                         j = j + 1
                     End If
                 End If
-                i = InStr(i, temp_Keep, "  ")
+                i = InStr(i, lineText, "  ")
             End While
             Application.DoEvents()
         Next k
     End Sub
 
     Public Sub Compare()
-        Dim temp_i As Integer
+        Dim boundary As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim test As Integer
-        Dim testary(200) As Integer
-        Dim testnum(ss) As Integer
-        Dim maxtest As Integer
+        Dim sharingLines As Integer
+        Dim keptStarts(200) As Integer
+        Dim lineCursor(MaxSampleSize) As Integer
+        Dim keptCount As Integer
         For j = 1 To SampleSize
-            testnum(j) = 0
+            lineCursor(j) = 0
         Next j
-        maxtest = 0
+        keptCount = 0
         i = 0
         Do
             ' Each pass finds the smallest positive boundary any line's cursor points at: the
             ' first loop takes the largest, the second lowers it to the smallest non-zero. Zero
             ' means every line is exhausted.
-            temp_i = Starts(testnum(1), 1)
+            boundary = Starts(lineCursor(1), 1)
             For j = 1 To SampleSize
-                If Starts(testnum(j), j) > temp_i Then temp_i = Starts(testnum(j), j)
+                If Starts(lineCursor(j), j) > boundary Then boundary = Starts(lineCursor(j), j)
             Next j
             For j = 1 To SampleSize
-                If Starts(testnum(j), j) < temp_i And Starts(testnum(j), j) > 0 Then temp_i = Starts(testnum(j), j)
+                If Starts(lineCursor(j), j) < boundary And Starts(lineCursor(j), j) > 0 Then boundary = Starts(lineCursor(j), j)
             Next j
-            If temp_i = 0 Then Exit Do
-            test = 0
+            If boundary = 0 Then Exit Do
+            sharingLines = 0
             For j = 1 To SampleSize
-                If Starts(testnum(j), j) = temp_i Then test = test + 1
+                If Starts(lineCursor(j), j) = boundary Then sharingLines = sharingLines + 1
             Next j
             ' A boundary is kept only when more than SampleSize * PercentMatch lines share it;
             ' with 50 lines that is at least 6. Lines that reported the value advance their cursor
             ' either way.
-            If test > SampleSize * PercentMatch Then
-                testary(maxtest) = temp_i
-                maxtest = maxtest + 1
+            If sharingLines > SampleSize * PercentMatch Then
+                keptStarts(keptCount) = boundary
+                keptCount = keptCount + 1
             End If
             For j = 1 To SampleSize
-                If Starts(testnum(j), j) = temp_i Then testnum(j) = testnum(j) + 1
+                If Starts(lineCursor(j), j) = boundary Then lineCursor(j) = lineCursor(j) + 1
             Next j
             i = i + 1
         Loop While i <= 200
         ' The consensus overwrites column 1, the only column InitDataDisplay reads.
-        For i = 0 To maxtest - 1
-            Starts(i, 1) = testary(i)
+        For i = 0 To keptCount - 1
+            Starts(i, 1) = keptStarts(i)
         Next i
-        For i = maxtest To MaxFields
+        For i = keptCount To MaxFields
             Starts(i, 1) = 0
         Next i
     End Sub
@@ -444,7 +444,7 @@ Friend Class FormFixedLength2
 #End Region
 
     Private Sub FormFixedLength2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        SampleSize = Math.Min(SampleSize, ss)
+        SampleSize = Math.Min(SampleSize, MaxSampleSize)
     End Sub
 
     Private Sub TxtData_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtData.MouseDoubleClick
