@@ -396,7 +396,7 @@ Friend Class FormFixedLength2
         Dim i As Integer
         Dim j As Integer
         Dim sharingLines As Integer
-        Dim keptStarts(200) As Integer
+        Dim keptStarts(MaxFields) As Integer
         Dim lineCursor(MaxSampleSize) As Integer
         Dim keptCount As Integer
         For j = 1 To SampleSize
