@@ -503,7 +503,7 @@ Module mod2DDataMatrix
         Dim i As Short
         Dim loc100 As Integer
         Dim loc40 As Integer
-        Dim toal As Integer
+        Dim tripletValue As Integer
         '2400 = 1600 * 3 - 2 * x12
         '40 * 3 *x12
         '1       * 3*x12
@@ -520,12 +520,12 @@ Module mod2DDataMatrix
             loc100 = 1600
             ' Each triplet is 1600*a + 40*b + c + 1 and fills codewords 2i and 2i+1. "ABC" gives
             ' 14, 15, 16, so 23017, written as 89 and 233.
-            toal = loc100 * charX12(Mid(inVal, i * 3 - 2, 1))
+            tripletValue = loc100 * charX12(Mid(inVal, i * 3 - 2, 1))
             loc40 = 40
-            toal = toal + loc40 * charX12(Mid(inVal, i * 3 - 1, 1))
-            toal = toal + charX12(Mid(inVal, i * 3, 1)) + 1
-            inValInt(i * 2) = toal \ 256
-            inValInt(i * 2 + 1) = toal Mod 256
+            tripletValue = tripletValue + loc40 * charX12(Mid(inVal, i * 3 - 1, 1))
+            tripletValue = tripletValue + charX12(Mid(inVal, i * 3, 1)) + 1
+            inValInt(i * 2) = tripletValue \ 256
+            inValInt(i * 2 + 1) = tripletValue Mod 256
         Next i
         inValInt(max_cw) = Asc(Mid(inVal, 64, 1)) + 1
     End Sub
@@ -630,15 +630,15 @@ Module mod2DDataMatrix
                 Debug.Print("Error: Not Writing Latch ")
             End If
         End If
-        Dim temper As Short
+        Dim pseudoRandom As Short
         Dim j As Integer
         If lastCwStart <= max_cw Then
             'Add Padding length (Sec 5.2.10)
             inValInt(lastCwStart) = 129
             If lastCwStart + 1 <= max_cw Then
                 For j = lastCwStart + 1 To max_cw
-                    temper = ((j * 149 Mod 253) + 1)
-                    inValInt(j) = (129 + temper) Mod 254
+                    pseudoRandom = ((j * 149 Mod 253) + 1)
+                    inValInt(j) = (129 + pseudoRandom) Mod 254
                     ' A result of 0 is replaced by 254.
                     If inValInt(j) = 0 Then inValInt(j) = 254
                 Next j
