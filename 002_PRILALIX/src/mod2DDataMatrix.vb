@@ -579,34 +579,34 @@ Module mod2DDataMatrix
     ''' </summary>
     Public Sub encodeC40(ByRef inValInt() As Short, ByVal inVal As String, ByRef max_cw As Short)
         Dim i As Integer
-        Dim nowAsciiCombo As Integer
-        Dim numTwos As Integer
+        Dim tripletValue As Integer
+        Dim numTriplets As Integer
         Dim iv As String
         Dim lastCwStart As Short
         'Add Latch (Set to C40)
         inValInt(1) = 230
         iv = charC40(inVal)
         ' Full triplets only; one or two leftover values are handled after the loop.
-        numTwos = Floor(Len(iv) / 3)
-        For i = 1 To numTwos
+        numTriplets = Floor(Len(iv) / 3)
+        For i = 1 To numTriplets
             '2400 = 1600 * 3 - 2 * x12
             '40 * 3 *x12
             '1       * 3*x12
             '===
-            nowAsciiCombo = 1600 * Asc(Mid(iv, i * 3 - 2, 1)) + 40 * Asc(Mid(iv, i * 3 - 1, 1)) + Asc(Mid(iv, i * 3, 1)) + 1
-            inValInt(i * 2) = nowAsciiCombo \ 256
-            inValInt(i * 2 + 1) = nowAsciiCombo Mod 256
+            tripletValue = 1600 * Asc(Mid(iv, i * 3 - 2, 1)) + 40 * Asc(Mid(iv, i * 3 - 1, 1)) + Asc(Mid(iv, i * 3, 1)) + 1
+            inValInt(i * 2) = tripletValue \ 256
+            inValInt(i * 2 + 1) = tripletValue Mod 256
         Next i
-        lastCwStart = (numTwos * 2 + 2)
-        If iv.Length - numTwos * 3 = 2 Then
+        lastCwStart = (numTriplets * 2 + 2)
+        If iv.Length - numTriplets * 3 = 2 Then
             ' A two-value tail is sent as a triplet with 0 as its third value, followed by 254.
-            nowAsciiCombo = 1600 * Asc(Mid(iv, numTwos * 3 + 1, 1)) + 40 * Asc(Mid(iv, numTwos * 3 + 2, 1)) + 1
-            inValInt(lastCwStart) = nowAsciiCombo \ 256
-            inValInt(lastCwStart + 1) = nowAsciiCombo Mod 256
+            tripletValue = 1600 * Asc(Mid(iv, numTriplets * 3 + 1, 1)) + 40 * Asc(Mid(iv, numTriplets * 3 + 2, 1)) + 1
+            inValInt(lastCwStart) = tripletValue \ 256
+            inValInt(lastCwStart + 1) = tripletValue Mod 256
             'Unlatch
             inValInt(lastCwStart + 2) = 254
             lastCwStart = lastCwStart + 3
-        ElseIf iv.Length - numTwos * 3 = 1 Then
+        ElseIf iv.Length - numTriplets * 3 = 1 Then
             If lastCwStart < max_cw Then
                 'Shift
                 inValInt(lastCwStart) = 254
