@@ -78,7 +78,6 @@ Module modBundleLabels
         If printNumBundles = 0 Then
             pdfPrinter.Close()
 
-            '#269
             If IO.File.Exists(sortDetails.BundleLabelFile) Then
                 IO.File.Delete(sortDetails.BundleLabelFile)
             End If
@@ -138,7 +137,7 @@ Module modBundleLabels
                 Exit For
             End If
 
-            '#296 fix; was infinite when odd QTY bundle was last of BINRS job.
+            ' Set at the end of the loop once the stacked labels' rows have run out.
             If exitOut Then
                 Exit For
             End If
