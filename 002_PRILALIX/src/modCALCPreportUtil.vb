@@ -85,7 +85,6 @@ Module modCALCPreportUtil
 
     End Sub
 
-    '#303
     Sub SetMailTypeLabelsOLD(mailType As Int16, ByRef mailSize As Int16,
                              ByRef enStr1 As String, ByRef frStr1 As String,
                              ByRef enStr2 As String, ByRef frStr2 As String,
