@@ -1,7 +1,6 @@
 Namespace Update
 ''' <summary>
-''' The updater's shared state and the closing of the running program, which modMain uses and no
-''' file of the first commit holds.
+''' The updater's shared state and the closing of the running program, which modMain uses.
 ''' </summary>
 Module modUpdate
 
