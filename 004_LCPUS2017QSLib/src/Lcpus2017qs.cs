@@ -1,5 +1,5 @@
-// The halves of the LCPUS2017QSLib interop that the other files name and no file holds:
-// the coclass interface Lcpus2017qs and the managed event interface _DLcpus2017qsEvents_Event.
+// Parts of the LCPUS2017QSLib interop: the coclass interface Lcpus2017qs and the managed event
+// interface _DLcpus2017qsEvents_Event.
 namespace LCPUS2017QSLib
 {
     using System.Runtime.InteropServices;
