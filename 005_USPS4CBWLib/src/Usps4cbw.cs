@@ -1,5 +1,5 @@
-// The halves of the USPS4CBWLib interop that the other files name and no file holds: the coclass
-// interface Usps4cbw, the event interfaces, and the event provider's clean-up.
+// Parts of the USPS4CBWLib interop: the coclass interface Usps4cbw, the event interfaces, and the
+// event provider's clean-up.
 namespace USPS4CBWLib
 {
     using System;
