@@ -1,5 +1,5 @@
-// The halves of the LCPUS2017QVLib interop that the other files name and no file holds: the
-// coclass interface Lcpus2017qv, the managed event interface, and the event provider's clean-up.
+// Parts of the LCPUS2017QVLib interop: the coclass interface Lcpus2017qv, the managed event
+// interface, and the event provider's clean-up.
 namespace LCPUS2017QVLib
 {
     using System;
