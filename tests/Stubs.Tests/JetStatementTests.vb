@@ -31,7 +31,7 @@ Public Class JetStatementTests
         Try
             db.Execute("CREATE TABLE NCOAupdate (iAddressID LONG, NCOA TEXT(4), CORRADD TEXT(50), ORIGADD TEXT(50))")
             db.Execute("INSERT INTO NCOAupdate VALUES (1, 'UF', '77 BANK ST', NULL)")
-            ' modNCOA.2 FillOutNcoaTable: the second table's values into the first; then FormNCOAview2's apply.
+            ' modNCOA.FillOutNcoaTableOLDNEEDSTOCHANGEFORUSNCOA: the second table's values into the first; then FormNCOAview2's apply.
             db.Execute("UPDATE NCOAupdate AS n, addlist AS a SET n.[ORIGADD] = a.[ADD] WHERE n.iAddressID = a.iAddressID")
             db.Execute("UPDATE addlist AS a, NCOAupdate AS n SET a.[ADD] = n.CORRADD, a.NCOA = 'A'+mid(n.NCOA,2) WHERE n.iAddressID = a.iAddressID and n.iAddressID=1")
             Dim rs As ADODB.Recordset = db.OpenRecordSet("SELECT a.[ADD], a.NCOA, n.ORIGADD FROM addlist AS a, NCOAupdate AS n WHERE a.iAddressID = n.iAddressID")
