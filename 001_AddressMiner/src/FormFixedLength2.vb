@@ -544,7 +544,7 @@ Friend Class FormFixedLength2
 
     Private Function CheckListForExisting(ByRef num As String, ByRef remove As Boolean) As Boolean
         For i As Integer = 0 To SepList.Count - 1
-            If CStr(Trim(SepList.Item(i))) = CStr(Trim(num)) Then
+            If Trim(SepList.Item(i)) = Trim(num) Then
                 If remove And i <> 0 Then
                     SepList.RemoveAt(i)
                     UpdateBox()
