@@ -65,7 +65,7 @@ Friend Class FormSelectTextFormat2
     ''' </summary>
     Public Function GuessHeader(ByVal fileName As String, ByVal charSet As String) As Boolean
         Try
-            Using sr As New StreamReader(fileName, System.Text.Encoding.GetEncoding(CInt(GetAnyInteger(charSet, 1252))))
+            Using sr As New StreamReader(fileName, System.Text.Encoding.GetEncoding(GetAnyInteger(charSet, 1252)))
                 Dim line1 As String = sr.ReadLine()
                 Dim line2 As String = sr.ReadLine()
                 If line1 Is Nothing OrElse line2 Is Nothing Then Return False
