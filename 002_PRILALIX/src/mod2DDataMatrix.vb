@@ -286,7 +286,7 @@ Module mod2DDataMatrix
 
         'Size is the listing of the symbol size
         'CountSerialsWithSize -2 for the 2 registration dots
-        CalcDigitsLocations((CShort(iSize) - 2), Digits + ECCSize)
+        CalcDigitsLocations((iSize - 2), Digits + ECCSize)
         ' Index 0 is not a codeword: data sits at 1..Digits and ECC follows. 72 is the 44 plus 28
         ' of the largest size.
         ReDim Ecc(72)
