@@ -17,7 +17,7 @@ Module modUSSettings
         If sAns = "" Then
             GetUSCorrectionOption = -1
         Else
-            GetUSCorrectionOption = CShort(GetAnyShort(sAns))
+            GetUSCorrectionOption = GetAnyShort(sAns)
 
         End If
 
