@@ -25,7 +25,7 @@ Friend Module modVars
         Dim headerRow() As String              'The header row
         Dim preAddressFields As Short           'How many fields we have before the address is specified.
         Dim postAddressFields As Short           'How many fields we have after the address is specified
-        Dim fileType_Renamed As Short                          'Added for ADM #DB0096
+        Dim fileType_Renamed As Short
 
         Public Sub Initialize()
             ReDim fileIn(1)
