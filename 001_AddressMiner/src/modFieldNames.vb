@@ -4,7 +4,7 @@ Friend Module modFieldNames
     ''' </summary>
     Public recCount As Double, countRep As Double
     Public ISITOversize As Boolean 'Set in import
-    Public CancelValidate As Boolean 'ADM #DB00035
+    Public CancelValidate As Boolean
     Public MergeFlag As Boolean
     Public MergeCount, hasSeedDupes As Short
     Public MergeFileNames() As String
