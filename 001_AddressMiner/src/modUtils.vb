@@ -177,7 +177,7 @@ End Function
 
                     ' Brackets let source column names contain spaces or other characters SQL
                     ' would reject.
-                    sqlQry = sqlQry & ",[" & strFieldName & "] VarChar(255)" '# v1.9.4100
+                    sqlQry = sqlQry & ",[" & strFieldName & "] VarChar(255)"
                 Next
 
 
