@@ -152,7 +152,7 @@ ErrorHandler:
     ''' record gets the state "U" and goes to the reject file.
     ''' </summary>
     Private Sub CorrectRecord(ByRef record As DataRow, ByRef recSet As DataTable)
-        Dim found() As String = Split(fixUncorrectable(toString_Renamed(record, recSet, outSettings.preAddressFields, outSettings.postAddressFields)), "|")
+        Dim found() As String = Split(fixUncorrectable(JoinAddressFields(record, recSet, outSettings.preAddressFields, outSettings.postAddressFields)), "|")
         Dim result() As String
         Dim i As Short
 

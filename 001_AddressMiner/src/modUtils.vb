@@ -245,17 +245,17 @@ End Function
             job.db.Close()
         End Try
     End Sub
-    Public Function toString_Renamed(ByRef dr As DataRow, ByRef dt As DataTable, ByVal PreAdd As Short, ByVal PostAdd As Short) As String
+    Public Function JoinAddressFields(ByRef dr As DataRow, ByRef dt As DataTable, ByVal PreAdd As Short, ByVal PostAdd As Short) As String
         Dim index As Short
         ' The first 12 + PreAdd columns and the last PostAdd columns are skipped, as are ADM-only
         ' names; values are joined with "|", e.g. "a", "b" gives "a|b".
         For index = 0 + PreAdd + 12 To dt.Columns.Count - PostAdd - 1
             If Not isADMOnlyField(dt.Columns(index).ToString()) Then
-                toString_Renamed = toString_Renamed & dr(index).ToString() & "|"
+                JoinAddressFields = JoinAddressFields & dr(index).ToString() & "|"
             End If
         Next
-        If Right(toString_Renamed, 1) = "|" Then
-            toString_Renamed = Left(toString_Renamed, Len(toString_Renamed) - 1)
+        If Right(JoinAddressFields, 1) = "|" Then
+            JoinAddressFields = Left(JoinAddressFields, Len(JoinAddressFields) - 1)
         End If
     End Function
 
@@ -397,7 +397,7 @@ L_ERROR:
 
     ''' <summary>
     ''' These names must stay identical to retCol in CreateWorkFile, or standard columns leak into
-    ''' toString_Renamed output.
+    ''' JoinAddressFields output.
     ''' </summary>
     Function isADMOnlyField(ByVal fieldname As String) As Boolean
         Select Case fieldname
