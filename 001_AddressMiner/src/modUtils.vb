@@ -259,9 +259,9 @@ End Function
         End If
     End Function
 
-    Function sysArrayInitialized(ByRef x() As String) As Boolean
+    Function sysArrayIsNothing(ByRef x() As String) As Boolean
         ' Returns True only when the array is Nothing.
-        sysArrayInitialized = x Is Nothing
+        sysArrayIsNothing = x Is Nothing
     End Function
 
     ''' <summary>
