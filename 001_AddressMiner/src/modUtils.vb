@@ -279,8 +279,7 @@ End Function
         Dim resultdialog As DialogResult = allPurpose.ShowDialog
 
         If resultdialog = DialogResult.OK Then
-            Dim selectedFile As String = allPurpose.FileName
-            Return selectedFile
+            Return allPurpose.FileName
         End If
 
         ' Cancel or close returns an empty string.
