@@ -37,7 +37,7 @@ Module modUpdaterUtils
             Next i
             Return False
         End Function
-        Public Function SourceFileIsNewer(ByVal strDownloadFileVersion As String, ByVal strSrcDate As Date, ByVal strDestinationName As String,
+        Public Function SourceFileIsNewer(ByVal strDownloadFileVersion As String, ByVal srcDate As Date, ByVal strDestinationName As String,
                             ByVal strDestinationDir As String) As FileComparison
 
             ' A missing installed file always counts as replaceable.
@@ -70,20 +70,20 @@ Module modUpdaterUtils
 
             '3.  If we use File Dates
 
-            Dim strCurrentFileDate As Date = FileDateTime(strDestinationDir & strDestinationName)
-            D.FileLog(C.DOWNLOAD_APP_LOG, "file=" & strDestinationName & " currentFile dateStamp=" & CType(strCurrentFileDate.Date, String) & " server version=" & CType(strSrcDate.Date, String))
+            Dim currentFileDate As Date = FileDateTime(strDestinationDir & strDestinationName)
+            D.FileLog(C.DOWNLOAD_APP_LOG, "file=" & strDestinationName & " currentFile dateStamp=" & CType(currentFileDate.Date, String) & " server version=" & CType(srcDate.Date, String))
 
 
             ' Only the calendar day is compared, so two files written at different times on the
             ' same day are equivalent.
-            If strSrcDate.Date = strCurrentFileDate.Date Then 'SHORTERDATE 
-                D.FileLog(C.DOWNLOAD_APP_LOG, "fcEquivalent: " & strSrcDate.Date & "=" & strCurrentFileDate.Date)
+            If srcDate.Date = currentFileDate.Date Then 'SHORTERDATE 
+                D.FileLog(C.DOWNLOAD_APP_LOG, "fcEquivalent: " & srcDate.Date & "=" & currentFileDate.Date)
                 Return FileComparison.fcEquivalent
-            ElseIf strSrcDate.Date > strCurrentFileDate.Date Then
-                D.FileLog(C.DOWNLOAD_APP_LOG, "fcNewer: " & strSrcDate.Date & ">" & strCurrentFileDate.Date)
+            ElseIf srcDate.Date > currentFileDate.Date Then
+                D.FileLog(C.DOWNLOAD_APP_LOG, "fcNewer: " & srcDate.Date & ">" & currentFileDate.Date)
                 Return FileComparison.fcNewer
             Else
-                D.FileLog(C.DOWNLOAD_APP_LOG, "fcOlder: Else: date:" & strCurrentFileDate)
+                D.FileLog(C.DOWNLOAD_APP_LOG, "fcOlder: Else: date:" & currentFileDate)
                 Return FileComparison.fcOlder
             End If
 
