@@ -14,11 +14,11 @@ Module modAccessNewer
         If GetVersionTableInformation(strDownloadedAccessFile, strDownloadedVersion, writeDateDownLoaded) Then
             Return isAccessFileDownloadedNewer(strDownloadedVersion, writeDateDownLoaded, strCurrentAccessFile)
         Else
-            Dim writeDateDownloaded2 As DateTime = FileDateTime(strDownloadedAccessFile)
+            Dim downloadedFileDate As DateTime = FileDateTime(strDownloadedAccessFile)
             Dim writeDateCurrent As DateTime = FileDateTime(strCurrentAccessFile)
-            If writeDateDownloaded2 = writeDateCurrent Then
+            If downloadedFileDate = writeDateCurrent Then
                 Return FileComparison.fcEquivalent
-            ElseIf writeDateDownloaded2 > writeDateCurrent Then
+            ElseIf downloadedFileDate > writeDateCurrent Then
                 Return FileComparison.fcNewer
             Else
                 Return FileComparison.fcOlder
@@ -38,11 +38,11 @@ Module modAccessNewer
         If GetVersionTableInformation(strCurrentAccessFile, strCurrentVersion, writeDateCurrent) Then
             Return isAccessFileDownloadedNewer(downloadedVersion, downloadedDate, strCurrentVersion, writeDateCurrent)
         Else
-            Dim writeDateCurrent2 As DateTime
-            writeDateCurrent2 = FileDateTime(strCurrentAccessFile)
-            If downloadedDate.Date = writeDateCurrent2.Date Then
+            Dim currentFileDate As DateTime
+            currentFileDate = FileDateTime(strCurrentAccessFile)
+            If downloadedDate.Date = currentFileDate.Date Then
                 Return FileComparison.fcEquivalent
-            ElseIf downloadedDate.Date > writeDateCurrent2.Date Then
+            ElseIf downloadedDate.Date > currentFileDate.Date Then
                 Return FileComparison.fcNewer
             Else
                 Return FileComparison.fcOlder
