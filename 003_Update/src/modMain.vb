@@ -128,7 +128,7 @@ Module modMain
 
         Dim LastSeparator As Integer
         Dim NextLastSeparator As Integer
-        Dim LastSeparator2 As Boolean
+        Dim zeroBasedPosition As Boolean
 
         ' InStrRev returns a one-based position, or 0 when there is no separator.
         LastSeparator = InStrRev(FullPath, System.IO.Path.DirectorySeparatorChar, , CompareMethod.Binary)
@@ -136,7 +136,7 @@ Module modMain
         If NextLastSeparator > LastSeparator Then LastSeparator = NextLastSeparator
 
         NextLastSeparator = FullPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
-        If NextLastSeparator > LastSeparator Then LastSeparator = NextLastSeparator : LastSeparator2 = True
+        If NextLastSeparator > LastSeparator Then LastSeparator = NextLastSeparator : zeroBasedPosition = True
 
         ' With no separator, the whole input is the file name and the path is the current
         ' directory.
@@ -144,7 +144,7 @@ Module modMain
             path = CurDir()
             filename = FullPath
         Else
-            If LastSeparator2 Then
+            If zeroBasedPosition Then
                 path = Microsoft.VisualBasic.Left$(FullPath, LastSeparator)
             Else
                 ' The path excludes the trailing separator. For example, "C:\a\b.txt" gives path
