@@ -34,7 +34,7 @@ Class pBar
         If correct = True Then trackCorrect = trackCorrect + 1 Else trackUncorrect = trackUncorrect + 1
         trackTotal = trackTotal + 1
         dispTime = Now
-        Dim elapsedTime As Short, recPerSec As Double, timeLeft As Double
+        Dim elapsedTime As Short, secPerRecord As Double, timeLeft As Double
         ' Counters change on every call, but no event is raised within a second of pBarLastUpdate.
         If DateDiff(DateInterval.Second, pBarLastUpdate, Now) < 1 Then Exit Sub
         ' tempCorrect is Short, so the rounded percentage ends up a whole number.
@@ -44,8 +44,8 @@ Class pBar
         elapsedTime = DateDiff(DateInterval.Second, pBarStartTime, dispTime)
         ' This is seconds per record: 20 s over 400 records gives 0.05, so with a maximum of 1000,
         ' timeLeft is 30.
-        recPerSec = elapsedTime / curVal
-        timeLeft = Math.Round(recPerSec * prMaxVal - recPerSec * curVal, 2)
+        secPerRecord = elapsedTime / curVal
+        timeLeft = Math.Round(secPerRecord * prMaxVal - secPerRecord * curVal, 2)
         'please do not change!!!!!!
 
         'call progress bar update event
