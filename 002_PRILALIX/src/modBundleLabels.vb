@@ -107,19 +107,19 @@ Module modBundleLabels
 
 
     Private Sub PrintPage(ByRef pdfPrinter As PDFSharpW, dt As DataTable)
-        Dim mNum As String
+        Dim mailNumber As String
         Dim xCoord, yCoord As Double
         Dim labelCounter As Int16
         Dim exitOut As Boolean = False
-        Dim bRs As Int32
+        Dim rowIndex As Int32
 
         ' Stackable labels are numbered down the stack of pages rather than across a page. For
         ' example, with 13 bundles on 3 pages, page 0 holds rows 0, 3, 6, 9 and 12, and page 1
         ' holds rows 1, 4, 7 and 10.
         If sortDetails.BundleLabelsStackable Then
-            bRs = printCurrentPage
+            rowIndex = printCurrentPage
         Else
-            bRs = printCurrentPage * 6
+            rowIndex = printCurrentPage * 6
         End If
 
         pdfPrinter.SetFont("ARIALBD", 11, True, False)
@@ -133,7 +133,7 @@ Module modBundleLabels
         FileLog(C.LOG_FILE_CA_LABEL, "modBundlables InputFileName=" & sortDetails.InputFileName)
 
         For labelCounter = 0 To 5 Step 1
-            If bRs >= dt.Rows.Count Then
+            If rowIndex >= dt.Rows.Count Then
                 Exit For
             End If
 
@@ -148,31 +148,31 @@ Module modBundleLabels
 
 
             ' A MONOPAL of "0" means no pallet. Otherwise the text reads like "P 2 / 5 / 17".
-            If dt.Rows(bRs)("MONOPAL").ToString.Equals("0") = False Then
-                mNum = ("P " + dt.Rows(bRs)("MONOPAL").ToString + " / " + dt.Rows(bRs)("contain").ToString + " / " + dt.Rows(bRs)("bundle").ToString).Trim
+            If dt.Rows(rowIndex)("MONOPAL").ToString.Equals("0") = False Then
+                mailNumber = ("P " + dt.Rows(rowIndex)("MONOPAL").ToString + " / " + dt.Rows(rowIndex)("contain").ToString + " / " + dt.Rows(rowIndex)("bundle").ToString).Trim
             Else
-                mNum = (dt.Rows(bRs)("contain").ToString + " / " + dt.Rows(bRs)("bundle").ToString).Trim
+                mailNumber = (dt.Rows(rowIndex)("contain").ToString + " / " + dt.Rows(rowIndex)("bundle").ToString).Trim
             End If
 
             ' Residue bundles show the city and province plus RESIDUE instead of a postal code.
-            If dt.Rows(bRs)("BUNTYPE").ToString.Equals("RES") Then
+            If dt.Rows(rowIndex)("BUNTYPE").ToString.Equals("RES") Then
                 pdfPrinter.SetFont("ARIALBD", 14, True, False)
-                pdfPrinter.PrintCenteredTextReduceFontIfNeeded(Trim(dt.Rows(bRs)("city").ToString & " " & dt.Rows(bRs)("prov").ToString), xCoord, xCoord + printLabelDesign.widthMM, yCoord + 15)  'town/city/prov
+                pdfPrinter.PrintCenteredTextReduceFontIfNeeded(Trim(dt.Rows(rowIndex)("city").ToString & " " & dt.Rows(rowIndex)("prov").ToString), xCoord, xCoord + printLabelDesign.widthMM, yCoord + 15)  'town/city/prov
 
                 pdfPrinter.PrintCenteredTextReduceFontIfNeeded("RESIDUE", xCoord, xCoord + printLabelDesign.widthMM, yCoord + 22)
             Else
                 pdfPrinter.SetFont("ARIALBD", 14, True, False)
-                pdfPrinter.PrintCenteredTextReduceFontIfNeeded(dt.Rows(bRs)("pc").ToString, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 15)  'pc
-                pdfPrinter.PrintCenteredTextReduceFontIfNeeded((dt.Rows(bRs)("city").ToString & " " & dt.Rows(bRs)("prov").ToString & " " & dt.Rows(bRs)("DFN").ToString).Trim, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 22)  'town/city/prov
+                pdfPrinter.PrintCenteredTextReduceFontIfNeeded(dt.Rows(rowIndex)("pc").ToString, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 15)  'pc
+                pdfPrinter.PrintCenteredTextReduceFontIfNeeded((dt.Rows(rowIndex)("city").ToString & " " & dt.Rows(rowIndex)("prov").ToString & " " & dt.Rows(rowIndex)("DFN").ToString).Trim, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 22)  'town/city/prov
             End If
 
             'Service Option
             pdfPrinter.SetFont("ARIALBD", 14, True, False)
-            pdfPrinter.PrintCenteredTextReduceFontIfNeeded(dt.Rows(bRs)("SERVICE_OPTION").ToString, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 29)
+            pdfPrinter.PrintCenteredTextReduceFontIfNeeded(dt.Rows(rowIndex)("SERVICE_OPTION").ToString, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 29)
 
             'Mail number 
             pdfPrinter.SetFont("ARIALBD", 8, True, False)
-            pdfPrinter.PrintCenteredTextReduceFontIfNeeded(mNum, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 45)
+            pdfPrinter.PrintCenteredTextReduceFontIfNeeded(mailNumber, xCoord, xCoord + printLabelDesign.widthMM, yCoord + 45)
 
             'Serialized seal
             pdfPrinter.LineBoxFill(xCoord + 2, yCoord + 65, printLabelDesign.widthMM - 2, 20, Color.FromArgb(128, 128, 128))
@@ -192,15 +192,15 @@ Module modBundleLabels
                 ' The next stacked row is one page count further on. Past the end, both the row
                 ' index and exitOut stop the loop.
                 If printNumBundles > (labelCounter + 1) * printNumPages + printCurrentPage Then
-                    bRs = (labelCounter + 1) * printNumPages + printCurrentPage
+                    rowIndex = (labelCounter + 1) * printNumPages + printCurrentPage
                 Else
                     'we ran out, stop collecting data for the bundle labels.
-                    bRs = dt.Rows.Count
+                    rowIndex = dt.Rows.Count
                     exitOut = True
                 End If
             Else
                 ' Sequential layout: page p holds rows p*6 to p*6+5.
-                bRs += 1
+                rowIndex += 1
             End If
 
 
