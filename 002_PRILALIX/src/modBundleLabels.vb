@@ -13,7 +13,7 @@ Module modBundleLabels
     ''' time.
     ''' </summary>
     Private printDoc As PrintDocument
-    Private printLabelDesign As modLabelDesgin.LabelDesign
+    Private printLabelDesign As modLabelDesign.LabelDesign
     Private printNumBundles As Int32
     Private printNumPages As Int32
     Private printCurrentPage As Int32

@@ -16,10 +16,10 @@ Module modContainerLabels
     ''' The "Old" design and details drive only the simple machineable labels. The other pair drives
     ''' the 2D labels.
     ''' </summary>
-    Private printContainerLabelDesignOld As modLabelDesgin.ContainerLabelDesignOld
+    Private printContainerLabelDesignOld As modLabelDesign.ContainerLabelDesignOld
     Private printLabelDetailsOld As LabelDetailsOld
 
-    Private printContainerLabelDesign As modLabelDesgin.ContainerLabelDesign
+    Private printContainerLabelDesign As modLabelDesign.ContainerLabelDesign
     Private printLabelDetails As LabelDetails
 
     Private Const NetNudge As Double = 4
@@ -218,7 +218,7 @@ Module modContainerLabels
         Return ""
     End Function
     Private Sub PrintContainerLabelsSetup(ByRef leftMargin As Double, ByRef topMargin As Double, ByRef rightMargin As Double, ByRef bottomMargin As Double)
-        printContainerLabelDesign = New modLabelDesgin.ContainerLabelDesign
+        printContainerLabelDesign = New modLabelDesign.ContainerLabelDesign
         If sortDetails.ContainerLabelsLegal Then
             SetContainerLabelDesignLegal2D(printContainerLabelDesign)
         Else

@@ -1,4 +1,4 @@
-Module modLabelDesgin
+Module modLabelDesign
 
     ''' <summary>
     ''' This structure is used by the simple machineable setters. As a value type it must stay ByRef
