@@ -111,22 +111,22 @@ Module modContainerLabels
         End If
 
         Dim tempStr As String
-        SetMailTypeLabelsOLD(sortDetails.mailType, sortDetails.mailSize, printLabelDetailsOld.MailTypeEnlgish1, printLabelDetailsOld.MailTypeFrench1, printLabelDetailsOld.MailTypeEnlgish2, printLabelDetailsOld.MailTypeFrench2,
-            printLabelDetailsOld.MailTypeEnlgish3, printLabelDetailsOld.MailTypeFrench3, printLabelDetailsOld.MailTypeEnlgish4, printLabelDetailsOld.MailTypeFrench4)
+        SetMailTypeLabelsOLD(sortDetails.mailType, sortDetails.mailSize, printLabelDetailsOld.MailTypeEnglish1, printLabelDetailsOld.MailTypeFrench1, printLabelDetailsOld.MailTypeEnglish2, printLabelDetailsOld.MailTypeFrench2,
+            printLabelDetailsOld.MailTypeEnglish3, printLabelDetailsOld.MailTypeFrench3, printLabelDetailsOld.MailTypeEnglish4, printLabelDetailsOld.MailTypeFrench4)
         ' For deposits in Quebec, each English/French pair is swapped so French lands in the
         ' first-printed slots.
         If sortDetails.ProvinceOfDeposit = "QC" Then
-            tempStr = printLabelDetailsOld.MailTypeEnlgish1
-            printLabelDetailsOld.MailTypeEnlgish1 = printLabelDetailsOld.MailTypeFrench1
+            tempStr = printLabelDetailsOld.MailTypeEnglish1
+            printLabelDetailsOld.MailTypeEnglish1 = printLabelDetailsOld.MailTypeFrench1
             printLabelDetailsOld.MailTypeFrench1 = tempStr
-            tempStr = printLabelDetailsOld.MailTypeEnlgish2
-            printLabelDetailsOld.MailTypeEnlgish2 = printLabelDetailsOld.MailTypeFrench2
+            tempStr = printLabelDetailsOld.MailTypeEnglish2
+            printLabelDetailsOld.MailTypeEnglish2 = printLabelDetailsOld.MailTypeFrench2
             printLabelDetailsOld.MailTypeFrench2 = tempStr
-            tempStr = printLabelDetailsOld.MailTypeEnlgish3
-            printLabelDetailsOld.MailTypeEnlgish3 = printLabelDetailsOld.MailTypeFrench3
+            tempStr = printLabelDetailsOld.MailTypeEnglish3
+            printLabelDetailsOld.MailTypeEnglish3 = printLabelDetailsOld.MailTypeFrench3
             printLabelDetailsOld.MailTypeFrench3 = tempStr
-            tempStr = printLabelDetailsOld.MailTypeEnlgish4
-            printLabelDetailsOld.MailTypeEnlgish4 = printLabelDetailsOld.MailTypeFrench4
+            tempStr = printLabelDetailsOld.MailTypeEnglish4
+            printLabelDetailsOld.MailTypeEnglish4 = printLabelDetailsOld.MailTypeFrench4
             printLabelDetailsOld.MailTypeFrench4 = tempStr
         End If
         Dim labelsOnPage As Short
@@ -713,14 +713,14 @@ Module modContainerLabels
         pdfPrinter.PrintText(Left(inLabelDetails.ld.line2, 3) + " " + Right(inLabelDetails.ld.line2, 3), x + inContainerLabelDesign.Line2XMM, y + inContainerLabelDesign.Line2YMM)
 
         pdfPrinter.SetFont("ARIALBD", 16, True)
-        pdfPrinter.PrintText(inLabelDetails.MailTypeEnlgish1, x + inContainerLabelDesign.MailTypeEnlgish1XMM, y + inContainerLabelDesign.MailTypeEnlgish1YMM)
+        pdfPrinter.PrintText(inLabelDetails.MailTypeEnglish1, x + inContainerLabelDesign.MailTypeEnglish1XMM, y + inContainerLabelDesign.MailTypeEnglish1YMM)
         pdfPrinter.PrintText(inLabelDetails.MailTypeFrench1, x + inContainerLabelDesign.MailTypeFrench1XMM, y + inContainerLabelDesign.MailTypeFrench1YMM)
-        pdfPrinter.PrintText(inLabelDetails.MailTypeEnlgish2, x + inContainerLabelDesign.MailTypeEnlgish2XMM, y + inContainerLabelDesign.MailTypeEnlgish2YMM)
+        pdfPrinter.PrintText(inLabelDetails.MailTypeEnglish2, x + inContainerLabelDesign.MailTypeEnglish2XMM, y + inContainerLabelDesign.MailTypeEnglish2YMM)
         pdfPrinter.PrintText(inLabelDetails.MailTypeFrench2, x + inContainerLabelDesign.MailTypeFrench2XMM, y + inContainerLabelDesign.MailTypeFrench2YMM)
 
-        pdfPrinter.PrintText(inLabelDetails.MailTypeEnlgish3, x + inContainerLabelDesign.MailTypeEnlgish3XMM, y + inContainerLabelDesign.MailTypeEnlgish3YMM)
+        pdfPrinter.PrintText(inLabelDetails.MailTypeEnglish3, x + inContainerLabelDesign.MailTypeEnglish3XMM, y + inContainerLabelDesign.MailTypeEnglish3YMM)
         pdfPrinter.PrintText(inLabelDetails.MailTypeFrench3, x + inContainerLabelDesign.MailTypeFrench3XMM, y + inContainerLabelDesign.MailTypeFrench3YMM)
-        pdfPrinter.PrintText(inLabelDetails.MailTypeEnlgish4, x + inContainerLabelDesign.MailTypeEnlgish4XMM, y + inContainerLabelDesign.MailTypeEnlgish4YMM)
+        pdfPrinter.PrintText(inLabelDetails.MailTypeEnglish4, x + inContainerLabelDesign.MailTypeEnglish4XMM, y + inContainerLabelDesign.MailTypeEnglish4YMM)
         pdfPrinter.PrintText(inLabelDetails.MailTypeFrench4, x + inContainerLabelDesign.MailTypeFrench4XMM, y + inContainerLabelDesign.MailTypeFrench4YMM)
 
         pdfPrinter.PrintText(inLabelDetails.ld.CustomText, x + inContainerLabelDesign.ExtraInfoXMM, y + inContainerLabelDesign.ExtraInfoYMM)
@@ -798,13 +798,13 @@ Module modContainerLabels
     ''' </summary>
     Structure LabelDetailsOld
         Dim ld As LabelDetails
-        Dim MailTypeEnlgish1 As String
+        Dim MailTypeEnglish1 As String
         Dim MailTypeFrench1 As String
-        Dim MailTypeEnlgish2 As String
+        Dim MailTypeEnglish2 As String
         Dim MailTypeFrench2 As String
-        Dim MailTypeEnlgish3 As String
+        Dim MailTypeEnglish3 As String
         Dim MailTypeFrench3 As String
-        Dim MailTypeEnlgish4 As String
+        Dim MailTypeEnglish4 As String
         Dim MailTypeFrench4 As String
         ''' <summary>
         ''' The simple machineable path sets and reads this field, not ld.timeCommitted.

@@ -15,20 +15,20 @@ Module modLabelDesign
         Public AddressBoxHeightMM As Short
         Public AddressBoxOffsetXMM As Short
         Public AddressBoxOffsetYMM As Short
-        Public MailTypeEnlgish1XMM As Short
-        Public MailTypeEnlgish1YMM As Short
+        Public MailTypeEnglish1XMM As Short
+        Public MailTypeEnglish1YMM As Short
         Public MailTypeFrench1XMM As Short
         Public MailTypeFrench1YMM As Short
-        Public MailTypeEnlgish2XMM As Short
-        Public MailTypeEnlgish2YMM As Short
+        Public MailTypeEnglish2XMM As Short
+        Public MailTypeEnglish2YMM As Short
         Public MailTypeFrench2XMM As Short
         Public MailTypeFrench2YMM As Short
-        Public MailTypeEnlgish3XMM As Short
-        Public MailTypeEnlgish3YMM As Short
+        Public MailTypeEnglish3XMM As Short
+        Public MailTypeEnglish3YMM As Short
         Public MailTypeFrench3XMM As Short
         Public MailTypeFrench3YMM As Short
-        Public MailTypeEnlgish4XMM As Short
-        Public MailTypeEnlgish4YMM As Short
+        Public MailTypeEnglish4XMM As Short
+        Public MailTypeEnglish4YMM As Short
         Public MailTypeFrench4XMM As Short
         Public MailTypeFrench4YMM As Short
         Public DestinationPlantXMM As Short
@@ -1124,20 +1124,20 @@ Module modLabelDesign
         inLabel.logoYMM = 5
         inLabel.logoXLengthMM = 29.5
         inLabel.logoYLengthMM = 7
-        inLabel.MailTypeEnlgish1XMM = 1
-        inLabel.MailTypeEnlgish1YMM = 31
+        inLabel.MailTypeEnglish1XMM = 1
+        inLabel.MailTypeEnglish1YMM = 31
         inLabel.MailTypeFrench1XMM = 46
         inLabel.MailTypeFrench1YMM = 31
-        inLabel.MailTypeEnlgish2XMM = 1
-        inLabel.MailTypeEnlgish2YMM = 37
+        inLabel.MailTypeEnglish2XMM = 1
+        inLabel.MailTypeEnglish2YMM = 37
         inLabel.MailTypeFrench2XMM = 46
         inLabel.MailTypeFrench2YMM = 37
-        inLabel.MailTypeEnlgish3XMM = 1
-        inLabel.MailTypeEnlgish3YMM = 43
+        inLabel.MailTypeEnglish3XMM = 1
+        inLabel.MailTypeEnglish3YMM = 43
         inLabel.MailTypeFrench3XMM = 46
         inLabel.MailTypeFrench3YMM = 43
-        inLabel.MailTypeEnlgish4XMM = 1
-        inLabel.MailTypeEnlgish4YMM = 49
+        inLabel.MailTypeEnglish4XMM = 1
+        inLabel.MailTypeEnglish4YMM = 49
         inLabel.MailTypeFrench4XMM = 46
         inLabel.MailTypeFrench4YMM = 49
         inLabel.DestinationPlantXMM = 55
