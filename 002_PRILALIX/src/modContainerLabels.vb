@@ -550,12 +550,12 @@ Module modContainerLabels
             ' The time-committed box and its texts come from the design, and they print only when
             ' the job is time-committed.
             If inLabelDetails.timeCommitted Then
-                pdfPrinter.LineBox(x + .timeCommitedBox.x, y + .timeCommitedBox.y, .timeCommitedBox.xLen, .timeCommitedBox.yLen, Drawing.Color.Black)
-                pdfPrinter.SetFont(.timeCommitedText(0).FontName, .timeCommitedText(0).FontSize, .timeCommitedText(0).FontBold, .timeCommitedText(0).FontItalic)
-                pdfPrinter.PrintTextH(.timeCommitedText(0).val_Renamed, x + .timeCommitedText(0).x, y + .timeCommitedText(0).y, 18)
-                pdfPrinter.SetFont(.timeCommitedText(1).FontName, .timeCommitedText(1).FontSize, .timeCommitedText(1).FontBold, .timeCommitedText(1).FontItalic)
-                pdfPrinter.PrintRotatedTextH(.timeCommitedText(1).val_Renamed, x + .timeCommitedText(1).x, y + .timeCommitedText(1).y, 1.993196, 90)
-                pdfPrinter.PrintRotatedTextH(.timeCommitedText(2).val_Renamed, x + .timeCommitedText(2).x, y + .timeCommitedText(2).y, 1.993196, 90)
+                pdfPrinter.LineBox(x + .timeCommittedBox.x, y + .timeCommittedBox.y, .timeCommittedBox.xLen, .timeCommittedBox.yLen, Drawing.Color.Black)
+                pdfPrinter.SetFont(.timeCommittedText(0).FontName, .timeCommittedText(0).FontSize, .timeCommittedText(0).FontBold, .timeCommittedText(0).FontItalic)
+                pdfPrinter.PrintTextH(.timeCommittedText(0).val_Renamed, x + .timeCommittedText(0).x, y + .timeCommittedText(0).y, 18)
+                pdfPrinter.SetFont(.timeCommittedText(1).FontName, .timeCommittedText(1).FontSize, .timeCommittedText(1).FontBold, .timeCommittedText(1).FontItalic)
+                pdfPrinter.PrintRotatedTextH(.timeCommittedText(1).val_Renamed, x + .timeCommittedText(1).x, y + .timeCommittedText(1).y, 1.993196, 90)
+                pdfPrinter.PrintRotatedTextH(.timeCommittedText(2).val_Renamed, x + .timeCommittedText(2).x, y + .timeCommittedText(2).y, 1.993196, 90)
             End If
 
             For i = 0 To UBound(.staticText)

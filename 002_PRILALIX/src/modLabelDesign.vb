@@ -177,8 +177,8 @@ Module modLabelDesign
         Public MachineableFlagXMM As Short
         Public MachineableFlagYMM As Short
         Public processStreamBox As LabelRectangle
-        Public timeCommitedText() As LabelText
-        Public timeCommitedBox As LabelRectangle
+        Public timeCommittedText() As LabelText
+        Public timeCommittedBox As LabelRectangle
         Public staticText() As LabelText
         Public lines() As LabelRectangle
         Public boxes() As LabelRectangle
@@ -195,9 +195,9 @@ Module modLabelDesign
         ''' values.
         ''' </summary>
         Public Sub Initialize()
-            ReDim timeCommitedText(2)
+            ReDim timeCommittedText(2)
             For i = 0 To 2
-                timeCommitedText(i) = New LabelText
+                timeCommittedText(i) = New LabelText
             Next
             ReDim staticText(15)
             For i = 0 To 15
@@ -446,37 +446,37 @@ Module modLabelDesign
             inLabel.MachineableFlagYMM = 29
 
             ' Set the time committed letter and text position
-            inLabel.timeCommitedText(0).val_Renamed = "J" ' Enter data row i
-            inLabel.timeCommitedText(0).x = 74
-            inLabel.timeCommitedText(0).y = 30
-            inLabel.timeCommitedText(0).FontName = "ARIALBD"
-            inLabel.timeCommitedText(0).FontSize = 64
-            inLabel.timeCommitedText(0).FontBold = True
-            inLabel.timeCommitedText(0).FontItalic = False
-            inLabel.timeCommitedText(0).rightJustification = False
-            inLabel.timeCommitedText(1).val_Renamed = "Time committed" ' Enter data row i
-            inLabel.timeCommitedText(1).x = 84
-            inLabel.timeCommitedText(1).y = 45
-            inLabel.timeCommitedText(1).FontName = "ARIAL"
-            inLabel.timeCommitedText(1).FontSize = 5
-            inLabel.timeCommitedText(1).FontBold = False
-            inLabel.timeCommitedText(1).FontItalic = False
-            inLabel.timeCommitedText(1).rightJustification = False
-            inLabel.timeCommitedText(2).val_Renamed = "À délai convenu" ' Enter data row i
-            inLabel.timeCommitedText(2).x = 86
-            inLabel.timeCommitedText(2).y = 45
-            inLabel.timeCommitedText(2).FontName = "ARIAL"
-            inLabel.timeCommitedText(2).FontSize = 5
-            inLabel.timeCommitedText(2).FontBold = False
-            inLabel.timeCommitedText(2).FontItalic = False
-            inLabel.timeCommitedText(2).rightJustification = False
+            inLabel.timeCommittedText(0).val_Renamed = "J" ' Enter data row i
+            inLabel.timeCommittedText(0).x = 74
+            inLabel.timeCommittedText(0).y = 30
+            inLabel.timeCommittedText(0).FontName = "ARIALBD"
+            inLabel.timeCommittedText(0).FontSize = 64
+            inLabel.timeCommittedText(0).FontBold = True
+            inLabel.timeCommittedText(0).FontItalic = False
+            inLabel.timeCommittedText(0).rightJustification = False
+            inLabel.timeCommittedText(1).val_Renamed = "Time committed" ' Enter data row i
+            inLabel.timeCommittedText(1).x = 84
+            inLabel.timeCommittedText(1).y = 45
+            inLabel.timeCommittedText(1).FontName = "ARIAL"
+            inLabel.timeCommittedText(1).FontSize = 5
+            inLabel.timeCommittedText(1).FontBold = False
+            inLabel.timeCommittedText(1).FontItalic = False
+            inLabel.timeCommittedText(1).rightJustification = False
+            inLabel.timeCommittedText(2).val_Renamed = "À délai convenu" ' Enter data row i
+            inLabel.timeCommittedText(2).x = 86
+            inLabel.timeCommittedText(2).y = 45
+            inLabel.timeCommittedText(2).FontName = "ARIAL"
+            inLabel.timeCommittedText(2).FontSize = 5
+            inLabel.timeCommittedText(2).FontBold = False
+            inLabel.timeCommittedText(2).FontItalic = False
+            inLabel.timeCommittedText(2).rightJustification = False
 
             ' This is a square 15.5 mm box spanning x 73 to 88.5, which ends 2.5 mm before the
             ' processing-stream box at 91.
-            inLabel.timeCommitedBox.x = 73
-            inLabel.timeCommitedBox.y = 31
-            inLabel.timeCommitedBox.xLen = 15.5
-            inLabel.timeCommitedBox.yLen = 15.5
+            inLabel.timeCommittedBox.x = 73
+            inLabel.timeCommittedBox.y = 31
+            inLabel.timeCommittedBox.xLen = 15.5
+            inLabel.timeCommittedBox.yLen = 15.5
 
             ' Set the static line text
             inLabel.staticText(0).val_Renamed = "ID du contenu" ' Enter data row i
@@ -778,35 +778,35 @@ Module modLabelDesign
             inLabel.MachineableFlagYMM = 71
 
             ' Set the time committed letter and text position
-            inLabel.timeCommitedText(0).val_Renamed = "J" ' Enter data row i
-            inLabel.timeCommitedText(0).x = 127
-            inLabel.timeCommitedText(0).y = 72
-            inLabel.timeCommitedText(0).FontName = "ARIALBD"
-            inLabel.timeCommitedText(0).FontSize = 96
-            inLabel.timeCommitedText(0).FontBold = True
-            inLabel.timeCommitedText(0).FontItalic = False
-            inLabel.timeCommitedText(0).rightJustification = False
-            inLabel.timeCommitedText(1).val_Renamed = "Time committed" ' Enter data row i
-            inLabel.timeCommitedText(1).x = 143
-            inLabel.timeCommitedText(1).y = 94
-            inLabel.timeCommitedText(1).FontName = "ARIAL"
-            inLabel.timeCommitedText(1).FontSize = 7
-            inLabel.timeCommitedText(1).FontBold = False
-            inLabel.timeCommitedText(1).FontItalic = False
-            inLabel.timeCommitedText(1).rightJustification = False
-            inLabel.timeCommitedText(2).val_Renamed = "À délai convenu" ' Enter data row i
-            inLabel.timeCommitedText(2).x = 146
-            inLabel.timeCommitedText(2).y = 94
-            inLabel.timeCommitedText(2).FontName = "ARIAL"
-            inLabel.timeCommitedText(2).FontSize = 7
-            inLabel.timeCommitedText(2).FontBold = False
-            inLabel.timeCommitedText(2).FontItalic = False
-            inLabel.timeCommitedText(2).rightJustification = False
+            inLabel.timeCommittedText(0).val_Renamed = "J" ' Enter data row i
+            inLabel.timeCommittedText(0).x = 127
+            inLabel.timeCommittedText(0).y = 72
+            inLabel.timeCommittedText(0).FontName = "ARIALBD"
+            inLabel.timeCommittedText(0).FontSize = 96
+            inLabel.timeCommittedText(0).FontBold = True
+            inLabel.timeCommittedText(0).FontItalic = False
+            inLabel.timeCommittedText(0).rightJustification = False
+            inLabel.timeCommittedText(1).val_Renamed = "Time committed" ' Enter data row i
+            inLabel.timeCommittedText(1).x = 143
+            inLabel.timeCommittedText(1).y = 94
+            inLabel.timeCommittedText(1).FontName = "ARIAL"
+            inLabel.timeCommittedText(1).FontSize = 7
+            inLabel.timeCommittedText(1).FontBold = False
+            inLabel.timeCommittedText(1).FontItalic = False
+            inLabel.timeCommittedText(1).rightJustification = False
+            inLabel.timeCommittedText(2).val_Renamed = "À délai convenu" ' Enter data row i
+            inLabel.timeCommittedText(2).x = 146
+            inLabel.timeCommittedText(2).y = 94
+            inLabel.timeCommittedText(2).FontName = "ARIAL"
+            inLabel.timeCommittedText(2).FontSize = 7
+            inLabel.timeCommittedText(2).FontBold = False
+            inLabel.timeCommittedText(2).FontItalic = False
+            inLabel.timeCommittedText(2).rightJustification = False
 
-            inLabel.timeCommitedBox.x = 125
-            inLabel.timeCommitedBox.y = 73
-            inLabel.timeCommitedBox.xLen = 24
-            inLabel.timeCommitedBox.yLen = 24
+            inLabel.timeCommittedBox.x = 125
+            inLabel.timeCommittedBox.y = 73
+            inLabel.timeCommittedBox.xLen = 24
+            inLabel.timeCommittedBox.yLen = 24
 
             ' Set the static line text
             inLabel.staticText(0).val_Renamed = "ID su contenu" ' Enter data row i
@@ -1033,8 +1033,8 @@ Module modLabelDesign
                 inLabel.staticText(14).val_Renamed = ""
                 inLabel.staticText(15).val_Renamed = ""
 
-                inLabel.timeCommitedText(1).val_Renamed = "À délai convenu" ' Enter data row i
-                inLabel.timeCommitedText(2).val_Renamed = "Time committed" ' Enter data row i
+                inLabel.timeCommittedText(1).val_Renamed = "À délai convenu" ' Enter data row i
+                inLabel.timeCommittedText(2).val_Renamed = "Time committed" ' Enter data row i
             Else
                 inLabel.staticText(0).val_Renamed = "Content ID"
                 inLabel.staticText(1).val_Renamed = "ID du contenu"
@@ -1053,16 +1053,16 @@ Module modLabelDesign
                 inLabel.staticText(14).val_Renamed = ""
                 inLabel.staticText(15).val_Renamed = ""
 
-                inLabel.timeCommitedText(1).val_Renamed = "Time committed" ' Enter data row i
-                inLabel.timeCommitedText(2).val_Renamed = "À délai convenu" ' Enter data row i
+                inLabel.timeCommittedText(1).val_Renamed = "Time committed" ' Enter data row i
+                inLabel.timeCommittedText(2).val_Renamed = "À délai convenu" ' Enter data row i
             End If
 
         End Sub
         ''' <summary>
         ''' Uses the same pairing rule as the container setter, extended to the pallet-only captions
-        ''' at 10 to 15. Every caption text at 0 to 15 and in timeCommitedText(1) and (2) is
+        ''' at 10 to 15. Every caption text at 0 to 15 and in timeCommittedText(1) and (2) is
         ''' overwritten, so only the x, y and font fields written by the layout setters survive a
-        ''' call. timeCommitedText(0) is never touched.
+        ''' call. timeCommittedText(0) is never touched.
         ''' </summary>
         Public Sub SetPalletLabelStaticText(ByRef inLabel As ContainerLabelDesign, ByRef prov As String)
 
@@ -1083,8 +1083,8 @@ Module modLabelDesign
                 inLabel.staticText(13).val_Renamed = "of"
                 inLabel.staticText(14).val_Renamed = "Conteneurs"
                 inLabel.staticText(15).val_Renamed = "Containers"
-                inLabel.timeCommitedText(1).val_Renamed = "À délai convenu" ' Enter data row i
-                inLabel.timeCommitedText(2).val_Renamed = "Time committed" ' Enter data row i
+                inLabel.timeCommittedText(1).val_Renamed = "À délai convenu" ' Enter data row i
+                inLabel.timeCommittedText(2).val_Renamed = "Time committed" ' Enter data row i
 
             Else
                 inLabel.staticText(0).val_Renamed = "Content ID"
@@ -1103,8 +1103,8 @@ Module modLabelDesign
                 inLabel.staticText(13).val_Renamed = "de"
                 inLabel.staticText(14).val_Renamed = "Containers"
                 inLabel.staticText(15).val_Renamed = "Conteneurs"
-                inLabel.timeCommitedText(1).val_Renamed = "Time committed" ' Enter data row i
-                inLabel.timeCommitedText(2).val_Renamed = "À délai convenu" ' Enter data row i
+                inLabel.timeCommittedText(1).val_Renamed = "Time committed" ' Enter data row i
+                inLabel.timeCommittedText(2).val_Renamed = "À délai convenu" ' Enter data row i
 
             End If
 

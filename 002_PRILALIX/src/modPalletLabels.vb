@@ -409,12 +409,12 @@ Module modPalletLabels
                 pdfPrinter.PrintTextH(inLabelDetails.MailType2, x + .MailType2XMM, y + .MailType2YMM, 6.103062)
             End If
             If (inLabelDetails.timeCommitted) Then
-                pdfPrinter.LineBox(x + .timeCommitedBox.x, y + .timeCommitedBox.y, .timeCommitedBox.xLen, .timeCommitedBox.yLen, Color.Black)
-                pdfPrinter.SetFont(.timeCommitedText(0).FontName, .timeCommitedText(0).FontSize, .timeCommitedText(0).FontBold, .timeCommitedText(0).FontItalic)
-                pdfPrinter.PrintTextH(.timeCommitedText(0).val_Renamed, x + .timeCommitedText(0).x, y + .timeCommitedText(0).y, 25)
-                pdfPrinter.SetFont(.timeCommitedText(1).FontName, .timeCommitedText(1).FontSize, .timeCommitedText(1).FontBold, .timeCommitedText(1).FontItalic)
-                pdfPrinter.PrintRotatedTextH(.timeCommitedText(1).val_Renamed, x + .timeCommitedText(1).x, y + .timeCommitedText(1).y, 2.786947, 90)
-                pdfPrinter.PrintRotatedTextH(.timeCommitedText(2).val_Renamed, x + .timeCommitedText(2).x, y + .timeCommitedText(2).y, 2.786947, 90)
+                pdfPrinter.LineBox(x + .timeCommittedBox.x, y + .timeCommittedBox.y, .timeCommittedBox.xLen, .timeCommittedBox.yLen, Color.Black)
+                pdfPrinter.SetFont(.timeCommittedText(0).FontName, .timeCommittedText(0).FontSize, .timeCommittedText(0).FontBold, .timeCommittedText(0).FontItalic)
+                pdfPrinter.PrintTextH(.timeCommittedText(0).val_Renamed, x + .timeCommittedText(0).x, y + .timeCommittedText(0).y, 25)
+                pdfPrinter.SetFont(.timeCommittedText(1).FontName, .timeCommittedText(1).FontSize, .timeCommittedText(1).FontBold, .timeCommittedText(1).FontItalic)
+                pdfPrinter.PrintRotatedTextH(.timeCommittedText(1).val_Renamed, x + .timeCommittedText(1).x, y + .timeCommittedText(1).y, 2.786947, 90)
+                pdfPrinter.PrintRotatedTextH(.timeCommittedText(2).val_Renamed, x + .timeCommittedText(2).x, y + .timeCommittedText(2).y, 2.786947, 90)
 
             End If
 
