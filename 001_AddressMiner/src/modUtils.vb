@@ -319,13 +319,13 @@ End Function
         IsDecimal = (Len(Trim(param)) > 0)
     End Function
 
-    Function FilesDelete(ByRef sDirectory As String, Optional ByRef sFilePatern As String = "", Optional ByRef dtModifiedOlderThan As Date = Nothing) As Integer
+    Function FilesDelete(ByRef sDirectory As String, Optional ByRef sFilePattern As String = "", Optional ByRef dtModifiedOlderThan As Date = Nothing) As Integer
         '------------------------------------------------------------------
         ' This function deletes all files in a directory corresponding to
         ' criteria.
         '
         ' PARAMETERS: sDirectory - the directory in which files have to be deleted
-        '             sFilePatern - file naming patern that filter files to be deleted
+        '             sFilePattern - file naming pattern that filter files to be deleted
         '             dtModifiedOlderThan - a date - only files in the directory
         '             that have been modified before this date will be deleted
         '
@@ -349,8 +349,8 @@ End Function
             ' An omitted date is Date.MinValue, whose OLE Automation value is 0, so 0 here means
             ' "no age filter".
             If (dtModifiedOlderThan.ToOADate <> 0) Then
-                If (Len(sFilePatern) <> 0) Then
-                    If ((oFile.name Like sFilePatern) And (oFile.DateLastModified < dtModifiedOlderThan)) Then
+                If (Len(sFilePattern) <> 0) Then
+                    If ((oFile.name Like sFilePattern) And (oFile.DateLastModified < dtModifiedOlderThan)) Then
                         lDeletedCount = lDeletedCount + 1
                         oFile.Delete(True)
                         bDelete = True
@@ -365,7 +365,7 @@ End Function
             Else
                 ' With no date given, the pattern is required: Like against an empty pattern
                 ' matches only an empty name, so nothing is deleted.
-                If (oFile.name Like sFilePatern) Then
+                If (oFile.name Like sFilePattern) Then
                     lDeletedCount = lDeletedCount + 1
                     oFile.Delete(True)
                 End If
