@@ -341,7 +341,7 @@ Friend Class FormFixedLength2
             If Not IO.File.Exists(loadTemplateFileName) AndAlso IO.File.Exists(tpl.GetCacheFile) Then
                 IO.File.Copy(tpl.GetCacheFile, loadTemplateFileName)
             End If
-            MsgBox(Lt("Template saved"), 0, Lt("Saved"))
+            MsgBox(Lt("Template saved"), MsgBoxStyle.OkOnly, Lt("Saved"))
             SaveTemplateFileName = loadTemplateFileName
         Catch ex As Exception
             GenericException(ex, Le("IADD:2160"))
