@@ -136,10 +136,10 @@ Public Class ADMMain
     Dim lastPercentUpdate As Double
     Sub updateBatchStatus(ByVal title As String, ByVal percent As Double, ByVal seconds As Double, ByVal recordsProcessed As Integer, ByVal eInfo As String)
         Dim s As String
-        Dim tmp As Double
-        Dim lpH As Integer
-        Dim lpM As Integer
-        Dim lpS As Integer
+        Dim estimatedSeconds As Double
+        Dim leftHours As Integer
+        Dim leftMinutes As Integer
+        Dim leftSeconds As Integer
         Dim secs As Double
         Dim recPerSec As Double
 
@@ -153,23 +153,23 @@ Public Class ADMMain
             If percent > 0.1 Then
                 ' Remaining seconds scale elapsed time by the share still to do, e.g. 25% done
                 ' after 300 s gives 75*300/25 = 900 s left.
-                tmp = ((100 - percent) * seconds) / (percent)
+                estimatedSeconds = ((100 - percent) * seconds) / (percent)
             Else
-                tmp = 0
+                estimatedSeconds = 0
             End If
             ' Over 100% gives a negative estimate, and the int max keeps the h:m:s split within
             ' Integer.
-            If tmp < 0 Or tmp > 2147483647 Then
+            If estimatedSeconds < 0 Or estimatedSeconds > 2147483647 Then
                 'sanity check
-                tmp = 0
+                estimatedSeconds = 0
             End If
-            secs = tmp
+            secs = estimatedSeconds
             ' 3725 s splits into 5 s, then 62 min, giving 2 min and 1 h, shown as 01:02:05.
-            lpS = secs Mod 60
-            secs = (secs - lpS) / 60
-            lpM = secs Mod 60
-            lpH = (secs - lpM) / 60
-            If tmp > 0 Then   'i.e. we have some new data
+            leftSeconds = secs Mod 60
+            secs = (secs - leftSeconds) / 60
+            leftMinutes = secs Mod 60
+            leftHours = (secs - leftMinutes) / 60
+            If estimatedSeconds > 0 Then   'i.e. we have some new data
                 ' Rate per second, shown per hour below. 2 records/s gives 7,200, and a rate of 0
                 ' formats as empty text under "#" patterns.
                 recPerSec = recordsProcessed / seconds
@@ -178,7 +178,7 @@ Public Class ADMMain
             lastPercentUpdate = percent
             lastUpdateTime = Now
             'IADD:2116
-            s = Trim(title) & " " & percent.ToString("0.00") & "%  " & Lt("ETC:") & " " & Now.AddSeconds(tmp).ToString("G") & "  " & Lt("Left: ") & lpH.ToString("00") & ":" & lpM.ToString("00") & ":" & lpS.ToString("00") & "  " & Lt("RPH:") & (recPerSec * 3600).ToString("#,###,###,###") & eInfo
+            s = Trim(title) & " " & percent.ToString("0.00") & "%  " & Lt("ETC:") & " " & Now.AddSeconds(estimatedSeconds).ToString("G") & "  " & Lt("Left: ") & leftHours.ToString("00") & ":" & leftMinutes.ToString("00") & ":" & leftSeconds.ToString("00") & "  " & Lt("RPH:") & (recPerSec * 3600).ToString("#,###,###,###") & eInfo
             progBarLabel.Text = s
             progBar.value = percent
         End If
