@@ -159,7 +159,7 @@ Public Class ADMMain
             End If
             ' Over 100% gives a negative estimate, and the int max keeps the h:m:s split within
             ' Integer.
-            If estimatedSeconds < 0 Or estimatedSeconds > 2147483647 Then
+            If estimatedSeconds < 0 Or estimatedSeconds > Integer.MaxValue Then
                 'sanity check
                 estimatedSeconds = 0
             End If
