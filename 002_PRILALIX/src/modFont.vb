@@ -9,19 +9,19 @@ Module modFont
 
     Public Function LoadFontResourceToFont(ByVal fontResource() As Byte, ByVal Size As Integer, ByVal Style As FontStyle) As Font
 
-        Dim fms As PrivateFontCollection = New PrivateFontCollection
-        LoadedFontCollections.Add(fms)
+        Dim pfc As PrivateFontCollection = New PrivateFontCollection
+        LoadedFontCollections.Add(pfc)
             ' AddMemoryFont takes a pointer to unmanaged memory, so the bytes are copied there
             ' first.
             Dim DataPointer As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(fontResource.Length)
 
             Runtime.InteropServices.Marshal.Copy(fontResource, 0, DataPointer, fontResource.Length)
 
-            fms.AddMemoryFont(DataPointer, fontResource.Length)
+            pfc.AddMemoryFont(DataPointer, fontResource.Length)
             ' The memory stays allocated because the collection reads it while rendering.
 
             ' Only the first family is used, and Size is in points.
-            Return New Drawing.Font(fms.Families(0), Size, Style)
+            Return New Drawing.Font(pfc.Families(0), Size, Style)
 
     End Function
 
