@@ -63,7 +63,7 @@ Module modMain
 
         Dim strCommandLine As String = String.Empty
         Dim intCDOffset As Integer
-        Dim bolShowSplash As Boolean
+        Dim relaunchProgram As Boolean
 
         gstrDestinationDir = C.UPDATES_DIR
         message = New clsLanguage
@@ -84,7 +84,7 @@ Module modMain
         ' When both /s and /p are given, silent mode takes precedence below.
         minimalMode = InStr(strCommandLine, "/p") <> 0
         silentMode = InStr(strCommandLine, "/s") <> 0
-        bolShowSplash = InStr(strCommandLine, "/r") <> 0
+        relaunchProgram = InStr(strCommandLine, "/r") <> 0
         intCDOffset = InStr(strCommandLine, "/d")
         If intCDOffset Then
             ' Takes up to seven characters, starting one character after "/d", and trims them. For
@@ -98,7 +98,7 @@ Module modMain
             frmMain.RunUpdate()
             ' The product is relaunched only after the update has finished. End then terminates
             ' the updater without going back to a message loop.
-            If bolShowSplash Then launchiAddress()
+            If relaunchProgram Then launchiAddress()
             End
         ElseIf minimalMode Then
             CloseProcess(C.IADDRESS_EXE)
@@ -107,7 +107,7 @@ Module modMain
             frmMain.Activate()
             ' Runs the update button's handler directly, with no sender, so no click is needed.
             frmMain.CmdUpdate_Click(Nothing, New System.EventArgs)
-            If bolShowSplash Then launchiAddress()
+            If relaunchProgram Then launchiAddress()
             End
         Else
             ' With no mode switch, the window is shown modally and the user starts the update.
