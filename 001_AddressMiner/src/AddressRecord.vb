@@ -242,77 +242,77 @@ Friend Class AddressRecord
     End Property
 
     Public Sub addToPostPos(ByVal vData As Short)
-        Dim tmp As Short
+        Dim slot As Short
         ' The constructor gives every list one unset slot (-1 for positions, Nothing for strings), so
         ' UBound 0 with that slot still unset is treated as empty and slot 0 is written in place.
         ' Otherwise the array grows by one and the value goes at the new end.
         If UBound(mvarPostPos) = 0 And mvarPostPos(0) = -1 Then
-            tmp = 0
+            slot = 0
         Else
-            tmp = UBound(mvarPostPos) + 1
-            ReDim Preserve mvarPostPos(tmp)
+            slot = UBound(mvarPostPos) + 1
+            ReDim Preserve mvarPostPos(slot)
         End If
-        mvarPostPos(tmp) = vData
+        mvarPostPos(slot) = vData
     End Sub
 
     Public Sub addToPrePos(ByVal vData As String)
-        Dim tmp As Short
+        Dim slot As Short
         If UBound(mvarPrePos) = 0 And mvarPrePos(0) = -1 Then
-            tmp = 0
+            slot = 0
         Else
-            tmp = UBound(mvarPrePos) + 1
-            ReDim Preserve mvarPrePos(tmp)
+            slot = UBound(mvarPrePos) + 1
+            ReDim Preserve mvarPrePos(slot)
         End If
-        mvarPrePos(tmp) = vData
+        mvarPrePos(slot) = vData
     End Sub
 
     Public Sub addToPost(ByVal vData As String)
-        Dim tmp As Short
+        Dim slot As Short
         If UBound(mvarPostAdd) = 0 And mvarPostAdd(0) Is Nothing Then
-            tmp = 0
+            slot = 0
         Else
-            tmp = UBound(mvarPostAdd) + 1
-            ReDim Preserve mvarPostAdd(tmp)
+            slot = UBound(mvarPostAdd) + 1
+            ReDim Preserve mvarPostAdd(slot)
         End If
-        mvarPostAdd(tmp) = vData
+        mvarPostAdd(slot) = vData
     End Sub
 
     Public Sub addToPre(ByVal vData As String)
-        Dim tmp As Short
+        Dim slot As Short
         If UBound(mvarPreAdd) = 0 And mvarPreAdd(0) Is Nothing Then
-            tmp = 0
+            slot = 0
         Else
-            tmp = UBound(mvarPreAdd) + 1
-            ReDim Preserve mvarPreAdd(tmp)
+            slot = UBound(mvarPreAdd) + 1
+            ReDim Preserve mvarPreAdd(slot)
         End If
-        mvarPreAdd(tmp) = vData
+        mvarPreAdd(slot) = vData
     End Sub
 
     Public Function minPos() As Short
-        Dim tmp As Short
-        tmp = add1Pos
-        tmp = IIf(add2Pos < 0 Or (tmp < add2Pos And tmp >= 0), tmp, add2Pos)
-        tmp = IIf(cityPos < 0 Or (tmp < cityPos And tmp >= 0), tmp, cityPos)
-        tmp = IIf(provPos < 0 Or (tmp < provPos And tmp >= 0), tmp, provPos)
-        tmp = IIf(pcPos < 0 Or (tmp < pcPos And tmp >= 0), tmp, pcPos)
-        tmp = IIf(countryPos < 0 Or (tmp < countryPos And tmp >= 0), tmp, countryPos)
+        Dim lowest As Short
+        lowest = add1Pos
+        lowest = IIf(add2Pos < 0 Or (lowest < add2Pos And lowest >= 0), lowest, add2Pos)
+        lowest = IIf(cityPos < 0 Or (lowest < cityPos And lowest >= 0), lowest, cityPos)
+        lowest = IIf(provPos < 0 Or (lowest < provPos And lowest >= 0), lowest, provPos)
+        lowest = IIf(pcPos < 0 Or (lowest < pcPos And lowest >= 0), lowest, pcPos)
+        lowest = IIf(countryPos < 0 Or (lowest < countryPos And lowest >= 0), lowest, countryPos)
         ' All positions start at -1, so a record with no located field yields 0 here, the same as
         ' a field at position 0.
-        tmp = IIf(tmp < 0, 0, tmp)  'No negatives
-        minPos = tmp
+        lowest = IIf(lowest < 0, 0, lowest)  'No negatives
+        minPos = lowest
     End Function
 
     Public Function maxPos() As Short
-        Dim tmp As Short
-        tmp = countryPos
-        tmp = IIf(tmp > pcPos, tmp, pcPos)
-        tmp = IIf(tmp > provPos, tmp, provPos)
-        tmp = IIf(tmp > cityPos, tmp, cityPos)
-        tmp = IIf(tmp > add2Pos, tmp, add2Pos)
-        tmp = IIf(tmp > add1Pos, tmp, add1Pos)
+        Dim highest As Short
+        highest = countryPos
+        highest = IIf(highest > pcPos, highest, pcPos)
+        highest = IIf(highest > provPos, highest, provPos)
+        highest = IIf(highest > cityPos, highest, cityPos)
+        highest = IIf(highest > add2Pos, highest, add2Pos)
+        highest = IIf(highest > add1Pos, highest, add1Pos)
         ' An unset -1 never beats a set position. When nothing is set, the result is 0.
-        tmp = IIf(tmp < 0, 0, tmp)  'No negatives
-        maxPos = tmp
+        highest = IIf(highest < 0, 0, highest)  'No negatives
+        maxPos = highest
     End Function
 
     Private Sub Class_Initialize_Renamed()
