@@ -555,8 +555,8 @@ Module modFixCSV
         Return retVal
     End Function
 
-    Function DoesContainCity(ByVal stringVal As String, ByRef city As String, ByRef PM As Double) As String
-        Dim LL As Double
+    Function DoesContainCity(ByVal stringVal As String, ByRef city As String, ByRef percentMatch As Double) As String
+        Dim lossyScore As Double
         Dim startPos As Short = 1
         Dim rv As String = ""
 
@@ -569,10 +569,10 @@ Module modFixCSV
         If citypos > 0 Then
             Return Mid(stringVal, citypos, Len(city))
         Else
-            LL = IsLossyCompare(stringVal, city)
-            ' Otherwise the whole field is returned when the lossy score is at most (1 - PM) times
-            ' the city length. With PM 0.75 and a 7-letter city, that limit is 1.75.
-            If LL <= (1 - PM) * Len(city) Then
+            lossyScore = IsLossyCompare(stringVal, city)
+            ' Otherwise the whole field is returned when the lossy score is at most (1 - percentMatch) times
+            ' the city length. With percentMatch 0.75 and a 7-letter city, that limit is 1.75.
+            If lossyScore <= (1 - percentMatch) * Len(city) Then
                 Return stringVal
             Else
                 Return ""
