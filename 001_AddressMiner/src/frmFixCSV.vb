@@ -79,7 +79,7 @@ ErrHnd:
 
     Private Function UpdateDBGridView()
         Dim DT As New DataTable
-        Dim [cstr] As Short
+        Dim counter As Short
         Dim columnCount As Short
         Dim columnMax As Short
         Dim columnName As String
@@ -104,13 +104,13 @@ ErrHnd:
 
             columnName = tryName
             ' Suffixes start at 2, so the first repeat is "-2".
-            [cstr] = 2
+            counter = 2
 
             ' Duplicates get "-2", "-3" and so on, compared case-insensitively. "Name", "name",
             ' "Name" become "Name", "name-2", "Name-3".
             Do While usedColumns.Contains(columnName)
-                columnName = tryName & "-" & [cstr]
-                [cstr] += 1
+                columnName = tryName & "-" & counter
+                counter += 1
             Loop
 
             usedColumns.Add(columnName)
@@ -124,11 +124,11 @@ ErrHnd:
         End If
         For columnCount = 0 To job.dt.Rows.Count - 1
             Dim dataStr(job.dt.Columns.Count - 1) As Object
-            [cstr] = 0
+            counter = 0
             For Each column In job.dt.Columns
-                ' DBNull cells show as empty text. cstr is reused here as the column index.
-                dataStr([cstr]) = IIf(IsDBNull(job.dt.Rows(columnCount)([cstr])), "", job.dt.Rows(columnCount)([cstr]))
-                [cstr] += 1
+                ' DBNull cells show as empty text. counter is reused here as the column index.
+                dataStr(counter) = IIf(IsDBNull(job.dt.Rows(columnCount)(counter)), "", job.dt.Rows(columnCount)(counter))
+                counter += 1
             Next
             DT.Rows.Add(dataStr)
         Next
