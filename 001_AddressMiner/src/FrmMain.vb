@@ -31,11 +31,11 @@ Friend Class frmMain
         ' list.rej.csv in the same folder.
         rejectPath.fileNameOnly = rejectPath.fileNameOnly & ".rej"
 
-        Dim tmpPath As String = Lt("Would you like to update your output file path for unparseable") & vbCrLf & Lt("records to the same directory as your input file?") & vbCrLf & vbCrLf & Lt("New Output Path") & ":" & vbCrLf & rejectPath.file
-        Dim t As String = Lt("Update Output Path?")
+        Dim prompt As String = Lt("Would you like to update your output file path for unparseable") & vbCrLf & Lt("records to the same directory as your input file?") & vbCrLf & vbCrLf & Lt("New Output Path") & ":" & vbCrLf & rejectPath.file
+        Dim title As String = Lt("Update Output Path?")
         ' The proposed path only replaces the job's reject path on Yes; on No the earlier output
         ' path is kept untouched.
-        If MsgBox(tmpPath, MsgBoxStyle.YesNo + MsgBoxStyle.OkOnly, t) = System.Windows.Forms.DialogResult.Yes Then
+        If MsgBox(prompt, MsgBoxStyle.YesNo + MsgBoxStyle.OkOnly, title) = System.Windows.Forms.DialogResult.Yes Then
             job.rejectFile.file = rejectPath.file
             Me.txtOutput.Text = job.rejectFile.file
         End If
