@@ -44,29 +44,29 @@ Friend Class FormGetFixedLength
 	''' </summary>
 	Private Function FixFile(ByRef fileName As String, ByRef num As Short) As String
         Dim linenum As Integer
-        Dim char_Renamed, tempstr, filepath As String
-        Dim fileobj, fso, objFileSystem As Object
+        Dim ch, tempstr, filepath As String
+        Dim fileNumber, fso, textStream As Object
         filepath = ""
         tempstr = ""
 
         fso = VB.CreateObject("Scripting.FileSystemObject")
         filepath = GenerateUniqueFileName(GetWorkPath(""), "pjf64", ".txt")
-        objFileSystem = fso.CreateTextFile(filepath, True)
+        textStream = fso.CreateTextFile(filepath, True)
 
-        fileobj = FreeFile()
-        FileOpen(fileobj, fileName, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        fileNumber = FreeFile()
+        FileOpen(fileNumber, fileName, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
-        Do Until EOF(fileobj)
-            Do Until EOF(fileobj)
+        Do Until EOF(fileNumber)
+            Do Until EOF(fileNumber)
                 linenum = linenum + 1
-                char_Renamed = InputString(fileobj, 1)
+                ch = InputString(fileNumber, 1)
                 ' Leading spaces do not count toward the length. With num 3, "  abcdef" gives
                 ' "abc" and "def".
-                If Asc(char_Renamed) = 32 And linenum = 1 Then
+                If Asc(ch) = 32 And linenum = 1 Then
                     'Skip leading spaces
                     linenum = 0
                 Else
-                    tempstr = tempstr & char_Renamed
+                    tempstr = tempstr & ch
                 End If
                 If num > 0 Then
                     If linenum >= num Then
@@ -78,11 +78,11 @@ Friend Class FormGetFixedLength
                 End If
             Loop 
             linenum = 0
-            objFileSystem.writeline(tempstr)
+            textStream.writeline(tempstr)
             tempstr = ""
         Loop 
-        FileClose(fileobj)
-        objFileSystem.Close()
+        FileClose(fileNumber)
+        textStream.Close()
         Return filepath
     End Function
 
