@@ -166,39 +166,39 @@ Module modfilefunction
     ''' first is 3 and last is 4 + 1 - 3 = 2, giving "ab".
     ''' </summary>
     Public Function Clean(ByRef temp As String) As String
-        Dim test As String = ""
+        Dim ch As String = ""
         Dim first, last As Integer
         Dim i As Integer = 0
 
-        ' test is set to "n" only to end the loop once Mid runs past the end; first then stays 0.
-        While test = ""
+        ' ch is set to "n" only to end the loop once Mid runs past the end; first then stays 0.
+        While ch = ""
             i = i + 1
-            test = Mid(temp, i, 1)
-            If test <> vbCr And test <> vbLf Then
-                If test = "" Then
-                    test = "n"
+            ch = Mid(temp, i, 1)
+            If ch <> vbCr And ch <> vbLf Then
+                If ch = "" Then
+                    ch = "n"
                 Else
                     first = i
                 End If
             Else
-                test = ""
+                ch = ""
             End If
         End While
 
         i = Len(temp) + 1
-        test = ""
-        While test = ""
+        ch = ""
+        While ch = ""
             i = i - 1
             If i = 0 Then
-                test = "n"
+                ch = "n"
             Else
-                test = Mid(temp, i, 1)
+                ch = Mid(temp, i, 1)
             End If
 
-            If test <> vbCr And test <> vbLf Then
+            If ch <> vbCr And ch <> vbLf Then
                 last = i + 1 - first
             Else
-                test = ""
+                ch = ""
             End If
         End While
 
