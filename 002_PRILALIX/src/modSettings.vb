@@ -1414,8 +1414,8 @@ noDate:
     Public Function GetWhatIsCurrentLanguage() As Short
         On Error GoTo noCurrentLanguage
         Dim tmpStr As String
-        Dim tmpMTI As String
-        Dim ll As Integer
+        Dim languageName As String
+        Dim lcid As Integer
         Dim lRetVal As Integer
         Dim LanguageStr As String
 
@@ -1426,19 +1426,19 @@ noDate:
 
         tmpStr = Trim(gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "Current Language is", "", True))
         If tmpStr = "" Then
-            ll = GetUserDefaultLCID
+            lcid = GetUserDefaultLCID
             ' GetLocaleInfo returns the character count including the terminating null, hence
             ' lRetVal - 1. A failed call returns 0, Left then gets -1 and raises, and the handler
             ' falls back to English.
-            lRetVal = GetLocaleInfo(ll, 2, LanguageStr, Len(LanguageStr)) 'Determines system language and puts in strData
+            lRetVal = GetLocaleInfo(lcid, 2, LanguageStr, Len(LanguageStr)) 'Determines system language and puts in strData
 
             'Get first Item of string
-            tmpMTI = Left(LanguageStr, lRetVal - 1).Trim.ToUpper()
-            If tmpMTI.Contains("ENGLISH") Then
+            languageName = Left(LanguageStr, lRetVal - 1).Trim.ToUpper()
+            If languageName.Contains("ENGLISH") Then
                 SetWhatIsCurrentLanguage(1)
                 Return 1
 
-            ElseIf tmpMTI.Contains("FRENCH") OrElse tmpMTI.Contains("FRANÇAIS") Then
+            ElseIf languageName.Contains("FRENCH") OrElse languageName.Contains("FRANÇAIS") Then
                 SetWhatIsCurrentLanguage(2)
                 Return 2
             End If
@@ -1475,8 +1475,8 @@ noCurrentLanguage:
     ''' makes Left raise to the caller.
     ''' </summary>
     Public Function GetCurrentSystemLocal() As Short
-        Dim tmpMTI As String
-        Dim ll As Integer
+        Dim languageName As String
+        Dim lcid As Integer
         Dim lRetVal As Integer
         Dim LanguageStr As String
 
@@ -1484,15 +1484,15 @@ noCurrentLanguage:
         GetCurrentSystemLocal = 1
 
 
-        ll = GetUserDefaultLCID
-        lRetVal = GetLocaleInfo(ll, 2, LanguageStr, Len(LanguageStr)) 'Determines system language and puts in strData
+        lcid = GetUserDefaultLCID
+        lRetVal = GetLocaleInfo(lcid, 2, LanguageStr, Len(LanguageStr)) 'Determines system language and puts in strData
 
         'Get first Item of string
-        tmpMTI = Left(LanguageStr, lRetVal - 1).Trim.ToUpper()
+        languageName = Left(LanguageStr, lRetVal - 1).Trim.ToUpper()
 
-        If tmpMTI.Contains("ENGLISH") Then
+        If languageName.Contains("ENGLISH") Then
             Return 1
-        ElseIf tmpMTI.Contains("FRENCH") OrElse tmpMTI.Contains("FRANÇAIS") Then
+        ElseIf languageName.Contains("FRENCH") OrElse languageName.Contains("FRANÇAIS") Then
             Return 2
         End If
 
