@@ -471,23 +471,23 @@ Module modContainerLabels
             If String.IsNullOrWhiteSpace(inLabelDetails.SequencedDelivery1) = False Then
                 pdfPrinter.LineBoxFill(x + .depoBannerXMM, y + .depoBannerYMM, .depoBannerXLengthMM, .depoBannerYLengthMM, Drawing.Color.Black)
                 pdfPrinter.SetfontExtended("ARIALBD", 12, True, False, False, False, Drawing.Color.White)
-                pdfPrinter.PrintTextH(inLabelDetails.SequencedDelivery1, x + .depoBannerXMM, y + .depoBannerYMM, 4.868338)
-                pdfPrinter.PrintRightTextH(inLabelDetails.SequencedDelivery2, x + .depoBannerXMM + .depoBannerXLengthMM, y + .depoBannerYMM, 4.868338)
+                pdfPrinter.PrintTextH(inLabelDetails.SequencedDelivery1, x + .depoBannerXMM, y + .depoBannerYMM, STATIC_FONT_SIZE_ARIAL_BOLD12)
+                pdfPrinter.PrintRightTextH(inLabelDetails.SequencedDelivery2, x + .depoBannerXMM + .depoBannerXLengthMM, y + .depoBannerYMM, STATIC_FONT_SIZE_ARIAL_BOLD12)
                 If inLabelDetails.SpecificDepotPC.Length > 0 Then
-                    pdfPrinter.PrintCenteredTextReduceFontIfNeededH(inLabelDetails.SpecificDepotPC, x + .depoBannerXMM, x + .depoBannerXMM + .depoBannerXLengthMM, y + .depoBannerYMM, 4.868338)
+                    pdfPrinter.PrintCenteredTextReduceFontIfNeededH(inLabelDetails.SpecificDepotPC, x + .depoBannerXMM, x + .depoBannerXMM + .depoBannerXLengthMM, y + .depoBannerYMM, STATIC_FONT_SIZE_ARIAL_BOLD12)
                 End If
             End If
             pdfPrinter.SetfontExtended("ARIAL", 9, False, False, False, False, Drawing.Color.Black)
-            pdfPrinter.PrintTextH(inLabelDetails.customerNumber, x + .CPCCustomerNumberXMM, y + .CPCCustomerNumberYMM, 3.510142)
+            pdfPrinter.PrintTextH(inLabelDetails.customerNumber, x + .CPCCustomerNumberXMM, y + .CPCCustomerNumberYMM, STATIC_FONT_SIZE_ARIAL9)
             ' The job name is right-aligned and trimmed to fit before a point 90 mm from the
             ' label's left edge.
-            pdfPrinter.PrintRightTextTrimIfNeededH(inLabelDetails.jobName, x + .JobNameXMM, x + 90, y + .JobNameYMM, 3.510142)
+            pdfPrinter.PrintRightTextTrimIfNeededH(inLabelDetails.jobName, x + .JobNameXMM, x + 90, y + .JobNameYMM, STATIC_FONT_SIZE_ARIAL9)
 
             ' RR and RDF sort levels use a smaller line2 and a larger line3, at their own vertical
             ' positions.
             If inLabelDetails.SortLevel = "RR" Or inLabelDetails.SortLevel = "RDF" Then
                 pdfPrinter.SetFont("ARIALBD", 16, True)
-                pdfPrinter.PrintTextH(inLabelDetails.line2, x + .Line2XMM, y + .Line2RRYMM, 6.473479)
+                pdfPrinter.PrintTextH(inLabelDetails.line2, x + .Line2XMM, y + .Line2RRYMM, STATIC_FONT_SIZE_ARIAL_BOLD16)
                 pdfPrinter.SetFont("ARIALBD", 28, True)
                 ' The right bound is the 2D matrix position, so the text shrinks rather than
                 ' running into the code.
@@ -499,8 +499,8 @@ Module modContainerLabels
                 pdfPrinter.PrintLeftTextReduceFontIfNeeded(inLabelDetails.line3, x + .Line3XMM, x + .barcode2DXMM, y + .Line3YMM)
             End If
             pdfPrinter.SetFont("ARIALBD", 28, True)
-            pdfPrinter.PrintRightTextH(inLabelDetails.FSA, x + .PostalCodeFSARightXMM, y + .PostalCodeFSAYMM, 11.34182)
-            pdfPrinter.PrintRightTextH(inLabelDetails.LDU, x + .PostalCodeLDURightXMM, y + .PostalCodeLDUYMM, 11.34182)
+            pdfPrinter.PrintRightTextH(inLabelDetails.FSA, x + .PostalCodeFSARightXMM, y + .PostalCodeFSAYMM, STATIC_FONT_SIZE_ARIAL_BOLD28)
+            pdfPrinter.PrintRightTextH(inLabelDetails.LDU, x + .PostalCodeLDURightXMM, y + .PostalCodeLDUYMM, STATIC_FONT_SIZE_ARIAL_BOLD28)
 
             pdfPrinter.SetFont("ARIAL", 11, False)
             Dim barcode2DFontSize As Double
@@ -518,34 +518,34 @@ Module modContainerLabels
                 ' the suffix from the text.
                 tempX = pdfPrinter.TEXTWIDTH(Left(inLabelDetails.MailType1, inLabelDetails.MailType1.Length - 3)) + tempX + 4
                 pdfPrinter.SetFont("ARIALBD", 15, True)
-                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType1, 3), tempX + barcode2DFontSize, y + .MailType1YMM - 1, 6.103062)
+                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType1, 3), tempX + barcode2DFontSize, y + .MailType1YMM - 1, STATIC_FONT_SIZE_ARIAL_BOLD15)
 
                 pdfPrinter.SetFont("ARIAL", 11, False)
                 tempX = x + .MailType2XMM
                 pdfPrinter.PrintTextH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3), tempX, y + .MailType2YMM, 4.533199)
                 tempX = pdfPrinter.TEXTWIDTH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3)) + tempX + 4
                 pdfPrinter.SetFont("ARIALBD", 15, True)
-                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType2, 3), tempX + barcode2DFontSize, y + .MailType2YMM - 1, 6.103062)
+                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType2, 3), tempX + barcode2DFontSize, y + .MailType2YMM - 1, STATIC_FONT_SIZE_ARIAL_BOLD15)
             Else
                 pdfPrinter.PrintTextH(inLabelDetails.MailType1, x + .MailType1XMM, y + .MailType1YMM, 4.533199)
                 pdfPrinter.PrintTextH(inLabelDetails.MailType2, x + .MailType2XMM, y + .MailType2YMM, 4.533199)
             End If
             pdfPrinter.SetFont("ARIAL", 9, False)
-            pdfPrinter.PrintTextH(inLabelDetails.barcodeText, x + .barcodeTextXMM, y + .barcodeTextYMM, 3.510142)
+            pdfPrinter.PrintTextH(inLabelDetails.barcodeText, x + .barcodeTextXMM, y + .barcodeTextYMM, STATIC_FONT_SIZE_ARIAL9)
             pdfPrinter.SetFont("ARIAL", 5, False)
-            pdfPrinter.PrintTextH(inLabelDetails.barcode2DText, x + .barcode2DTextXMM, y + .barcode2DTextYMM, 1.993196)
+            pdfPrinter.PrintTextH(inLabelDetails.barcode2DText, x + .barcode2DTextXMM, y + .barcode2DTextYMM, STATIC_FONT_SIZE_ARIAL5)
             draw2DDataMatrix(pdfPrinter, "X12", inLabelDetails.barcode2D, 1, x + .barcode2DXMM, y + .barcode2DYMM, 26)
             pdfPrinter.SetFont("ARIALBD", 10, True)
             pdfPrinter.PrintTextH(inLabelDetails.rangeFirstPC, x + .RangeFirstPCXMM, y + .RangeFirstPCYMM, 3.986393)
             pdfPrinter.PrintTextH(inLabelDetails.rangeLastPC, x + .RangeLastPCXMM, y + .RangeLastPCYMM, 3.986393)
             pdfPrinter.SetFont("ARIAL", 11, False)
-            pdfPrinter.PrintTextH(inLabelDetails.Tray, x + .TrayInfoXMM, y + .TrayInfoYMM, 4.35681)
-            pdfPrinter.PrintTextH(inLabelDetails.Pallet, x + .PalletInfoXMM, y + .PalletInfoYMM, 4.35681)
+            pdfPrinter.PrintTextH(inLabelDetails.Tray, x + .TrayInfoXMM, y + .TrayInfoYMM, STATIC_FONT_SIZE_ARIAL11)
+            pdfPrinter.PrintTextH(inLabelDetails.Pallet, x + .PalletInfoXMM, y + .PalletInfoYMM, STATIC_FONT_SIZE_ARIAL11)
             pdfPrinter.SetFont("ARIALBD", 8, True)
-            pdfPrinter.PrintRightTextH(inLabelDetails.totalBundles, x + .BundleInfoXMM, y + .BundleInfoYMM, 3.298476)
-            pdfPrinter.PrintRightTextH(inLabelDetails.totalPieces, x + .PieceInfoXMM, y + .PieceInfoYMM, 3.298476)
+            pdfPrinter.PrintRightTextH(inLabelDetails.totalBundles, x + .BundleInfoXMM, y + .BundleInfoYMM, STATIC_FONT_SIZE_ARIAL_BOLD8)
+            pdfPrinter.PrintRightTextH(inLabelDetails.totalPieces, x + .PieceInfoXMM, y + .PieceInfoYMM, STATIC_FONT_SIZE_ARIAL_BOLD8)
             pdfPrinter.SetFont("ARIAL", 7, True)
-            pdfPrinter.PrintTextH(inLabelDetails.CustomText, x + .ExtraInfoXMM, y + .ExtraInfoYMM, 2.786947)
+            pdfPrinter.PrintTextH(inLabelDetails.CustomText, x + .ExtraInfoXMM, y + .ExtraInfoYMM, STATIC_FONT_SIZE_ARIAL7)
 
             ' The time-committed box and its texts come from the design, and they print only when
             ' the job is time-committed.
