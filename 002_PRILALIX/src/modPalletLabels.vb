@@ -356,9 +356,9 @@ Module modPalletLabels
             End If
 
             pdfPrinter.SetfontExtended("ARIAL", 12, False, False, False, False, Color.Black)
-            pdfPrinter.PrintTextH(inLabelDetails.customerNumber, x + .CPCCustomerNumberXMM, y + .CPCCustomerNumberYMM, 4.744866)
+            pdfPrinter.PrintTextH(inLabelDetails.customerNumber, x + .CPCCustomerNumberXMM, y + .CPCCustomerNumberYMM, STATIC_FONT_SIZE_ARIAL12)
             ' The job name is right-aligned at JobNameXMM and trimmed to fit before x + 148.
-            pdfPrinter.PrintRightTextTrimIfNeededH(inLabelDetails.jobName, x + .JobNameXMM, x + 148, y + .JobNameYMM, 4.744866)
+            pdfPrinter.PrintRightTextTrimIfNeededH(inLabelDetails.jobName, x + .JobNameXMM, x + 148, y + .JobNameYMM, STATIC_FONT_SIZE_ARIAL12)
             If ("RESIDUE" = inLabelDetails.line1) Then
                 pdfPrinter.SetFont("ARIALBD", 60, False, False)
                 pdfPrinter.PrintTextH(inLabelDetails.line1, x + .Line1XMM, y + .Line1YMM, 34)
@@ -370,7 +370,7 @@ Module modPalletLabels
             ' own Y positions; other levels shrink the 28-point font to fit 190 mm.
             If (inLabelDetails.SortLevel = "RR") Or (inLabelDetails.SortLevel = "RDF") Then
                 pdfPrinter.SetFont("ARIALBD", 20, False, False)
-                pdfPrinter.PrintTextH(inLabelDetails.line2, x + .Line2XMM, y + .Line2RRYMM, 8.043342)
+                pdfPrinter.PrintTextH(inLabelDetails.line2, x + .Line2XMM, y + .Line2RRYMM, STATIC_FONT_SIZE_ARIAL_BOLD20)
                 pdfPrinter.SetFont("ARIALBD", 46, False, False)
                 pdfPrinter.PrintTextH(inLabelDetails.line3, x + .Line3XMM, y + .line3RRYMM, 11.34182)
 
@@ -387,26 +387,26 @@ Module modPalletLabels
             If Right(inLabelDetails.MailType1, 3) = " SH" Then
                 Dim l As Double = 1
                 Dim cxMailType1 = x + .MailType1XMM
-                pdfPrinter.PrintTextH(Left(inLabelDetails.MailType1, inLabelDetails.MailType1.Length - 3), cxMailType1, y + .MailType1YMM, 6.103062)
+                pdfPrinter.PrintTextH(Left(inLabelDetails.MailType1, inLabelDetails.MailType1.Length - 3), cxMailType1, y + .MailType1YMM, STATIC_FONT_SIZE_ARIAL_BOLD15)
                 ' Measure the width while the 15-point font is still set; switching to 18 points
                 ' first would measure the wrong font and misplace the suffix.
                 cxMailType1 = pdfPrinter.TEXTWIDTH(Left(inLabelDetails.MailType1, inLabelDetails.MailType1.Length - 3)) + cxMailType1 + l
                 pdfPrinter.SetFont("ARIALBD", 18, True, False)
-                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType1, 3), cxMailType1, y + .MailType1YMM - 1, 7.320146)
+                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType1, 3), cxMailType1, y + .MailType1YMM - 1, STATIC_FONT_SIZE_ARIAL_BOLD18)
                 pdfPrinter.SetFont("ARIALBD", 15, False, False)
             Else
-                pdfPrinter.PrintTextH(inLabelDetails.MailType1, x + .MailType1XMM, y + .MailType1YMM, 6.103062)
+                pdfPrinter.PrintTextH(inLabelDetails.MailType1, x + .MailType1XMM, y + .MailType1YMM, STATIC_FONT_SIZE_ARIAL_BOLD15)
             End If
             If Right(inLabelDetails.MailType2, 3) = " SH" Then
                 Dim l As Double = 1
                 Dim cxMailType2 = x + .MailType2XMM
-                pdfPrinter.PrintTextH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3), x + .MailType2XMM, y + .MailType2YMM, 6.103062)
+                pdfPrinter.PrintTextH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3), x + .MailType2XMM, y + .MailType2YMM, STATIC_FONT_SIZE_ARIAL_BOLD15)
                 cxMailType2 = pdfPrinter.TEXTWIDTH(Left(inLabelDetails.MailType2, inLabelDetails.MailType2.Length - 3)) + cxMailType2 + l
                 pdfPrinter.SetFont("ARIALBD", 18, True, False)
-                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType2, 3), cxMailType2, y + .MailType2YMM - 1, 7.320146)
+                pdfPrinter.PrintTextH(Right(inLabelDetails.MailType2, 3), cxMailType2, y + .MailType2YMM - 1, STATIC_FONT_SIZE_ARIAL_BOLD18)
                 pdfPrinter.SetFont("ARIALBD", 15, False, False)
             Else
-                pdfPrinter.PrintTextH(inLabelDetails.MailType2, x + .MailType2XMM, y + .MailType2YMM, 6.103062)
+                pdfPrinter.PrintTextH(inLabelDetails.MailType2, x + .MailType2XMM, y + .MailType2YMM, STATIC_FONT_SIZE_ARIAL_BOLD15)
             End If
             If (inLabelDetails.timeCommitted) Then
                 pdfPrinter.LineBox(x + .timeCommittedBox.x, y + .timeCommittedBox.y, .timeCommittedBox.xLen, .timeCommittedBox.yLen, Color.Black)
@@ -419,9 +419,9 @@ Module modPalletLabels
             End If
 
             pdfPrinter.SetFont("ARIAL", 16, False, False)
-            pdfPrinter.PrintTextH(inLabelDetails.barcodeText, x + .barcodeTextXMM, y + .barcodeTextYMM, 6.314728)
+            pdfPrinter.PrintTextH(inLabelDetails.barcodeText, x + .barcodeTextXMM, y + .barcodeTextYMM, STATIC_FONT_SIZE_ARIAL16)
             pdfPrinter.SetFont("ARIAL", 9, False, False)
-            pdfPrinter.PrintTextH(inLabelDetails.barcode2DText, x + .barcode2DTextXMM, y + .barcode2DTextYMM, 3.510142)
+            pdfPrinter.PrintTextH(inLabelDetails.barcode2DText, x + .barcode2DTextXMM, y + .barcode2DTextYMM, STATIC_FONT_SIZE_ARIAL9)
             ' The same data is drawn as three Data Matrix symbols: one large and two small at
             ' separate positions.
             draw2DDataMatrix(pdfPrinter, "X12", inLabelDetails.barcode2D, 1.3, x + .barcode2DXMM, y + .barcode2DYMM, 26)
@@ -436,13 +436,13 @@ Module modPalletLabels
             pdfPrinter.PrintRightTextH(inLabelDetails.totalPallets, x + .PalletInfoXMM, y + .PalletInfoYMM, 11)
             pdfPrinter.PrintRightTextH(inLabelDetails.totalContainers, x + .TrayInfoXMM, y + .TrayInfoYMM, 11)
             pdfPrinter.SetFont("ARIAL", 14, False, False)
-            pdfPrinter.PrintRightTextH(inLabelDetails.totalBundles, x + .BundleInfoXMM, y + .BundleInfoYMM, 5.538617)
-            pdfPrinter.PrintRightTextH(inLabelDetails.totalPieces, x + .PieceInfoXMM, y + .PieceInfoYMM, 5.538617)
+            pdfPrinter.PrintRightTextH(inLabelDetails.totalBundles, x + .BundleInfoXMM, y + .BundleInfoYMM, STATIC_FONT_SIZE_ARIAL14)
+            pdfPrinter.PrintRightTextH(inLabelDetails.totalPieces, x + .PieceInfoXMM, y + .PieceInfoYMM, STATIC_FONT_SIZE_ARIAL14)
 
             pdfPrinter.SetFont("ARIAL", 10, False, False)
 
 
-            pdfPrinter.PrintTextH(inLabelDetails.CustomText, x + .ExtraInfoXMM, y + .ExtraInfoYMM, 3.986393)
+            pdfPrinter.PrintTextH(inLabelDetails.CustomText, x + .ExtraInfoXMM, y + .ExtraInfoYMM, STATIC_FONT_SIZE_ARIAL10)
             Dim i As Integer
             ' Each static text entry sets its own font and alignment.
             For i = 0 To (.staticText.Length - 1)
