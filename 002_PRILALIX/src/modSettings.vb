@@ -968,8 +968,8 @@ noDate:
     Public Function GetDupesPrioritySequential() As String
         Return gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", "", True)
     End Function
-    Public Sub SetDupesPrioritySequential(ByRef DupesPrioritySequntial As String)
-        gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequntial)
+    Public Sub SetDupesPrioritySequential(ByRef DupesPrioritySequential As String)
+        gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequential)
     End Sub
     ''' <summary>
     ''' The comparison is case-insensitive and the result is always upper case. Anything other than
