@@ -1262,12 +1262,12 @@ noDate:
     ''' The default 14 is saved only when the value is empty. Non-numeric or negative text returns
     ''' 14 and keeps the stored text.
     ''' </summary>
-    Public Function GetContinousLinesPerLabelContainers() As String
+    Public Function GetContinuousLinesPerLabelContainers() As String
         Dim tmSTR As String
         tmSTR = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", "", True)
 
         If tmSTR = "" Then
-            SetContinousLinesPerLabelContainers("14")
+            SetContinuousLinesPerLabelContainers("14")
             Return "14"
         End If
         If Not IsNumeric(tmSTR) Then
@@ -1278,19 +1278,19 @@ noDate:
         End If
         Return tmSTR
     End Function
-    Public Sub SetContinousLinesPerLabelContainers(ByRef linesPerLabel As String)
+    Public Sub SetContinuousLinesPerLabelContainers(ByRef linesPerLabel As String)
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", linesPerLabel)
     End Sub
 
     ''' <summary>
     ''' Same rules as the lines per label, with a default width of 32.
     ''' </summary>
-    Public Function GetContinousLabelWidthContainer() As String
+    Public Function GetContinuousLabelWidthContainer() As String
         Dim tmSTR As String
         tmSTR = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", "", True)
 
         If tmSTR = "" Then
-            SetContinousLabelWidthContainer("32")
+            SetContinuousLabelWidthContainer("32")
             Return "32"
         End If
         If Not IsNumeric(tmSTR) Then
@@ -1302,7 +1302,7 @@ noDate:
         Return tmSTR
 
     End Function
-    Public Sub SetContinousLabelWidthContainer(ByRef labelwidth As String)
+    Public Sub SetContinuousLabelWidthContainer(ByRef labelwidth As String)
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", labelwidth)
     End Sub
     Public Sub SetContainerBagPrinterType(ByRef printertype As String)
