@@ -896,8 +896,8 @@ Module modSettings
     Function GetDupesPrioritySequential() As String
         GetDupesPrioritySequential = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", "", True)
     End Function
-    Sub SetDupesPrioritySequential(ByRef DupesPrioritySequntial As String)
-        Call gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequntial)
+    Sub SetDupesPrioritySequential(ByRef DupesPrioritySequential As String)
+        Call gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequential)
     End Sub
     Function GetDupesPrioritySequentialAsceDesc() As String
         Dim str As String
@@ -1108,46 +1108,46 @@ Module modSettings
         Call gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Printing\WindowsPrint", CHECK_FOR_TRUNCATION, trunc)
     End Sub
 
-    Function GetContinousLinesPerLabelContainers() As String
+    Function GetContinuousLinesPerLabelContainers() As String
         Dim str As String
 
         str = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", "", True)
         ' Only blank is saved back. Non-numeric or negative text returns 14 but stays stored, and
         ' zero passes.
         If str = "" Then
-            SetContinousLinesPerLabelContainers("14")
-            GetContinousLinesPerLabelContainers = "14"
+            SetContinuousLinesPerLabelContainers("14")
+            GetContinuousLinesPerLabelContainers = "14"
         ElseIf Not IsNumeric(str) Then
-            GetContinousLinesPerLabelContainers = "14"
+            GetContinuousLinesPerLabelContainers = "14"
         ElseIf GetAnyNumber(str) < 0.0# Then
-            GetContinousLinesPerLabelContainers = "14"
+            GetContinuousLinesPerLabelContainers = "14"
         Else
-            GetContinousLinesPerLabelContainers = str
+            GetContinuousLinesPerLabelContainers = str
         End If
     End Function
 
-    Sub SetContinousLinesPerLabelContainers(ByRef linesPerLabel As String)
+    Sub SetContinuousLinesPerLabelContainers(ByRef linesPerLabel As String)
         Call gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", linesPerLabel)
     End Sub
 
-    Function GetContinousLabelWidthContainer() As String
+    Function GetContinuousLabelWidthContainer() As String
         Dim str As String
 
         str = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", "", True)
         ' Same rules as the lines-per-label setting, with a default of 32.
         If str = "" Then
-            SetContinousLabelWidthContainer("32")
-            GetContinousLabelWidthContainer = "32"
+            SetContinuousLabelWidthContainer("32")
+            GetContinuousLabelWidthContainer = "32"
         ElseIf Not IsNumeric(str) Then
-            GetContinousLabelWidthContainer = "32"
+            GetContinuousLabelWidthContainer = "32"
         ElseIf GetAnyNumber(str) < 0.0# Then
-            GetContinousLabelWidthContainer = "32"
+            GetContinuousLabelWidthContainer = "32"
         Else
-            GetContinousLabelWidthContainer = str
+            GetContinuousLabelWidthContainer = str
         End If
     End Function
 
-    Sub SetContinousLabelWidthContainer(ByRef labelwidth As String)
+    Sub SetContinuousLabelWidthContainer(ByRef labelwidth As String)
         Call gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", labelwidth)
     End Sub
 
