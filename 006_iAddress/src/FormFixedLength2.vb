@@ -22,11 +22,11 @@ Friend Class FormFixedLength2
 
     ''' <summary>
     ''' Number of lines actually sampled; ReadDataFile lowers it for short files. It must never
-    ''' exceed ss, which fixes the array bounds.
+    ''' exceed MaxSampleSize, which fixes the array bounds.
     ''' </summary>
     Private SampleSize As Integer = 50
 
-    Private Const ss As Short = 50
+    Private Const MaxSampleSize As Short = 50
     Private Const MaxFields As Short = 200
     ''' <summary>
     ''' A start survives Compare only when more than SampleSize * PercentMatch lines share it: with
@@ -38,7 +38,7 @@ Friend Class FormFixedLength2
     ''' where a field begins, and a 0 ends that row's list. After Compare, Starts(., 1) holds the
     ''' agreed starts instead.
     ''' </summary>
-    Private ReadOnly Starts(MaxFields, ss) As Integer
+    Private ReadOnly Starts(MaxFields, MaxSampleSize) As Integer
     Private fi As Integer
     Private Const spacing As Short = 10 'Tenths of an inch
     Private recordLength As Integer
@@ -47,7 +47,7 @@ Friend Class FormFixedLength2
     Private previousEnd As Integer
 
     Private filename As String
-    Private ReadOnly dataLine(ss) As String
+    Private ReadOnly dataLine(MaxSampleSize) As String
     Private fixedFileName As String
     Private fixedFilePath As String
     Public SaveTemplateFileName As String
@@ -446,7 +446,7 @@ Friend Class FormFixedLength2
         Dim iField As Integer
         Dim N As Integer
         Dim S As Integer
-        Dim junk() As Integer = New Integer(ss) {}
+        Dim junk() As Integer = New Integer(MaxSampleSize) {}
         Dim temp() As Integer = New Integer(MaxFields) {}
         Dim N1 As Integer
 
@@ -501,7 +501,7 @@ Friend Class FormFixedLength2
     Private Sub FormFixedLength2_Load(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Load
         ' Load runs inside ShowDialog, after DoCommon has sampled the file, so the count of
         ' sampled lines is kept for later redraws.
-        SampleSize = Math.Min(SampleSize, ss)
+        SampleSize = Math.Min(SampleSize, MaxSampleSize)
     End Sub
 
     Private Sub TxtData_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtData.MouseDoubleClick
@@ -1025,7 +1025,7 @@ Friend Class FormFixedLength2
         filename = fixedFilePath & "\" & fixedFileName
 
         ' reset all the data
-        SampleSize = ss
+        SampleSize = MaxSampleSize
 
         For _whichAddressField = 0 To MaxFields
             ' fi doubles as a loop counter here; Process takes a fresh number from FreeFile before
