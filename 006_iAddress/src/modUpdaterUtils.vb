@@ -53,7 +53,7 @@ Module modUpdaterUtils
     ''' newer.
     ''' </summary>
     Public Function SourceFileIsNewer(strDownloadFileVersion As String, _
-                                      strSrcDate As Date, _
+                                      srcDate As Date, _
                                       strDestinationName As String, _
                                       strDestinationDir As String) _
                                                          As modUpdaterUtils.FileComparison
@@ -101,15 +101,15 @@ Module modUpdaterUtils
         dateStamp = FileDateTime(strDestinationDir & strDestinationName)
         D.FileLog(C.DOWNLOAD_APP_LOG, "file=" & strDestinationName & _
                   " currentFile dateStamp=" & dateStamp.Date & _
-                  " server version=" & strSrcDate.Date)
+                  " server version=" & srcDate.Date)
 
         ' Only the calendar day counts; two files dated the same day are equivalent whatever their
         ' times.
-        If strSrcDate.Date = dateStamp.Date Then
-            D.FileLog(C.DOWNLOAD_APP_LOG, "fcEquivalent: " & strSrcDate.Date & "=" & dateStamp.Date)
+        If srcDate.Date = dateStamp.Date Then
+            D.FileLog(C.DOWNLOAD_APP_LOG, "fcEquivalent: " & srcDate.Date & "=" & dateStamp.Date)
             Return modUpdaterUtils.FileComparison.fcEquivalent
-        ElseIf strSrcDate.Date > dateStamp.Date Then
-            D.FileLog(C.DOWNLOAD_APP_LOG, "fcNewer: " & strSrcDate.Date & ">" & dateStamp.Date)
+        ElseIf srcDate.Date > dateStamp.Date Then
+            D.FileLog(C.DOWNLOAD_APP_LOG, "fcNewer: " & srcDate.Date & ">" & dateStamp.Date)
             Return modUpdaterUtils.FileComparison.fcNewer
         Else
             D.FileLog(C.DOWNLOAD_APP_LOG, "fcOlder: Else: date:" & CStr(dateStamp))
