@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The spreadsheet helpers that FormPackageLabels.CustomsPICAndServiceBlocks.vb imports as lormeza.modSpreadsheetUtilities.
-''' No part holds the module, and no line of the first commit calls a member of it, so it holds
-''' none; it is here so that the import names a module of this part.
+''' Nothing calls a member of it, so it holds none; it is here so that the import names a module
+''' of this part.
 ''' </summary>
 Module modSpreadsheetUtilities
 End Module
