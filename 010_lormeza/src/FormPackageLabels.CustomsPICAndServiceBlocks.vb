@@ -24,7 +24,7 @@ Partial Friend Class FormPackageLabels
     ''' vertical size.
     ''' </summary>
     Private Sub RenderCustomsPackageLabelPIC(ByRef obj As OBJPrinter, ByRef t As Double, ByRef l As Double)
-        Dim hack As Double
+        Dim declarationWidth As Double
         Dim barcodeDimensions As New DPoint
         Dim adjustY As Double
         Dim nextX As Double
@@ -89,9 +89,9 @@ Partial Friend Class FormPackageLabels
         MakeTransportationInstructions(obj, t + label.DELIVERY_ADDRESS_MARGIN_TOP + label.DELIVERY_ADDRESS_HEIGHT, l + label.CUSTOMS_WIDTH, w - label.MILITARY_MAIL_DECLARATION_HEIGHT - label.WAIVER_HEIGHT - label.DELIVERY_ADDRESS_MARGIN_TOP - label.DELIVERY_ADDRESS_HEIGHT)
         ' Width of everything right of the customs strip, shared by the declaration box and its
         ' contents.
-        hack = h - label.CUSTOMS_WIDTH
-        obj.LineBox(l + label.CUSTOMS_WIDTH, t + w - label.MILITARY_MAIL_DECLARATION_HEIGHT - label.WAIVER_HEIGHT, hack, label.MILITARY_MAIL_DECLARATION_HEIGHT, ColorTranslator.ToOle(Color.Black))
-        MakeInternationalDeclarationSection(obj, t + w - label.MILITARY_MAIL_DECLARATION_HEIGHT - label.WAIVER_HEIGHT, l + label.CUSTOMS_WIDTH, label.MILITARY_MAIL_DECLARATION_HEIGHT, hack)
+        declarationWidth = h - label.CUSTOMS_WIDTH
+        obj.LineBox(l + label.CUSTOMS_WIDTH, t + w - label.MILITARY_MAIL_DECLARATION_HEIGHT - label.WAIVER_HEIGHT, declarationWidth, label.MILITARY_MAIL_DECLARATION_HEIGHT, ColorTranslator.ToOle(Color.Black))
+        MakeInternationalDeclarationSection(obj, t + w - label.MILITARY_MAIL_DECLARATION_HEIGHT - label.WAIVER_HEIGHT, l + label.CUSTOMS_WIDTH, label.MILITARY_MAIL_DECLARATION_HEIGHT, declarationWidth)
         ' VERTICAL BLOCK
         nextX = l + label.BARCODE_HEIGHT
         ' The vertical customs column starts right of the barcode strip. Each section's height is
