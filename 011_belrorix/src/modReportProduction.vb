@@ -9,7 +9,7 @@ Module modReportProduction
         Dim currentLineCtr As Short = 0
         Dim lastpallet As Short = -1
         Dim lasttray As Short = -1
-        Dim llp As Short = 1
+        Dim portraitOrLandscape As Short = 1
 
         Dim cmd As OleDb.OleDbCommand = Nothing
         Dim cmd1 As OleDb.OleDbCommand = Nothing
@@ -51,7 +51,7 @@ Module modReportProduction
                         cmd.Parameters.Clear()
                         cmd.Parameters.AddWithValue("@data", recordHeader)
                         ' Every page is saved with the same PortraitOrLandscape value.
-                        cmd.Parameters.AddWithValue("@PortraitOrLandscape", llp)
+                        cmd.Parameters.AddWithValue("@PortraitOrLandscape", portraitOrLandscape)
                         cmd.ExecuteNonQuery()
                         recordHeader = GetProductionHeader()
                         currentLineCtr = 0
@@ -108,7 +108,7 @@ Module modReportProduction
             ' only the header.
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@data", recordHeader)
-            cmd.Parameters.AddWithValue("@PortraitOrLandscape", llp)
+            cmd.Parameters.AddWithValue("@PortraitOrLandscape", portraitOrLandscape)
             cmd.ExecuteNonQuery()
 
             Return ""
