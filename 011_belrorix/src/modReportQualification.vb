@@ -1604,32 +1604,32 @@ Module modReportQualification
     ''' </summary>
     Private Function displayPieceDest(ByRef pieceDest As String, ByRef bunType As String, ByRef trayLevel As String, ByRef isBundled As Boolean, ByRef gpIndicator As String) As String
 
-        Dim zpclvl As String = ""
+        Dim destPrefix As String = ""
         If (Len(pieceDest) = 3) Then
             If (isBundled) Then
                 Select Case (bunType)
                     Case "MADC", "MAADC", "MAAD"
-                        zpclvl = "A"
+                        destPrefix = "A"
                     Case Else
-                        zpclvl = ""
+                        destPrefix = ""
                 End Select
             Else
                 ' InStr returns a position, so any tray level containing ADC, such as AADC,
                 ' counts as true.
                 If (bunType = "3DGS" And InStr(trayLevel, "ADC")) Then
-                    zpclvl = "S"
+                    destPrefix = "S"
                 Else
                     Select Case (trayLevel)
                         Case "MADC", "MAADC", "MAAD"
-                            zpclvl = "A"
+                            destPrefix = "A"
                         Case Else
-                            zpclvl = ""
+                            destPrefix = ""
                     End Select
                 End If
             End If
         End If
 
-        Return zpclvl & pieceDest
+        Return destPrefix & pieceDest
 
     End Function
 
@@ -2219,13 +2219,13 @@ Module modReportQualification
 
         footer2 = footer2 & RightJustify(runningTotal, 8)
 
-        Dim wint As Integer = footer2.Length
+        Dim ruleWidth As Integer = footer2.Length
         'Increase footer size for carrier route reports
         If soptions.SimpleCarrierRoute And Not soptions.Merged And soptions.CarrierRouteSequence <> "ELOT" Then
             ' The rules widen to cover the carrier route columns when they are shown.
-            wint += 38
+            ruleWidth += 38
         End If
-        generateQualPageFooter = New String("-"c, wint) & Environment.NewLine & footer & Environment.NewLine & New String("-"c, wint) & Environment.NewLine & footer2 & Environment.NewLine & New String("-"c, wint) & Environment.NewLine
+        generateQualPageFooter = New String("-"c, ruleWidth) & Environment.NewLine & footer & Environment.NewLine & New String("-"c, ruleWidth) & Environment.NewLine & footer2 & Environment.NewLine & New String("-"c, ruleWidth) & Environment.NewLine
 
     End Function
 
@@ -2249,7 +2249,7 @@ Module modReportQualification
         Dim footer1 As String
         Dim cnt As Integer
         Dim totalPieces As Integer
-        Dim coifCols As Short
+        Dim totalsLabelWidth As Short
         Dim c As Short
         Dim CRFlagRates_index(2) As Integer
         Dim AutoFlagRates_index(4) As Integer
@@ -2301,25 +2301,25 @@ Module modReportQualification
             ' container type 12 when trays are shown, 15 for the pallet, 15 for trays, 23 for
             ' bundles, 10 for piece destination and 5 for zone. Example: tray pallets with
             ' bundles, no size column and no zone give 69.
-            coifCols = 0
-            coifCols = coifCols + 6
+            totalsLabelWidth = 0
+            totalsLabelWidth = totalsLabelWidth + 6
 
             If Not bundlesOnPallets And soptions.USContainerTypeCode = "12" Then
-                coifCols = coifCols + 5
+                totalsLabelWidth = totalsLabelWidth + 5
             End If
-            coifCols = coifCols + 15    'Pallet Level
+            totalsLabelWidth = totalsLabelWidth + 15    'Pallet Level
 
             If Not bundlesOnPallets Then
-                coifCols = coifCols + 15    'Tray Level
+                totalsLabelWidth = totalsLabelWidth + 15    'Tray Level
             End If
 
             If bundles Then
-                coifCols = coifCols + 23
+                totalsLabelWidth = totalsLabelWidth + 23
             End If
 
-            coifCols = coifCols + 10
+            totalsLabelWidth = totalsLabelWidth + 10
             If periodical Then
-                coifCols = coifCols + 5
+                totalsLabelWidth = totalsLabelWidth + 5
             End If
 
             ' Counts are grouped into three columns by rate code: carrier route (WS, HD, CR),
@@ -2391,10 +2391,10 @@ Module modReportQualification
             ' The per-pallet line shows each rate's count, while the grand line shows blanks
             ' of the same width.
             If palletNumber > 0 Then
-                footer1 = SpacePad("Pallet " & palletNumber & " Totals", coifCols)
+                footer1 = SpacePad("Pallet " & palletNumber & " Totals", totalsLabelWidth)
                 footer1 = footer1 & footer & Space(8)
             Else
-                footer1 = SpacePad("Pallet Grand Totals", coifCols)
+                footer1 = SpacePad("Pallet Grand Totals", totalsLabelWidth)
                 footer1 = footer1 & Space(Len(footer)) & Space(8)
             End If
 
