@@ -270,21 +270,21 @@ Partial Module ussort_modUSReportsV2
     ''' </summary>
     Private Function BoundPrintedMatterPostageStatementTablePartA(ByRef bpmPostageTable As DataTable, ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef report As BackGroundReport, isNonPresorted As Boolean) As Double
         Dim stotal As Double = 0
-        Dim rop As Double = 0
+        Dim parcelsTotal As Double = 0
         Try
             If soptions.PieceType = "FLAT" Then
                 stotal = BoundPrintedMatterPostageStatementTablePartAFlats(bpmPostageTable, db, soptions, report, isNonPresorted)
             ElseIf soptions.PieceType = "PARCEL" Or soptions.PieceType = "IRREGULARPARCEL" Then
-                rop = BoundPrintedMatterPostageStatementTablePartAParcels(bpmPostageTable, db, soptions, report, isNonPresorted)
+                parcelsTotal = BoundPrintedMatterPostageStatementTablePartAParcels(bpmPostageTable, db, soptions, report, isNonPresorted)
             End If
             ' The part A total and the software line are written only when part A has a positive
             ' amount.
-            If stotal + rop > 0 Then
+            If stotal + parcelsTotal > 0 Then
                 report.InsertValue(db, "PART_A_CONT_2", "X", False)
-                report.InsertValue(db, "PART_A_TOTAL", DecToSql(SciRound(stotal + rop, 4)), True)
+                report.InsertValue(db, "PART_A_TOTAL", DecToSql(SciRound(stotal + parcelsTotal, 4)), True)
                 report.InsertValue(db, "PRODUCT_AND_VERSION_4", soptions.SoftwareCompany & ", " & soptions.SoftwareName & " " & soptions.SoftwareVersion & " Facsimile" & If(soptions.CustomerReferenceNumber <> "", " CR# " & soptions.CustomerReferenceNumber, ""), False)
             End If
-            Return stotal + rop
+            Return stotal + parcelsTotal
         Catch ex As Exception
             Throw New Exception(Le("Failed in BPM Part A"), ex)
         End Try

@@ -241,13 +241,13 @@ Partial Module ussort_modUSReportsV2
                 Dim totalPostage3 As Double = SciRound(totalpostage1a + totalpostage1b + totalpostage1c + totalPostage1d + totalPostage2e + totalPostage2f + totalpostage2g + totalpostage2j + totalpostage2h + totalpostage2i, 2)
                 If totalPostage3 > 0 Then report.InsertValue(db, "TOTAL_POSTAGE", totalPostage3, True)
 
-                Dim pcsCademicmailer As Double
+                Dim trayPresortPieces As Double
                 ' Affixed postage counts presort pieces summed from trays, which can differ from
                 ' TOTAL_PIECES counted from addlist.
                 Using ocmd As New OleDb.OleDbCommand("SELECT Sum(PRESORT_PIECES) AS total FROM TRAY", db.connection)
                     Using rs As OleDbDataReader = ocmd.ExecuteReader
-                        pcsCademicmailer = 0
-                        If rs.Read Then pcsCademicmailer = FVD(rs, "total")
+                        trayPresortPieces = 0
+                        If rs.Read Then trayPresortPieces = FVD(rs, "total")
                     End Using
                 End Using
                 Dim totalPostage4 As Double
@@ -258,14 +258,14 @@ Partial Module ussort_modUSReportsV2
                     Case "PRECANCELED STAMPS"
                         ' For example, 1000 pieces × 0.05 = 50.00 affixed. Only a price of exactly
                         ' 0.05 marks the lowest-rate box; any other price marks neither.
-                        totalPostage4 = pcsCademicmailer * soptions.StampPrice
+                        totalPostage4 = trayPresortPieces * soptions.StampPrice
                         report.InsertValue(db, "PRECANCELED_STAMPS", "X", False)
                         If soptions.StampPrice = 5 / 100 Then
                             report.InsertValue(db, "POSTAGE_RATE_LOWEST", "X", False)
                         Else
                             report.InsertValue(db, "POSTAGE_RATE_NEITHER", "X", False)
                         End If
-                        report.InsertValue(db, "POSTAGE_PCS", Floor(pcsCademicmailer), True)
+                        report.InsertValue(db, "POSTAGE_PCS", Floor(trayPresortPieces), True)
                         ' The stamp price is split into whole dollars and a fractional part for
                         ' separate boxes, e.g. 0.05 gives 0 dollars.
                         report.InsertValue(db, "POSTAGE_DOLLARS", Floor(soptions.StampPrice), False)
@@ -274,14 +274,14 @@ Partial Module ussort_modUSReportsV2
                     Case "PERMIT IMPRINT"
                         report.InsertValue(db, "PERMIT_IMPRINT", "X", False)
                     Case "METERED"
-                        totalPostage4 = pcsCademicmailer * soptions.StampPrice
+                        totalPostage4 = trayPresortPieces * soptions.StampPrice
                         report.InsertValue(db, "METERED", "X", False)
                         If soptions.StampPrice = 5 / 100 Then
                             report.InsertValue(db, "POSTAGE_RATE_LOWEST", "X", False)
                         Else
                             report.InsertValue(db, "POSTAGE_RATE_NEITHER", "X", False)
                         End If
-                        report.InsertValue(db, "POSTAGE_PCS", Floor(pcsCademicmailer), True)
+                        report.InsertValue(db, "POSTAGE_PCS", Floor(trayPresortPieces), True)
                         report.InsertValue(db, "POSTAGE_DOLLARS", Floor(soptions.StampPrice), False)
                         report.InsertValue(db, "POSTAGE_CENTS", DecimalValues(soptions.StampPrice), False)
                         report.InsertValue(db, "POSTAGE_AFFIXED", totalPostage4, True)

@@ -30,7 +30,7 @@ Partial Module ussort_modUSReportsV2
         Dim pptpricetype As String
         Dim poundPrice As Double
         Dim pieceCount As Integer
-        Dim equalD As Boolean
+        Dim fourOuncesOrLess As Boolean
         Dim search As String
         Dim ecrSatPieces As Long
         Try
@@ -68,7 +68,7 @@ Partial Module ussort_modUSReportsV2
                         ' priced by piece only, heavier pieces by piece plus pound. PieceWeight is
                         ' the same for every row, so all rows take the same branch.
                         If soptions.PieceWeight <= 4.0R Then
-                            equalD = True
+                            fourOuncesOrLess = True
                             ' Report keys are built from weight class, price type and density
                             ' level. They must match the field names in the report.
                             search = "ECR_FLATS_UNDER_" & pptpricetype & "_"
@@ -302,7 +302,7 @@ Partial Module ussort_modUSReportsV2
 
                 ' True only when pieces were 4 oz or less and at least one row was read. Only then
                 ' is the first page of this part marked.
-                If (equalD) Then
+                If (fourOuncesOrLess) Then
                     report.InsertValue(db, "PAGE_PART_F", "X", False)
                     report.InsertValue(db, "PRODUCT_AND_VERSION_8", soptions.SoftwareCompany + ", " + soptions.SoftwareName + " " + soptions.SoftwareVersion + " Facsimile" + If(soptions.CustomerReferenceNumber <> "", " CR# " + soptions.CustomerReferenceNumber, ""), False)
                 End If
