@@ -64,8 +64,8 @@ Partial Friend Class FormPackageLabels
 
         If label.CustomsLabel Then
 
-            ' Only type 3 prints upright; every other type takes the rotated branch.
-            If obj.GetObjType = 3 Then
+            ' Only type PICTURE_PRINTER prints upright; every other type takes the rotated branch.
+            If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
                 ' print the mailer id
                 obj.PrintText("MID: " & soptions.PreparedFor.USMailerID.MailerID, l + sizeLimit - obj.TEXTWIDTH("MID: " & soptions.PreparedFor.USMailerID.MailerID), t + (obj.TEXTHEIGHT("ÉQ") * -1) + (obj.GetFontSize * adjustY))
                 ' The mailer ID is one line above t and the phone two lines above, both
@@ -148,14 +148,14 @@ Partial Friend Class FormPackageLabels
         ' wrapped extra lines change the real block height.
         textBlockHeight = (addressHeight - (obj.TEXTHEIGHT("ÉQ") * addresses.Length)) / 2.0#
         For i As Integer = 0 To addresses.Length - 1
-            txt = FillFields(addresses(i), obj.GetObjType = 3)
+            txt = FillFields(addresses(i), obj.GetObjType = OBJPrinter.PICTURE_PRINTER)
             If Not String.IsNullOrWhiteSpace(txt) Then
                 ' From the USPS Spec 2016 PDF page 11
                 ' The address can be preceded, but not followed, by other printed matter such as
                 ' (a) a company, firm, or organization name (max two lines),
                 ' (b) a delivery instruction (max two lines), or
                 ' (c) attention information (max one line).
-                If label.CustomsLabel And obj.GetObjType = 7 Then
+                If label.CustomsLabel And obj.GetObjType = OBJPrinter.PDF_SHARP Then
                     ' Rotated customs lines are not wrapped; every other case is wrapped to the
                     ' label width.
                     adjustX = adjustX + 1
@@ -193,7 +193,7 @@ Partial Friend Class FormPackageLabels
         ' An empty or blank CARRIER_ROUTE prints nothing, box included.
         If Not String.IsNullOrWhiteSpace(routecode.Trim) Then
             ' Types other than 3 and 7 get the route code with no box.
-            If obj.GetObjType = 3 Then
+            If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
 
                 ' The box is padded by ROUTE_CODE_CLEAR_ZONE left and right of the text and by the
                 ' small fixed offset above and below.
@@ -201,7 +201,7 @@ Partial Friend Class FormPackageLabels
                 obj.PenWidth(l - label.ROUTE_CODE_CLEAR_ZONE, t - 0.003472222222222222, l - label.ROUTE_CODE_CLEAR_ZONE, t + 0.003472222222222222 + obj.TEXTHEIGHT(routecode), 1.5, ColorTranslator.ToOle(Color.Black))
                 obj.PenWidth(l - label.ROUTE_CODE_CLEAR_ZONE, t + 0.003472222222222222 + obj.TEXTHEIGHT(routecode), l + label.ROUTE_CODE_CLEAR_ZONE + obj.TEXTWIDTH(routecode), t + 0.003472222222222222 + obj.TEXTHEIGHT(routecode), 1.5, ColorTranslator.ToOle(Color.Black))
                 obj.PenWidth(l + label.ROUTE_CODE_CLEAR_ZONE + obj.TEXTWIDTH(routecode), t - 0.003472222222222222, l + label.ROUTE_CODE_CLEAR_ZONE + obj.TEXTWIDTH(routecode), t + 0.003472222222222222 + obj.TEXTHEIGHT(routecode), 1.5, ColorTranslator.ToOle(Color.Black))
-            ElseIf obj.GetObjType = 7 Then
+            ElseIf obj.GetObjType = OBJPrinter.PDF_SHARP Then
                 obj.LineBoxFill(l - label.ROUTE_CODE_CLEAR_ZONE, t - 0.003472222222222222, obj.TEXTWIDTH(routecode) + (label.ROUTE_CODE_CLEAR_ZONE * 2), 0.006944444444444444, ColorTranslator.ToOle(Color.Black))
                 obj.LineBoxFill(l - label.ROUTE_CODE_CLEAR_ZONE, t - 0.003472222222222222, 0.006944444444444444, obj.TEXTHEIGHT(routecode), ColorTranslator.ToOle(Color.Black))
                 obj.LineBoxFill(l - label.ROUTE_CODE_CLEAR_ZONE, t + 0.003472222222222222 + obj.TEXTHEIGHT(routecode), obj.TEXTWIDTH(routecode) + (label.ROUTE_CODE_CLEAR_ZONE * 2), 0.006944444444444444, ColorTranslator.ToOle(Color.Black))
@@ -222,8 +222,8 @@ Partial Friend Class FormPackageLabels
         Dim imageExt As String
         Dim datum As Double
         Dim label_code As String
-        If obj.GetObjType = 7 Then
-            ' The "_90" image set is chosen only for type 7.
+        If obj.GetObjType = OBJPrinter.PDF_SHARP Then
+            ' The "_90" image set is chosen only for type PDF_SHARP.
             imageExt = "_90"
         Else
             imageExt = ""
@@ -246,7 +246,7 @@ Partial Friend Class FormPackageLabels
 
         For i As Integer = 0 To transportations.Count - 1
             Dim p As Double
-            If obj.GetObjType = 3 Then
+            If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
                 ' Icons are spread evenly over the combined width. With a total of 4.0 and three
                 ' icons the step is 4.0 / 4 = 1.0, placing them at 1.0, 2.0 and 3.0 from l.
                 p = l + (((label.DELIVERY_ADDRESS_WIDTH + label.CUSTOMS_TO_WIDTH) / (transportations.Count + 1)) * (i + 1))
@@ -283,7 +283,7 @@ Partial Friend Class FormPackageLabels
 
         ' Centering example: a width of 2.0 and text 0.8 wide gives l + 0.6. In the rotated form
         ' height and width swap roles and the offset runs toward smaller t.
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             ' print the exception in the exact center of the block.
             obj.PrintText(excemption, l + ((width - obj.TEXTWIDTH(excemption)) / 2), t + ((height - obj.TEXTHEIGHT(excemption)) / 2))
         Else
@@ -296,7 +296,7 @@ Partial Friend Class FormPackageLabels
         obj.Setfont(label.FONT, 6, True, False)
         Dim cust_name As String = "CN22-CUSTOMS DECLARATION"
 
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             ' Centered in the CUSTOMS_DECLARATION_WIDTH by CUSTOMS_DECLARATION_HEIGHT box. The
             ' rotated form swaps the axes.
             obj.PrintText(cust_name, l + (label.CUSTOMS_DECLARATION_WIDTH / 2) - (obj.TEXTWIDTH(cust_name) / 2), t + (label.CUSTOMS_DECLARATION_HEIGHT / 2) - (obj.TEXTHEIGHT(cust_name) / 2))
@@ -306,7 +306,7 @@ Partial Friend Class FormPackageLabels
         End If
     End Sub
     Private Sub MakeCustomsOriginPost(ByRef obj As OBJPrinter, ByRef l As Double, ByRef t As Double)
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.Setfont(label.FONT, 5)
             obj.PrintText("Origin Post", l, t)
             obj.Setfont(label.FONT, 5, True)
@@ -319,7 +319,7 @@ Partial Friend Class FormPackageLabels
         End If
     End Sub
     Private Sub MakeCustomsDateOfMailing(ByRef obj As OBJPrinter, ByRef l As Double, ByRef t As Double)
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.Setfont(label.FONT, 5)
             obj.PrintText("Date of Mailing", l, t)
             obj.Setfont(label.FONT, 5, True)
@@ -335,7 +335,7 @@ Partial Friend Class FormPackageLabels
         obj.Setfont(label.FONT, 5)
         Dim item As String = "Category of Item: " & mdo.DescriptionOfPackage
 
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.PrintText(item, l, t)
         Else
             obj.PrintRotatedText(item, l, t, 90)
@@ -345,7 +345,7 @@ Partial Friend Class FormPackageLabels
         obj.Setfont(label.FONT, 5)
         Dim item As String = "AES/ITN/Exemptions: NOEEI 30.37(a)"
 
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.PrintText(item, l, t)
         Else
             obj.PrintRotatedText(item, l, t, 90)
@@ -355,7 +355,7 @@ Partial Friend Class FormPackageLabels
     Private Sub MakeCustomsDescription(ByRef obj As OBJPrinter, ByRef l As Double, ByRef t As Double)
         Dim txt As String = "Detailed description of contents"
         obj.Setfont(label.FONT, 5)
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.PrintText(txt, l, t)
             ' The contents comments go CUSTOMS_DESCRIPTION_TITLE_HEIGHT below the title as a
             ' single unwrapped line.

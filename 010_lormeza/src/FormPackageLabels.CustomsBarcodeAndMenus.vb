@@ -107,9 +107,9 @@ Partial Friend Class FormPackageLabels
 		x(5) = "requirements under federal law and regulations."
 
 
-		' Type 3 is the object this form creates for picPreview; the preview draws upright text,
+		' Type PICTURE_PRINTER is the object this form creates for picPreview; the preview draws upright text,
 		' and every other target draws it rotated 90 degrees.
-		If obj.GetObjType() = 3 Then
+		If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 			For i = 0 To 5
 				obj.PrintText(x(i), l, t + (obj.TextHeight("ÉQ") * i))
 			Next i
@@ -125,7 +125,7 @@ Partial Friend Class FormPackageLabels
 
 		obj.SetFont(label.FONT, 5, False, False)
 
-		If obj.GetObjType() = 3 Then
+		If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 			obj.PrintText(z, l, t)
 		Else
 			obj.PrintRotatedText(z, l, t, 90)
@@ -143,7 +143,7 @@ Partial Friend Class FormPackageLabels
 
 		' Form name at the left, notice in the centre and official-opening note at the right, each
 		' kept NUDGE from the edges.
-		If obj.GetObjType() = 3 Then
+		If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 			obj.PrintText(form1, l + label.NUDGE, t)
 			obj.PrintText(form2, l + (width / 2) - obj.TextWidth(form2) / 2, t)
 			obj.PrintText(print_, l + width - obj.TextWidth(print_) - label.NUDGE, t)
@@ -174,7 +174,7 @@ Partial Friend Class FormPackageLabels
 									 FVS(dataRow, "barcode"))
 
 		If label.CustomsLabel = True Then
-			If obj.GetObjType() = 3 Then
+			If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 				obj.SetFont(Le("USPS128C"), 16, False, False)
 				' Rotated 270 degrees and centred across the label width, leaving out the waiver
 				' strip.
@@ -189,7 +189,7 @@ Partial Friend Class FormPackageLabels
 		Else
 			obj.SetFont(Le("iAddCode128USPS"), 16, False, False)
 
-			If obj.GetObjType() = 3 Then
+			If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 				obj.PrintText(barcode, l + label.BARCODE_CLEAR_SPACE_X + label.BARCODE_FONT_OFFSET, t + label.BARCODE_CLEAR_SPACE_Y)
 			Else
 				obj.PrintText(barcode, l + label.BARCODE_CLEAR_SPACE_X + label.BARCODE_FONT_OFFSET, t)
@@ -206,7 +206,7 @@ Partial Friend Class FormPackageLabels
 
 		obj.SetFont(label.FONT, 12, True, False)
 		If label.CustomsLabel = True Then
-			If obj.GetObjType() = 3 Then
+			If obj.GetObjType() = OBJPrinter.PICTURE_PRINTER Then
 				obj.PrintRotatedText(human, -t + (label.BARCODE_SECTION_WIDTH - obj.TEXTWIDTH(human)) / 2, l - obj.TextHeight(human), 270)
 			Else
 				' Text turned 180 degrees runs toward smaller x, so it starts half its width to
@@ -345,7 +345,7 @@ Partial Friend Class FormPackageLabels
 	Private Sub PreviewLabel()
 
 		' Renders only while the preview is visible; the 1-based position box updates either way.
-		Using objPic As New OBJPrinter(3, picPreview)
+		Using objPic As New OBJPrinter(OBJPrinter.PICTURE_PRINTER, picPreview)
 			txtPosition.Text = (currentRow + 1).ToString
 			If picPreview.Visible = True Then
 				RunRender(objPic)
@@ -442,7 +442,7 @@ Partial Friend Class FormPackageLabels
 		label.LabelHeight = 4
 		label.LabelWidth = 4
 
-		Using objPic As OBJPrinter = New OBJPrinter(3, picPreview)
+		Using objPic As OBJPrinter = New OBJPrinter(OBJPrinter.PICTURE_PRINTER, picPreview)
 			SetupPage(objPic)
 		End Using
 
@@ -453,7 +453,7 @@ Partial Friend Class FormPackageLabels
 		label.LabelHeight = 6
 		label.LabelWidth = 4
 
-		Using objPic As OBJPrinter = New OBJPrinter(3, picPreview)
+		Using objPic As OBJPrinter = New OBJPrinter(OBJPrinter.PICTURE_PRINTER, picPreview)
 			SetupPage(objPic)
 		End Using
 
@@ -465,7 +465,7 @@ Partial Friend Class FormPackageLabels
 		label.LabelHeight = 3
 		label.LabelWidth = 6
 
-		Using objPic As OBJPrinter = New OBJPrinter(3, picPreview)
+		Using objPic As OBJPrinter = New OBJPrinter(OBJPrinter.PICTURE_PRINTER, picPreview)
 			SetupPage(objPic)
 		End Using
 

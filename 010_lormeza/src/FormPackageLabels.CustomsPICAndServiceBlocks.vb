@@ -147,15 +147,15 @@ Partial Friend Class FormPackageLabels
     Private Sub MakeCustomsFrom(ByRef obj As OBJPrinter, ByRef t As Double, ByRef l As Double)
         Dim x As Double
         Dim adjustY As Double
-        ' Output type 7 uses the separate bold face, and the others use FONT with the bold flag.
-        If obj.GetObjType = 7 Then
+        ' Output type PDF_SHARP uses the separate bold face, and the others use FONT with the bold flag.
+        If obj.GetObjType = OBJPrinter.PDF_SHARP Then
             obj.Setfont(label.FontBold, 8, True, False)
         Else
             obj.Setfont(label.FONT, 8, True, False)
         End If
         ' One letter height serves as the spacing between the stacked letters.
         adjustY = obj.TEXTHEIGHT("F") ' 0.07
-        If obj.GetObjType = 3 Then  ' WORD
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then  ' WORD
             ' Word stacks the letters upright and centres them on the width of M, the widest of
             ' the four.
             x = l + (label.CUSTOMS_FROM_WIDTH - obj.TEXTWIDTH("M")) / 2
@@ -174,7 +174,7 @@ Partial Friend Class FormPackageLabels
     End Sub
     Private Sub MakeCustomsTo(ByRef obj As OBJPrinter, ByRef t As Double, ByRef l As Double)
         obj.Setfont(label.FontBold, 16, True, False)
-        If obj.GetObjType = 3 Then  ' WORD
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then  ' WORD
             obj.PrintTextH("TO", l + (label.CUSTOMS_TO_WIDTH - obj.TEXTWIDTH("TO")) / 2, t + (label.DELIVERY_ADDRESS_HEIGHT - obj.TEXTHEIGHT("TO")) / 2, 0.25)
         Else
             ' Rotation swaps the axes: centring along l uses the address height and text height,
@@ -204,7 +204,7 @@ Partial Friend Class FormPackageLabels
                 ElseIf soptions.MailClass = ShipmentOptions.PriorityMailExpress Then
                     a = "E"
                 End If
-                If obj.GetObjType = 3 Then ' WORD
+                If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then ' WORD
                     obj.PrintText(a, l + label.CLEARSPACE, t + obj.GetFontSize * adjustY)
                 Else
                     ' The rotated path ignores CLEARSPACE and adjustY and prints at the block's
@@ -213,7 +213,7 @@ Partial Friend Class FormPackageLabels
                 End If
             Else
                 ' PAYMENT STATUS - SERVICE TYPE BOX
-                If obj.GetObjType = 3 Then ' WORD
+                If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then ' WORD
                     obj.PenWidth(l + adjustX, t + adjustX, l + label.SERVICE_ICON_BLOCK_WIDTH - label.CLEARSPACE - adjustX, t + label.SERVICE_ICON_BLOCK_HEIGHT - adjustX, 2, ColorTranslator.ToOle(Color.Black))
                     obj.PenWidth(l + label.SERVICE_ICON_BLOCK_WIDTH - label.CLEARSPACE - adjustX, t + adjustX, l + adjustX, t + label.SERVICE_ICON_BLOCK_HEIGHT - adjustX, 2, ColorTranslator.ToOle(Color.Black))
                     obj.PenWidth(l + label.SERVICE_ICON_BLOCK_WIDTH - label.CLEARSPACE, t, l + label.SERVICE_ICON_BLOCK_WIDTH - label.CLEARSPACE, t + label.SERVICE_ICON_BLOCK_HEIGHT, 2, ColorTranslator.ToOle(Color.Black))
@@ -229,7 +229,7 @@ Partial Friend Class FormPackageLabels
         Else
             obj.Setfont(label.FONT, 72, True, False)
             Dim x, y As Double
-            If obj.GetObjType = 3 Then ' WORD
+            If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then ' WORD
                 x = l
                 ' PAYMENT STATUS - SERVICE TYPE small top right corner P or F P I or M
                 y = MinZero(t + label.SERVICE_ICON_MARGIN_TOP + obj.GetFontSize * 1.75 * adjustY)
@@ -315,7 +315,7 @@ Partial Friend Class FormPackageLabels
             End If
         Next
         For pos As Integer = 0 To outstrs.Count - 1
-            If Not label.CustomsLabel Or obj.GetObjType = 3 Then ' WORD
+            If Not label.CustomsLabel Or obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then ' WORD
                 obj.PrintText(outstrs(pos), r - size.X + (size.X - obj.TEXTWIDTH(outstrs(pos))) / 2, t + obj.TEXTHEIGHT("ÉQ") * pos + obj.GetFontSize * adjustY)
             Else
                 ' Rotated output steps each line along r by one line height and does the centring

@@ -446,9 +446,9 @@ Partial Friend Class FormPackageLabels
 			' it.
 			label = Nothing
 			
-            ' Type 3 marks the picture-box target; PickRenderLabel uses that type to choose the
+            ' Type PICTURE_PRINTER marks the picture-box target; PickRenderLabel uses that type to choose the
             ' preview renderer.
-            Using objPic = New OBJPrinter(3, picPreview)
+            Using objPic = New OBJPrinter(OBJPrinter.PICTURE_PRINTER, picPreview)
                 If (LoadDataObjects(databasePath, info) = 0) Then
                     ShowPackageLabels = Lt("No sorted records")
                     Exit Function
@@ -545,7 +545,7 @@ Partial Friend Class FormPackageLabels
         ' Both operands are always evaluated here.
         If IsUSInternationalDomestic(FVS(dataRow, "STATE")) And _
             mdo.DoInternationalCustoms Then
-            If obj.GetObjType = 3 Then
+            If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
                 RenderCustomsPackageLabelPIC(obj, t, l)
             Else
                 RenderCustomsPackageLabelPDF(obj, t, l)

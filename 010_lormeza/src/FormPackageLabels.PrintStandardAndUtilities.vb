@@ -20,7 +20,7 @@ Partial Friend Class FormPackageLabels
             PrintStandard = Lt(tLabel)
             Exit Function
         End If
-        Using mainPrintHandle As New OBJPrinter(7, Nothing, filename)
+        Using mainPrintHandle As New OBJPrinter(OBJPrinter.PDF_SHARP, Nothing, filename)
             Try
                 mainPrintHandle.SetScaleMode(5)
                 Select Case label.PaperType

@@ -25,8 +25,8 @@ Partial Friend Class FormPackageLabels
         Dim tempPoint As DPoint
         Dim ypos As Double
         label.CustomsLabel = False 'NO CUSTOMS is this patch
-        ' Type 3 recalculates the label size before any geometry below is read.
-        If obj.GetObjType = 3 Then SetLabelSize(False)
+        ' Type PICTURE_PRINTER recalculates the label size before any geometry below is read.
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then SetLabelSize(False)
         'Draw the lable outline
         obj.SetScaleMode(PrinterScaleModes.vbPPInches)
         obj.LineBox(l, t, label.LabelWidth, label.LabelHeight, ColorTranslator.ToOle(Color.Black))
@@ -90,10 +90,10 @@ Partial Friend Class FormPackageLabels
         End If
 
         'Identification bar
-        If obj.GetObjType = 3 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER Then
             obj.PenWidth(l, t + label.LabelHeight - label.BARCODE_TOP, l + label.BARCODE_SECTION_WIDTH, t + label.LabelHeight - label.BARCODE_TOP, label.IDENTIFICATION_BAR_WIDTH_PEN, ColorTranslator.ToOle(Color.Black))
             obj.PenWidth(l, t + label.LabelHeight - label.USER_SECTION_HEIGHT, l + label.BARCODE_SECTION_WIDTH, t + label.LabelHeight - label.USER_SECTION_HEIGHT, label.IDENTIFICATION_BAR_WIDTH_PEN, ColorTranslator.ToOle(Color.Black))
-        ElseIf obj.GetObjType = 7 Then 'solid rectangles
+        ElseIf obj.GetObjType = OBJPrinter.PDF_SHARP Then 'solid rectangles
             obj.LineBoxFill(l, t + label.LabelHeight - label.BARCODE_TOP - label.IDENTIFICATION_BAR_WIDTH, label.BARCODE_SECTION_WIDTH, label.IDENTIFICATION_BAR_WIDTH * 2, ColorTranslator.ToOle(Color.Black))
             obj.LineBoxFill(l, t + label.LabelHeight - label.USER_SECTION_HEIGHT - label.IDENTIFICATION_BAR_WIDTH, label.BARCODE_SECTION_WIDTH, label.IDENTIFICATION_BAR_WIDTH * 2, ColorTranslator.ToOle(Color.Black))
         End If
