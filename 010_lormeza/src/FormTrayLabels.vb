@@ -22,7 +22,7 @@ Partial Friend Class FormTrayLabels
     ' preview a label
     Public Function PreviewLabel() As Short
         Using labelObject As New OBJPrinter
-            Dim params As New OBJPrinterParam With {.objType = 3}
+            Dim params As New OBJPrinterParam With {.objType = OBJPrinter.PICTURE_PRINTER}
             If labelObject.Constructor(params) = False Then Return 0
             ' a technique to preview the label
             labelObject.SetRealObject(CObj(picLabel))
@@ -406,7 +406,7 @@ Partial Friend Class FormTrayLabels
             End If
             ' prepare the fields for printing
             If automate Then ExtraLabelInformation.Reset()
-            Using labelObject As New OBJPrinter(7, Nothing, fileName)
+            Using labelObject As New OBJPrinter(OBJPrinter.PDF_SHARP, Nothing, fileName)
                 With labelObject
                     .SetScaleMode(5)
                     .StartPage(1, PRINTERPAPERORIENTATION)

@@ -692,7 +692,7 @@ Friend Class PDFLabelDialog
         Me.Size = New System.Drawing.Size(offScreenWidth, offScreenHeight)
         Me.Invalidate()
         Me.Update()
-        Using MyPrinter As New OBJPrinter(3, CObj(picRep))
+        Using MyPrinter As New OBJPrinter(OBJPrinter.PICTURE_PRINTER, CObj(picRep))
             MyPrinter.SetScaleMode(5)
             MyPrinter.NewPage()
             ' Rows and columns come from the text boxes, so an edit shows before it reaches label.

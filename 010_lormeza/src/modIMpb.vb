@@ -181,7 +181,7 @@ Module modIMpb
         Dim sa As Double
 
         ' Scale Dimensions
-        If obj.GetObjType = 3 OrElse obj.GetObjType = 7 Then
+        If obj.GetObjType = OBJPrinter.PICTURE_PRINTER OrElse obj.GetObjType = OBJPrinter.PDF_SHARP Then
             ' Only printer object types 3 and 7 are drawn. Any other type draws nothing and
             ' returns 0.
             xwidth = XWIDTHTWIPS

@@ -139,7 +139,7 @@ Module modUSPalletLabels
 						' With no rows, no document is started, yet the filename is still
 						' returned.
 						If (wsData.Rows.Count > 0) Then
-							Using Printer As New OBJPrinter(7, Nothing, filename)
+							Using Printer As New OBJPrinter(OBJPrinter.PDF_SHARP, Nothing, filename)
 								Printer.SetScaleMode(5) ' scale mode of 5 is "points"
 
 								Printer.StartPage(PaperSize, 2)
@@ -291,7 +291,7 @@ Module modUSPalletLabels
 			End If
 
 			Dim objParam = New OBJPrinterParam With {
-					.objType = 7,
+					.objType = OBJPrinter.PDF_SHARP,
 					.fileName = filename
 			}
 
