@@ -383,8 +383,7 @@ Public Class WebClientEx
             ' When the caller passes a collection, this entry is set on that same object, so it
             ' is still there after the call returns.
             headerData("Content-Type") = "application/json"
-            Dim r As WebExResult = SendWebRequest(New Uri(url), jsonDataBytes, HttpMethod, headerData, security)
-            Return r
+            Return SendWebRequest(New Uri(url), jsonDataBytes, HttpMethod, headerData, security)
         Catch ex As Exception
             Return New WebExResult(String.Empty, ex.Message, HttpStatusCode.BadRequest)
         End Try
