@@ -58,9 +58,6 @@ Module ussort_modXMLInput
 
     Private Sub Load_Node(ByRef node As XmlElement, ByRef groupIndex As Integer, ByRef MYsOptions As USSortOptions, ByRef mdo As EFileOptions)
         Dim pName As String
-        Dim MYsop As USSortOptions
-        MYsop = MYsOptions
-
 
         ' Settings are chosen by the parent element's name in upper case, so the case of tags in
         ' the file does not matter.
@@ -97,7 +94,6 @@ Module ussort_modXMLInput
                     typeAutomate.JobFlow(GetAnyInteger(node.ParentNode.Attributes.GetNamedItem("number").InnerText)).USExportPaveFile = YesToBoolean(node.InnerText)
             End Select
         End If
-        MYsop = Nothing
     End Sub
 
 End Module
