@@ -464,8 +464,7 @@ Partial Module ussort_modUSReportsV2
             End Using
             DoOutsideCountyBundleReport = ""
         Catch ex As Exception
-            Dim esg As String = "The Outside County Bundle Report has failed to be created."
-            DoOutsideCountyBundleReport = Le(esg)
+            DoOutsideCountyBundleReport = Le("The Outside County Bundle Report has failed to be created.")
         End Try
     End Function
 
