@@ -122,7 +122,6 @@ Partial Module ussort_modMailDat24
 
         currentSection = Lt("WSR File")
 
-        Dim s As String = ""
     End Sub
 
     ''' <summary>
@@ -136,7 +135,6 @@ Partial Module ussort_modMailDat24
         currentSection = Lt("SNR File")
 
 
-        Dim s As String = ""
 
     End Sub
     ''' <summary>
@@ -149,7 +147,6 @@ Partial Module ussort_modMailDat24
         currentSection = Lt("ICR File")
 
 
-        Dim s As String = ""
 
     End Sub
     ''' <summary>

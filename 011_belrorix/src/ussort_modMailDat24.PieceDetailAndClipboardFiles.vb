@@ -193,51 +193,39 @@ Partial Module ussort_modMailDat24
 
     Private Sub GenerateSpclFeesChrgsRecordFile(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef sfr As MailDatFilePiece)
         currentSection = Lt("SFR File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateSpecialFeeBarcodeFile(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef sfb As MailDatFilePiece)
         currentSection = Lt("SFB File")
-        Dim s As String = ""
     End Sub
     Private Sub GeneratePostageAdjustmentRecordFile(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef par As MailDatFilePiece)
         currentSection = Lt("PAR File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateUncodedParcelAddress(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef upa As MailDatFilePiece)
         currentSection = Lt("UPA File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateExtraPieceDetail(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef epd As MailDatFilePiece)
         currentSection = Lt("EPD File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateReferenceableMailFile(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef rmr As MailDatFilePiece)
         currentSection = Lt("RMR File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateReferenceableMailSummaryRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef rms As MailDatFilePiece)
         currentSection = Lt("RMS File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateReferenceableMailBarcodeRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef rmb As MailDatFilePiece)
         currentSection = Lt("RMB File")
-        Dim s As String = ""
     End Sub
     Private Sub GenerateCertificateMailingHeaderRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef chr As MailDatFilePiece)
         currentSection = Lt("CHR File")
-        Dim s As String = String.Empty
     End Sub
     Private Sub GenerateCertificateMailingBulkRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef cbr As MailDatFilePiece)
         currentSection = Lt("CBR File")
-        Dim s As String = String.Empty
     End Sub
     Private Sub GenerateCertificateMailingDetailRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef cdr As MailDatFilePiece)
         currentSection = Lt("CDR File")
-        Dim s As String = String.Empty
     End Sub
     Private Sub GenerateCertificateMailingSpecialFeeRecord(ByRef db As DBOLE, ByRef soptions As USSortOptions, ByRef mdo As EFileOptions, ByRef cfr As MailDatFilePiece)
         currentSection = Lt("CFR File")
-        Dim s As String = String.Empty
     End Sub
 
     ''' <summary>
