@@ -37,7 +37,7 @@ Module modIMpb
 
         ' With the three-digit prefix, zipcode needs an odd digit count: 5 digits give 8 and 9
         ' give 12. An odd total returns Nothing.
-        zipcode = "420" & CStr(zipcode) 'In this charset, 420 denotes subset B
+        zipcode = "420" & zipcode 'In this charset, 420 denotes subset B
 
         'Code B can only encode even-numbers of numeric digits.
         If Len(zipcode) Mod 2 <> 0 Or Len(secondPart) Mod 2 <> 0 Then Return Nothing
