@@ -716,7 +716,7 @@ Module modIMB
         ' Only 31-character numeric values are converted, as 20 tracker digits and 11 routing
         ' digits. Anything else, including bars already encoded, is returned unchanged, so a
         ' second run leaves them as they are.
-        If Len(barcode) = 31 And IsNumeric(CStr(barcode)) Then
+        If Len(barcode) = 31 And IsNumeric(barcode) Then
             Dim tracker As String = Mid(barcode, 1, 20)
             Dim routing As String = Mid(barcode, 21, 11)
             Return Ext.OneCodeBars(tracker & routing)
