@@ -385,9 +385,9 @@ Partial Module modQRCReport
 
         ' Splits the RGB() value, which packs red + green*256 + blue*65536.
         Blue = Floor(currentColor / 65536)
-        currentColor = currentColor - (CInt(Blue) * 65536)
+        currentColor = currentColor - (Blue * 65536)
         Green = Floor(currentColor / 256)
-        currentColor = currentColor - (CInt(Green) * 256)
+        currentColor = currentColor - (Green * 256)
         Red = currentColor
         Dim defColor As Integer
         If Red > 0 Then defColor = Red
