@@ -283,7 +283,7 @@ Module modUSUtility
         Dim tint As Short
 
         tstr = ""
-        ret = CDate(DateSerial(1985, 10, 25))
+        ret = DateSerial(1985, 10, 25)
 
         If Not System.IO.File.Exists(modUSSettings.GetUSZoneMatrixFile()) Then
             Return ret
@@ -354,7 +354,7 @@ Module modUSUtility
         strTemp_Renamed = Space(2)
         FileGet(tint, strTemp_Renamed, reccnt)
         FileClose(tint)
-        If CStr(Trim(strTemp_Renamed)) = "0" Then
+        If Trim(strTemp_Renamed) = "0" Then
             System.Windows.Forms.Application.DoEvents()
         End If
         GetZoneAns = strTemp_Renamed
