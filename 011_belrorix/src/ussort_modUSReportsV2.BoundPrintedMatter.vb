@@ -149,7 +149,7 @@ Partial Module ussort_modUSReportsV2
                 report.InsertValue(db, "TOTAL_PIECES", CStr(pieces), True)
 
                 ' Total weight is pieces times the rounded pound weight, e.g. 1000 × 0.63 = 630.
-                tpcs = CDbl(SciRound(pieces * weight, 4))
+                tpcs = SciRound(pieces * weight, 4)
                 report.InsertValue(db, "TOTAL_WEIGHT", CStr(tpcs), True)
 
                 Dim trayConType As String
