@@ -252,7 +252,7 @@ Partial Friend Class FormPackageLabels
 				End If
 				' An unknown field discards everything built so far and returns either the error
 				' text or an empty string.
-				If Not DoesFieldExist(dataTable, CStr(Mid(t, 1, ptr - 1))) Then
+				If Not DoesFieldExist(dataTable, Mid(t, 1, ptr - 1)) Then
 					If returnErrorInformation = True Then
 						FillFields = Lt("ERROR") & " " & Le("[") & Mid(t, 1, ptr - 1) & Le("]") & " " & Lt("is not a valid field.")
 					Else
