@@ -280,7 +280,7 @@ Module modUSUtility
     Public Function GetZoneDate() As Date
         Dim tstr As String
         Dim ret As Date
-        Dim tint As Short
+        Dim fileNumber As Short
 
         tstr = ""
         ret = DateSerial(1985, 10, 25)
@@ -289,10 +289,10 @@ Module modUSUtility
             Return ret
         End If
 
-        tint = FreeFile()
-        FileOpen(tint, modUSSettings.GetUSZoneMatrixFile(), OpenMode.Input)
-        Input(tint, tstr)
-        FileClose(tint)
+        fileNumber = FreeFile()
+        FileOpen(fileNumber, modUSSettings.GetUSZoneMatrixFile(), OpenMode.Input)
+        Input(fileNumber, tstr)
+        FileClose(fileNumber)
         tstr = Trim(tstr)
         ' The first field must be exactly eight characters in MMDDYYYY order; anything else keeps
         ' the fallback date.
@@ -309,7 +309,7 @@ Module modUSUtility
     Public Function GetZoneAns(ByVal zip As String, ByRef zipDestination As String) As String
         Dim zoneNum As Integer
         Dim reccnt As Integer
-        Dim tint As Short
+        Dim fileNumber As Short
         'UPGRADE_NOTE: strTemp was upgraded to strTemp_Renamed. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
         Dim strTemp_Renamed As String
         Dim temp_Renamed As Integer
@@ -317,7 +317,7 @@ Module modUSUtility
         ' Only the first three characters of the origin ZIP select the block.
         zip = Microsoft.VisualBasic.Left(Trim(zip), 3)
 
-        tint = FreeFile()
+        fileNumber = FreeFile()
 
         If Not System.IO.File.Exists(modUSSettings.GetUSZoneMatrixFile()) Then
             Return "!!"
@@ -342,7 +342,7 @@ Module modUSUtility
             Exit Function
         End If
 
-        FileOpen(tint, modUSSettings.GetUSZoneMatrixFile(), OpenMode.Binary)
+        FileOpen(fileNumber, modUSSettings.GetUSZoneMatrixFile(), OpenMode.Binary)
 
         ' The matrix holds 2,000 bytes per three-digit origin prefix, two characters per
         ' destination prefix, and FileGet positions are 1-based. Origin 5 and destination 10 give
@@ -352,8 +352,8 @@ Module modUSUtility
         reccnt = zoneNum - 2000 + (temp_Renamed - 1)
         ' Space(2) fixes the read length at two characters; the value is returned untrimmed.
         strTemp_Renamed = Space(2)
-        FileGet(tint, strTemp_Renamed, reccnt)
-        FileClose(tint)
+        FileGet(fileNumber, strTemp_Renamed, reccnt)
+        FileClose(fileNumber)
         If Trim(strTemp_Renamed) = "0" Then
             System.Windows.Forms.Application.DoEvents()
         End If
