@@ -97,7 +97,7 @@ Partial Module ussort_modUSReportsV2
             Using cmdInsert As New OleDbCommand("INSERT INTO Qualification_Report_Table (DATA, PortraitOrLandscape) VALUES " &
                                                  "(@Data, @PortraitOrLandscape)", db.connection)
                 cmdInsert.Parameters.AddWithValue("@Data", sPrint)
-                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
                 cmdInsert.ExecuteNonQuery()
             End Using
 
@@ -439,7 +439,7 @@ Partial Module ussort_modUSReportsV2
                                 ' be added in the order of the VALUES list.
                                 cmdInsert.Parameters.Clear()
                                 cmdInsert.Parameters.AddWithValue("@Data", sPrint)
-                                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
                                 cmdInsert.ExecuteNonQuery()
 
                                 sPrint = ""
@@ -458,7 +458,7 @@ Partial Module ussort_modUSReportsV2
 
                 cmdInsert.Parameters.Clear()
                 cmdInsert.Parameters.AddWithValue("@Data", sPrint)
-                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                cmdInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
                 cmdInsert.ExecuteNonQuery()
                 End If
             End Using

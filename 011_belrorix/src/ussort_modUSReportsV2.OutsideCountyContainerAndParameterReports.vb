@@ -69,7 +69,7 @@ Partial Module ussort_modUSReportsV2
 								' the previous page must be cleared first.
 								insCommand.Parameters.Clear()
 								insCommand.Parameters.AddWithValue("@Data", strReport)
-								insCommand.Parameters.AddWithValue("@PortraitOrLandscape", vbPRCMMonochrome)
+								insCommand.Parameters.AddWithValue("@PortraitOrLandscape", vbPRORPortrait)
 								insCommand.ExecuteNonQuery()
 
 								strReport = ""
@@ -88,7 +88,7 @@ Partial Module ussort_modUSReportsV2
 				strReport = strReport & footer
 				insCommand.Parameters.Clear()
 				insCommand.Parameters.AddWithValue("@Data", strReport)
-				insCommand.Parameters.AddWithValue("@PortraitOrLandscape", vbPRCMMonochrome)
+				insCommand.Parameters.AddWithValue("@PortraitOrLandscape", vbPRORPortrait)
 				insCommand.ExecuteNonQuery()
 				End If
 
