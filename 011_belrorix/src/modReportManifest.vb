@@ -378,7 +378,7 @@ Module modReportManifest
                                 Using rsSortReportInsert As New OleDb.OleDbCommand("INSERT INTO " & desttable & " (data, PortraitOrLandscape) values (@data, @PortraitOrLandscape)", db.connection)
 
                                     rsSortReportInsert.Parameters.AddWithValue("@data", currentHeader)
-                                    rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                                    rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
                                     rsSortReportInsert.ExecuteNonQuery()
 
                                 End Using
@@ -423,7 +423,7 @@ Module modReportManifest
             Using rsSortReportInsert As New OleDb.OleDbCommand("INSERT INTO " & desttable & " (data, PortraitOrLandscape) values (@data, @PortraitOrLandscape)", db.connection)
 
                 rsSortReportInsert.Parameters.AddWithValue("@data", currentHeader)
-                rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
                 rsSortReportInsert.ExecuteNonQuery()
 
             End Using
@@ -511,7 +511,7 @@ Module modReportManifest
             'store the report page in the database
             Using rsSortReportInsert As New OleDb.OleDbCommand("INSERT INTO " & desttable & " (data, PortraitOrLandscape) values (@data, @PortraitOrLandscape)", db.connection)
                 rsSortReportInsert.Parameters.AddWithValue("@data", repStr)
-                rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                rsSortReportInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
 
                 rsSortReportInsert.ExecuteNonQuery()
             End Using
@@ -627,7 +627,7 @@ Module modReportManifest
 
             Using rsReportOleInsert As New OleDb.OleDbCommand("INSERT INTO " & desttable & " (data, PortraitOrLandscape) values (@data, @PortraitOrLandscape)", db.connection)
                 rsReportOleInsert.Parameters.AddWithValue("@data", target)
-                rsReportOleInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRCMMonochrome)
+                rsReportOleInsert.Parameters.AddWithValue("@PortraitOrLandscape", VB6Printing.vbPRORPortrait)
 
                 rsReportOleInsert.ExecuteNonQuery()
             End Using
