@@ -240,7 +240,7 @@ Partial Friend Class FormPackageLabels
         If soptions.EsSignatureConfirmation Or soptions.EsInsurance > 500 Then
             transportations.Add(New ResourcePicture("US_Signature" & imageExt, ".jpg"))
         End If
-        If soptions.EsUSPSTracking Or soptions.MailClass <> 101 Then
+        If soptions.EsUSPSTracking Or soptions.MailClass <> MailClassES.Standard_Mail Then
             transportations.Add(New ResourcePicture("US_Scan_barcode" & imageExt, ".jpg"))
         End If
 

@@ -40,7 +40,7 @@ Partial Friend Class FormPackageLabels
             'Postage payment indicia
             Dim msc As Double
             'Set a default
-            If modLabelGlobals.soptions.MailClass = 103 And dataTable.Rows.Count >= 300 Then
+            If modLabelGlobals.soptions.MailClass = MailClassES.Bound_Printed_Matter And dataTable.Rows.Count >= 300 Then
                 ' 0.11806 in is 3.00 mm (0.11806 x 25.4). This lifts the indicia only for mail
                 ' class 103 with at least 300 rows.
                 msc = 0.11806 '3.00mm
