@@ -425,7 +425,7 @@ Module modUSSort
                 ' AndAlso binds tighter than OrElse, so this reads as (class 101 and PROFIT) or
                 ' any class other than 101. NON_PROFIT is stored only for class 101 when the
                 ' option differs from the localized PROFIT text.
-                If soptions.MailClass = 101 AndAlso soptions.Profit_nonProfit = Lt("PROFIT") OrElse soptions.MailClass <> 101 Then
+                If soptions.MailClass = MailClassES.Standard_Mail AndAlso soptions.Profit_nonProfit = Lt("PROFIT") OrElse soptions.MailClass <> MailClassES.Standard_Mail Then
                     oCmd.Parameters.Add("@fvProfitNonProfit", OleDbType.VarWChar).Value = Lt("PROFIT")
                 Else
                     oCmd.Parameters.Add("@fvProfitNonProfit", OleDbType.VarWChar).Value = Lt("NON_PROFIT")
