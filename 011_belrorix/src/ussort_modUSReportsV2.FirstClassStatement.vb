@@ -175,15 +175,15 @@ Partial Module ussort_modUSReportsV2
 					cmd.CommandText = "SELECT SUM(US_WEIGHT_OZ) as total FROM addlist WHERE not listOrder is null"
 					Using rdr As OleDb.OleDbDataReader = cmd.ExecuteReader()
 						If rdr.Read() Then
-							totalPieces = Convert.ToDouble(SciRound(FVD(rdr, "total"), 4))
+							totalPieces = SciRound(FVD(rdr, "total"), 4)
 						End If
 						totalPieces = OunceToPound(totalPieces, 4)
 					End Using
 				Else
 					If soptions.MailClass = USPSMailClass.CLASS_BOUND_PRINTED_MATTER Then
-						totalPieces = Convert.ToDouble(SciRound(totalPieces * weight, 4))
+						totalPieces = SciRound(totalPieces * weight, 4)
 					Else
-						totalPieces = Convert.ToDouble(SciRound(totalPieces * weight, 4))
+						totalPieces = SciRound(totalPieces * weight, 4)
 					End If
 				End If
 
@@ -264,7 +264,7 @@ Partial Module ussort_modUSReportsV2
 
 				Dim postageDue, specialServices As Double
 				' Rates of parts that were not called stay at zero.
-				postageDue = Convert.ToDouble(SciRound(rateSingle + rateVariable + rateGroundAdvantage + rateExtraServices, 2))
+				postageDue = SciRound(rateSingle + rateVariable + rateGroundAdvantage + rateExtraServices, 2)
 
 				fcBGR.InsertValue(db, "TOTAL_POSTAGE", postageDue, True)
 				' totalPieces is reused again, now as the sum of presort pieces over all trays.

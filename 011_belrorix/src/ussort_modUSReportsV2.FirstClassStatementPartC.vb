@@ -137,7 +137,7 @@ Partial Module ussort_modUSReportsV2
                     PartCTotal += total
                 End While
                 ' The sum is rounded to 4 decimals before it is stored and handed back.
-                PartCTotal = Convert.ToDouble(SciRound(PartCTotal, 4))
+                PartCTotal = SciRound(PartCTotal, 4)
                 ' With no priced rows the total stays 0 and none of the summary fields are
                 ' written.
                 If PartCTotal <> 0 Then

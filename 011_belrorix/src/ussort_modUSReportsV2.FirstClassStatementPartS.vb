@@ -52,7 +52,7 @@ Partial Module ussort_modUSReportsV2
                                 End If
                                 ' The service subtotals are summed and rounded to four decimal
                                 ' places before being added to the running total.
-                                PartSTotal = Convert.ToDouble(SciRound(subTotalOfOldService + subTotalOfOldSignatureService + subTotalOfOldAddonService, 4)) + PartSTotal
+                                PartSTotal = SciRound(subTotalOfOldService + subTotalOfOldSignatureService + subTotalOfOldAddonService, 4) + PartSTotal
                             Loop
                         End If
                         ' A zero total leaves the section unmarked and writes no total or software

@@ -145,10 +145,10 @@ Partial Module ussort_modUSReportsV2
                                     ' order can move totals by a fraction of a cent. For example,
                                     ' 1,000 pieces at 0.2 give 200; 375 lb at 0.5 give 187.5; the
                                     ' group total is 387.5.
-                                    pieceSubTotal = Convert.ToDouble(SciRound((price * totalPieces), 4))
-                                    poundSubTotal = Convert.ToDouble(SciRound((standardPiecePerPound * totalPieces), 4))
-                                    pounds = Convert.ToDouble(SciRound((poundSubTotal * poundPrice), 4))
-                                    zipGroupTotal = Convert.ToDouble(SciRound((pieceSubTotal + pounds), 4))
+                                    pieceSubTotal = SciRound((price * totalPieces), 4)
+                                    poundSubTotal = SciRound((standardPiecePerPound * totalPieces), 4)
+                                    pounds = SciRound((poundSubTotal * poundPrice), 4)
+                                    zipGroupTotal = SciRound((pieceSubTotal + pounds), 4)
 
                                     pieceCount += totalPieces
 
@@ -165,10 +165,10 @@ Partial Module ussort_modUSReportsV2
                                     price = GetStandardPiecePriceNew(marketingTable, "ECR", "HIGH_DENSITY_PLUS", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
                                     poundPrice = GetStandardPoundPriceNew(marketingTable, "ECR", "HIGH_DENSITY_PLUS", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
 
-                                    pieceSubTotal = Convert.ToDouble(SciRound((price * totalPieces), 4))
-                                    poundSubTotal = Convert.ToDouble(SciRound((standardPiecePerPound * totalPieces), 4))
-                                    pounds = Convert.ToDouble(SciRound((poundSubTotal * poundPrice), 4))
-                                    zipGroupTotal = Convert.ToDouble(SciRound((pieceSubTotal + pounds), 4))
+                                    pieceSubTotal = SciRound((price * totalPieces), 4)
+                                    poundSubTotal = SciRound((standardPiecePerPound * totalPieces), 4)
+                                    pounds = SciRound((poundSubTotal * poundPrice), 4)
+                                    zipGroupTotal = SciRound((pieceSubTotal + pounds), 4)
 
                                     pieceCount += totalPieces
 
@@ -185,10 +185,10 @@ Partial Module ussort_modUSReportsV2
                                     price = GetStandardPiecePriceNew(marketingTable, "ECR", "HIGH_DENSITY", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
                                     poundPrice = GetStandardPoundPriceNew(marketingTable, "ECR", "HIGH_DENSITY", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
 
-                                    pieceSubTotal = Convert.ToDouble(SciRound((price * totalPieces), 4))
-                                    poundSubTotal = Convert.ToDouble(SciRound((standardPiecePerPound * totalPieces), 4))
-                                    pounds = Convert.ToDouble(SciRound((poundSubTotal * poundPrice), 4))
-                                    zipGroupTotal = Convert.ToDouble(SciRound((pieceSubTotal + pounds), 4))
+                                    pieceSubTotal = SciRound((price * totalPieces), 4)
+                                    poundSubTotal = SciRound((standardPiecePerPound * totalPieces), 4)
+                                    pounds = SciRound((poundSubTotal * poundPrice), 4)
+                                    zipGroupTotal = SciRound((pieceSubTotal + pounds), 4)
 
                                     pieceCount += totalPieces
 
@@ -205,10 +205,10 @@ Partial Module ussort_modUSReportsV2
                                     price = GetStandardPiecePriceNew(marketingTable, "ECR", "BASIC", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
                                     poundPrice = GetStandardPoundPriceNew(marketingTable, "ECR", "BASIC", "FLAT", "REGULAR", soptions.Profit_nonProfit, soptions.MailingDate, soptions.PieceWeight, pptpricetype)
 
-                                    pieceSubTotal = Convert.ToDouble(SciRound((price * totalPieces), 4))
-                                    poundSubTotal = Convert.ToDouble(SciRound((standardPiecePerPound * totalPieces), 4))
-                                    pounds = Convert.ToDouble(SciRound((poundSubTotal * poundPrice), 4))
-                                    zipGroupTotal = Convert.ToDouble(SciRound((pieceSubTotal + pounds), 4))
+                                    pieceSubTotal = SciRound((price * totalPieces), 4)
+                                    poundSubTotal = SciRound((standardPiecePerPound * totalPieces), 4)
+                                    pounds = SciRound((poundSubTotal * poundPrice), 4)
+                                    zipGroupTotal = SciRound((pieceSubTotal + pounds), 4)
 
                                     pieceCount += totalPieces
 
