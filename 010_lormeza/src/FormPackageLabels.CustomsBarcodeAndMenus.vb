@@ -21,7 +21,7 @@ Partial Friend Class FormPackageLabels
 	Private Sub MakeCustomsChartPDF(ByRef obj As OBJPrinter, ByRef l As Double, ByRef t As Double)
 		Dim tx, tt As Double
 		Dim i As ParcelContent
-		Dim deo As String
+		Dim poundsText As String
 		Dim va, vv As Double
 		Dim wa, wf, dec As Double
 
@@ -79,10 +79,10 @@ Partial Friend Class FormPackageLabels
 			obj.PrintRotatedText("1", l + tx * (2 + i_index), wf + obj.TEXTWIDTH("1") / 2, 90)
 
 			' Ounces are shown as pounds; 24 ounces prints as 1.5.
-			deo = CStr(i.Ounces / 16)
-			obj.PrintRotatedText(deo, l + tx * (2 + i_index), wa + obj.TEXTWIDTH(deo) / 2, 90)
+			poundsText = CStr(i.Ounces / 16)
+			obj.PrintRotatedText(poundsText, l + tx * (2 + i_index), wa + obj.TEXTWIDTH(poundsText) / 2, 90)
 
-			obj.PrintRotatedText("0", l + tx * (2 + i_index), va + obj.TEXTWIDTH(deo) / 2, 90)
+			obj.PrintRotatedText("0", l + tx * (2 + i_index), va + obj.TEXTWIDTH(poundsText) / 2, 90)
 
 			obj.PrintRotatedText(CStr(i.Value), l + tx * (2 + i_index), vv + obj.TEXTWIDTH(CStr(i.Value)) / 2, 90)
 			obj.PrintRotatedText(i.CustomsCategoryArticle, l + tx * (2 + i_index), dec, 90)

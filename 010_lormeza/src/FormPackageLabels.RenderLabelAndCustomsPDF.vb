@@ -38,22 +38,22 @@ Partial Friend Class FormPackageLabels
 
         If modLabelGlobals.soptions.PostageType = "PERMIT IMPRINT" Then
             'Postage payment indicia
-            Dim msc As Double
+            Dim indiciaLift As Double
             'Set a default
             If modLabelGlobals.soptions.MailClass = MailClassES.Bound_Printed_Matter And dataTable.Rows.Count >= 300 Then
                 ' 0.11806 in is 3.00 mm (0.11806 x 25.4). This lifts the indicia only for mail
                 ' class 103 with at least 300 rows.
-                msc = 0.11806 '3.00mm
+                indiciaLift = 0.11806 '3.00mm
             Else
-                msc = 0.0
+                indiciaLift = 0.0
             End If
 
             ' The indicia is anchored at its right edge and returns its size, with X as width and
             ' Y as height. The box drawn next can only be sized after this call.
-            tempPoint = MakePaymentIndicia(obj, t + label.POSTAGE_PAYMENT_MARGIN_TOP - msc, l + label.LabelWidth - label.POSTAGE_PAYMENT_MARGIN_RIGHT, 0)
+            tempPoint = MakePaymentIndicia(obj, t + label.POSTAGE_PAYMENT_MARGIN_TOP - indiciaLift, l + label.LabelWidth - label.POSTAGE_PAYMENT_MARGIN_RIGHT, 0)
             ' Frames the indicia with CLEARSPACE on every side. For example, a 1.20 in wide
             ' indicia with 0.05 clearspace gets a 1.30 in box starting 1.25 in left of the anchor.
-            obj.LineBox(l + label.LabelWidth - label.POSTAGE_PAYMENT_MARGIN_RIGHT - label.CLEARSPACE - tempPoint.X, t + label.POSTAGE_PAYMENT_MARGIN_TOP - label.CLEARSPACE - msc, tempPoint.X + 2 * label.CLEARSPACE, tempPoint.Y + 2 * label.CLEARSPACE, ColorTranslator.ToOle(Color.Black))
+            obj.LineBox(l + label.LabelWidth - label.POSTAGE_PAYMENT_MARGIN_RIGHT - label.CLEARSPACE - tempPoint.X, t + label.POSTAGE_PAYMENT_MARGIN_TOP - label.CLEARSPACE - indiciaLift, tempPoint.X + 2 * label.CLEARSPACE, tempPoint.Y + 2 * label.CLEARSPACE, ColorTranslator.ToOle(Color.Black))
         End If
 
         'Service banner
