@@ -1070,8 +1070,8 @@ Module modSettings
         GetDupesPrioritySequential = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", "", True)
     End Function
 
-    Public Sub SetDupesPrioritySequential(ByRef DupesPrioritySequntial As String)
-        gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequntial)
+    Public Sub SetDupesPrioritySequential(ByRef DupesPrioritySequential As String)
+        gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential", DupesPrioritySequential)
     End Sub
 
     Public Function GetDupesPrioritySequentialAsceDesc() As String
@@ -1337,7 +1337,7 @@ Module modSettings
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Printing\WindowsPrint", CHECK_FOR_TRUNCATION, trunc)
     End Sub
 
-    Public Function GetContinousLinesPerLabelContainers() As String
+    Public Function GetContinuousLinesPerLabelContainers() As String
         '=======================================================================
         'THIS REPLACES REFERENCES TO
         'CLASS CONTAINER.CONTAINER_LINES_PER_LABEL
@@ -1346,7 +1346,7 @@ Module modSettings
         Dim str As String
         str = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", "", True)
         If str = "" Then
-            SetContinousLinesPerLabelContainers("14")
+            SetContinuousLinesPerLabelContainers("14")
             str = "14"
         Else
             If Not IsNumeric(str) Then
@@ -1359,11 +1359,11 @@ Module modSettings
         End If
         Return str
     End Function
-    Public Sub SetContinousLinesPerLabelContainers(ByRef linesPerLabel As String)
+    Public Sub SetContinuousLinesPerLabelContainers(ByRef linesPerLabel As String)
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Lines Per Label", linesPerLabel)
     End Sub
 
-    Public Function GetContinousLabelWidthContainer() As String
+    Public Function GetContinuousLabelWidthContainer() As String
         '=======================================================================
         'THIS REPLACES REFERENCES TO
         'CLASS CONTAINER.CONTAINER_CONTINOUS_LABEL_WIDTH
@@ -1372,7 +1372,7 @@ Module modSettings
         Dim str As String
         str = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", "", True)
         If str = "" Then
-            SetContinousLabelWidthContainer("32")
+            SetContinuousLabelWidthContainer("32")
             str = "32"
         Else
             If Not IsNumeric(str) Then
@@ -1384,7 +1384,7 @@ Module modSettings
         End If
         Return str
     End Function
-    Public Sub SetContinousLabelWidthContainer(ByRef labelwidth As String)
+    Public Sub SetContinuousLabelWidthContainer(ByRef labelwidth As String)
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Container_Bag_Labels", "Container Continous Label Width", labelwidth)
     End Sub
     Public Sub SetContainerBagPrinterType(ByRef printertype As String)
