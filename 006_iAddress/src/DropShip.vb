@@ -818,7 +818,7 @@ Public Class DropShip
         End Try
     End Function
 
-    Private Function ReturnString(ByRef ll As DataTable, ByVal type As String, ByRef mapOfZips As Dictionary(Of String, Integer)) As String
+    Private Function ReturnString(ByRef labelListTable As DataTable, ByVal type As String, ByRef mapOfZips As Dictionary(Of String, Integer)) As String
         Dim sb As New Text.StringBuilder("")
         sb.Append("|")
         sb.Append(type)
@@ -828,7 +828,7 @@ Public Class DropShip
             Dim lookup = passOver.Key
             ' Only totals above 50 are reported: 51 is listed, 50 is not.
             If count > 50 Then
-                sb.Append(lookup & "," & FindReverseLabelListCityStateMapping(ll, lookup) & "," & count.ToString() & "*")
+                sb.Append(lookup & "," & FindReverseLabelListCityStateMapping(labelListTable, lookup) & "," & count.ToString() & "*")
             End If
         Next
         Return sb.ToString()
