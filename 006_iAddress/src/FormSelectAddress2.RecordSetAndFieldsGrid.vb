@@ -113,13 +113,13 @@ Partial Friend Class FormSelectAddress2
 
             stepCode = "2"
 
-            ' Bug 9156 - Limit the total number of fields for automated merges based on the found content in the fields in the input file.
+            ' Limit the total number of fields for automated merges based on the found content in the fields in the input file.
             If Not Automation_ON Then
                 If NumFields > fieldMax Then
                     ' This case only informs the user. Nothing is truncated and loading continues
                     ' with the full NumFields.
                     If ImpFile.fieldCount > 249 And NumFields > 5 And NumFields < 250 Then
-                        ' Bug 8378 - Adjust the warning and error messages when merging files.
+                        ' Adjust the warning and error messages when merging files.
                         MsgBox(Lt("The current job already has over 250 fields. You can only merge this job in if you intend") & Environment.NewLine &
                                Lt("to map all the fields in this new db to fields that are already in the job file.") & Environment.NewLine &
                                Lt("Example: FNAM,LNAM,ADD1 ..."), vbInformation, "iAddress™")
@@ -419,7 +419,7 @@ Partial Friend Class FormSelectAddress2
         Next
         SetOptionsToSelection()
     End Sub
-    'Bug9965 for supporting English field name assignment in automation mode
+    'For supporting English field name assignment in automation mode
     ''' <summary>
     ''' True if no iAddress system field names match the stored entries.
     ''' </summary>

@@ -14,7 +14,7 @@ Module modUtilityDB
     ''' Parses formatted seed record strings and adds them to the database.
     ''' </summary>
     ''' <param name="seedRecords">Formatted seed records to add.</param>
-    ''' <remarks>Created 03/30/2011 CASE #0224.</remarks>
+    ''' <remarks>Created 03/30/2011.</remarks>
     Public Sub ParseAndSetSeedRecords(ByRef seedRecords As List(Of String))
 
         Dim seedRecordsArray() As String
@@ -228,7 +228,6 @@ Module modUtilityDB
     ''' Checks if sizes of modUtility.AddRecordsFields parameters will fit inside database.
     ''' </summary>
     ''' <Date>16 May 2013</Date>
-    ''' <Ticket>#0055</Ticket>
     Public Function CheckNewRecordSizes(ByRef fields As AddRecordsFields) As String
 
         ' Returns an empty string when every value fits. Otherwise it returns a comma-separated
@@ -425,7 +424,6 @@ Module modUtilityDB
     ''' <param name="newFieldSize">New size of the field being altered (non-text, so use nothing).</param>
     ''' <returns>Error message or nothing if success.</returns>
     ''' <Date>12 June 2013</Date>
-    '''<Ticket>#0191</Ticket>
     Public Function AlterDatabaseField(ByRef tempDB As DBADO, ByVal tableName As String,
                                        ByVal oldFieldName As String, ByVal newFieldName As String,
                                        ByVal newFieldType As DataTypeEnum, ByVal newFieldSize As Integer,
@@ -464,7 +462,6 @@ Module modUtilityDB
     ''' <param name="newFieldDefinition">New definition of the field being altered, e.g. TEXT(254).</param>
     ''' <returns>Error message or nothing if success.</returns>
     ''' <Date>08 July 2013</Date>
-    '''<Ticket>#0043</Ticket>
     Public Function AlterDatabaseField(ByRef tempDB As DBOLE, ByVal tableName As String,
                                       ByVal oldFieldName As String, ByVal newFieldName As String,
                                       ByVal newFieldDefinition As String) As String
