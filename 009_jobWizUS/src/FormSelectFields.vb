@@ -1113,12 +1113,12 @@ Friend Class FormSelectFields
 			' For delimited text, the schema is built before the connection below is opened.
 			' Fixed-length files get none here.
 			If jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1).inputFileType = "TXT" Then
-				'bug8185, Pivot Schema
+				'Pivot Schema
 				With jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).jfi(jobWizUS.typeAutomate.JobFlow(jobWizUS.modJWiz_GlobalsUS.JobNumber).numFiles - 1)
 					If .tabDelimited = True Then
 						Dim RsTempName As String = StripPathName(.InputFile)
 						Dim strTempCleaned As String = StripFileName(.InputFile)
-						jobWizUS.modSchema.CreateTabSchema(RsTempName, strTempCleaned, .isHeaderRow, .allFieldsAsText, .characterSet, .textDelimiter) 'bug7046
+						jobWizUS.modSchema.CreateTabSchema(RsTempName, strTempCleaned, .isHeaderRow, .allFieldsAsText, .characterSet, .textDelimiter)
 					ElseIf .isFixedLength = False Then
 						Dim FilePath As String = StripPathName(.InputFile)
 						Dim FolderName As String = StripFileName(.InputFile)
