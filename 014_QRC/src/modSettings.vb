@@ -121,7 +121,7 @@ Module modSettings
     Public Const AVERY_STANDARD As String = "Avery Standard"
     Public Const AVERY_A4 As String = "Avery A4"
     Public Const CUSTOM_FORM As String = "Custom Form" 'Custom Label Form
-    Public Const EXTRA_CONTROL_FIELDS As String = "Extra Control Fields" '#4273 - List of extra fields fields to be added to the output (continuous) control file for the IMPB
+    Public Const EXTRA_CONTROL_FIELDS As String = "Extra Control Fields" ' List of extra fields fields to be added to the output (continuous) control file for the IMPB
     Public Const EXTRA_EXPORT_FIELDS As String = "Extra Export Fields" 'Save Drop One Export fields 
     Public Const AUTO_SAVE As String = "AutoSave" 'Used to Determine if the Draft File should be Saved
     Public Const DELETE_AUTO_SAVE As String = "UseAutoDelete"
@@ -168,12 +168,12 @@ Module modSettings
 
     Public Const LAST_EXPORT_COLUMN_HEADERS As String = "LastExportColumnHeaders"
 
-    Public Const EXTRA_CONTROL_FIELDS_US As String = "Extra Control Fields US" '#4460 the list of extra fields to export
+    Public Const EXTRA_CONTROL_FIELDS_US As String = "Extra Control Fields US" 'the list of extra fields to export
 
     Public Const DEFAULT_UNITS As String = "Default_Units"
     Public Const METRIC As String = "Metric"
     Public Const IMPERIAL As String = "Imperial"
-    ' Canada pallet dimension constants - #4505
+    ' Canada pallet dimension constants
     ' Maximum pallet dimensions - Domestic
     Public Const CDN_POST_PALLET_WEIGHT_KG_MAX As Short = 875
     ''' <summary>
@@ -615,7 +615,7 @@ Module modSettings
             GetCASortOptionString = defVal
         Else
             GetCASortOptionString = sValue
-            '#4505 - If Pallet Height mm Min in Prov is set to less than value (Y < X), reset to default Pallet Height mm Min in Prov (X)
+            'If Pallet Height mm Min in Prov is set to less than value (Y < X), reset to default Pallet Height mm Min in Prov (X)
             If (sortOption = "Pallet Height mm Min in Prov") And (Val(GetCASortOptionString) < Val(defVal)) Then
                 GetCASortOptionString = defVal
             End If
@@ -861,7 +861,7 @@ Module modSettings
     ''' clause, so the result is Object holding a String.
     ''' </summary>
     Public Function GetPalletWeightMax()
-        '#4577 [OBSOLETE AND REQUIRES RELEASE VALIDATION] Substitute class Pallet size named constant references with routine reference to the file settings for CDN_POST_PALLET_WEIGHT_KG_MAX
+        '[OBSOLETE AND REQUIRES RELEASE VALIDATION] Substitute class Pallet size named constant references with routine reference to the file settings for CDN_POST_PALLET_WEIGHT_KG_MAX
         'Updated so that values not equal to the registry value won't trash the translation
         Dim sValue As String
 
@@ -921,12 +921,12 @@ Module modSettings
     End Sub
 
     Public Function GetLastExportType() As String
-        '#4130 Preserve the last export type.
+        'Preserve the last export type.
         Dim lastExportType As String
 
         lastExportType = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", LAST_EXPORT_TYPE, "", True)
 
-        '#4366 Excel 97 had an export type of "Mac Excel 5.0". That is now obsolete so it will be reset to "Excel 97" here.
+        'Excel 97 had an export type of "Mac Excel 5.0". That is now obsolete so it will be reset to "Excel 97" here.
         If lastExportType = "" Or lastExportType = "Excel 4.0" Or lastExportType = "Excel 5.0" Or lastExportType = "Excel 3.0" Then
             ' Empty text and the legacy "Excel 3.0", "Excel 4.0" and "Excel 5.0" values are
             ' replaced by EXPORT_TYPE_EXCEL97, and the replacement is saved.
@@ -938,7 +938,7 @@ Module modSettings
     End Function
 
     Public Sub SetLastExportType(ByRef exportType As String)
-        '#4130 Preserve the last export type.
+        'Preserve the last export type.
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options", LAST_EXPORT_TYPE, exportType)
     End Sub
 
@@ -1115,7 +1115,6 @@ Module modSettings
         gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Dupes", "Dupes Priority Sequential Compare Type", DupesPrioritySequentialCompareType)
     End Sub
     Public Function GetLastExportColumnHeaders() As Boolean
-        '#4395
         Dim str As String
         str = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", LAST_EXPORT_COLUMN_HEADERS, "", True)
         If String.IsNullOrWhiteSpace(str) Then
@@ -1137,8 +1136,7 @@ Module modSettings
         'THE DEFAULT IS .5 INCH
         Dim str As String
 
-        'Moving the calls to the current user Registry path to SOFTWARE\iAddress\Options in Windows 10 because the old Labels\Address Labels/Container_Bag_Labels key cannot be modified without Admin rights. #4600
-        ' Azure Fix #4598
+        'Moving the calls to the current user Registry path to SOFTWARE\iAddress\Options in Windows 10 because the old Labels\Address Labels/Container_Bag_Labels key cannot be modified without Admin rights.
         Dim setVal As Double
         ' NaN is the sentinel for a missing or unreadable value. It must not be a number a user
         ' could store.
