@@ -256,7 +256,6 @@ bad_error:
         ' If DoExitRoutine(False) returns False, the logout is cancelled before the user is asked
         ' anything.
         If DoExitRoutine(False) = False Then Exit Sub
-        ' 6 is the value of MsgBoxResult.Yes.
         If MsgBoxResult.Yes = MsgBox(Lt("Are you sure you want to log out?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Me.Text) Then
             RemoveLoggedInUserKey()
             Me.Close()
