@@ -1,5 +1,5 @@
-' Wizard page "genderize names", shown from JWiz_modOCX, FormStart and FormSelectWizardOptions,
-' over GenderOptions; the prefixes follow the program's own genderization form.
+' Wizard page "genderize names", shown from JWiz_modOCX (FormStart and FormSelectWizardOptions
+' call its SetDefaults), over GenderOptions; the prefixes follow the program's own genderization form.
 Option Strict Off
 Option Explicit On
 Friend Class FormGenderize
