@@ -1,7 +1,7 @@
 ' Wizard page "filter the mailing" of the Canadian job wizard (the US wizard's page filters by
 ' states and ZIP codes; the program's own filter works on the open job rather than on options).
-' Shown from JWiz_modOCX (DoPart(0) before move update, DoPart(1) after it); it fills FilterOptions
-' and the configuration lines that GetAutomationInformation writes for it.
+' Shown from JWiz_modOCX (DoPart(0) before move update, DoPart(1) after it); it fills the job's
+' FilterOptions, which GetAutomationInformation writes out as configuration lines.
 Option Strict Off
 Option Explicit On
 Friend Class FormFilterMailing
