@@ -1,6 +1,5 @@
 ' The sortation page's steps and event handlers: what shows a screen, moves between them and
-' handles the buttons and option changes, over the screens' GrabInfo functions, CASortOptions and
-' the configuration lines the wizard writes.
+' handles the buttons and option changes, over the screens' GrabInfo functions and CASortOptions.
 Option Strict Off
 Option Explicit On
 
