@@ -6,7 +6,7 @@ Imports System.Text
 ' (CAPcad, the CanPocadCLI engine) -- the batch (DoPOCADCorrectionBatch), the automation's cluster
 ' call, the Validation menu (CorrectionValidationCommon), the re-correction after edits (Recorrect),
 ' one address (CorrectOneAddress), the dupe check's pre-correction (PCADCorrectDBForDupe) and the
-' cancel. Each engine reply is read through PostalAddress (008) as "id+", the engine's 26
+' cancel. The batch reads each engine reply through PostalAddress (008) as "id+", the engine's 26
 ' "+"-separated fields (status, address 1, address 2, municipality, province, postal code,
 ' correction codes ...) and one more part.
 Partial Module modCACorrection
