@@ -317,7 +317,9 @@ ErrHandler:
                     End If
                     If tempStartPos > 0 Then
                         Dim s As String = Mid(tempLabel, startPos, tempStartPos - startPos)
-                        If AddLabel(s, lastStartPos + startPos, tempStartPos - startPos, dt, dtLabelList) = False Then
+                        ' A blank page (two form feeds in a row) gives an empty label, which
+                        ' AddLabel passes over; only a failure on a label with text stops the scan.
+                        If AddLabel(s, lastStartPos + startPos, tempStartPos - startPos, dt, dtLabelList) = False And Len(s) > 0 Then
                             FileClose(fileNum)
                             Exit Sub
                         End If
@@ -560,8 +562,8 @@ ErrHandler:
 
         On Error GoTo ErrHandler
 
-        ' An empty label returns False, which callers treat as a stop. The only exception is an
-        ' empty label at offset 1.
+        ' An empty label returns False and adds nothing. The only exception is an empty label at
+        ' offset 1.
         If (Len(label) = 0) Then
             If (startPos <> 1) Then
                 Exit Function

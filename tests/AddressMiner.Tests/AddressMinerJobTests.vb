@@ -56,11 +56,13 @@ Public Class AddressMinerJobTests
     End Sub
 
     <Fact>
-    Public Sub RunKeepsEveryLabelOfAFormFeedLabelFileLongerThanOneRead()
+    Public Sub RunKeepsEveryLabelOfAFormFeedLabelFileLongerThanOneReadWithABlankPage()
         Dim folder As String = NewFolder()
         Dim input As String = Path.Combine(folder, "labels.txt")
         ' 500 labels of 43 characters: one of them crosses the end of the first 20480-character read.
-        File.WriteAllText(input, String.Concat(Enumerable.Repeat("Jim Beam" & vbCrLf & "77 Queen St" & vbCrLf & "Kingston ON K7L 3N6" & Chr(12), 500)))
+        ' A blank page (a second form feed) follows the first label.
+        Dim label As String = "Jim Beam" & vbCrLf & "77 Queen St" & vbCrLf & "Kingston ON K7L 3N6" & Chr(12)
+        File.WriteAllText(input, label & Chr(12) & String.Concat(Enumerable.Repeat(label, 499)))
         Dim xml As String = "<adm><input_file>" & input & "</input_file><reject_file>" & Path.Combine(folder, "labels.rej") & "</reject_file>" &
                             "<label_file>Y</label_file><label_type>2</label_type></adm>"
 
