@@ -160,7 +160,7 @@ Module modUSSettings
     ''' Only the text TRUE, in any case, counts as true here.
     ''' </summary>
     Public Function GetDoGetValuesFromFileFormUsSortOptions() As Boolean
-        Dim value As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "Do_Create_Certification_Export_Table", "", True).Trim.ToUpper
+        Dim value As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "Do_Get_File_Values_Form_US_Sort_Options", "", True).Trim.ToUpper
         If value.Equals("TRUE") Then
             Return True
         Else

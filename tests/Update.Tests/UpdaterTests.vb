@@ -133,6 +133,12 @@ Public Class UpdaterTests
     End Sub
 
     <Fact>
+    Public Sub SortOptionsFileValuesSettingIsReadFromItsOwnValue()
+        gReg.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "Do_Get_File_Values_Form_US_Sort_Options", "TRUE")
+        Assert.True(modUSSettings.GetDoGetValuesFromFileFormUsSortOptions())
+    End Sub
+
+    <Fact>
     Public Sub SwitchesSilentMinimalRelaunchAndFolderAreRead()
         Dim root As String = NewRoot()
         Dim app As String = Path.Combine(root, "app")
