@@ -114,11 +114,7 @@ Imports System.Runtime.Serialization.Formatters.Binary
     Public Property minVolumePerDeposit As Short
     Public Property containerType As String
     Public Property maxContainerWeightGrams As Double
-    ''' <summary>
-    ''' As a Short this holds at most 32767; a larger value raises an OverflowException on
-    ''' assignment.
-    ''' </summary>
-    Public Property maxPalletWeightGrams As Short
+    Public Property maxPalletWeightGrams As Integer
     Public Property minContainerPerPalletInProv As Short
     Public Property minContainerPerPalletOutProv As Short
     Public Property maxContainerPerPallet As Short
