@@ -129,7 +129,7 @@ Module modUSSettings
     End Function
 
     Function GetDoGetValuesFromFileFormUsSortOptions() As Boolean
-        Dim ret_value As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "Do_Create_Certification_Export_Table", "", True)
+        Dim ret_value As String = gReg.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options\us", "Do_Get_File_Values_Form_US_Sort_Options", "", True)
         ' Only "TRUE", ignoring case and surrounding spaces, gives True. "Yes" or "1" give False.
         If ret_value.Trim.ToUpper.Equals("TRUE") Then
             Return True
