@@ -409,7 +409,7 @@ Module Enc64
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'*
 
-		ReDim btaDecoded(((UBound(btaEncoded) + 1) \ 4 * 3) - 1)
+		ReDim btaDecoded((((UBound(btaEncoded) + 1) \ 4) * 3) - 1)
 
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'* Decode.
