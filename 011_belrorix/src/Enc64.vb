@@ -154,21 +154,19 @@ Module Enc64
 		End If
 
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
-		'* Convert string to Unicode byte array.
+		'* Convert string to byte array, one byte per character.
 		'*
 		'* At this time, our string will be stored in a byte array of form.
 		'*
-		'*    byString[i    ] = Field 1, byte 1
-		'*    byString[i + 1] = Field 1, byte 2
-		'*    byString[i + 2] = Field 2, byte 1
-		'*    byString[i + 3] = Field 2, byte 2
+		'*    byString[i    ] = Field 1
+		'*    byString[i + 1] = Field 2
 		'*    :
 		'*    :
 		'*    byString[i + n] = etc.
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'*
 
-		btaBytes = System.Text.Encoding.Unicode.GetBytes(StrConv(sString, VB.VbStrConv.None, 0))
+		btaBytes = System.Text.Encoding.GetEncoding(28591).GetBytes(StrConv(sString, VB.VbStrConv.None, 0))
 
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'* Initialize byte array for encoded string.
@@ -201,8 +199,8 @@ Module Enc64
 
 		lCRLFCounter = 0
 
-		' Padding makes the character count a multiple of 3, and UTF-16 gives two bytes per
-		' character, so the byte count is a multiple of 6 and lByteIndex + 2 stays in bounds.
+		' Padding makes the character count a multiple of 3, and each character gives one byte,
+		' so the byte count is a multiple of 3 and lByteIndex + 2 stays in bounds.
 		For lByteIndex = LBound(btaBytes) To UBound(btaBytes) Step 3
 
 			' Combine three bytes and pad into four.
@@ -285,7 +283,7 @@ Module Enc64
 		'* Return encoded string.
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'*
-		Encode64 = StrConv(System.Text.Encoding.Unicode.GetString(btaEncoded), VB.VbStrConv.None, 0)
+		Encode64 = StrConv(System.Text.Encoding.GetEncoding(28591).GetString(btaEncoded), VB.VbStrConv.None, 0)
 
 	End Function
 
@@ -402,7 +400,7 @@ Module Enc64
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'*
 
-		btaEncoded = System.Text.Encoding.Unicode.GetBytes(StrConv(sString, VB.VbStrConv.None, 0))
+		btaEncoded = System.Text.Encoding.GetEncoding(28591).GetBytes(StrConv(sString, VB.VbStrConv.None, 0))
 
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'* Initialize decoded string.
@@ -442,7 +440,7 @@ Module Enc64
 		'* # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # #
 		'*
 
-		sDecodedString = StrConv(System.Text.Encoding.Unicode.GetString(btaDecoded), VB.VbStrConv.None, 0)
+		sDecodedString = StrConv(System.Text.Encoding.GetEncoding(28591).GetString(btaDecoded), VB.VbStrConv.None, 0)
 
 		' Left drops the last iPadBytes characters of the decoded string.
 		If iPadBytes Then
