@@ -182,12 +182,13 @@ Partial Module JWiz_modSortControls
                     End If
                 Else
                     ' Without bundles on pallets, classes 100 and 102 get TOP and class 103 gets
-                    ' SOP. Any other class keeps the current selection.
+                    ' SOP. Class 101 gets SOP for parcels and TOP otherwise. Any other class keeps
+                    ' the current selection.
                     If sortChoices.MailClass = 100 Or sortChoices.MailClass = 102 Then
                         If frm.cmbPalletization.Items.Contains(DISPLAY_PALLETIZATION_TOP) Then frm.cmbPalletization.SelectedItem = DISPLAY_PALLETIZATION_TOP
                     ElseIf sortChoices.MailClass = 103 Then
                         If frm.cmbPalletization.Items.Contains(DISPLAY_PALLETIZATION_SOP) Then frm.cmbPalletization.SelectedItem = DISPLAY_PALLETIZATION_SOP
-                    ElseIf sortChoices.MailClass = 102 Then
+                    ElseIf sortChoices.MailClass = 101 Then
                         If sortChoices.PieceType = "PARCEL" Or
                             sortChoices.PieceType = "IRREGULARPARCEL" Then
                             If frm.cmbPalletization.Items.Contains(DISPLAY_PALLETIZATION_SOP) Then frm.cmbPalletization.SelectedItem = DISPLAY_PALLETIZATION_SOP

@@ -311,6 +311,21 @@ Public Class JobWizUSTests
     End Sub
 
     <Fact>
+    Public Sub MarketingParcelsWithoutBundlesOnPalletsReloadAsSacksOnPallets()
+        clearJobFlow()
+        JobNumber = 0
+        With JobFlow(0).USSortOptions
+            .MailClass = 101 : .PieceType = "PARCEL" : .USContainerTypeCode = "S" : .BundlesOnPallets = False
+        End With
+        Dim f As New FormSortation()
+        Pick(f.cmbMailClass, DISPLAY_MAILCLASS_MKT)
+        Pick(f.cmbPieceType, DISPLAY_PIECETYPE_MPC)
+        Pick(f.cmbPalletization, DISPLAY_PALLETIZATION_POP)
+        LoadPrevValues(f, 2)
+        Assert.Equal(DISPLAY_PALLETIZATION_SOP, SelectedComboItem(f.cmbPalletization))
+    End Sub
+
+    <Fact>
     Public Sub PeriodicalFlatBundlesKeepUnderSixInches()
         clearJobFlow()
         JobNumber = 0
