@@ -850,7 +850,7 @@ Module modPCT
                     p.SeedMatchCount = CInt(retString)
                     ' Same layout as the postal-code result: a 6-character entry sets the postal
                     ' code for the seeds after it.
-                    If SeedBlocks(0) <> "" Then
+                    If IsAllocated(SeedBlocks) AndAlso SeedBlocks(0) <> "" Then
                         'these are POCIs
                         nlines = 0
                         For i = 0 To SeedBlocks.Length - 1
@@ -993,7 +993,8 @@ Module modPCT
     ''' Polls every 3 seconds until no request is still running. The timeout counter restarts
     ''' whenever the number still running drops. It therefore gives up only after about 60 polls,
     ''' roughly three minutes, with no progress. Returns True only when one block has come back for
-    ''' each entry in batches; otherwise the caller sends missing chunks again and waits again.
+    ''' each entry in batches (none when the empty first slot shows that nothing was sent); otherwise
+    ''' the caller sends missing chunks again and waits again.
     ''' </summary>
     Private Function WaitAndOrder(ByRef webArr As WebClientArray) As Boolean
         Dim i As Integer
@@ -1017,7 +1018,7 @@ runFinished:
         ReturnedBlocks.Sort()
 
         'if we have all the blocks then return true
-        Return ReturnedBlocks.Count = batches.Length
+        Return ReturnedBlocks.Count = If(batches(0) = "", 0, batches.Length)
 
 
     End Function
