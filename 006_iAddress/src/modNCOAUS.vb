@@ -1334,14 +1334,16 @@ ErrHere:
                 If File.Exists(filename) Then Kill(filename)
 
                 msg = LT("Return data is being zipped up, please stand by... ")
-                ' There is no time limit here. The loop ends only when the target file exists
-                ' locally or a call throws, and a download that did not happen just waits another
-                ' 30 seconds and asks again.
+                ' There is no time limit here. The loop ends when the target file exists locally,
+                ' a call throws, or ncoaCancel is set (by the user, or by a failure reply to the zip
+                ' check), which returns False within a second; a download that did not happen just
+                ' waits another 30 seconds and asks again.
                 Do
                     For x As Integer = 1 To 30
                         SetPBar(msg & TimeFormat(DateDiff(DateInterval.Second, startTime, Now)))
                         System.Windows.Forms.Application.DoEvents()
                         System.Threading.Thread.Sleep(1000)
+                        If ncoaCancel = 1 Then Return False
                     Next
 
                     ' The server zip is named after the id passed in, which ProcessNCOAUS supplies
@@ -1359,7 +1361,7 @@ ErrHere:
                 Loop Until File.Exists(filename)
             End Using
         Catch ex As Exception
-            ' Every failure ends here with False, and DownloadFile then sets ncoaCancel to 1.
+            ' A call that throws ends here with False, and DownloadFile then sets ncoaCancel to 1.
             LogIt(Err.Description, 2, False)
             Return False
         End Try
