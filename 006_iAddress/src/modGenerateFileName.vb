@@ -31,10 +31,14 @@ Module modGenerateFileName
                     DBADO.CreateDatabase(fileName, My.Resources.EmptyMDB, False)
                 Else
                     IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
+                    ' An unknown extension is not retried.
+                    Exit While
                 End If
                 If File.Exists(fileName) Then
                     db = DBADO.OpenDatabase(fileName)
                 End If
+                ' A database that failed without an exception counts as a failed attempt too.
+                If db Is Nothing Then retryCount += 1
 
             Catch ex As Exception
                 ' Messages are pumped and the thread paused 100 ms after each failure, so the
@@ -42,7 +46,7 @@ Module modGenerateFileName
                 System.Windows.Forms.Application.DoEvents()
                 System.Threading.Thread.Sleep(100)
                 retryCount += 1
-                ' The warning is shown once, only after the last failed attempt.
+                ' The warning is shown once, only when the last attempt throws.
                 If retryCount >= retires Then IAddressMessage(Err, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file:")}{Environment.NewLine}{Lt("The error you are encountering is typically caused by the absence of the Microsoft Database Engine on your system. To resolve this issue, please ensure that the necessary database components are installed and properly configured.")}", "iAddress Error")
             End Try
         End While
@@ -75,7 +79,10 @@ Module modGenerateFileName
                     DBOLE.CreateDatabase(fileName, My.Resources.EmptyMDB)
                 Else
                     IAddressMessage(Nothing, modIAddressMessage.MessageType.mtWarningOKOnly, $"IADD:2117{Environment.NewLine}{Lt("Failed to create work file: unknown extension")}", "iAddress Error")
+                    ' An unknown extension is not retried.
+                    Exit While
                 End If
+                If Not File.Exists(fileName) Then retryCount += 1
             Catch ex As Exception
                 System.Windows.Forms.Application.DoEvents()
                 System.Threading.Thread.Sleep(100)

@@ -114,4 +114,18 @@ Public Class JobImportTests
         Assert.Equal({"René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5"}, {row("NAME1"), row("ADD"), row("CITY"), row("PROV"), row("PC")})
     End Sub
 
+    ''' <summary>A work file asked for with an extension that is neither .pjf nor .pjf64 is refused once (the warning is
+    ''' logged during automation), not asked for again and again.</summary>
+    <Fact>
+    Public Sub AWorkFileOfAnUnknownKindIsRefusedOnce()
+        Automation_ON = True
+        Try
+            Dim making = Threading.Tasks.Task.Run(Function() CreateWorkFileOLE(Path.GetTempPath(), ".txt"))
+            Assert.True(making.Wait(30000))
+            Assert.False(File.Exists(making.Result))
+        Finally
+            Automation_ON = False
+        End Try
+    End Sub
+
 End Class
