@@ -276,7 +276,8 @@ Partial Module modProject
 
                             End With
 
-                            ReDim .inputFileOptions(-1)
+                            ' One set was saved per input file, each under its own "N-OP_" keys.
+                            ReDim .inputFileOptions(CInt(accessDB.getCountFromSSQL("SELECT count(*) FROM Save WHERE Idx LIKE '%-OP_INPUT_FILE'")) - 1)
                             For r As Integer = 0 To .inputFileOptions.Length - 1
                                 .inputFileOptions(r) = New InputFileOptions
                                 LoadInputFileOptions(accessDB, r + 1, .inputFileOptions(r))
