@@ -135,11 +135,10 @@ Module modUSSettings
     End Function
 
     Function GetDoGetValuesFromFileFormUsSortOptions() As Boolean
-        ' This reads the same value as GetDoCreateCertifcationTable, but only the text TRUE,
-        ' trimmed and in any case, gives True; other values that GetAnyBoolean might accept
-        ' give False here.
+        ' Only the text TRUE, trimmed and in any case, gives True; other values that
+        ' GetAnyBoolean might accept give False here.
         Dim ss As String = gReg.ReadRegistryKey("SOFTWARE\ExampleSoft\iAddress\Options\us",
-                                                "Do_Create_Certification_Export_Table", "", True) _
+                                                "Do_Get_File_Values_Form_US_Sort_Options", "", True) _
                              .Trim.ToUpper
         If ss.Equals("TRUE") Then
             Return True
