@@ -202,7 +202,8 @@ Partial Friend Class FormDOSPrint2
     End Sub
 
     ''' <summary>
-    ''' An empty inFName sends the output to the selected printer; otherwise it goes to that file.
+    ''' An empty inFName sends the output to the selected printer (for a printer on the FILE: port,
+    ''' to the file that the user picks); otherwise it goes to that file.
     ''' testPrint leaves out the continuous-form trailer. The Finally block always restores the
     ''' parent's current row and closes the dialog.
     ''' </summary>
@@ -429,7 +430,7 @@ Partial Friend Class FormDOSPrint2
 
             If inFName <> "" Then
                 File.Move(strPrintStr, inFName)
-            Else
+            ElseIf portText <> "FILE:" Then
                 RawPrinterHelper.SendFileToPrinter(lstPrinters.SelectedItem.ToString(), strPrintStr)
                 File.Delete(strPrintStr)
 
