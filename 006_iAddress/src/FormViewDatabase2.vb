@@ -120,9 +120,10 @@ Partial Friend Class FormViewDatabase2
         Try
             ' Finds duplicate groups in which every row now has the same IsDupe value and that
             ' value is true, so no row in the group is marked as the keeper. The loop clears
-            ' IsDupe on the first row it reads from each such group. With no ORDER BY, which row
-            ' becomes the keeper depends on the recordset order.
-            sql = "SELECT iAddressID, dupes FROM addlist WHERE isdupe = true AND dupes in (SELECT dupes FROM (SELECT dupes, isdupe FROM addlist WHERE dupes<>0 GROUP BY dupes, isdupe) group by dupes having count(*) = 1)"
+            ' IsDupe on the first row it reads from each such group. The rows come in Dupes order,
+            ' so each group's rows are read together; which of them becomes the keeper depends on
+            ' the recordset order within the group.
+            sql = "SELECT iAddressID, dupes FROM addlist WHERE isdupe = true AND dupes in (SELECT dupes FROM (SELECT dupes, isdupe FROM addlist WHERE dupes<>0 GROUP BY dupes, isdupe) group by dupes having count(*) = 1) ORDER BY dupes"
             rs = ImpFile.dbADO.OpenRecordSet(sql)
             ' Dupes is always non-zero in these rows, so the starting "0" never matches and the
             ' first group is always handled.

@@ -272,4 +272,35 @@ Public Class MenuTests
         Assert.Equal("NDC DALLAS - MXD (90)", shown)
     End Sub
 
+    ''' <summary>
+    ''' Deflagging the kept rows of two duplicate groups whose rows take turns by ID leaves one
+    ''' keeper in each group.
+    ''' </summary>
+    <Fact>
+    Public Sub ViewDatabaseDeflagLeavesOneKeeperInEachDuplicateGroup()
+        Dim statements As New List(Of String) From {"CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [LISTORDER] integer, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), [BAGBUN] varchar(20), [DMC] varchar(20), [Valid] varchar(1), [Dupes] integer, [IsDupe] integer, [IsCommon] integer, [MergeFile] integer)"}
+        ' Rows 1 to 6 in groups 1 2 1 2 1 2; rows 1 and 2 are the keepers.
+        For i As Integer = 1 To 6
+            statements.Add("INSERT INTO addlist ([NAME1], [Dupes], [IsDupe], [IsCommon], [MergeFile]) VALUES ('N" & i & "', " & (2 - i Mod 2) & ", " & If(i <= 2, 0, -1) & ", 0, 1)")
+        Next
+        Dim main = OpenJob("CA_DB", statements.ToArray())
+        Dim clicked As Boolean = False
+        Script = Function(f)
+                     Dim view = TryCast(f, FormViewDatabase2)
+                     If view Is Nothing OrElse clicked Then Return view IsNot Nothing
+                     clicked = True
+                     view.optDuplicates.Checked = True
+                     For Each row As DataGridViewRow In view.grdDataGrid.Rows
+                         row.Selected = CInt(row.Cells("ID").Value) <= 2
+                     Next
+                     view.cmdDeflag.PerformClick()
+                     view.Close()
+                     Return True
+                 End Function
+        Click(main.mnuViewDatabase)
+
+        ' One keeper (IsDupe 0) in group 1 and one in group 2.
+        Assert.Equal({"1", "2"}, Rows("SELECT Dupes FROM addlist WHERE Dupes <> 0 AND IsDupe = 0 ORDER BY Dupes").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+    End Sub
+
 End Class
