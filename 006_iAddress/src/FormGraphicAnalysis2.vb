@@ -11,6 +11,9 @@ Friend Class FormGraphicAnalysis2
 
 
     Dim reportString As String
+    ' The report's lines and the first one that the next page prints.
+    Dim printLines() As String
+    Dim nextPrintLine As Integer
     ''' <summary>
     ''' reportString must be set before ShowDialog, because the Load handler reads it.
     ''' </summary>
@@ -38,6 +41,8 @@ Friend Class FormGraphicAnalysis2
 
             AddHandler doc.PrintPage, AddressOf PrintPageHandler
 
+            printLines = reportString.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
+            nextPrintLine = 0
             doc.Print()
 
             RemoveHandler doc.PrintPage, AddressOf PrintPageHandler
@@ -45,7 +50,7 @@ Friend Class FormGraphicAnalysis2
 
     End Sub
     ''' <summary>
-    ''' HasMorePages is never set, so the document has a single page.
+    ''' Each page prints as many of the report's lines as fit, from where the page before stopped.
     ''' </summary>
     Private Sub PrintPageHandler(sender As Object, args As PrintPageEventArgs)
 
@@ -61,7 +66,11 @@ Friend Class FormGraphicAnalysis2
         printer.SetRealObject(realPrinter)
 
 
-        printer.PrintParagraph(reportString, 0.25, 0.25)
+        ' A page takes the lines that fit above its bottom margin at the font's line spacing.
+        Dim lineCount As Integer = Math.Max(1, Math.Min(printLines.Length - nextPrintLine, CInt(Int((args.MarginBounds.Bottom - 0.25) / txtData.Font.GetHeight(args.Graphics)))))
+        printer.PrintParagraph(String.Join(Environment.NewLine, printLines, nextPrintLine, lineCount), 0.25, 0.25)
+        nextPrintLine += lineCount
+        args.HasMorePages = nextPrintLine < printLines.Length
         printer.EndDoc()
 
 

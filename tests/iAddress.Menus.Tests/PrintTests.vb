@@ -226,4 +226,38 @@ Public Class PrintTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>A graphic analysis report longer than a page prints all its lines, page after page.</summary>
+    <Fact>
+    Public Sub GraphicAnalysisReportLongerThanAPagePrintsAllItsLines()
+        Dim report As String = String.Join(Environment.NewLine, Enumerable.Range(1, 150).Select(Function(i) "Line " & i))
+        Dim chosen, clicked, done As Boolean
+        Script = Function(f)
+                     Dim printer = TryCast(f, FormPrinterSelect)
+                     If printer IsNot Nothing Then
+                         If Not chosen Then printer.BeginInvoke(New Action(AddressOf printer.cmdPrint.PerformClick))
+                         chosen = True
+                         Return True
+                     End If
+                     Dim analysis = TryCast(f, FormGraphicAnalysis2)
+                     If analysis Is Nothing Then Return False
+                     If Not clicked Then
+                         clicked = True
+                         analysis.BeginInvoke(New Action(Sub()
+                                                             analysis.cmdPrint.PerformClick()
+                                                             done = True
+                                                         End Sub))
+                     ElseIf done Then
+                         ' Under Mono the window stays disabled after the printer's dialog, and a disabled window ignores Close.
+                         analysis.DialogResult = DialogResult.Cancel
+                     End If
+                     Return True
+                 End Function
+        Dim main As Form = GetFormMainMenu()
+        Dim text As String = Printed(1, Sub() Answering(Sub() GetFormGraphicAnalysis().ShowReport(main, report))).Single()
+
+        For i As Integer = 1 To 150
+            Assert.Matches("(?m)^\s*Line " & i & "\s*$", text)
+        Next
+    End Sub
+
 End Class
