@@ -310,14 +310,14 @@ Imports System.IO
         End Set
     End Property
     ''' <summary>
-    ''' Short caps this at 32,767, while maxContainerWeightGrams is a Double. Under Option Strict
-    ''' Off, assigning a larger number from a wider type raises OverflowException.
+    ''' An Integer, as the sort details' MaxPalletWeightGrams, so a pallet limit of hundreds of
+    ''' kilograms in grams fits.
     ''' </summary>
-    Public Property maxPalletWeightGrams() As Short
+    Public Property maxPalletWeightGrams() As Integer
         Get
             Return _maxPalletWeightGrams
         End Get
-        Set(ByVal Value As Short)
+        Set(ByVal Value As Integer)
             _maxPalletWeightGrams = Value
         End Set
     End Property
@@ -725,7 +725,7 @@ Imports System.IO
     Private _minVolumePerDeposit As Short
     Private _containerType As String
     Private _maxContainerWeightGrams As Double
-    Private _maxPalletWeightGrams As Short
+    Private _maxPalletWeightGrams As Integer
     Private _minContainerPerPalletInProv As Short
     Private _minContainerPerPalletOutProv As Short
     Private _maxContainerPerPallet As Short
