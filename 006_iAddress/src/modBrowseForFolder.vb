@@ -64,6 +64,12 @@ Private Const BFFM_SELCHANGED As Short = 2
 ''' </summary>
 Private mstrSTARTFOLDER As String
 ''' <summary>
+''' The shell calls BrowseCallbackProc through this delegate's pointer; the module keeps the delegate
+''' so that the pointer stays valid while the dialog is open.
+''' </summary>
+Private Delegate Function BrowseCallback(ByVal HWND As Integer, ByVal uMsg As Integer, ByVal lp As Integer, ByVal pData As Integer) As Integer
+Private ReadOnly mBrowseCallback As BrowseCallback = AddressOf BrowseCallbackProc
+''' <summary>
 ''' Field order matches the shell's BROWSEINFO layout and must not be reordered.
 ''' </summary>
 Private Structure BrowseInfo
@@ -155,6 +161,8 @@ Public Function GetFolder(hWndModal As Integer, ByRef StartFolder As String, ByR
         Else
             mstrSTARTFOLDER = ""
         End If
+        ' The callback selects the start folder and fills the status line.
+        .lpfnCallback = GetAddressofFunction(System.Runtime.InteropServices.Marshal.GetFunctionPointerForDelegate(mBrowseCallback).ToInt32)
     End With
     iRtn = SHBrowseForFolder(X)
 
