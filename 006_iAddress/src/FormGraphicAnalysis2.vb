@@ -66,8 +66,9 @@ Friend Class FormGraphicAnalysis2
         printer.SetRealObject(realPrinter)
 
 
-        ' A page takes the lines that fit above its bottom margin at the font's line spacing.
-        Dim lineCount As Integer = Math.Max(1, Math.Min(printLines.Length - nextPrintLine, CInt(Int((args.MarginBounds.Bottom - 0.25) / txtData.Font.GetHeight(args.Graphics)))))
+        ' A page takes the lines that fit between the text's top (0.25 in) and the bottom margin, in
+        ' hundredths of an inch as MarginBounds and GetHeight give them.
+        Dim lineCount As Integer = Math.Max(1, Math.Min(printLines.Length - nextPrintLine, CInt(Int((args.MarginBounds.Bottom - 25) / txtData.Font.GetHeight(args.Graphics)))))
         printer.PrintParagraph(String.Join(Environment.NewLine, printLines, nextPrintLine, lineCount), 0.25, 0.25)
         nextPrintLine += lineCount
         args.HasMorePages = nextPrintLine < printLines.Length
