@@ -731,10 +731,17 @@ Public Class WinRegistry
     End Function
 
     Public Sub SaveBCGPassword(password As String)
-        WriteRegistryKey(HKEY_CURRENT_USER_STR & SECTION_USERPATH, BCG_PASSWORD, password)
+        ' Kept protected for the current user, not in clear in the cache file.
+        WriteRegistryKey(HKEY_CURRENT_USER_STR & SECTION_USERPATH, BCG_PASSWORD, Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(password), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)))
     End Sub
     Public Function GetBCGPassword() As String
-        Return ReadRegistryKey(HKEY_CURRENT_USER_STR & SECTION_USERPATH, BCG_PASSWORD)
+        Dim stored As String = ReadRegistryKey(HKEY_CURRENT_USER_STR & SECTION_USERPATH, BCG_PASSWORD)
+        Try
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(stored), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            ' A password saved in clear before it was protected reads as it was written.
+            Return stored
+        End Try
     End Function
 
     'XBOOK Function
