@@ -129,7 +129,7 @@ cmdOutputBrowse_Click_Error:
         ' An answer of No leaves the form open with the job unchanged so the user can pick another
         ' path.
         If Not Validate_Renamed Then Exit Sub
-        If DirectoryExists(job.rejectFile.file) Then
+        If IO.File.Exists(job.rejectFile.file) Then
             If MsgBox(Lt("There is an existing output file named:") & " " & vbCrLf & job.rejectFile.file & vbCrLf & Lt("Would you like to overwrite this file?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, Lt("Overwrite existing output file?")) = System.Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If

@@ -91,4 +91,35 @@ Public Class AddressMinerJobTests
         Assert.Equal("", modFixCSV.fixUncorrectable("Jane Doe|45 King St W|Ottawa ON"))
     End Sub
 
+    <Fact>
+    Public Sub RunAsksBeforeOverwritingAnExistingRejectFile()
+        Dim folder As String = NewFolder()
+        Dim input As String = Path.Combine(folder, "list.csv")
+        Dim reject As String = Path.Combine(folder, "list.rej.csv")
+        File.WriteAllLines(input, {"John Smith,123 Main St,Toronto ON,M5V 2T6"})
+        File.WriteAllText(reject, "earlier rejects")
+        job = New AutoJob
+        ' Each dialog that opens is noted and answered No.
+        Dim titles As New List(Of String)
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If f.Modal Then
+                                            titles.Add(f.Text)
+                                            f.DialogResult = DialogResult.No
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Using f As New frmMain
+            f.txtInput.Text = input
+            f.txtOutput.Text = reject
+            GetType(frmMain).GetMethod("cmdRun_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.cmdRun, EventArgs.Empty})
+        End Using
+        answer.Stop()
+
+        Assert.Equal({"Overwrite existing output file?"}, titles)
+        Assert.Equal("earlier rejects", File.ReadAllText(reject))
+    End Sub
+
 End Class
