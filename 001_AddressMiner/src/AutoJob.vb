@@ -93,10 +93,10 @@ Friend Class AutoJob
 
     ''' <summary>
     ''' Elements with more than one child node are walked as groups. Any other element is read as a
-    ''' single setting.
+    ''' single setting. Comments and text between the elements are passed over.
     ''' </summary>
     Private Sub examine_Node(ByRef parentNode As XmlElement)
-        For Each node As XmlElement In parentNode.ChildNodes
+        For Each node As XmlElement In parentNode.ChildNodes.OfType(Of XmlElement)()
             If node.ChildNodes.Count > 1 Then
                 examine_Node(node)
             Else

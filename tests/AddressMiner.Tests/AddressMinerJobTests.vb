@@ -92,6 +92,13 @@ Public Class AddressMinerJobTests
     End Sub
 
     <Fact>
+    Public Sub LoadXMLPassesOverACommentInTheConfiguration()
+        Dim cfg As New AutoJob
+        Assert.True(cfg.loadXML("<adm><!-- saved by the wizard --><input_file>list.csv</input_file></adm>"))
+        Assert.Equal("list.csv", cfg.inputFile.file)
+    End Sub
+
+    <Fact>
     Public Sub RunAsksBeforeOverwritingAnExistingRejectFile()
         Dim folder As String = NewFolder()
         Dim input As String = Path.Combine(folder, "list.csv")
