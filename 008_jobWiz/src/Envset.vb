@@ -797,7 +797,7 @@ Public Class Envset
         Try
             Dim sql As String
             ' The rows are loaded into a DataTable first, so rows inserted by this loop are not
-            ' read back. The frm-named rows are left in place; update 40 later renames them.
+            ' read back. The frm-named rows are left in place; update 40 later drops them.
             Dim Dt As DataTable = db.GetDataTable("Select templatename, Formname, Fieldname, theValue, type FROM GenericTemplate")
             Dim Max As Int32 = Dt.Rows.Count
             Dim FormName As String
@@ -1094,8 +1094,9 @@ Public Class Envset
         End Try
     End Sub
     ''' <summary>
-    ''' Creates GenericTemplate if absent, adds owner and template IDs, then moves rows still under
-    ''' frmLabelOptions and frmReportOptions to the Form names.
+    ''' Creates GenericTemplate if absent, adds owner and template IDs, then drops the rows under
+    ''' frmLabelOptions and frmReportOptions that update 28 copied to the Form names and moves the
+    ''' rest there.
     ''' </summary>
     Private Sub ApplyEnvsetUpdateVersion40(db As DBOLE)
         Try
@@ -1128,8 +1129,12 @@ Public Class Envset
                 End Using
             End If
             ' Renaming happens after numbering, so the IDs above were assigned under the old form
-            ' names.
+            ' names. A row that update 28 already copied under the Form name is dropped instead.
+            sql = "DELETE FROM GenericTemplate WHERE Formname='frmLabelOptions' AND EXISTS (SELECT * FROM GenericTemplate AS g WHERE g.Formname='FormLabelOptions' AND g.Templatename=GenericTemplate.Templatename AND g.Fieldname=GenericTemplate.Fieldname)"
+            db.Execute(sql)
             sql = "UPDATE GenericTemplate SET Formname='FormLabelOptions' WHERE Formname='frmLabelOptions'"
+            db.Execute(sql)
+            sql = "DELETE FROM GenericTemplate WHERE Formname='frmReportOptions' AND EXISTS (SELECT * FROM GenericTemplate AS g WHERE g.Formname='FormReportOptions' AND g.Templatename=GenericTemplate.Templatename AND g.Fieldname=GenericTemplate.Fieldname)"
             db.Execute(sql)
             sql = "UPDATE GenericTemplate SET Formname='FormReportOptions' WHERE Formname='frmReportOptions'"
             db.Execute(sql)

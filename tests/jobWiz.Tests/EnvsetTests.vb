@@ -30,4 +30,37 @@ Public Class EnvsetTests
         End Using
         Assert.Equal({"44|2024-05-01 10:30"}, rows.ToArray)
     End Sub
+
+    <Fact>
+    Public Sub UpdateFromAnOldFileKeepsOneCopyOfATemplateSavedUnderTheOldFormName()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "envset" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim settings As String = IO.Path.Combine(folder, "settings.prop")
+        ' A new file has no version yet, so every update runs on it, as on a file of the first release.
+        Using env As New jobWiz.Envset(settings)
+        End Using
+        Using cn As New SqliteConnection("Data Source=" & settings)
+            cn.Open()
+            Using cmd As New SqliteCommand("INSERT INTO GenericTemplate (Templatename, Formname, Fieldname, theValue, type) VALUES ('MINE', 'frmLabelOptions', 'chkPathDefault', 'Y', 0)", cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+
+        Using env As New jobWiz.Envset(settings)
+            env.CheckForUpdates()
+        End Using
+
+        Dim rows As New List(Of String)
+        Using cn As New SqliteConnection("Data Source=" & settings)
+            cn.Open()
+            Using cmd As New SqliteCommand("SELECT Formname, Fieldname FROM GenericTemplate WHERE Templatename = 'MINE'", cn)
+                Using rd = cmd.ExecuteReader()
+                    While rd.Read()
+                        rows.Add(rd.GetString(0) & "|" & rd.GetString(1))
+                    End While
+                End Using
+            End Using
+        End Using
+        Assert.Equal({"FormLabelOptions|chkPathDefault"}, rows.ToArray)
+    End Sub
 End Class
