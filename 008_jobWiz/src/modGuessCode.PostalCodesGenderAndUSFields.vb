@@ -477,7 +477,7 @@ ReturnPC:
                     ' Every field
                     For j = 0 To maxFields
 
-                        If DBADO.IsColumnNumeric(rstemp.Fields(j).Type) Then
+                        If DBADO.IsColumnString(rstemp.Fields(j).Type) Then
                             strValue = FVSADODB(rstemp.Fields(j)).Trim()
 
                             ' find a field longer than 5
@@ -485,7 +485,7 @@ ReturnPC:
                                IsNumeric(Left(strValue, 1)) = False AndAlso IsNumeric(Right(strValue, 1)) = False Then
                                 If Disregard_Cities_that_Sound_like_Names(strValue) = False Then
                                     ' Check the city
-                                    If Table_DistinctPreferedCity.Select("ucase(Prefered_City)='" & strValue.Replace("'", "''").ToUpper() & "'").Length > 0 Then
+                                    If Table_DistinctPreferedCity.Select("Prefered_City='" & strValue.Replace("'", "''").ToUpper() & "'").Length > 0 Then
                                         Return j
                                     End If
                                 End If

@@ -47,4 +47,31 @@ Public Class JobDataTests
         Assert.Equal("Toys <5 yrs> & games", copy.CustomsDescription)
         Assert.Equal(12.5, copy.Value)
     End Sub
+
+    <Fact>
+    Public Sub USCityColumnIsFoundWithoutAZipColumn()
+        Dim data As String = IO.Path.Combine(IO.Path.GetTempPath(), "citystate" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(data)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & IO.Path.Combine(data, "CityState.mdb"))
+            cn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("CREATE TABLE Distinct_Prefered_City_Name (zip TEXT, Prefered_City TEXT); INSERT INTO Distinct_Prefered_City_Name VALUES ('12207', 'ALBANY');" &
+                                                           "CREATE TABLE Distinct_Zipcodes (zip TEXT); INSERT INTO Distinct_Zipcodes VALUES ('12207')", cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim wizard As Reflection.Assembly = GetType(jobWiz.member).Assembly
+        wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, data)
+        Dim rs As New ADODB.Recordset
+        rs.Fields.Append("NAME", ADODB.DataTypeEnum.adVarWChar, 50)
+        rs.Fields.Append("CITY", ADODB.DataTypeEnum.adVarWChar, 50)
+        rs.Open(, , ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        For Each name As String In {"Ann Lee", "Bob Ray", "Cy Young"}
+            rs.AddNew({"NAME", "CITY"}, {name, "Albany"})
+        Next
+        Try
+            Assert.Equal(1, CInt(wizard.GetType("jobWiz.modGuessCode").GetMethod("FindUS_City").Invoke(Nothing, {rs, -1, 3L, 1})))
+        Finally
+            wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, Nothing)
+        End Try
+    End Sub
 End Class
