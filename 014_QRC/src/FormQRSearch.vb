@@ -31,8 +31,7 @@ Friend Class FormQRSearch
         Using wc As New WebClientEx
             Dim postParams() As String = {"userDefinedID=" & URLEncode(ud)}
             wc.AddParameters(postParams, GetUserPasswordScodeArray())
-            MsgBox("If you're seeing this, there is a URL that is wrong!")
-            retStr = wc.Post("192.168.2.182:8080/QRCampaign", "QRCampaignIDLookup", wc.GetParameters)
+            retStr = wc.Post(C.QR_URL, "QRCampaignIDLookup", wc.GetParameters)
         End Using
 
         If IsNumeric(retStr) Then

@@ -176,6 +176,32 @@ Public Class QRCampaignTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CampaignSearchPostsTheIDToTheCampaignService()
+        ' The component is entered through its Controller, which reads the service settings.
+        Dim ctl As New Controller()
+        ' The user types an ID into the search window and presses Search.
+        Dim search = DirectCast(Activator.CreateInstance(GetType(Controller).Assembly.GetType("QRC.FormQRSearch")), Form)
+        Dim pressed = False
+        Using ticks As New Timer With {.Interval = 200}
+            AddHandler ticks.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If f.Visible AndAlso f.GetType.Name = "MessageBoxForm" Then
+                                               f.AcceptButton.PerformClick()
+                                           ElseIf f Is search AndAlso f.Visible AndAlso Not pressed Then
+                                               pressed = True
+                                               f.Controls.Find("txtUserDefinedID", True)(0).Text = "SPRING"
+                                               f.BeginInvoke(New Action(AddressOf DirectCast(f.Controls.Find("cmdSearch", True)(0), Button).PerformClick))
+                                           End If
+                                       Next
+                                   End Sub
+            ticks.Start()
+            search.GetType.GetMethod("openSearch").Invoke(search, {Nothing})
+        End Using
+
+        Assert.Contains(requests, Function(r) r.StartsWith("/Q/QRCampaignIDLookup?") AndAlso r.Contains("userDefinedID=SPRING"))
+    End Sub
+
     ' A page fetched as a phone's browser fetches the code's link.
     Private Shared Function Visit(url As String) As String
         Using wc As New WebClient()
