@@ -256,12 +256,13 @@ Partial Module modAutomate
                 x = 0
                 fieldname = UCase(fieldname)
 
-                ' Outside a START section the field name may appear anywhere in the line. Inside a
-                ' section it must begin the line and be followed at once by "=". Every matching
-                ' line is replaced, and a field not already in the cfg is never added.
+                ' Inside or outside a START section the field name must begin the line and be
+                ' followed at once by "=". Every matching line is replaced, and a field not already
+                ' in the cfg is never added.
                 If ON_START = -1 And ON_File = -1 Then
                     'search the current line for the string
                     x = InStr(newString, fieldname, CompareMethod.Text)
+                    If x = 1 AndAlso Mid(newString, Len(fieldname) + 1, 1) <> "=" Then x = 0
                 ElseIf ON_START > -1 And ON_File = -1 And normalExportMatch = -1 Then
                     'match field name and start number
                     If ON_START = jnum Then

@@ -122,6 +122,20 @@ Public Class AutomationTests
         Assert.Contains("USPS has discontinued First Class Parcels on July 9 2023.", File.ReadAllText(iAddSettings.logfile))
     End Sub
 
+    ''' <summary>
+    ''' A setting given on the command line replaces only the header line of that name: KEEP, which the cfg
+    ''' lacks, leaves KEEP_IADDRESS_OPEN=Y as it is.
+    ''' </summary>
+    <Fact>
+    Public Sub ACommandLineSettingLeavesTheHeaderSettingItsNameBegins()
+        Dim cfg As String = Path.Combine(root, "job.cfg")
+        File.WriteAllLines(cfg, {"KEEP_IADDRESS_OPEN=Y", "START=0", "JOB_NAME=list", "END=0"})
+        Dim makeChanges = GetType(modAutomate).GetMethod("MakeChanges", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim autoFix As String = CStr(makeChanges.Invoke(Nothing, {cfg & " -KEEP=N"}))
+
+        Assert.Contains("KEEP_IADDRESS_OPEN=Y", File.ReadAllText(autoFix))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ImpFile.CloseADO()
         Try
