@@ -648,16 +648,17 @@ Module modImport
                     End If
                 End Using
 
-            ElseIf fileExtension = "tab" Then
-                ' If the job folder is not writable, the file is copied to the work folder and the
-                ' schema is created there.
+            ElseIf fileExtension = ".tab" AndAlso String.IsNullOrWhiteSpace(schemeFile) Then
+                ' A .tab list that the caller wrote no schema for is read as tab delimited. If the
+                ' job folder is not writable, the file is copied to the work folder and the schema
+                ' is created there.
                 If CanWriteToPath(ImpFile.path) = False Then
                     'copy the file over to the work directory
                     FileCopy(AddDirSep(ImpFile.path) & ImpFile.filename, GetWorkPath(ImpFile.filename))
                     SetAttr(GetWorkPath(ImpFile.filename), vbNormal)
                     ImpFile.path = GetWorkPath("")
                 End If
-                CreateTabSchema(ImpFile.filename, ImpFile.path, Not (InStr(1, inFileOption.GetHeaderString, "yes", vbTextCompare) = 0), CDbl("") > 0, False, inFileOption.textDelimiter)
+                CreateTabSchema(ImpFile.filename, ImpFile.path, Not (InStr(1, inFileOption.GetHeaderString, "yes", vbTextCompare) = 0), inFileOption.allFieldsAsText, inFileOption.characterSet, inFileOption.textDelimiter)
             End If
 
         End If

@@ -44,7 +44,8 @@ Public Class JobImportTests
     ''' <summary>
     ''' Imports the csv lines as the test above does, for a job of the options' country, with the program's
     ''' messages logged only (a failed import shows no window). A list of another kind is written as fileName,
-    ''' and writeSchema (the file's name, its folder) writes its schema.
+    ''' and writeSchema (the file's name, its folder) writes its schema, which the import is told of, as the automation
+    ''' tells it of the schema it wrote.
     ''' </summary>
     Private Shared Function ImportList(lines As String(), options As InputFileOptions, Optional fileName As String = "list.csv",
                                        Optional writeSchema As Action(Of String, String) = Nothing) As DataTable
@@ -67,7 +68,7 @@ Public Class JobImportTests
                 writeSchema(Path.GetFileName(input), folder)
             End If
             Assert.True(DoCreateJobFile(options))
-            Assert.True(SetImportDBRS(Nothing, options, Path.Combine(folder, "schema.ini")))
+            Assert.True(SetImportDBRS(Nothing, options, If(File.Exists(Path.Combine(folder, "schema.ini")), Path.Combine(folder, "schema.ini"), "")))
             Assert.True(CreateDBV5(options))
         Finally
             Automation_ON = False
@@ -112,6 +113,20 @@ Public Class JobImportTests
 
         Dim row As DataRow = rows.Rows.Cast(Of DataRow).Single()
         Assert.Equal({"René Côté", "12 rue Principale", "Québec", "QC", "G1R 4P5"}, {row("NAME1"), row("ADD"), row("CITY"), row("PROV"), row("PC")})
+    End Sub
+
+    ''' <summary>An automated import of a .tab list that no schema was written for reads it as tab delimited.</summary>
+    <Fact>
+    Public Sub TabListWithoutASchemaImportsAsTabDelimited()
+        Dim rows As DataTable = ImportList({String.Join(vbTab, "Name", "Address", "City", "Prov", "Postal"),
+                                            String.Join(vbTab, "John Smith", "12 Main St", "Halifax", "NS", "B3H 1A1")},
+                                           New InputFileOptions With {.isHeaderRow = True, .allFieldsAsText = True, .characterSet = "1252",
+                                                                      .name1Column = "[Name]", .add1Column = "[Address]", .cityColumn = "[City]",
+                                                                      .provinceColumn = "[Prov]", .postalCodeColumn = "[Postal]"},
+                                           "list.tab", Sub(name, folder)
+                                                       End Sub)
+
+        Assert.Equal("12 Main St|Halifax|B3H 1A1", String.Join("|", rows.Rows(0)("ADD"), rows.Rows(0)("CITY"), rows.Rows(0)("PC")))
     End Sub
 
     ''' <summary>A work file asked for with an extension that is neither .pjf nor .pjf64 is refused once (the warning is
