@@ -187,7 +187,9 @@ Partial Module modAutomate
                         Dim msge As String = Lt("DBF Codepage Check Failed! Codepage is set to ") + DBFCodePage + " but should be " + JobFlow(jobCount).checkCodePageIs
                         IAddressMessage(Nothing, MessageType.mtFatal, msge, "DBF Codepage Check Failed!")
                         ' Exit Sub still runs the Finally block, so priority, logging and state
-                        ' reset happen even on this early exit.
+                        ' reset happen even on this early exit, and the batch is logged as
+                        ' unsuccessful even after an earlier job finished.
+                        finished = False
                         Exit Sub
                     End If
                 End If
