@@ -3,8 +3,9 @@ Imports CANLCPRPT64
 Partial Module modCASort
     ''' <summary>
     ''' Maps automation sort options onto sortDetails and saves the result in ImpFile. Returns False
-    ''' when no database covers the mailing date, when a restructure cannot be done, or when an
-    ''' exception occurs. Otherwise returns True. caSortOption is changed in place.
+    ''' when the mail type is blank or unknown, when no database covers the mailing date, when a
+    ''' restructure cannot be done, or when an exception occurs. Otherwise returns True.
+    ''' caSortOption is changed in place.
     ''' </summary>
     Public Function SetSortDetailsFromAutomation(ByRef caSortOption As CASortOptions, ByRef sortDetails As CASortDetails, _
                                                  ByRef mailOnBeHalf As Customer, ByRef company As Customer, _
@@ -75,6 +76,7 @@ Partial Module modCASort
                     Else
                         IAddressMessage(Nothing, MessageType.mtWarningOKOnly, Lt("The mail type specified is invalid") & " " & [caSortOption].sortType, Lt("Invalid Mail Type"))
                     End If
+                    Return False
             End Select
 
             'get customer data from the ipm file

@@ -136,6 +136,31 @@ Public Class AutomationTests
         Assert.Contains("KEEP_IADDRESS_OPEN=Y", File.ReadAllText(autoFix))
     End Sub
 
+    ''' <summary>
+    ''' An automated CA sort whose mail type is none of the sort's names is refused, where the same job with a known
+    ''' mail type is set up for the sort (the Canada Post data: the current data's file headers, which date it).
+    ''' </summary>
+    <Fact>
+    Public Sub ACASortOfAnUnknownMailTypeIsRefused()
+        For Each name As String In {"rcode.fsc", "dmddmd.fsc", "dmdDO.fsc"}
+            Call New GZip().WriteStringToFile(Path.Combine(root, name), "13373|2020-01-01|2099-12-31|X|" & vbNullChar, Text.Encoding.ASCII)
+        Next
+        forceCurrentDataPath = root
+        forceFutureDataPath = root
+        ImpFile.inputFileOptions = {New InputFileOptions With {.originalInputFile = "list.csv"}}
+        Dim mailingDate As Date = Today
+        Automation_ON = True
+        Try
+            Dim known As Boolean = SetSortDetailsFromAutomation(New CASortOptions With {.sortType = "LETTERMAIL_MACHINEABLE"}, New CASortDetails, New Customer, New Customer, mailingDate, False)
+            Dim unknown As Boolean = SetSortDetailsFromAutomation(New CASortOptions With {.sortType = "LETTERMAIL"}, New CASortDetails, New Customer, New Customer, mailingDate, False)
+            Assert.Equal({True, False}, {known, unknown})
+        Finally
+            Automation_ON = False
+            forceCurrentDataPath = ""
+            forceFutureDataPath = ""
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ImpFile.CloseADO()
         Try
