@@ -1030,11 +1030,15 @@ Public Class Envset
                 End Using
             End If
 
-            ' After these two updates, no row keeps the frmLabelOptions or frmReportOptions form
-            ' names.
-            Dim sql2 = "UPDATE GenericTemplate SET Formname='FormLabelOptions' WHERE Formname='frmLabelOptions'"
+            ' After these updates, no row keeps the frmLabelOptions or frmReportOptions form
+            ' names. A row that update 28 already copied under the Form name is dropped instead.
+            Dim sql2 = "DELETE FROM GenericTemplate WHERE Formname='frmLabelOptions' AND EXISTS (SELECT * FROM GenericTemplate AS g WHERE g.Formname='FormLabelOptions' AND g.Templatename=GenericTemplate.Templatename AND g.Fieldname=GenericTemplate.Fieldname)"
+            db.Execute(sql2)
+            sql2 = "UPDATE GenericTemplate SET Formname='FormLabelOptions' WHERE Formname='frmLabelOptions'"
             db.Execute(sql2)
 
+            sql2 = "DELETE FROM GenericTemplate WHERE Formname='frmReportOptions' AND EXISTS (SELECT * FROM GenericTemplate AS g WHERE g.Formname='FormReportOptions' AND g.Templatename=GenericTemplate.Templatename AND g.Fieldname=GenericTemplate.Fieldname)"
+            db.Execute(sql2)
             sql2 = "UPDATE GenericTemplate SET Formname='FormReportOptions' WHERE Formname='frmReportOptions'"
             db.Execute(sql2)
 

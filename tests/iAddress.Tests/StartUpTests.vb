@@ -42,7 +42,8 @@ Public Class StartUpTests
     End Sub
 
     ''' <summary>The settings file as Sub Main upgrades it (Envset.CheckForUpdates): an old file's 2009 sortation template
-    ''' is copied whole to 2011 and the file ends at the current version, so the steps do not run again.</summary>
+    ''' is copied whole to 2011, a label template saved under the old form name is kept once under the new one, and the
+    ''' file ends at the current version, so the steps do not run again.</summary>
     <Fact>
     Public Sub AnOldSettingsFileIsUpgradedWithItsTemplatesCopiedToTheCurrentVersion()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "envset" & Guid.NewGuid.ToString("N") & ".mdb")
@@ -50,12 +51,15 @@ Public Class StartUpTests
             Using db As New iAddress.DBOLE(file, iAddress.DBOLE.DatabaseTypeEnum.Access2000, iAddress.DBOLE.OpenModeEnum.READWRITE)
                 db.Execute("INSERT INTO GenericTemplate (TemplateName, FormName, FieldName, theValue, type) VALUES ('Weekly', 'JWiz_frmSortation2009', 'txtFirst', 'A', 0)")
                 db.Execute("INSERT INTO GenericTemplate (TemplateName, FormName, FieldName, theValue, type) VALUES ('Weekly', 'JWiz_frmSortation2009', 'txtSecond', 'B', 0)")
+                db.Execute("INSERT INTO GenericTemplate (TemplateName, FormName, FieldName, theValue, type) VALUES ('Mine', 'frmLabelOptions', 'chkPathDefault', 'Y', 0)")
             End Using
             env.CheckForUpdates()
         End Using
         Dim copied = iAddress.DBOLE.GetDataTable(file, iAddress.DBOLE.DatabaseTypeEnum.Access2000, iAddress.DBOLE.OpenModeEnum.READ, False, "",
                                                  "SELECT FieldName FROM GenericTemplate WHERE FormName='JWiz_frmSortation2011' ORDER BY FieldName")
         Assert.Equal({"txtFirst", "txtSecond"}, copied.Rows.Cast(Of DataRow).Select(Function(r) r("FieldName").ToString()))
+        Dim labels = iAddress.DBOLE.GetDataTable(file, iAddress.DBOLE.DatabaseTypeEnum.Access2000, iAddress.DBOLE.OpenModeEnum.READ, False, "", "SELECT FormName FROM GenericTemplate WHERE TemplateName='Mine'")
+        Assert.Equal({"FormLabelOptions"}, labels.Rows.Cast(Of DataRow).Select(Function(r) r("FormName").ToString()))
         Dim version = iAddress.DBOLE.GetDataTable(file, iAddress.DBOLE.DatabaseTypeEnum.Access2000, iAddress.DBOLE.OpenModeEnum.READ, False, "", "SELECT Version FROM Version")
         Assert.Equal(44, Convert.ToInt32(version.Rows(0)("Version")))
     End Sub
