@@ -262,7 +262,7 @@ Partial Friend Class FormDOSPrint2
                 End If
             End If
 
-            Dim wFile As FileStream = File.Open(strPrintStr, FileMode.OpenOrCreate)
+            Dim wFile As FileStream = File.Open(strPrintStr, FileMode.Create)
 
 
             ' ANSI (1252), as Encoding.Default is on an English Windows, so that the OEM option's text lands as its 437 bytes.
