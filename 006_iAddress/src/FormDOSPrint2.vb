@@ -222,6 +222,8 @@ Partial Friend Class FormDOSPrint2
         Dim strDel As String = ""
         Dim streamWriter As StreamWriter = Nothing
         Dim portText As String = ""
+        ' Set once the output is written to its end; only then is it moved or printed.
+        Dim written As Boolean = False
 
         SaveFormOptions()
 
@@ -415,6 +417,7 @@ Partial Friend Class FormDOSPrint2
                 streamWriter.WriteLine(dosLabelsForm.GetOptions())
 
             End If
+            written = True
 
 
         Catch ex As Exception
@@ -429,9 +432,10 @@ Partial Friend Class FormDOSPrint2
             End If
 
             If inFName <> "" Then
-                File.Move(strPrintStr, inFName)
-            ElseIf portText <> "FILE:" Then
-                RawPrinterHelper.SendFileToPrinter(lstPrinters.SelectedItem.ToString(), strPrintStr)
+                If written Then File.Move(strPrintStr, inFName)
+            ElseIf portText <> "FILE:" AndAlso strPrintStr <> "" Then
+                ' The temporary file of a run that failed or stopped before the end is removed unprinted.
+                If written Then RawPrinterHelper.SendFileToPrinter(lstPrinters.SelectedItem.ToString(), strPrintStr)
                 File.Delete(strPrintStr)
 
             End If

@@ -222,6 +222,44 @@ Public Class PrintTests
         Assert.DoesNotContain("~~~", File.ReadAllText(labels))
     End Sub
 
+    ''' <summary>
+    ''' DOS labels printed with no printer chosen (none installed) end in the printing form's
+    ''' message; nothing is sent on.
+    ''' </summary>
+    <Fact>
+    Public Sub DosLabelsPrintedWithNoPrinterChosenEndInAMessage()
+        Dim main = OpenJob("CA_DB", AddList, Ella)
+        Dim clicked As New List(Of Form)
+        Dim thrown As Exception = Nothing
+        Script = Function(f)
+                     If TypeOf f IsNot FormDOSLabels2 AndAlso TypeOf f IsNot FormDOSPrint2 Then Return False
+                     If clicked.Contains(f) Then
+                         If TypeOf f Is FormDOSLabels2 AndAlso clicked.Count > 1 AndAlso Not clicked.Last.Visible Then f.Close()
+                         Return True
+                     End If
+                     clicked.Add(f)
+                     Dim print = TryCast(f, FormDOSPrint2)
+                     If print Is Nothing Then
+                         f.BeginInvoke(New Action(AddressOf DirectCast(f, FormDOSLabels2).cmdPrint.PerformClick))
+                         Return True
+                     End If
+                     print.lstPrinters.SelectedIndex = -1
+                     print.BeginInvoke(New Action(Sub()
+                                                      Try
+                                                          print.cmdPrint.PerformClick()
+                                                      Catch ex As Exception
+                                                          thrown = ex
+                                                          print.Close()
+                                                      End Try
+                                                  End Sub))
+                     Return True
+                 End Function
+        Click(main.mnuDOSPrint)
+
+        Assert.Null(thrown)
+        Assert.Contains(Messages, Function(m) m.Contains("Please check the status of your printer"))
+    End Sub
+
     <Fact>
     Public Sub PresortPrintAllReportsPrintsTheCanadianSortsReports()
         ' One container of one bundle on one pallet, as the Canadian sort leaves them in the job file.
