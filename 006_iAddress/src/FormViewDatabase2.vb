@@ -146,11 +146,11 @@ Partial Friend Class FormViewDatabase2
         ViewWhich()
 
         ' Deflagging can remove rows from the Duplicates or Common view, so the index is clamped
-        ' to the last row.
+        ' to the last row. A view left empty has no row to select and nothing more to deflag.
         If rowIndex > grdDataGrid.Rows.Count - 1 Then rowIndex = grdDataGrid.Rows.Count - 1
 
-        grdDataGrid.CurrentCell = grdDataGrid.Rows.Item(rowIndex).Cells(0)
-        cmdDeflag.Enabled = True
+        If rowIndex >= 0 Then grdDataGrid.CurrentCell = grdDataGrid.Rows.Item(rowIndex).Cells(0)
+        cmdDeflag.Enabled = rowIndex >= 0
         Me.Cursor = Cursors.Default
     End Sub
 

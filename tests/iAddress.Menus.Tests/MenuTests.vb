@@ -303,4 +303,32 @@ Public Class MenuTests
         Assert.Equal({"1", "2"}, Rows("SELECT Dupes FROM addlist WHERE Dupes <> 0 AND IsDupe = 0 ORDER BY Dupes").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
     End Sub
 
+    ''' <summary>Deflagging the last duplicate group leaves the view empty and ready again.</summary>
+    <Fact>
+    Public Sub ViewDatabaseDeflagOfTheLastDuplicateGroupLeavesAnEmptyView()
+        Dim main = OpenJob("CA_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [LISTORDER] integer, [NAME1] varchar(60), [ADD] varchar(60), [ADD2] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), [BAGBUN] varchar(20), [DMC] varchar(20), [Valid] varchar(1), [Dupes] integer, [IsDupe] integer, [IsCommon] integer, [MergeFile] integer)",
+                           "INSERT INTO addlist ([NAME1], [Dupes], [IsDupe], [IsCommon], [MergeFile]) VALUES ('N1', 1, 0, 0, 1)",
+                           "INSERT INTO addlist ([NAME1], [Dupes], [IsDupe], [IsCommon], [MergeFile]) VALUES ('N2', 1, -1, 0, 1)")
+        Dim thrown As Exception = Nothing
+        Dim cursor As Cursor = Nothing
+        Script = Function(f)
+                     Dim view = TryCast(f, FormViewDatabase2)
+                     If view Is Nothing OrElse cursor IsNot Nothing Then Return view IsNot Nothing
+                     view.optDuplicates.Checked = True
+                     view.grdDataGrid.SelectAll()
+                     Try
+                         view.cmdDeflag.PerformClick()
+                     Catch ex As Exception
+                         thrown = ex
+                     End Try
+                     cursor = view.Cursor
+                     view.Close()
+                     Return True
+                 End Function
+        Click(main.mnuViewDatabase)
+
+        Assert.Null(thrown)
+        Assert.Equal(Cursors.Default, cursor)
+    End Sub
+
 End Class
