@@ -215,11 +215,11 @@ Public Class FormMailDatOutput
                 segmentList.Add(data)
             End If
         Else
-            ' The list is new, but the segment objects are shared with ImpFile.mdo, so date and
-            ' pallet edits reach them even if the dialog is cancelled.
+            ' The dialog edits copies of ImpFile.mdo's segments, so date and pallet edits reach the
+            ' job only when the list is handed back after OK and the save, not on a cancel.
             If LoadSegment() Is Nothing Then MsgBox(Lt("Failed to load job information."), MsgBoxStyle.OkOnly, "iAddress™")
             For Each seg As EFileOptions.Segment In ImpFile.mdo.SegmentList
-                segmentList.Add(seg)
+                segmentList.Add(New EFileOptions.Segment(seg.ID) With {.MailingDate = seg.MailingDate, .PalletList = New List(Of Integer)(seg.PalletList)})
             Next
         End If
     End Sub

@@ -331,4 +331,28 @@ Public Class MenuTests
         Assert.Equal(Cursors.Default, cursor)
     End Sub
 
+    ''' <summary>Pallets split off to a new Mail.dat segment stay in their segment when the dialog is cancelled.</summary>
+    <Fact>
+    Public Sub MaildatSplitThenCancelKeepsTheSegmentsPallets()
+        Dim main = OpenJob("US_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY)", "CREATE TABLE PALLET ([Pallet_ID] integer, [Pallet_Level] varchar(10), [Pallet_Dest] varchar(60), [PRESORT_PIECES] integer)",
+                           "INSERT INTO PALLET VALUES (1, 'SCF', 'ALBANY NY', 100)", "INSERT INTO PALLET VALUES (2, 'ADC', 'BUFFALO NY', 50)")
+        Dim segment As New EFileOptions.Segment(1)
+        segment.PalletList.AddRange({1, 2})
+        ImpFile.mdo.SegmentList.Add(segment)
+        Dim done As Boolean = False
+        Script = Function(f)
+                     Dim maildat = TryCast(f, FormMailDatOutput)
+                     If maildat Is Nothing OrElse done Then Return maildat IsNot Nothing
+                     done = True
+                     maildat.lstSegments.SelectedIndex = 0
+                     maildat.chkLstPallets.SetItemChecked(0, True)
+                     maildat.cmdSplit.PerformClick()
+                     maildat.cmdCancel.PerformClick()
+                     Return True
+                 End Function
+        Click(main.mnuPresortElectronicfilesMaildat)
+
+        Assert.Equal({1, 2}, segment.PalletList)
+    End Sub
+
 End Class
