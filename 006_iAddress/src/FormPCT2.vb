@@ -60,7 +60,8 @@ Partial Class FormPCT2
         Me.ShowDialog(parent)
 
         ' Runs after the modal dialog returns, whether the user cancelled, exported or converted.
-        If ImpFile.DbTemp.DoesTableExist("PCT_TEMP") Then
+        ' A conversion whose new job could not be created leaves no job open, so nothing to drop.
+        If ImpFile.DbTemp IsNot Nothing AndAlso ImpFile.DbTemp.DoesTableExist("PCT_TEMP") Then
             ImpFile.DbTemp.Execute("DROP TABLE PCT_TEMP")
         End If
 
@@ -821,7 +822,9 @@ Partial Class FormPCT2
             ImpFile.PCTMode = True
             Me.Close()
         Else
-            End
+            ' The old job is already closed and the converted data stays in newWork; the dialog
+            ' closes and leaves no job open.
+            Me.Close()
         End If
 
     End Sub

@@ -355,4 +355,30 @@ Public Class MenuTests
         Assert.Equal({1, 2}, segment.PalletList)
     End Sub
 
+    ''' <summary>
+    ''' A PCT estimate converted to a mailing list whose new job is not made (its field mapping is
+    ''' cancelled) closes the PCT window without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub PctConvertToListWithoutANewJobClosesCleanly()
+        Dim main = OpenJob("CA_DB", "CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [NAME1] varchar(60))",
+                           "CREATE TABLE PCT_TEMP ([ID] AUTOINCREMENT PRIMARY KEY, [NAME1] varchar(60), [ADD] varchar(60), [CITY] varchar(60), [PROV] varchar(2), [PC] varchar(7), [demographicOrder] integer)",
+                           "INSERT INTO PCT_TEMP ([NAME1], [ADD], [CITY], [PROV], [PC]) VALUES ('ANN LEE', '1 MAIN ST', 'OTTAWA', 'ON', 'K1A 0B1')")
+        Dim clicked As Boolean = False
+        Script = Function(f)
+                     Dim pct = TryCast(f, FormPCT2)
+                     If TypeOf f Is FormSelectAddress2 Then f.Close()
+                     If pct Is Nothing OrElse clicked Then Return pct IsNot Nothing
+                     clicked = True
+                     ' The estimate's panel, as the PCT service's answer shows it.
+                     pct.frameEstimate.Visible = True
+                     pct.BeginInvoke(New Action(AddressOf pct.cmdConvertToList.PerformClick))
+                     Return True
+                 End Function
+        Click(main.mnuAddressmanagementPCT)
+
+        Assert.Contains(Messages, Function(m) m.StartsWith("Any current data will be lost"))
+        Assert.False(ImpFile.jobLoaded)
+    End Sub
+
 End Class
