@@ -39,9 +39,11 @@ Partial Class FormMainMenu2
         If ImpFile.DbTemp.DoesTableExist("Secondary_Mailing") Then
             ' Rows that were split off into Secondary_Mailing are copied back into addlist before
             ' that table is dropped. Reversing this order would lose them. SELECT * only works
-            ' while both tables have the same column layout.
+            ' while both tables have the same column layout. The copied rows are then deleted
+            ' there, so a rerun after a failed drop does not copy them again.
             SQL = "insert into addlist select * FROM Secondary_Mailing"
             ImpFile.DbTemp.Execute(SQL)
+            ImpFile.DbTemp.Execute("DELETE FROM Secondary_Mailing")
             ImpFile.Rstemp.MoveLast()
             ImpFile.Rstemp.MoveFirst()
             SaveField("HAS_SECONDARY_MAILING", "NO")
@@ -128,8 +130,9 @@ bad_error:
         ImpFile.Rstemp.MoveLast()
         ImpFile.Rstemp.MoveFirst()
         ' Error 3211 reruns the whole unsort. A second pass is harmless because every DROP and the
-        ' restore from Secondary_Mailing check that the table exists, and the Save delete and the
-        ' column reset give the same result when repeated.
+        ' restore from Secondary_Mailing check that the table exists, the restore finds no row that
+        ' it copied before, and the Save delete and the column reset give the same result when
+        ' repeated.
         If Err.Number = 3211 Then
             US_Unsort()
         Else
