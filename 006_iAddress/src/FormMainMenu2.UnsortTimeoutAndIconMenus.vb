@@ -18,8 +18,9 @@ Partial Class FormMainMenu2
     ''' <summary>
     ''' This undoes a presort. It restores the secondary mailing rows, drops the sort tables, clears
     ''' the sort columns in addlist, and then brings the screen back to its state before the sort.
+    ''' isRetry marks the one rerun after a locked table (error 3211).
     ''' </summary>
-    Public Sub US_Unsort()
+    Public Sub US_Unsort(Optional ByVal isRetry As Boolean = False)
 
         ' In debug mode errors are not trapped, so they stop execution where they happen.
         If Not C.isDebugMode() Then
@@ -129,12 +130,12 @@ bad_error:
         ImpFile.Rstemp = ImpFile.DbTemp.OpenTable("addlist", False, False)
         ImpFile.Rstemp.MoveLast()
         ImpFile.Rstemp.MoveFirst()
-        ' Error 3211 reruns the whole unsort. A second pass is harmless because every DROP and the
-        ' restore from Secondary_Mailing check that the table exists, the restore finds no row that
-        ' it copied before, and the Save delete and the column reset give the same result when
-        ' repeated.
-        If Err.Number = 3211 Then
-            US_Unsort()
+        ' Error 3211 reruns the whole unsort once; a second 3211 is reported. A second pass is
+        ' harmless because every DROP and the restore from Secondary_Mailing check that the table
+        ' exists, the restore finds no row that it copied before, and the Save delete and the
+        ' column reset give the same result when repeated.
+        If Err.Number = 3211 AndAlso Not isRetry Then
+            US_Unsort(True)
         Else
             msg = Err.Description
             fileOut = Err.Number
