@@ -162,13 +162,14 @@ Module modNCOAUS
                     'Close and remove form
                 End Using
             Else
-                ' ncoaCancel still holds the value set inside ProcessNCOAUS. A cancelled run drops
-                ' NCOAupdate so its partial rows cannot be applied later; any other failure shows
-                ' an error instead.
+                ' ncoaCancel still holds the value set inside ProcessNCOAUS. A cancelled run deletes
+                ' the NCOAupdate rows of records left without a code, so its partial rows cannot be
+                ' applied later while those of earlier runs stay; any other failure shows an error
+                ' instead.
                 If (ncoaCancel = 1) Then
                     'Must successfully process a job before
                     'applying changes and purge nixie else
-                    'Make sure to DROP NCOAupdate table 
+                    'Make sure to DELETE its NCOAupdate rows
                     Dim wasOpenADO As Boolean = False
 
                     Try
@@ -177,7 +178,7 @@ Module modNCOAUS
                         'Create DBOLE for View form
                         Using dbole As DBOLE = New DBOLE(ImpFile.WorkName, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE, False, "")
                             If (dbole.DoesTableExist("NCOAupdate")) Then
-                                dbole.Execute("DROP TABLE NCOAupdate")
+                                dbole.Execute("DELETE FROM NCOAupdate WHERE IAddressID IN (SELECT iAddressID FROM addlist WHERE NCOA='' OR NCOA IS NULL)")
                             End If
                         End Using
                     Finally
@@ -220,6 +221,7 @@ Module modNCOAUS
         Dim downloadZipFile As String = ""
         Dim returnFilename As String = ""
         Dim updateErr As String = ""
+        Dim codesWritten As Boolean = False
 
         Dim NCOArecordset As ADODB.Recordset = Nothing 'Returned mail file recordset
         Dim attemptCount As Integer = 0
@@ -694,12 +696,13 @@ Module modNCOAUS
                 End If
 
                 SetPBar(LT("Updating NCOA values to job"))
+                codesWritten = True
                 updateErr = UpdateUSNCOAData(downloadZipFile, SASID, PAFID)
                 modNCOA.FillOutNcoaTableOLDNEEDSTOCHANGEFORUSNCOA()
 
                 ' Codes have already been written to addlist at this point, and there is no retry.
-                ' Setting ncoaCancel to 1 makes the Finally block clear every NCOA code and drop
-                ' NCOAupdate.
+                ' Setting ncoaCancel to 1 makes the Finally block clear the codes this run wrote and
+                ' their NCOAupdate rows.
                 If updateErr <> "" Then
                     'Log report before cancelling the iaddress NCOA session
                     LogIt(updateErr, 2, False)
@@ -730,8 +733,8 @@ Module modNCOAUS
             'These are no-fatal warnings, so report and continue processing.
             Dim reportWriteFailureString As String = WriteReportFilesToJob(GetWorkPath("out_" & uniqueCode))
             ' Although worded as a warning, a report failure sets ncoaCancel to 1 and returns. The
-            ' Finally block then clears the NCOA codes and drops NCOAupdate, and hasNCOA stays
-            ' unset.
+            ' Finally block then clears the NCOA codes this run wrote and their NCOAupdate rows,
+            ' and hasNCOA stays unset.
             If (reportWriteFailureString <> "") Then
                 If Not typeAutomate.Automation_ON Then
                     Using merror As FormNCOAinformation = New FormNCOAinformation()
@@ -780,13 +783,9 @@ Module modNCOAUS
             GetFormMainMenu.cmdCancelNcoa.Enabled = False
             GetFormMainMenu.cmdCancelNcoa.Visible = False
 
-            If Not (NCOArecordset Is Nothing) Then
-                NCOArecordset.Close()
-                NCOArecordset = Nothing
-            End If
-
-            ' Both 1 and 3 drop NCOAupdate and set NCOA to '' on every addlist row, including rows
-            ' that were coded before this run.
+            ' Both 1 and 3 undo only what this run wrote: once codes were written, the rows it sent
+            ' (those of NCOArecordset, uncoded when it was opened) get NCOA '' back and the
+            ' NCOAupdate rows of uncoded records are deleted. Codes and rows of earlier runs stay.
             If (ncoaCancel = 1 Or ncoaCancel = 3) Then
                 If (ncoaCancel = 1) Then
                     IAddressMessage(Nothing, MessageType.mtInformation, LT("NCOA Cancelled; Purging update table and status"), "")
@@ -794,10 +793,20 @@ Module modNCOAUS
                     IAddressMessage(Nothing, MessageType.mtInformation, LT("An error was returned during communication with the server; Purging update table and status"), "")
                 End If
 
-                If ImpFile.DbTemp.DoesTableExist("NCOAupdate") Then
-                    ImpFile.DbTemp.Execute("DROP TABLE NCOAupdate")
+                If codesWritten Then
+                    Dim clearCode As ADODB.Command = ImpFile.DbTemp.PrepareStatement("UPDATE addlist SET NCOA='' WHERE iAddressID=?")
+                    NCOArecordset.MoveFirst()
+                    While Not NCOArecordset.EOF
+                        clearCode.Execute(, {NCOArecordset.Fields("iAddressID").Value})
+                        NCOArecordset.MoveNext()
+                    End While
+                    ImpFile.DbTemp.Execute("DELETE FROM NCOAupdate WHERE IAddressID IN (SELECT iAddressID FROM addlist WHERE NCOA='' OR NCOA IS NULL)")
                 End If
-                ImpFile.DbTemp.Execute("UPDATE addlist SET NCOA=''")
+            End If
+
+            If Not (NCOArecordset Is Nothing) Then
+                NCOArecordset.Close()
+                NCOArecordset = Nothing
             End If
 
             UnsetPBar()
@@ -1473,8 +1482,8 @@ ErrHere:
         End Using
 
         ' Setting ncoaCancel to 3 is how an upload failure reaches ProcessNCOAUS. It checks for 3
-        ' right after UploadFile and returns a communication error, and its Finally block then
-        ' drops NCOAupdate and clears the NCOA codes.
+        ' right after UploadFile and returns a communication error; nothing is coded yet, so
+        ' its Finally block leaves the NCOA codes and NCOAupdate as they were.
         ncoaCancel = 3
     End Sub
 
