@@ -167,6 +167,7 @@ Module modUSCorrection
                     For clientIndex = 0 To 9
                         webClients(clientIndex) = New WebClientEx()
                         AddHandler webClients(clientIndex).ExecutePostDataComplete, AddressOf ExecutePostDataComplete
+                        AddHandler webClients(clientIndex).ExecuteComplete, AddressOf ExecutePostDataComplete
                     Next clientIndex
 
                     SetMainCaption(Lt("Checking Columns"))
@@ -756,7 +757,9 @@ Module modUSCorrection
     Private ReadOnly webClients(9) As WebClientEx
     Public Sub ExecutePostDataComplete(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim args As System.Net.UploadDataCompletedEventArgs = CType(e, System.Net.UploadDataCompletedEventArgs)
+            ' A batch completes with UploadDataCompletedEventArgs, and a follow-up that PullResults
+            ' sends with Execute with UploadValuesCompletedEventArgs; both carry these members.
+            Dim args As Object = e
             ' UserState must be the slot number from 0 to 9. It indexes readString and the other
             ' slot arrays.
             Dim id As Short = CShort(args.UserState)
@@ -864,8 +867,10 @@ Module modUSCorrection
             System.Threading.Thread.Sleep(100)
 
         Loop Until ((DateTimeOffset.Now.ToUnixTimeSeconds() > deadline) Or (gCurrentPosition >= maxRecords)) And ConnectionsStillExecuting() = 0
-        ' This final pull applies any reply that completed during the last sleep.
+        ' This final pull applies any reply that completed during the last sleep. A follow-up
+        ' that it sends is waited for in the same way.
         PullResults(cols, db, totalRecords, -1, addr)
+        If ConnectionsStillExecuting() > 0 And Not CancelUSCorrection Then FinishConnections(cols, db, totalRecords, maxRecords, addr)
     End Sub
     Private Function ConnectionsStillExecuting() As Integer
         Dim ret As Integer = 0
