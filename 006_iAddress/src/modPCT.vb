@@ -521,18 +521,20 @@ Module modPCT
                                           "&logid=" & URLEncode(logID), ReturnedBlocks)
                     End If
 
-                    ' Repeats until a block has arrived for every chunk. Any position where the
-                    ' sorted chunk IDs skip a number is requested again.
+                    ' Repeats until a block has arrived for every chunk. Each pass asks again for
+                    ' as many chunks as blocks are missing: the lowest chunk IDs that no returned
+                    ' block carries, the last chunk included.
                     While Not WaitAndOrder(webArr)
+                        Dim returnedIDs As List(Of Integer) = Enumerable.Range(0, ReturnedBlocks.Count).Select(AddressOf RetStringIndex).ToList()
                         Dim index As Integer = 0
-                        For j As Integer = 0 To ReturnedBlocks.Count - 1
-                            If index <> RetStringIndex(j) Then
-                                'rerequest packet
-                                webArr.WaitResult(str, "chunkID=" & index & "&pcData=" & URLEncode(batches(j)) & "&filters=" &
+                        For j As Integer = ReturnedBlocks.Count To batches.Length - 1
+                            While returnedIDs.Contains(index)
+                                index += 1
+                            End While
+                            'rerequest packet
+                            webArr.WaitResult(str, "chunkID=" & index & "&pcData=" & URLEncode(batches(index)) & "&filters=" &
                                               URLEncode(HouseholderValues) & "&truncLength=" & URLEncode(pct.truncationLength) &
                                               "&logid=" & URLEncode(logID), ReturnedBlocks)
-                                index = index + 1
-                            End If
                             index += 1
                         Next
                     End While
@@ -654,14 +656,15 @@ Module modPCT
                         End If
 
                         While Not WaitAndOrder(webArr)
+                            Dim returnedIDs As List(Of Integer) = Enumerable.Range(0, ReturnedBlocks.Count).Select(AddressOf RetStringIndex).ToList()
                             Dim index As Integer = 0
-                            For j As Integer = 0 To ReturnedBlocks.Count - 1
-                                If index <> RetStringIndex(j) Then
-                                    'rerequest packet
-                                    webArr.WaitResult(str, "data=" & URLEncode(batches(index)) & "&chunkID=" & index &
-                                                      "&logid=" & URLEncode(logID), ReturnedBlocks)
-                                    index = index + 1
-                                End If
+                            For j As Integer = ReturnedBlocks.Count To batches.Length - 1
+                                While returnedIDs.Contains(index)
+                                    index += 1
+                                End While
+                                'rerequest packet
+                                webArr.WaitResult(str, "data=" & URLEncode(batches(index)) & "&chunkID=" & index &
+                                                  "&logid=" & URLEncode(logID), ReturnedBlocks)
                                 index += 1
                             Next
                         End While
@@ -821,14 +824,15 @@ Module modPCT
                         End If
 
                         While Not WaitAndOrder(webArr)
+                            Dim returnedIDs As List(Of Integer) = Enumerable.Range(0, ReturnedBlocks.Count).Select(AddressOf RetStringIndex).ToList()
                             Dim index As Integer = 0
-                            For j As Integer = 0 To ReturnedBlocks.Count - 1
-                                If index <> RetStringIndex(j) Then
-                                    'rerequest packet
-                                    webArr.WaitResult(str, "data=" & URLEncode(batches(index)) & "&truncLength=" & URLEncode(pct.truncationLength) &
-                                                      "&chunkID=" & index & "&logid=" & URLEncode(logID), ReturnedBlocks)
-                                    index = index + 1
-                                End If
+                            For j As Integer = ReturnedBlocks.Count To batches.Length - 1
+                                While returnedIDs.Contains(index)
+                                    index += 1
+                                End While
+                                'rerequest packet
+                                webArr.WaitResult(str, "data=" & URLEncode(batches(index)) & "&truncLength=" & URLEncode(pct.truncationLength) &
+                                                  "&chunkID=" & index & "&logid=" & URLEncode(logID), ReturnedBlocks)
                                 index += 1
                             Next
                         End While
