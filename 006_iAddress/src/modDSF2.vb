@@ -649,11 +649,13 @@ errEX:
 
                 ' Polls every 5 seconds until the job is available for download or the user
                 ' cancels. CheckPTStatus returns False on any error, so network faults keep
-                ' waiting rather than ending the loop.
+                ' waiting rather than ending the loop. DoEvents keeps the window answering during
+                ' the wait, as DownloadFile's does.
                 While Not CheckPTStatus(PONumber) And Not dsf2Cancel = 1
                     fileCheckRetryCount += 1
                     SetMainCaption(Lt("Waiting for DSF2 data...  ") & TimeFormat(DateDiff(DateInterval.Second, responseDateStart, Now())))
                     MovePBar(LogarithmicProgress(fileCheckRetryCount, 300))
+                    Application.DoEvents()
                     Thread.Sleep(5000)
                 End While
 
