@@ -169,7 +169,8 @@ Public Class PrintTests
 
     ''' <summary>
     ''' On a label narrower than the city, province and postal code, that line is cut to the
-    ''' label's width and the postal code kept whole.
+    ''' label's width and the postal code kept whole. Saved over a longer file, they leave nothing
+    ''' of its old text.
     ''' </summary>
     <Theory>
     <InlineData(12, "O O K2P 1Y6")>
@@ -190,34 +191,12 @@ Public Class PrintTests
                      Return True
                  End Function
         Dim labels As String = Path.Combine(Root, "labels.txt")
-        Paths.Enqueue(labels)
-        Click(main.mnuDOSPrint)
-
-        Assert.Contains(Environment.NewLine & line & Environment.NewLine, File.ReadAllText(labels))
-    End Sub
-
-    ''' <summary>Labels saved over a longer file leave nothing of its old text.</summary>
-    <Fact>
-    Public Sub DosLabelsSavedOverALongerFileReplaceAllOfIt()
-        Dim main = OpenJob("CA_DB", AddList, Ella)
-        Dim clicked As New List(Of Form)
-        Script = Function(f)
-                     If TypeOf f IsNot FormDOSLabels2 AndAlso TypeOf f IsNot FormDOSPrint2 Then Return False
-                     If clicked.Contains(f) Then
-                         If TypeOf f Is FormDOSLabels2 AndAlso clicked.Count > 1 AndAlso Not clicked.Last.Visible Then f.Close()
-                         Return True
-                     End If
-                     clicked.Add(f)
-                     Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
-                     f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
-                     Return True
-                 End Function
-        Dim labels As String = Path.Combine(Root, "labels.txt")
         File.WriteAllText(labels, New String("~"c, 5000))
         ' The question whether to overwrite it is answered Yes.
         Paths.Enqueue(labels)
         Click(main.mnuDOSPrint)
 
+        Assert.Contains(Environment.NewLine & line & Environment.NewLine, File.ReadAllText(labels))
         Assert.Contains("ELLA FOX", File.ReadAllText(labels))
         Assert.DoesNotContain("~~~", File.ReadAllText(labels))
     End Sub
