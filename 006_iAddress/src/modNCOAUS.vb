@@ -518,8 +518,7 @@ Module modNCOAUS
             End If
 
             successFlag = False
-            ' In quiet mode an empty account name repeats the check with no limit and no pause.
-            ' Interactive and omr modes cancel on the first failure, and the retry answer is not
+            ' Every mode cancels on the first empty account name, and the retry answer is not
             ' used.
             While successFlag = False
                 'Verify the account information can be fetched from the server
@@ -535,8 +534,6 @@ Module modNCOAUS
                                                   & LT("If the problem persists please contact Corvane Systems at") _
                                                   & " " & Environment.NewLine & "<light blue>555-010-0147</> or <light blue>1-800-555-0123 extension 3.</>", ncoaCancel = 1)
                         End Using
-                    Else
-                        Continue While
                     End If
                     ncoaCancel = 1
                     Return LT("Failed to connect to server")
