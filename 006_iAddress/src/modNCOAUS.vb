@@ -729,9 +729,8 @@ Module modNCOAUS
             'Write the report files to the job, Many possible errors returned from WriteReportFilesToJob()
             'These are no-fatal warnings, so report and continue processing.
             Dim reportWriteFailureString As String = WriteReportFilesToJob(GetWorkPath("out_" & uniqueCode))
-            ' Although worded as a warning, a report failure sets ncoaCancel to 1 and returns. The
-            ' Finally block then clears the NCOA codes this run wrote and their NCOAupdate rows,
-            ' and hasNCOA stays unset.
+            ' A report failure is shown as a warning only: the codes this run wrote stay and the
+            ' run ends as a success below.
             If (reportWriteFailureString <> "") Then
                 If Not typeAutomate.Automation_ON Then
                     Using merror As FormNCOAinformation = New FormNCOAinformation()
@@ -746,11 +745,9 @@ Module modNCOAUS
                                 & LT("This is a warning not an error.") & Environment.NewLine _
                                 & """" & LT("Warning Message:") & " " & reportWriteFailureString & """", "")
                 End If
-                ncoaCancel = 1
-                Return LT("Your NCOA process completed successfully but the report files failed")
             End If
 
-            ' hasNCOA is set only on this full-success path.
+            ' hasNCOA is set only on this success path.
             ImpFile.hasNCOA = True
 
             Return ""
