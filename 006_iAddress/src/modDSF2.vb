@@ -308,6 +308,8 @@ errEX:
                 onlineCheck = True
             ElseIf iAddSettings.omrMode Then
                 IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not currently online."), "")
+                dsf2Cancel = 1
+                Return "CANCEL"
             ElseIf Not iAddSettings.quietMode Then
                 'Show the reply to the user just in case it is actually what the proram wants to hear
                 Using formMessage As New FormNCOAinformation
@@ -317,6 +319,9 @@ errEX:
                 End Using
                 dsf2Cancel = 1
                 Return Lt("Failed to open job.")
+            Else
+                dsf2Cancel = 1
+                Return "CANCEL"
             End If
         End While
         'Fetched to here so all is well with the communications
@@ -426,6 +431,8 @@ errEX:
                 onlineCheck = True
             ElseIf iAddSettings.omrMode Then
                 IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not currently online."), "")
+                dsf2Cancel = 1
+                Return "CANCEL"
             ElseIf Not iAddSettings.quietMode Then
                 'Show the reply to the user just in case it is actually what the proram wants to hear
                 Using formMessage As New FormNCOAinformation
@@ -435,6 +442,9 @@ errEX:
                 End Using
                 dsf2Cancel = 1
                 Return Lt("Failed to open job.")
+            Else
+                dsf2Cancel = 1
+                Return "CANCEL"
             End If
         End While
         'Fetched to here so all is well with the communications
@@ -629,10 +639,11 @@ errEX:
                     End If
 
                     ' Cleared so the next upload attempt is not stopped by the failure that
-                    ' brought us here.
+                    ' brought us here. Only an interactive run retries; omr and quiet runs end here.
                     dsf2Cancel = 0
                     If iAddSettings.omrMode Then
                         IAddressMessage(Nothing, MessageType.mtFatal, Lt("The DSF2 server is not processing jobs."), "")
+                        Return Lt("DSF2 server is not processing.")
                     ElseIf Not iAddSettings.quietMode Then
                         'Show the reply to the user just in case it is actually what the proram wants to hear
                         Using formMessage As New FormNCOAinformation
@@ -640,6 +651,8 @@ errEX:
                                 Return String.Empty
                             End If
                         End Using
+                    Else
+                        Return Lt("DSF2 server is not processing.")
                     End If
                 End While
 
