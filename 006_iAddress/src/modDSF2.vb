@@ -367,9 +367,9 @@ errEX:
                         Using formMessage As New FormNCOAinformation
                             formMessage.DisplayMessageRetry(Lt("Unable to open DSF2 job.") & Environment.NewLine & Lt("If the problem persists please contact Examplecorp Systems Inc. at") & Space(1) & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199" & Space(1) & "extension 3.</>", dsf2Cancel = 1)
                         End Using
-                        dsf2Cancel = 1
-                        Return Lt("Failed to open job.")
                     End If
+                    dsf2Cancel = 1
+                    Return Lt("Failed to open job.")
                 End If
             End While
         End Using
@@ -393,9 +393,9 @@ errEX:
                         Using formMessage As New FormNCOAinformation
                             formMessage.DisplayMessageRetry(Lt("Unable to open DSF2 job.") & Environment.NewLine & Lt("If the problem persists please contact Examplecorp Systems Inc. at") & Space(1) & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199" & Space(1) & "extension 3.</>", dsf2Cancel = 1)
                         End Using
-                        dsf2Cancel = 1
-                        Return Lt("Failed to open job.")
                     End If
+                    dsf2Cancel = 1
+                    Return Lt("Failed to open job.")
                 End If
             End While
         End Using
@@ -486,9 +486,9 @@ errEX:
                         Using formMessage As New FormNCOAinformation
                             formMessage.DisplayMessageRetry(Lt("Unable to open DSF2 job.") & Environment.NewLine & Lt("If the problem persists please contact Examplecorp Systems Inc. at") & Space(1) & Environment.NewLine & "<light blue>555-010-0199</> or <light blue>1-800-555-0199" & Space(1) & "extension 3.</>", dsf2Cancel = 1)
                         End Using
-                        dsf2Cancel = 1
-                        Return Lt("Failed to open job.")
                     End If
+                    dsf2Cancel = 1
+                    Return Lt("Failed to open job.")
                 End If
             End While
         End Using
