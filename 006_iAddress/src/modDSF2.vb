@@ -527,7 +527,8 @@ errEX:
             start.AddParameters(New String() {"id=" & ImpFile.dsf2ID})
 
             ' Polls once a second until the server answers QUOTING. ERROR cancels, and any other
-            ' reply keeps waiting.
+            ' reply keeps waiting. DoEvents keeps the window answering during the wait, as
+            ' DownloadFile's does.
             While inQuotePhase And dsf2Cancel = 0
                 'Now wait while the job is quoting.
                 attempts += 1
@@ -540,6 +541,7 @@ errEX:
                     dsf2Cancel = 1
                     Return "CANCEL"
                 Else
+                    Application.DoEvents()
                     System.Threading.Thread.Sleep(1000)
 
                     ' At the 120th poll, about two minutes at one second per poll,
