@@ -627,7 +627,7 @@ Module modImport
                 inFileOption.InputFile = fileExtension
                 ImpFile.filename = System.IO.Path.GetFileName(fileExtension)
                 If Automation_ON AndAlso Not String.IsNullOrWhiteSpace(schemeFile) Then
-                    schemeFileSb = New Text.StringBuilder("[" & System.IO.Path.GetFileName(inFileOption.InputFile) & "]")
+                    schemeFileSb = New Text.StringBuilder("[" & System.IO.Path.GetFileName(inFileOption.InputFile) & "]" & Environment.NewLine)
                     Dim schemeFileLns As String() = System.IO.File.ReadAllLines(schemeFile)
                     For i = 1 To schemeFileLns.Length - 1
                         schemeFileSb.AppendLine(schemeFileLns(i))

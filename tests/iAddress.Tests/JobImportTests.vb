@@ -129,6 +129,18 @@ Public Class JobImportTests
         Assert.Equal("12 Main St|Halifax|B3H 1A1", String.Join("|", rows.Rows(0)("ADD"), rows.Rows(0)("CITY"), rows.Rows(0)("PC")))
     End Sub
 
+    ''' <summary>An automated import of a list of another extension reads it through the schema it was given (copied as .txt).</summary>
+    <Fact>
+    Public Sub SemicolonListOfAnotherExtensionImportsThroughItsSchema()
+        Dim rows As DataTable = ImportList({"Name;Address;City;Prov;Postal", "John Smith;12 Main St;Halifax;NS;B3H 1A1"},
+                                           New InputFileOptions With {.specifyDelimiter = ";", .isHeaderRow = True, .allFieldsAsText = True, .characterSet = "1252",
+                                                                      .name1Column = "[Name]", .add1Column = "[Address]", .cityColumn = "[City]",
+                                                                      .provinceColumn = "[Prov]", .postalCodeColumn = "[Postal]"},
+                                           "list.dat", Sub(name, folder) CreateSpecifySchema(name, folder, True, ";", True, "1252", Chr(34)))
+
+        Assert.Equal("12 Main St|Halifax|B3H 1A1", String.Join("|", rows.Rows(0)("ADD"), rows.Rows(0)("CITY"), rows.Rows(0)("PC")))
+    End Sub
+
     ''' <summary>A work file asked for with an extension that is neither .pjf nor .pjf64 is refused once (the warning is
     ''' logged during automation), not asked for again and again.</summary>
     <Fact>
