@@ -874,12 +874,13 @@ Module modPCT
                                     rstemp.Fields("PC").Value = pc
                                     rstemp.Fields("POCI").Value = SeedBlocks(i)
                                     ' With truncation on, the element after a seed POCI is read as
-                                    ' "ADDR+CITY+PROV". Seeds get no rndVal.
+                                    ' "ADDR+CITY+PROV" and then passed over. Seeds get no rndVal.
                                     If pct.truncationLength > 0 And i + 1 <= SeedBlocks.Length - 1 Then
                                         lineParts = Split(SeedBlocks(i + 1), "+")
                                         rstemp.Fields("ADDR").Value = lineParts(0)
                                         rstemp.Fields("CITY").Value = lineParts(1)
                                         rstemp.Fields("PROV").Value = lineParts(2)
+                                        i += 1
                                     End If
                                     rstemp.Update()
                                 Catch eee As Exception

@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' The wait of the Canada Post targeting list (modPCT) for a suppression or seed selection whose query returns no rows:
 ''' nothing is sent, the batch list keeps only its empty first slot and no block comes back, and the wait is over.
-''' And the postal-code list of a job in two chunks whose last reply is lost: that chunk is asked for again.
+''' And the postal-code list of a job in two chunks whose last reply is lost: that chunk is asked for again; and the seeds added to the list.
 ''' </summary>
 Public Class PCTTests
 
@@ -24,24 +24,49 @@ Public Class PCTTests
 
     <Fact>
     Public Sub ALostReplyOfTheLastChunkIsAskedForAgain()
-        ' A job of 101 postal codes, sent as chunks 0 (100 codes) and 1 (one code).
+        ' A job of 101 postal codes, sent as chunks 0 (100 codes) and 1 (one code); the first reply for chunk 1 comes back empty.
+        Dim asked As New List(Of String)
+        RunList(Enumerable.Range(0, 101).Select(Function(n) "'K1A" & n.ToString("000") & "', '', '', '', '', ''"),
+                New PCTFormChoices With {.seedSelectNone = True, .suppressSelectNone = True},
+                Function(url, form)
+                    asked.Add(form("chunkID"))
+                    Return If(asked.FindAll(Function(c) c = "1").Count = 1 And form("chunkID") = "1", "", "*" & form("chunkID") & "*1*K1A000")
+                End Function)
+        Assert.Equal({"0", "1", "1"}, asked.OrderBy(Function(c) c))
+    End Sub
+
+    ''' <summary>Seeds with truncation on: each seed POCI is followed by its address, which is stored with it and is no seed of its own.</summary>
+    <Fact>
+    Public Sub SeedsWithTheirAddressesAreAddedOnce()
+        Dim stored As Integer
+        Dim result As String = RunList({"'K1A0B1', '', 'A', '2', 'ELM ST', 'C'"},
+                                       New PCTFormChoices With {.suppressSelectNone = True, .truncationLength = 70},
+                                       Function(url, form) If(url.EndsWith("PCList"), "*0*1*K1A0B1|11111111111" & "1 MAIN ST+OTTAWA+ON",
+                                                              "*0*1*K1A0B1|22222222222,2 ELM ST+OTTAWA+ON"), stored)
+        Assert.Equal("", result)
+        Assert.Equal(2, stored)
+    End Sub
+
+    ''' <summary>GetPOCIList for a job whose addlist holds rows (PC, RRNUMBER, addType, STREETNUMBER, STREETNAME, Valid), against a
+    ''' service on 127.0.0.1 that answers each request (its path, its form) with reply; gives the result and the rows of PCT_TEMP.</summary>
+    Private Shared Function RunList(rows As IEnumerable(Of String), choices As PCTFormChoices, reply As Func(Of String, Specialized.NameValueCollection, String),
+                                    Optional ByRef stored As Integer = 0) As String
         Dim workFile As String = Path.Combine(Path.GetTempPath(), "pct" & Guid.NewGuid.ToString("N") & ".pjf64")
         File.WriteAllBytes(workFile, {})
         Using db As New DBOLE(workFile, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
-            db.Execute("CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [PC] varchar(7), [RRNUMBER] varchar(10))")
-            For n As Integer = 0 To 100
-                db.Execute("INSERT INTO addlist ([PC], [RRNUMBER]) VALUES (?, '')", "K1A" & n.ToString("000"))
+            db.Execute("CREATE TABLE addlist ([iAddressID] AUTOINCREMENT PRIMARY KEY, [PC] varchar(7), [RRNUMBER] varchar(10), [addType] varchar(1), " &
+                       "[POBOXNUMBER] varchar(10), [STREETNUMBER] varchar(10), [STREETNAME] varchar(50), [SUITE] varchar(10), [Valid] varchar(1))")
+            For Each row As String In rows
+                db.Execute("INSERT INTO addlist ([PC], [RRNUMBER], [addType], [STREETNUMBER], [STREETNAME], [Valid]) VALUES (" & row & ")")
             Next
         End Using
         ImpFile.CloseADO()
         ImpFile.WorkName = workFile
         ImpFile.OpenADO()
-        ' The service: the first reply for chunk 1 comes back empty.
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Dim asked As New List(Of String)
         Dim constants As Constants = modCustom.C
         Dim server As String = Environment.GetEnvironmentVariable("IADDRESS_SERVER")
         Using service As New HttpListener()
@@ -50,29 +75,33 @@ Public Class PCTTests
             Threading.Tasks.Task.Run(Sub()
                                          While True
                                              Dim ctx = service.GetContext()
-                                             Dim chunk As String = Web.HttpUtility.ParseQueryString(New StreamReader(ctx.Request.InputStream).ReadToEnd())("chunkID")
-                                             asked.Add(chunk)
-                                             Dim bytes = Text.Encoding.UTF8.GetBytes(If(asked.FindAll(Function(c) c = "1").Count = 1 And chunk = "1", "", "*" & chunk & "*1*K1A000"))
+                                             Dim bytes = Text.Encoding.UTF8.GetBytes(reply(ctx.Request.Url.AbsolutePath, Web.HttpUtility.ParseQueryString(New StreamReader(ctx.Request.InputStream).ReadToEnd())))
                                              ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
                                              ctx.Response.Close()
                                          End While
                                      End Sub)
             Environment.SetEnvironmentVariable("IADDRESS_SERVER", "http://127.0.0.1:" & port)
             modCustom.C = New Constants()
+            iAddSettings.quietMode = True
             Try
                 Dim list As MethodInfo = GetType(WebClientArray).Assembly.GetType("iAddress.modPCT").GetMethod("GetPOCIList", BindingFlags.NonPublic Or BindingFlags.Static)
-                Dim run As New Threading.Thread(Sub() list.Invoke(Nothing, {Nothing, Nothing, New PCTInfo, New PCTFormChoices With {.seedSelectNone = True, .suppressSelectNone = True}, ""}))
+                Dim result As String = Nothing
+                Dim run As New Threading.Thread(Sub() result = CStr(list.Invoke(Nothing, {Nothing, Nothing, New PCTInfo, choices, ""})))
                 run.IsBackground = True
                 run.Start()
                 Assert.True(run.Join(60000))
+                Dim rs As ADODB.Recordset = ImpFile.DbTemp.OpenRecordSet("SELECT count(*) AS n FROM PCT_TEMP")
+                stored = CInt(rs("n").Value)
+                rs.Close()
+                Return result
             Finally
+                iAddSettings.quietMode = False
                 modCustom.C = constants
                 Environment.SetEnvironmentVariable("IADDRESS_SERVER", server)
                 ImpFile.CloseADO()
                 File.Delete(workFile)
             End Try
         End Using
-        Assert.Equal({"0", "1", "1"}, asked.OrderBy(Function(c) c))
-    End Sub
+    End Function
 
 End Class
