@@ -869,6 +869,9 @@ Module modPCT
                                 ' SeedAddedCount is increased before the insert, so a seed skipped
                                 ' by the error check below is still counted.
                                 p.SeedAddedCount += 1
+                                ' HSET holds every POCI that the list or an earlier seed stored; one
+                                ' deleted since by suppression or the limit is inserted again.
+                                Dim isStored As Boolean = Not HSET.Add(SeedBlocks(i))
                                 Try
                                     rstemp.AddNew()
                                     rstemp.Fields("PC").Value = pc
@@ -884,9 +887,11 @@ Module modPCT
                                     End If
                                     rstemp.Update()
                                 Catch eee As Exception
-                                    ' Only error 3022 is passed over, and that seed row is
-                                    ' skipped. Any other failure is wrapped and thrown again.
-                                    If Err.Number = 3022 Then
+                                    ' Only a seed whose POCI is stored already (a duplicate key) is
+                                    ' passed over, and that seed row is cancelled. Any other failure
+                                    ' is wrapped and thrown again.
+                                    If isStored Then
+                                        rstemp.CancelUpdate()
                                         Continue For
                                     Else
                                         Throw New Exception(Lt("Failed updating PCT record."), eee)

@@ -35,14 +35,15 @@ Public Class PCTTests
         Assert.Equal({"0", "1", "1"}, asked.OrderBy(Function(c) c))
     End Sub
 
-    ''' <summary>Seeds with truncation on: each seed POCI is followed by its address, which is stored with it and is no seed of its own.</summary>
+    ''' <summary>Seeds with truncation on: each seed POCI is followed by its address, which is stored with it and is no seed of its own;
+    ''' a seed that the list holds already is passed over.</summary>
     <Fact>
     Public Sub SeedsWithTheirAddressesAreAddedOnce()
         Dim stored As Integer
-        Dim result As String = RunList({"'K1A0B1', '', 'A', '2', 'ELM ST', 'C'"},
+        Dim result As String = RunList({"'K1A0B1', '', 'A', '1', 'MAIN ST', 'C'", "'K1A0B1', '', 'A', '2', 'ELM ST', 'C'"},
                                        New PCTFormChoices With {.suppressSelectNone = True, .truncationLength = 70},
                                        Function(url, form) If(url.EndsWith("PCList"), "*0*1*K1A0B1|11111111111" & "1 MAIN ST+OTTAWA+ON",
-                                                              "*0*1*K1A0B1|22222222222,2 ELM ST+OTTAWA+ON"), stored)
+                                                              "*0*2*K1A0B1|11111111111,1 MAIN ST+OTTAWA+ON,22222222222,2 ELM ST+OTTAWA+ON"), stored)
         Assert.Equal("", result)
         Assert.Equal(2, stored)
     End Sub
