@@ -268,7 +268,8 @@ Module modPCT
             MakeAndDisplayPDF(frmMain, frmPCT, p, pct, reportFileName, True, str)
 
         Catch ee As Exception
-            Return String.Empty
+            IAddressMessage(Nothing, MessageType.mtFatal, ee.Message, Lt("Error"))
+            Return ee.Message
         Finally
             If rs IsNot Nothing Then rs.Close()
             UnsetPBar(frmMain, frmPCT)

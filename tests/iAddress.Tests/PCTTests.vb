@@ -48,10 +48,21 @@ Public Class PCTTests
         Assert.Equal(2, stored)
     End Sub
 
+    ''' <summary>An export whose report cannot be written (its folder is missing) fails with the reason, not as a success.</summary>
+    <Fact>
+    Public Sub AnExportWhoseReportCannotBeWrittenFails()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "pct" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim result As String = RunList({"'K1A0B1', '', 'A', '1', 'MAIN ST', 'C'"}, New PCTFormChoices With {.seedSelectNone = True, .suppressSelectNone = True},
+                                       Function(url, form) If(url.EndsWith("OpenJob"), "1234*5678", "*0*1*K1A0B1|11111111111"), 0,
+                                       Function(c) DoPCTExport(Nothing, Nothing, c, Path.Combine(folder, "list.txt"), Path.Combine(folder, "missing", "report.pdf")))
+        Assert.NotEqual("", result)
+    End Sub
+
     ''' <summary>GetPOCIList for a job whose addlist holds rows (PC, RRNUMBER, addType, STREETNUMBER, STREETNAME, Valid), against a
-    ''' service on 127.0.0.1 that answers each request (its path, its form) with reply; gives the result and the rows of PCT_TEMP.</summary>
+    ''' service on 127.0.0.1 that answers each request (its path, its form) with reply; gives the result (of run, when given) and the rows of PCT_TEMP.</summary>
     Private Shared Function RunList(rows As IEnumerable(Of String), choices As PCTFormChoices, reply As Func(Of String, Specialized.NameValueCollection, String),
-                                    Optional ByRef stored As Integer = 0) As String
+                                    Optional ByRef stored As Integer = 0, Optional run As Func(Of PCTFormChoices, String) = Nothing) As String
         Dim workFile As String = Path.Combine(Path.GetTempPath(), "pct" & Guid.NewGuid.ToString("N") & ".pjf64")
         File.WriteAllBytes(workFile, {})
         Using db As New DBOLE(workFile, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
@@ -87,10 +98,10 @@ Public Class PCTTests
             Try
                 Dim list As MethodInfo = GetType(WebClientArray).Assembly.GetType("iAddress.modPCT").GetMethod("GetPOCIList", BindingFlags.NonPublic Or BindingFlags.Static)
                 Dim result As String = Nothing
-                Dim run As New Threading.Thread(Sub() result = CStr(list.Invoke(Nothing, {Nothing, Nothing, New PCTInfo, choices, ""})))
-                run.IsBackground = True
-                run.Start()
-                Assert.True(run.Join(60000))
+                Dim worker As New Threading.Thread(Sub() result = If(run Is Nothing, CStr(list.Invoke(Nothing, {Nothing, Nothing, New PCTInfo, choices, ""})), run(choices)))
+                worker.IsBackground = True
+                worker.Start()
+                Assert.True(worker.Join(60000))
                 Dim rs As ADODB.Recordset = ImpFile.DbTemp.OpenRecordSet("SELECT count(*) AS n FROM PCT_TEMP")
                 stored = CInt(rs("n").Value)
                 rs.Close()
