@@ -367,8 +367,8 @@ Module modStandardFileUtils
         '
         Dim moveSuccessful As Boolean = False
         Dim counter As Integer = 0
-        ' Retries follow immediately with no delay. A numOfRetries of zero or less returns False
-        ' without trying.
+        ' Each failed attempt is followed by a one-second wait. A numOfRetries of zero or less
+        ' returns False without trying.
         While counter < numOfRetries
             Try
                 '
@@ -381,6 +381,7 @@ Module modStandardFileUtils
             Catch ex As Exception
                 D.FileLog("Reg.log", "In ReplaceFileWithRetry exception:" & ex.Message)
                 counter += 1
+                Threading.Thread.Sleep(1000)
             End Try
         End While
         Return moveSuccessful

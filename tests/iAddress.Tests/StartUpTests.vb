@@ -78,4 +78,18 @@ Public Class StartUpTests
         Assert.Equal("kept", starting.Result)
     End Sub
 
+    ''' <summary>A setting saved while another instance holds the cache file for a moment is written once the file is free.</summary>
+    <Fact>
+    Public Sub ASettingSavedWhileTheCacheIsHeldForAMomentIsKept()
+        Dim saving As New iAddress.WinRegistry()
+        Dim saved As Threading.Tasks.Task
+        Using held As New IO.FileStream(saving.GetRegistryFilePath(), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+            saved = Threading.Tasks.Task.Run(Sub() saving.WriteRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StartUpCheck", "saved " & Guid.NewGuid.ToString()))
+            Threading.Thread.Sleep(1500)
+        End Using
+        saved.Wait()
+        Assert.Equal(saving.ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StartUpCheck", "", False),
+                     New iAddress.WinRegistry().ReadRegistryKey("SOFTWARE\Flagship\iAddress\Options", "StartUpCheck", "", False))
+    End Sub
+
 End Class
