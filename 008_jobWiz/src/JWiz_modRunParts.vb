@@ -49,10 +49,8 @@ Module JWiz_modRunParts
 #Region " Running Canadian parts requiring a form "
 
     Private Function RunGeocodeCanadianPart(ByRef iOptions As Input_Options) As Short
-        ' Return Nothing in a Short function gives 0, the same value a completed part returns.
-        ' DoJobWizPart therefore still builds the configuration when loading fails here, and in
-        ' the export, NCOA, e-mail and phone parts.
-        If Not LoadDatabaseStuff(iOptions) Then Return Nothing
+        ' A failed load returns -2, as in every part, so DoJobWizPart builds no configuration.
+        If Not LoadDatabaseStuff(iOptions) Then Return -2
         ' globalRunningPart is set before each form opens; nothing in this module clears it.
         globalRunningPart = True
         ' The result comes straight from the form's DoPart. On refusal geoDoGeocode is forced off,
@@ -68,7 +66,7 @@ Module JWiz_modRunParts
     End Function
 
     Private Function RunExportCanadianPart(iOptions As Input_Options) As Short
-        If Not LoadDatabaseStuff(iOptions) Then Return Nothing
+        If Not LoadDatabaseStuff(iOptions) Then Return -2
         globalRunningPart = True
 
         With JobFlow(JobNumber)
@@ -100,7 +98,7 @@ Module JWiz_modRunParts
     '=================================================================================
 
     Private Function RunNcoaCanadianPart(ByRef iOptions As Input_Options) As Short
-        If Not LoadDatabaseStuff(iOptions) Then Return Nothing
+        If Not LoadDatabaseStuff(iOptions) Then Return -2
         'NCOA doesn't save columnclasses, so we set these here manually
         JobFlow(JobNumber).moveUpdateOption.NcoaOnlyCMA = iOptions.CmaOnly
         JobFlow(JobNumber).moveUpdateOption.NcoaOnlyCDL = iOptions.CdlOnly
@@ -168,7 +166,7 @@ Module JWiz_modRunParts
     ''' Run the Email Validation part of Jobwiz.
     ''' </summary>
     Private Function RunEmailValidationPart(ByRef iOptions As Input_Options) As Short
-        If Not LoadDatabaseStuff(iOptions) Then Return Nothing
+        If Not LoadDatabaseStuff(iOptions) Then Return -2
 
         'Email Validation could be calculated here.
         globalRunningPart = True
@@ -193,7 +191,7 @@ Module JWiz_modRunParts
     ''' Run the Phone Validation part of Jobwiz.
     ''' </summary>
     Private Function RunPhoneValidationPart(ByRef iOptions As Input_Options) As Short
-        If Not LoadDatabaseStuff(iOptions) Then Return Nothing
+        If Not LoadDatabaseStuff(iOptions) Then Return -2
 
         'Phone Validation could be calculated here.
         globalRunningPart = True

@@ -74,4 +74,12 @@ Public Class JobDataTests
             wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, Nothing)
         End Try
     End Sub
+
+    ''' <summary>A part whose job database cannot be opened hands the program no configuration.</summary>
+    <Fact>
+    Public Sub PartWithAMissingJobDatabaseGivesNoConfiguration()
+        JobFixture.PrepareSettings()
+        Dim missing As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".mdb")
+        Assert.Equal("", New jobWiz.member().ExecutePart(4, 0, "<MAIN><DATABASE>" & missing & "</DATABASE><TABLE>addlist</TABLE></MAIN>"))
+    End Sub
 End Class
