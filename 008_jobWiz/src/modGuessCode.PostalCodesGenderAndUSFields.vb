@@ -371,8 +371,8 @@ ReturnPC:
             ' every record, so lets skip some
             If recordCount > 50 Then
                 bail = 50
-                ' With 1,000 records this gives 50 samples, each 51 records apart.
-                getCount = CInt(Math.Floor(recordCount * 0.05)) + 1
+                ' With 1,000 records this gives 50 samples, each 20 records apart.
+                getCount = CInt(recordCount \ 50)
             Else
                 bail = CInt(recordCount - 1)
                 getCount = 1

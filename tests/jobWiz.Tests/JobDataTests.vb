@@ -75,6 +75,13 @@ Public Class JobDataTests
         End Try
     End Sub
 
+    ''' <summary>A long file with no state column: its CA column is still found among the 50 samples.</summary>
+    <Fact>
+    Public Sub USStateSearchOfALongFileReturnsItsCAColumn()
+        Dim guess As Type = GetType(jobWiz.member).Assembly.GetType("jobWiz.modGuessCode")
+        Assert.Equal(1, CInt(guess.GetMethod("FindUS_State").Invoke(Nothing, {NameAnd("COUNTRY", Enumerable.Repeat("CA", 60)), 60L, 1})))
+    End Sub
+
     ''' <summary>A part whose job database cannot be opened hands the program no configuration.</summary>
     <Fact>
     Public Sub PartWithAMissingJobDatabaseGivesNoConfiguration()
@@ -82,4 +89,17 @@ Public Class JobDataTests
         Dim missing As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".mdb")
         Assert.Equal("", New jobWiz.member().ExecutePart(4, 0, "<MAIN><DATABASE>" & missing & "</DATABASE><TABLE>addlist</TABLE></MAIN>"))
     End Sub
+
+    ''' <summary>A recordset of the columns NAME and column, a row per value, on its first row.</summary>
+    Private Shared Function NameAnd(column As String, values As IEnumerable(Of String)) As ADODB.Recordset
+        Dim rs As New ADODB.Recordset
+        rs.Fields.Append("NAME", ADODB.DataTypeEnum.adVarWChar, 50)
+        rs.Fields.Append(column, ADODB.DataTypeEnum.adVarWChar, 50)
+        rs.Open(, , ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        For Each value As String In values
+            rs.AddNew({"NAME", column}, {"Ann Lee", value})
+        Next
+        rs.MoveFirst()
+        Return rs
+    End Function
 End Class
