@@ -737,15 +737,14 @@ ReturnPC:
                 num += 50
                 ' The first pass always lands here, since num is then 50, so sampling jumps to a
                 ' random record instead of stepping through one block. After that, num grows by 50
-                ' on each pass and also serves as the count of records to step. Once it passes
-                ' recordCount - 1, the cursor is rewound and a new random offset is drawn. An
-                ' offset of zero checks the current record again.
+                ' on each pass and is the position of the next sample, stepped to from the first
+                ' record. Once it passes recordCount - 1, a new random offset is drawn. An offset
+                ' of zero samples the first record.
                 If num = 50 OrElse num > recordCount - 1 Then
-                    rstemp.MoveFirst()
                     num = Floor((recordCount - 1) * Rnd())
                 End If
                 ' get the next record
-
+                rstemp.MoveFirst()
                 For i = 0 To num - 1
                     rstemp.MoveNext()
                 Next i

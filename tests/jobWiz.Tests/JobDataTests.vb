@@ -82,6 +82,15 @@ Public Class JobDataTests
         Assert.Equal(1, CInt(guess.GetMethod("FindUS_State").Invoke(Nothing, {NameAnd("COUNTRY", Enumerable.Repeat("CA", 60)), 60L, 1})))
     End Sub
 
+    ''' <summary>Address lines only in the last 50 of 300 records: the samples, 50 records apart from a random start, reach them.</summary>
+    <Fact>
+    Public Sub USAddressColumnIsFoundInTheLastRecordsOfALongFile()
+        Dim guess As Type = GetType(jobWiz.member).Assembly.GetType("jobWiz.modGuessCode")
+        Dim rs As ADODB.Recordset = NameAnd("ADD", Enumerable.Range(0, 300).Select(Function(i) If(i < 250, "", "12 MAIN ST")))
+        Rnd(-1) : Randomize(1)
+        Assert.Equal(1, CInt(guess.GetMethod("FindUS_Add1").Invoke(Nothing, {rs, 300L, 1})))
+    End Sub
+
     ''' <summary>A part whose job database cannot be opened hands the program no configuration.</summary>
     <Fact>
     Public Sub PartWithAMissingJobDatabaseGivesNoConfiguration()
