@@ -295,9 +295,10 @@ Partial Module modGuessCode
             End If
 
         Catch ex As Exception
-
+            ' The error is reported, so the CA default returned below is not taken for a result.
+            GenericException(ex)
         Finally
-            ' Runs on every return and after a swallowed exception, so the exit time is always
+            ' Runs on every return and after a reported exception, so the exit time is always
             ' logged.
             watch.Stop()
             FileLog(LOG_FILE_STOPWATCH, "Exit Check_If_More_US_Or_CA_Records:" + watch.Elapsed.ToString())

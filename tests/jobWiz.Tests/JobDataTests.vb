@@ -91,6 +91,22 @@ Public Class JobDataTests
         Assert.Equal(1, CInt(guess.GetMethod("FindUS_Add1").Invoke(Nothing, {rs, 300L, 1})))
     End Sub
 
+    ''' <summary>The US or Canada guess tells of a city database that it cannot read, rather than answering CA as if it had sampled.</summary>
+    <Fact>
+    Public Sub CountryGuessReportsAnUnreadableCityDatabase()
+        Dim data As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "citystate" & Guid.NewGuid.ToString("N"))).FullName
+        IO.File.WriteAllText(IO.Path.Combine(data, "CityState.mdb"), "")
+        Dim wizard As Reflection.Assembly = GetType(jobWiz.member).Assembly
+        wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, data)
+        Dim driver As New WizardDriver
+        Try
+            driver.Run(Sub() wizard.GetType("jobWiz.modGuessCode").GetMethod("Check_If_More_US_Or_CA_Records").Invoke(Nothing, {-1, 1, -1, 1, NameAnd("ZIP", {"12207"}), 1L}), 30)
+        Finally
+            wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, Nothing)
+        End Try
+        Assert.Single(driver.Messages)
+    End Sub
+
     ''' <summary>A part whose job database cannot be opened hands the program no configuration.</summary>
     <Fact>
     Public Sub PartWithAMissingJobDatabaseGivesNoConfiguration()
