@@ -10,7 +10,7 @@ Partial Module ussort_modUSReportsV2
         Dim j As Integer
         Try
             'Find all the count of permit/destination numbers
-            Using com As New OleDb.OleDbCommand("SELECT s.[sortNumber], s.[EntryLevel], s.[EntryZip], s.[DEntryDDU] & s.[DEntrySCF] & s.[DEntryADC] & s.[DEntryASF] & s.[DEntryNDC] as [DestinationEntries], p.[pallets], count(*) as totalRecords FROM [addlist] a, [SubSortDetails] s, (SELECT [sortNumber], count(*) as pallets FROM [pallet] GROUP BY [sortNumber]) p WHERE a.[PALLET] = p.[pallets] AND p.[sortNumber] = s.[sortNumber] AND NOT a.[listOrder] IS NULL GROUP BY s.[sortNumber], s.[entryLevel], s.[EntryZip], s.[DEntryDDU] & s.[DEntrySCF] & s.[DEntryADC] & s.[DEntryASF] & s.[DEntryNDC], p.[pallets]", db.connection)
+            Using com As New OleDb.OleDbCommand("SELECT s.[sortNumber], s.[EntryLevel], s.[EntryZip], s.[DEntryDDU] & s.[DEntrySCF] & s.[DEntryADC] & s.[DEntryASF] & s.[DEntryNDC] as [DestinationEntries], p.[pallets], count(*) as totalRecords FROM [addlist] a, [SubSortDetails] s, (SELECT [sortNumber], count(*) as pallets FROM [pallet] GROUP BY [sortNumber]) p WHERE a.[containerSortNumber] = p.[sortNumber] AND p.[sortNumber] = s.[sortNumber] AND NOT a.[listOrder] IS NULL GROUP BY s.[sortNumber], s.[entryLevel], s.[EntryZip], s.[DEntryDDU] & s.[DEntrySCF] & s.[DEntryADC] & s.[DEntryASF] & s.[DEntryNDC], p.[pallets]", db.connection)
                 Using dr As OleDb.OleDbDataReader = com.ExecuteReader()
                     While dr.Read()
                         ' DestinationEntries is the five entry columns joined together. Only the
@@ -231,7 +231,7 @@ Partial Module ussort_modUSReportsV2
                         If soptions.PieceType = "PARCEL" Or soptions.PieceType = "IRREGULARPARCEL" Then
                             ' This counts only addlist rows with ListOrder set, the same filter
                             ' the grouping query uses.
-                            Using com As New OleDb.OleDbCommand("SELECT count(*) as total FROM [addlist] WHERE [sortNumber] in (" & mListOfSubsortNumbers & ") AND NOT [ListOrder] IS NULL", db.connection)
+                            Using com As New OleDb.OleDbCommand("SELECT count(*) as total FROM [addlist] WHERE [containerSortNumber] in (" & mListOfSubsortNumbers & ") AND NOT [ListOrder] IS NULL", db.connection)
                                 Using dr As OleDb.OleDbDataReader = com.ExecuteReader()
                                     If dr.Read Then
                                         bg.InsertFullValuePage(db, "NO_PARCELS",

@@ -114,4 +114,25 @@ Public Class USReportsTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("LETTER")>
+    <InlineData("PARCEL")>
+    Public Sub TheDropShipmentReportWeighsTheRecordsOfItsEntryBySortNumber(pieceType As String)
+        Using job As New USSortJob
+            Dim s As USSortOptions = job.Options(pieceType)
+            s.USDSCF = "10199"
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READWRITE)
+                db.Execute("UPDATE SubSortDetails SET EntryLevel = 'DSCF', EntryZip = '10199', DEntrySCF = '10199'")
+            End Using
+
+            Assert.Equal("", Doit(job, s))
+
+            Using db As New DBOLE(job.Database, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+                ' The 7 pieces of sort 1 (on its one pallet, number 0) at 1 oz: 0.4375 lb.
+                Assert.Equal("0.4375", db.GetDataTable("SELECT Data FROM Drop_Shipment_Table WHERE Description = 'TOTAL_GROSS_WEIGHT'").Rows(0)(0))
+                If pieceType = "PARCEL" Then Assert.Equal("7", db.GetDataTable("SELECT Data FROM Drop_Shipment_Table WHERE Description = 'NO_PARCELS'").Rows(0)(0))
+            End Using
+        End Using
+    End Sub
+
 End Class
