@@ -102,8 +102,8 @@ Public Class WebClientEx
 
         For Each k As String In paramData.AllKeys
             ' The separator is skipped while ret is still blank, so keys a and b give "a=1&b=2".
-            ' Values are joined as they stand, without encoding.
-            ret &= (If(String.IsNullOrWhiteSpace(ret), "", "&")).ToString & k & "=" & paramData.Get(k)
+            ' Each value is URL-encoded, so "a b&c" goes as "a+b%26c".
+            ret &= (If(String.IsNullOrWhiteSpace(ret), "", "&")).ToString & k & "=" & System.Web.HttpUtility.UrlEncode(paramData.Get(k))
         Next
 
         Return ret
@@ -948,7 +948,7 @@ Public Class WebClientEx
 
     ''' <summary>
     ''' This behaves like DownloadInfoCustomPbar but takes the parameters as a collection. For GET
-    ''' they are joined unencoded by PrintParametersGetData.
+    ''' they are joined, their values URL-encoded, by PrintParametersGetData.
     ''' </summary>
     Private Function DownloadStringPbar(ByVal inUrl As String, ByVal jsp As String,
              ByRef method As HTTPMethodEnum, ByRef paramData As NameValueCollection,

@@ -210,4 +210,15 @@ Public Class QRCampaignTests
         End Using
     End Function
 
+    <Fact>
+    Public Sub AGetRequestCarriesValuesWithAnAmpersandSpacesAndAHashWhole()
+        Dim wc As New WebClientEx()
+        Dim getMethod = GetType(WebClientEx).GetMethod("GetMethod", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        wc.AddParameters({"user=tester", "userDefinedID=FALL & WINTER #2", "urlLink=example.org"})
+        Dim id = CStr(getMethod.Invoke(wc, {server.Url & "/Q", "QRCreateCampaign", wc.GetParameters, True}))
+        wc.ClearParameters()
+        wc.AddParameters({"campaignID=" & id})
+        Assert.Equal("FALL & WINTER #2|example.org", getMethod.Invoke(wc, {server.Url & "/Q", "QRCampaignInfo", wc.GetParameters, True}))
+    End Sub
+
 End Class
