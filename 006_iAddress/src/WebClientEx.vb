@@ -78,9 +78,9 @@ Public Class WebClientEx
     Public Function PrintParametersGetData(ByRef paramData As NameValueCollection) As String
         Dim tmp As String = ""
         For Each param In paramData.AllKeys
-            ' This gives "a=1&b=2". A name added twice with 1 and 2 prints as "a=1,2". Values are
-            ' written as stored, without encoding.
-            tmp &= (If(String.IsNullOrWhiteSpace(tmp), "", "&")).ToString & param & "=" & paramData.Get(param)
+            ' This gives "a=1&b=2". A name added twice with 1 and 2 prints as "a=1,2". Each value is
+            ' URL-encoded, so "a b&c" goes as "a+b%26c".
+            tmp &= (If(String.IsNullOrWhiteSpace(tmp), "", "&")).ToString & param & "=" & System.Web.HttpUtility.UrlEncode(paramData.Get(param))
         Next
         Return tmp
     End Function
