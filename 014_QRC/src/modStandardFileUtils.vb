@@ -336,8 +336,8 @@ Module modStandardFileUtils
         '                   - False, if file can not be replace after numOfRetries.
         Dim isReplaceSuccessful As Boolean = False
         Dim retryCounter As Integer = 0
-        ' There is no pause between attempts. With numOfRetries of 0 or less, nothing is tried
-        ' and the result is False.
+        ' Each failed attempt is followed by a one-second wait. With numOfRetries of 0 or less,
+        ' nothing is tried and the result is False.
         While retryCounter < numOfRetries
             Try
                 ' The source is copied over the destination and then removed, so the old
@@ -349,6 +349,7 @@ Module modStandardFileUtils
             Catch ex As Exception
                 D.FileLog("Reg.log", "In ReplaceFileWithRetry exception:" & ex.Message)
                 retryCounter += 1
+                System.Threading.Thread.Sleep(1000)
             End Try
         End While
         Return isReplaceSuccessful
