@@ -1735,9 +1735,10 @@ handler:
                         tempQueue.items.Add(remainingDupe)
                     End If
                 End If
-            Else
+            ElseIf groupQueue.items.Count > 0 Then
                 ' Neighbour mode compares each record only with the one before it in sort order.
-                ' So A~B and B~C join one group even when A and C would not match.
+                ' So A~B and B~C join one group even when A and C would not match. A group left
+                ' empty (an abort or the rural filter while loading) has nothing to compare.
                 Dim dupeOriginal As DUPE_RECORD = groupQueue.items(0)
                 dupeOriginal.city = DupeCleanCity(dupeOriginal.city)
                 dupeOriginal.Address1 = DupeCleanAddress(dupeOriginal.Address1)

@@ -40,6 +40,17 @@ Public Class AddressJobTests
         Assert.DoesNotContain(Messages, Function(m) m.Contains("Error") OrElse m.Contains("merge file"))
     End Sub
 
+    ''' <summary>A quick dupe check that ignores rurals, on a list of rural records only, finds no duplicate.</summary>
+    <Fact>
+    Public Sub PriorityDupesQuickCheckOfOnlyIgnoredRuralsFindsNone()
+        ImportJob("Ann Lee,RR 1,Ottawa,ON,K1A 0B1", "Ann Lee,RR 1,Ottawa,ON,K1A 0B1")
+        Dim result As DupeResults = Nothing
+        Answering(Sub() result = DupeCheckThreaded(New DupeOptions With {.performPreCorrection = False, .quickDupe = True, .ignoreRural = True}, Nothing, Nothing))
+
+        Assert.Equal("", result.ErrorMessage)
+        Assert.Equal(0, Rows("SELECT * FROM addlist WHERE Dupes > 0").Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub PriorityDupesCancelledPrioritiesAreNotKept()
         Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1")
