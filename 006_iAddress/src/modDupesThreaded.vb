@@ -950,9 +950,9 @@ handler:
         GenericError(Err, "IADD:2034")
     End Sub
     ''' <summary>
-    ''' Interactive runs show the print dialog and print through PrintPageHandler. Automation writes
-    ''' the same lines as text to dupeFilename in the system default encoding. A positive file2count
-    ''' switches the wording to the subtraction report.
+    ''' Interactive runs show the print dialog and, unless it is cancelled, print through
+    ''' PrintPageHandler. Automation writes the same lines as text to dupeFilename in the system
+    ''' default encoding. A positive file2count switches the wording to the subtraction report.
     ''' </summary>
     Public Sub PrintDupeReport(totalRec As Long, dupeRec As Long, remainRec As Long, ByRef file2count As Integer, dupeOption As DupeOptions, Optional ByRef dupeFilename As String = Nothing)
         Dim prnt As New PrintDialog
@@ -963,7 +963,7 @@ handler:
                 prnt.AllowPrintToFile = True
                 prnt.AllowSelection = False
                 prnt.AllowSomePages = False
-                prnt.ShowDialog()
+                If prnt.ShowDialog() <> DialogResult.OK Then Exit Sub
                 printCopy = 1
                 printFont = New Font(New FontFamily("Courier New"), 10, FontStyle.Regular, GraphicsUnit.Point)
                 With printDupeStats

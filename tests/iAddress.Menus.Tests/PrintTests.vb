@@ -269,6 +269,16 @@ Public Class PrintTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>The dupes' report whose print dialog is cancelled is not printed.</summary>
+    <Fact>
+    Public Sub DupeReportCancelledInThePrintDialogIsNotPrinted()
+        Using cancel As New Timer With {.Interval = 250}
+            AddHandler cancel.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+            cancel.Start()
+            Assert.Empty(Printed(1, Sub() PrintDupeReport(2, 1, 1, 0, New DupeOptions)))
+        End Using
+    End Sub
+
     ''' <summary>A graphic analysis report longer than a page prints all its lines, page after page.</summary>
     <Fact>
     Public Sub GraphicAnalysisReportLongerThanAPagePrintsAllItsLines()
