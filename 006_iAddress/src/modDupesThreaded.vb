@@ -754,8 +754,9 @@ Module modDupesThreaded
     ''' <summary>
     ''' Keeps the records that hold the winning value of the sequential field. The first non-blank
     ''' value seeds the keeper. A numeric value replaces a numeric keeper when larger under D or
-    ''' smaller under A; other values are compared with StrComp. Returns False when no value was
-    ''' found or several records hold the winner, leaving them to the next rule.
+    ''' smaller under A; other non-blank values are compared with StrComp in the same way. Returns
+    ''' False when no value was found or several records hold the winner, leaving them to the next
+    ''' rule.
     ''' </summary>
     Private Function PrioritySequential(ByRef recordQueue As DUPE_QUEUE, dupeOptions As DupeOptions) As Boolean
         If Not dupeOptions.sequential Then Return False
@@ -773,14 +774,14 @@ Module modDupesThreaded
                             sequentialKeeper = d.sequential
                         End If
                     End If
-                Else
+                ElseIf Not String.IsNullOrWhiteSpace(d.sequential) Then
                     ' A compare method outside Binary to Text is reset to Text, and the change is
                     ' stored in the options.
                     If dupeOptions.priorities.SequenceTypeOfCompare > CompareMethod.Text Or dupeOptions.priorities.SequenceTypeOfCompare < CompareMethod.Binary Then dupeOptions.priorities.SequenceTypeOfCompare = CompareMethod.Text
                     Dim compareResult = StrComp(d.sequential, sequentialKeeper, dupeOptions.priorities.SequenceTypeOfCompare)
-                    If dupeOptions.priorities.SequentialAsceDesc = "D" And compareResult = -1 Then
+                    If dupeOptions.priorities.SequentialAsceDesc = "D" And compareResult = 1 Then
                         sequentialKeeper = d.sequential
-                    ElseIf dupeOptions.priorities.SequentialAsceDesc = "A" And compareResult = 1 Then
+                    ElseIf dupeOptions.priorities.SequentialAsceDesc = "A" And compareResult = -1 Then
                         sequentialKeeper = d.sequential
                     End If
                 End If

@@ -40,6 +40,24 @@ Public Class AddressJobTests
         Assert.DoesNotContain(Messages, Function(m) m.Contains("Error") OrElse m.Contains("merge file"))
     End Sub
 
+    ''' <summary>
+    ''' A sequential priority on a text field keeps the later name descending and the earlier one
+    ''' ascending, as on numbers; a blank name never wins.
+    ''' </summary>
+    <Theory>
+    <InlineData("D", "Bob Ray")>
+    <InlineData("A", "Ann Lee")>
+    Public Sub PriorityDupesSequentialOnTextKeepsTheNameFirstInItsOrder(order As String, kept As String)
+        ImportJob("Bob Ray,150 Main St,Ottawa,ON,K1A 0B1", "Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", ",150 Main St,Ottawa,ON,K1A 0B1")
+        Dim options As New DupeOptions With {.performPreCorrection = False}
+        options.priorities.priorityOrderArray = New List(Of String) From {"Sequential"}
+        options.priorities.SequentialField = "NAME1"
+        options.priorities.SequentialAsceDesc = order
+        Answering(Sub() DupeCheckThreaded(options, Nothing, Nothing))
+
+        Assert.Equal({kept}, Rows("SELECT NAME1 FROM addlist WHERE Dupes > 0 AND IsDupe = 0").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+    End Sub
+
     ''' <summary>A quick dupe check that ignores rurals, on a list of rural records only, finds no duplicate.</summary>
     <Fact>
     Public Sub PriorityDupesQuickCheckOfOnlyIgnoredRuralsFindsNone()
