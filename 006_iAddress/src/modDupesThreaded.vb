@@ -1237,7 +1237,7 @@ handler:
     Public Sub deleteDupe(ByRef dupeResult As DupeResults)
         ImpFile.DbTemp.Execute("delete from Addlist where IsDupe = True")
         dupeResult.DupesDeleted += ImpFile.DbTemp.RecordsAffected
-        ImpFile.recordcount -= dupeResult.DupesDeleted
+        ImpFile.recordcount -= ImpFile.DbTemp.RecordsAffected
         GetFormMainMenu().lblRecordCount.Text = CStr(ImpFile.recordcount)
     End Sub
 

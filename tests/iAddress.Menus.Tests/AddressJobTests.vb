@@ -38,6 +38,10 @@ Public Class AddressJobTests
         Assert.Equal({"Ann Lee", "Bob Ray"}, Rows("SELECT NAME1 FROM addlist ORDER BY iAddressID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
         Assert.Contains("You are about to delete 1 records, proceed?", Messages)
         Assert.DoesNotContain(Messages, Function(m) m.Contains("Error") OrElse m.Contains("merge file"))
+        ' A second delete with results that deleted one record before (none is flagged now) takes nothing off the count.
+        Dim count As Long = ImpFile.recordcount
+        deleteDupe(New DupeResults("", 3, 1, 1, 1, 0))
+        Assert.Equal(count, ImpFile.recordcount)
     End Sub
 
     ''' <summary>
