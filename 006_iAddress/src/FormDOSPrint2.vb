@@ -312,7 +312,7 @@ Partial Friend Class FormDOSPrint2
             ' Printable lines per label; for example, 12 lines with a top margin of 2 gives 10.
             intNoLines = CInt(dosLabelsForm.txtLinesPerLabel.Text) - CInt(dosLabelsForm.txtTopMargin.Text)
 
-            Do While (optReverse.Checked = True And dosLabelsForm.dtCurrentRow > 0 Or optForward.Checked = True And dosLabelsForm.dtCurrentRow < dosLabelsForm.dt.Rows.Count)
+            Do While (optReverse.Checked = True And dosLabelsForm.dtCurrentRow >= 0 Or optForward.Checked = True And dosLabelsForm.dtCurrentRow < dosLabelsForm.dt.Rows.Count)
 
                 TimeOfDay.ToString()
 

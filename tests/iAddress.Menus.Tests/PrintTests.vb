@@ -135,11 +135,15 @@ Public Class PrintTests
         Assert.NotNull(company)
     End Sub
 
-    ''' <summary>The character set chosen on the printer's form, ANSI (code page 1252) or OEM (437), is the file's.</summary>
+    ''' <summary>
+    ''' The character set chosen on the printer's form, ANSI (code page 1252) or OEM (437), is the
+    ''' file's; printed in reverse, the labels still hold every record down to the first.
+    ''' </summary>
     <Theory>
-    <InlineData(False, 1252)>
-    <InlineData(True, 437)>
-    Public Sub DosLabelsSavedToAFileHoldTheRecords(oem As Boolean, codePage As Integer)
+    <InlineData(False, 1252, True)>
+    <InlineData(False, 1252, False)>
+    <InlineData(True, 437, False)>
+    Public Sub DosLabelsSavedToAFileHoldTheRecords(oem As Boolean, codePage As Integer, reverse As Boolean)
         Dim main = OpenJob("CA_DB", AddList, Ella, Guy.Replace("GUY ROY", "René ROY"))
         ' The labels' form prints; the printer's form saves the labels to the file that its dialog gets.
         Dim clicked As New List(Of Form)
@@ -152,6 +156,7 @@ Public Class PrintTests
                      End If
                      clicked.Add(f)
                      If TypeOf f Is FormDOSPrint2 Then DirectCast(f.Controls.Find(If(oem, "optOem", "optAnsi"), True).First(), RadioButton).Checked = True
+                     If TypeOf f Is FormDOSPrint2 Then DirectCast(f.Controls.Find(If(reverse, "optReverse", "optForward"), True).First(), RadioButton).Checked = True
                      Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
                      f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
                      Return True
