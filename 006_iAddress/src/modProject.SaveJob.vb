@@ -419,6 +419,7 @@ Partial Module modProject
             .InputFile = LoadString(db, sPrefix & "INPUT_FILE")
             .dontExpandFields = YesToBoolean(LoadString(db, sPrefix & "DONT_EXPAND_FIELDS"))
             .currentTableName = LoadString(db, sPrefix & "CURRENTABLENAME")
+            .fixedLengthSchema = LoadString(db, sPrefix & "FIXEDLENGTHSCHEMA")
             .isHeaderRow = YesToBoolean(LoadString(db, sPrefix & "IS_HEADER_ROW"))
 
             .add1Column = LoadString(db, sPrefix & "ADD_COLUMN")

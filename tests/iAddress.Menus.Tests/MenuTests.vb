@@ -29,9 +29,16 @@ Public Class MenuTests
         Dim main As FormMainMenu2 = GetFormMainMenu()
         Dim saved As String = Path.Combine(Root, "saved.pjf64")
         Dim work As String = ImpFile.WorkName
+        ImpFile.inputFileOptions(0).fixedLengthSchema = "[list.csv]"
         ' The save dialog, then the open dialog (after "abandon your open job?" is answered Yes).
         Paths.Enqueue(saved)
         Click(main.mnuSaveJob)
+        ' A job file without JobTable is loaded from the keys that the save writes beside it.
+        Dim keys As New InputFileOptions
+        Using db As New DBOLE(saved, DBOLE.DatabaseTypeEnum.Accdb, DBOLE.OpenModeEnum.READ)
+            LoadInputFileOptions(db, 1, keys)
+        End Using
+        Assert.Equal("[list.csv]", keys.fixedLengthSchema)
         Paths.Enqueue(saved)
         Click(main.mnuOpenJob)
 
