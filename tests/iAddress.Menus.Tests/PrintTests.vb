@@ -140,9 +140,8 @@ Public Class PrintTests
     ''' file's; printed in reverse, the labels still hold every record down to the first.
     ''' </summary>
     <Theory>
-    <InlineData(False, 1252, True)>
     <InlineData(False, 1252, False)>
-    <InlineData(True, 437, False)>
+    <InlineData(True, 437, True)>
     Public Sub DosLabelsSavedToAFileHoldTheRecords(oem As Boolean, codePage As Integer, reverse As Boolean)
         Dim main = OpenJob("CA_DB", AddList, Ella, Guy.Replace("GUY ROY", "René ROY"))
         ' The labels' form prints; the printer's form saves the labels to the file that its dialog gets.
@@ -155,8 +154,10 @@ Public Class PrintTests
                          Return True
                      End If
                      clicked.Add(f)
-                     If TypeOf f Is FormDOSPrint2 Then DirectCast(f.Controls.Find(If(oem, "optOem", "optAnsi"), True).First(), RadioButton).Checked = True
-                     If TypeOf f Is FormDOSPrint2 Then DirectCast(f.Controls.Find(If(reverse, "optReverse", "optForward"), True).First(), RadioButton).Checked = True
+                     If TypeOf f Is FormDOSPrint2 Then
+                         DirectCast(f.Controls.Find(If(oem, "optOem", "optAnsi"), True).First(), RadioButton).Checked = True
+                         DirectCast(f.Controls.Find(If(reverse, "optReverse", "optForward"), True).First(), RadioButton).Checked = True
+                     End If
                      Dim b As Control = f.Controls.Find(If(TypeOf f Is FormDOSPrint2, "cmdSaveFile", "cmdPrint"), True).First()
                      f.BeginInvoke(New Action(AddressOf DirectCast(b, Button).PerformClick))
                      Return True

@@ -61,13 +61,7 @@ Public Class JobDataTests
         End Using
         Dim wizard As Reflection.Assembly = GetType(jobWiz.member).Assembly
         wizard.GetType("jobWiz.modSettings").GetField("forceUSDataPath").SetValue(Nothing, data)
-        Dim rs As New ADODB.Recordset
-        rs.Fields.Append("NAME", ADODB.DataTypeEnum.adVarWChar, 50)
-        rs.Fields.Append("CITY", ADODB.DataTypeEnum.adVarWChar, 50)
-        rs.Open(, , ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        For Each name As String In {"Ann Lee", "Bob Ray", "Cy Young"}
-            rs.AddNew({"NAME", "CITY"}, {name, "Albany"})
-        Next
+        Dim rs As ADODB.Recordset = NameAnd("CITY", Enumerable.Repeat("Albany", 3))
         Try
             Assert.Equal(1, CInt(wizard.GetType("jobWiz.modGuessCode").GetMethod("FindUS_City").Invoke(Nothing, {rs, -1, 3L, 1})))
         Finally
