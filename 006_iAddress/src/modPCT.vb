@@ -761,8 +761,10 @@ Module modPCT
                         rstemp.Delete(AffectEnum.adAffectCurrent)
                         precLimit -= 1
                     End While
-                    ' PociCount now holds the limited count, which the reports read.
-                    p.PociCount = precLimit
+                    ' PociCount now holds the limited count, which the reports read. Like the
+                    ' unlimited count it still includes the suppressed rows, which the summary
+                    ' subtracts.
+                    p.PociCount = precLimit + p.SuppressRemovedCount
 
                     SetPBar(frmMain, frmPCT, Lt("Limiting the number of barcodes"), 100)
                 End If

@@ -8,6 +8,7 @@ Imports Xunit
 ''' The wait of the Canada Post targeting list (modPCT) for a suppression or seed selection whose query returns no rows:
 ''' nothing is sent, the batch list keeps only its empty first slot and no block comes back, and the wait is over.
 ''' And the postal-code list of a job in two chunks whose last reply is lost: that chunk is asked for again; and the seeds added to the list.
+''' And the pieces that the report of an export with a record limit and suppression counts.
 ''' </summary>
 Public Class PCTTests
 
@@ -57,6 +58,20 @@ Public Class PCTTests
                                        Function(url, form) If(url.EndsWith("OpenJob"), "1234*5678", "*0*1*K1A0B1|11111111111"), 0,
                                        Function(c) DoPCTExport(Nothing, Nothing, c, Path.Combine(folder, "list.txt"), Path.Combine(folder, "missing", "report.pdf")))
         Assert.NotEqual("", result)
+    End Sub
+
+    ''' <summary>An export limited to 2 records, of a list of 3 of which suppression removed 1: the report counts the 2 pieces left.</summary>
+    <Fact>
+    Public Sub ALimitedExportCountsTheSuppressedRowsOnce()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "pct" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        RunList({"'K1A0B1', '', 'A', '1', 'MAIN ST', 'C'"}, New PCTFormChoices With {.seedSelectNone = True, .limitResults = True, .limitResultsCount = 2},
+                Function(url, form) If(url.EndsWith("OpenJob"), "1234*5678", If(url.EndsWith("PCList"),
+                    "*0*1*K1A0B1|11111111111A+B+ON,22222222222A+B+ON,33333333333A+B+ON", "*0*1*K1A0B1|11111111111")), 0,
+                Function(c) DoPCTExport(Nothing, Nothing, c, Path.Combine(folder, "list.txt"), Path.Combine(folder, "report.pdf")))
+        Using doc = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(folder, "report.pdf"))
+            Assert.Matches("Total Printable Barcoded Pieces: *2\b", doc.GetPage(1).Text)
+        End Using
     End Sub
 
     ''' <summary>GetPOCIList for a job whose addlist holds rows (PC, RRNUMBER, addType, STREETNUMBER, STREETNAME, Valid), against a
