@@ -227,7 +227,7 @@ Module modDupesThreaded
         If (Not ContainsNumber(value1) AndAlso String.IsNullOrWhiteSpace(value2)) OrElse (Not ContainsNumber(value1) AndAlso IsUnitType(value2)) Then
             ' check if we have nothing but direction, street type or unit type
             Return True
-        ElseIf value2 = val2SuiteNumber AndAlso String.IsNullOrWhiteSpace(val1SuiteNumber) Then
+        ElseIf value2 = val2SuiteNumber AndAlso value2 <> "" AndAlso String.IsNullOrWhiteSpace(val1SuiteNumber) Then
             ' Check if we have an simple match of a number
             Return True
         ElseIf Not IsNumeric(value1) AndAlso Len(value1) > 4 AndAlso

@@ -73,6 +73,15 @@ Public Class AddressJobTests
         Assert.Equal(0, Rows("SELECT * FROM addlist WHERE Dupes > 0").Rows.Count)
     End Sub
 
+    ''' <summary>An address with a street number is no duplicate of the same street without one, neither having a suite.</summary>
+    <Fact>
+    Public Sub PriorityDupesStreetNumberMissingFromTheOtherIsNoDuplicate()
+        ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Ann Lee,Main St,Ottawa,ON,K1A 0B1")
+        Answering(Sub() DupeCheckThreaded(New DupeOptions With {.performPreCorrection = False}, Nothing, Nothing))
+
+        Assert.Equal(0, Rows("SELECT * FROM addlist WHERE Dupes > 0").Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub PriorityDupesCancelledPrioritiesAreNotKept()
         Dim main = ImportJob("Ann Lee,150 Main St,Ottawa,ON,K1A 0B1", "Bob Ray,12 King St,Halifax,NS,B3H 1A1")
