@@ -2347,9 +2347,9 @@ ErrHere:
             strSql &= "[Ncoa_Fname] TEXT(26) DEFAULT '', " &
               "[Ncoa_Mname] TEXT(4) DEFAULT '', " &
               "[Ncoa_Lname] TEXT(26) DEFAULT '', " &
-              "[Ncoa_Sfx] TEXT(3) DEFAULT '', " &
-              "[Ncoa_add1] TEXT(40) DEFAULT '', " &
-              "[Ncoa_add2] TEXT(40) DEFAULT '', " &
+              "[Ncoa_Sfx] TEXT(5) DEFAULT '', " &
+              "[Ncoa_add1] TEXT(65) DEFAULT '', " &
+              "[Ncoa_add2] TEXT(65) DEFAULT '', " &
               "[Ncoa_City] TEXT(40) DEFAULT '', " &
               "[Ncoa_Zip] TEXT(10) DEFAULT '', " &
               "[Ncoa_State] TEXT(2) DEFAULT '', " &
