@@ -1147,6 +1147,7 @@ Module modNCOAUS
 ' Reached on any runtime error in this function, such as a non-numeric id or a rejected insert.
 ' The record is counted as unmatchable and its id is named in the returned line.
 Err_Here:
+        If ncoaRS.EditMode <> EditModeEnum.adEditNone Then ncoaRS.CancelUpdate()
         unMatchable = unMatchable + 1
         Return LT("error matching record ") & iaddressID & System.Environment.NewLine
     End Function
@@ -1174,6 +1175,7 @@ Err_Here:
         Return String.Empty
 
 Err_herazil:
+        If ncoaRS.EditMode <> EditModeEnum.adEditNone Then ncoaRS.CancelUpdate()
         unmatch = unmatch + 1
         Return LT("error on nixie record ") & iaddressID & System.Environment.NewLine
 
