@@ -221,6 +221,7 @@ Module modImport
                 'Password Protected
                 If Automation_ON = True And iAddSettings.quietMode = True Then
                     IAddressMessage(Err, MessageType.mtFatal, Lt("This database is password protected."), Lt("Database Access Error"))
+                    Exit Function
                 End If
                 ' An empty entry, which is also what Cancel returns, exits with the default False.
                 ' The retry always opens as Access 2000.
