@@ -70,7 +70,7 @@ Public Class PCTTests
                     "*0*1*K1A0B1|11111111111A+B+ON,22222222222A+B+ON,33333333333A+B+ON", "*0*1*K1A0B1|11111111111")), 0,
                 Function(c) DoPCTExport(Nothing, Nothing, c, Path.Combine(folder, "list.txt"), Path.Combine(folder, "report.pdf")))
         Using doc = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(folder, "report.pdf"))
-            Assert.Matches("Total Printable Barcoded Pieces: *2\b", doc.GetPage(1).Text)
+            Assert.Matches("Total Printable Barcoded Pieces: *2(?!\d)", doc.GetPage(1).Text)
         End Using
     End Sub
 
